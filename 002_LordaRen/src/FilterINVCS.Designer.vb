@@ -1,0 +1,583 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
+Partial Class FilterINVCS
+#Region "Windows Form Designer generated code "
+	<System.Diagnostics.DebuggerNonUserCode()>
+	Public Sub New()
+		MyBase.New()
+		'This call is required by the Windows Form Designer.
+		InitializeComponent()
+	End Sub
+	'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()>
+    Protected Overloads Overrides Sub Dispose(ByVal Disposing As Boolean)
+        If Disposing Then
+            If Not components Is Nothing Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(Disposing)
+    End Sub
+	'Required by the Windows Form Designer
+	Private components As System.ComponentModel.IContainer
+	Public ToolTip1 As System.Windows.Forms.ToolTip
+    Public WithEvents ChkNoSales As System.Windows.Forms.CheckBox
+    Public WithEvents OptAll As System.Windows.Forms.RadioButton
+    Public WithEvents Frame9 As System.Windows.Forms.GroupBox
+    Public WithEvents ChkSpacing As System.Windows.Forms.CheckBox
+    Public WithEvents ChkPrintRight As System.Windows.Forms.CheckBox
+    Public WithEvents ChkNewPageGroup As System.Windows.Forms.CheckBox
+    Public WithEvents Frame4 As System.Windows.Forms.GroupBox
+    Public WithEvents OptSortSuppl As System.Windows.Forms.RadioButton
+    Public WithEvents OptSortItem As System.Windows.Forms.RadioButton
+    Public WithEvents OptSortGroup As System.Windows.Forms.RadioButton
+    Public WithEvents Frame8 As System.Windows.Forms.GroupBox
+    Public WithEvents Frame3 As System.Windows.Forms.GroupBox
+    Public WithEvents Command1 As System.Windows.Forms.Button
+    Public WithEvents Exit_Renamed As System.Windows.Forms.Button
+    Public WithEvents Frame2 As System.Windows.Forms.GroupBox
+    Public WithEvents OptSortCat3 As System.Windows.Forms.RadioButton
+    Public WithEvents OptSortCat2 As System.Windows.Forms.RadioButton
+    Public WithEvents OptSortCat1 As System.Windows.Forms.RadioButton
+    Public WithEvents FrameSort As System.Windows.Forms.GroupBox
+    Public WithEvents CmbList3 As System.Windows.Forms.ComboBox
+    Public WithEvents CmbList2 As System.Windows.Forms.ComboBox
+    Public WithEvents CmbList1 As System.Windows.Forms.ComboBox
+    Public WithEvents OptSelectNone As System.Windows.Forms.RadioButton
+    Public WithEvents Opt1 As System.Windows.Forms.RadioButton
+    Public WithEvents Opt2 As System.Windows.Forms.RadioButton
+    Public WithEvents Opt3 As System.Windows.Forms.RadioButton
+    Public WithEvents Frame6 As System.Windows.Forms.GroupBox
+    Public WithEvents LblList1 As System.Windows.Forms.Label
+    Public WithEvents LblList2 As System.Windows.Forms.Label
+    Public WithEvents LblList3 As System.Windows.Forms.Label
+    Public WithEvents Frame1 As System.Windows.Forms.GroupBox
+    Public WithEvents OptSortNone As System.Windows.Forms.RadioButton
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()>
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
+        Me.Frame3 = New System.Windows.Forms.GroupBox()
+        Me.Frame9 = New System.Windows.Forms.GroupBox()
+        Me.ChkNoSales = New System.Windows.Forms.CheckBox()
+        Me.OptAll = New System.Windows.Forms.RadioButton()
+        Me.Frame4 = New System.Windows.Forms.GroupBox()
+        Me.ChkSpacing = New System.Windows.Forms.CheckBox()
+        Me.ChkPrintRight = New System.Windows.Forms.CheckBox()
+        Me.ChkNewPageGroup = New System.Windows.Forms.CheckBox()
+        Me.Frame8 = New System.Windows.Forms.GroupBox()
+        Me.OptSortSuppl = New System.Windows.Forms.RadioButton()
+        Me.OptSortItem = New System.Windows.Forms.RadioButton()
+        Me.OptSortGroup = New System.Windows.Forms.RadioButton()
+        Me.Frame2 = New System.Windows.Forms.GroupBox()
+        Me.Command1 = New System.Windows.Forms.Button()
+        Me.Exit_Renamed = New System.Windows.Forms.Button()
+        Me.Frame1 = New System.Windows.Forms.GroupBox()
+        Me.FrameSort = New System.Windows.Forms.GroupBox()
+        Me.OptSortNone = New System.Windows.Forms.RadioButton()
+        Me.OptSortCat3 = New System.Windows.Forms.RadioButton()
+        Me.OptSortCat2 = New System.Windows.Forms.RadioButton()
+        Me.OptSortCat1 = New System.Windows.Forms.RadioButton()
+        Me.CmbList3 = New System.Windows.Forms.ComboBox()
+        Me.CmbList2 = New System.Windows.Forms.ComboBox()
+        Me.CmbList1 = New System.Windows.Forms.ComboBox()
+        Me.Frame6 = New System.Windows.Forms.GroupBox()
+        Me.OptSelectNone = New System.Windows.Forms.RadioButton()
+        Me.Opt1 = New System.Windows.Forms.RadioButton()
+        Me.Opt2 = New System.Windows.Forms.RadioButton()
+        Me.Opt3 = New System.Windows.Forms.RadioButton()
+        Me.LblList1 = New System.Windows.Forms.Label()
+        Me.LblList2 = New System.Windows.Forms.Label()
+        Me.LblList3 = New System.Windows.Forms.Label()
+        Me.Frame3.SuspendLayout()
+        Me.Frame9.SuspendLayout()
+        Me.Frame4.SuspendLayout()
+        Me.Frame8.SuspendLayout()
+        Me.Frame2.SuspendLayout()
+        Me.Frame1.SuspendLayout()
+        Me.FrameSort.SuspendLayout()
+        Me.Frame6.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'Frame3
+        '
+        Me.Frame3.BackColor = System.Drawing.SystemColors.Control
+        Me.Frame3.Controls.Add(Me.Frame9)
+        Me.Frame3.Controls.Add(Me.Frame4)
+        Me.Frame3.Controls.Add(Me.Frame8)
+        Me.Frame3.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.830189!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Frame3.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Frame3.Location = New System.Drawing.Point(53, 18)
+        Me.Frame3.Name = "Frame3"
+        Me.Frame3.Padding = New System.Windows.Forms.Padding(0)
+        Me.Frame3.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Frame3.Size = New System.Drawing.Size(660, 301)
+        Me.Frame3.TabIndex = 4
+        Me.Frame3.TabStop = False
+        Me.Frame3.Text = "Report Options"
+        '
+        'Frame9
+        '
+        Me.Frame9.BackColor = System.Drawing.SystemColors.Control
+        Me.Frame9.Controls.Add(Me.ChkNoSales)
+        Me.Frame9.Controls.Add(Me.OptAll)
+        Me.Frame9.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Frame9.Location = New System.Drawing.Point(41, 29)
+        Me.Frame9.Name = "Frame9"
+        Me.Frame9.Padding = New System.Windows.Forms.Padding(0)
+        Me.Frame9.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Frame9.Size = New System.Drawing.Size(577, 77)
+        Me.Frame9.TabIndex = 30
+        Me.Frame9.TabStop = False
+        Me.Frame9.Text = "Item Type"
+        '
+        'ChkNoSales
+        '
+        Me.ChkNoSales.BackColor = System.Drawing.SystemColors.Control
+        Me.ChkNoSales.Cursor = System.Windows.Forms.Cursors.Default
+        Me.ChkNoSales.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.ChkNoSales.Location = New System.Drawing.Point(343, 28)
+        Me.ChkNoSales.Name = "ChkNoSales"
+        Me.ChkNoSales.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.ChkNoSales.Size = New System.Drawing.Size(202, 28)
+        Me.ChkNoSales.TabIndex = 36
+        Me.ChkNoSales.Text = "Include Items with no sales"
+        Me.ChkNoSales.UseVisualStyleBackColor = False
+        '
+        'OptAll
+        '
+        Me.OptAll.BackColor = System.Drawing.SystemColors.Control
+        Me.OptAll.Cursor = System.Windows.Forms.Cursors.Default
+        Me.OptAll.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.OptAll.Location = New System.Drawing.Point(79, 27)
+        Me.OptAll.Name = "OptAll"
+        Me.OptAll.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.OptAll.Size = New System.Drawing.Size(161, 28)
+        Me.OptAll.TabIndex = 33
+        Me.OptAll.TabStop = True
+        Me.OptAll.Text = "All Items"
+        Me.OptAll.UseVisualStyleBackColor = False
+        '
+        'Frame4
+        '
+        Me.Frame4.BackColor = System.Drawing.SystemColors.Control
+        Me.Frame4.Controls.Add(Me.ChkSpacing)
+        Me.Frame4.Controls.Add(Me.ChkPrintRight)
+        Me.Frame4.Controls.Add(Me.ChkNewPageGroup)
+        Me.Frame4.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Frame4.Location = New System.Drawing.Point(343, 128)
+        Me.Frame4.Name = "Frame4"
+        Me.Frame4.Padding = New System.Windows.Forms.Padding(0)
+        Me.Frame4.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Frame4.Size = New System.Drawing.Size(275, 139)
+        Me.Frame4.TabIndex = 23
+        Me.Frame4.TabStop = False
+        Me.Frame4.Text = "Print Options"
+        '
+        'ChkSpacing
+        '
+        Me.ChkSpacing.BackColor = System.Drawing.SystemColors.Control
+        Me.ChkSpacing.Cursor = System.Windows.Forms.Cursors.Default
+        Me.ChkSpacing.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.ChkSpacing.Location = New System.Drawing.Point(36, 98)
+        Me.ChkSpacing.Name = "ChkSpacing"
+        Me.ChkSpacing.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.ChkSpacing.Size = New System.Drawing.Size(196, 28)
+        Me.ChkSpacing.TabIndex = 35
+        Me.ChkSpacing.Text = "Print double spacing"
+        Me.ChkSpacing.UseVisualStyleBackColor = False
+        '
+        'ChkPrintRight
+        '
+        Me.ChkPrintRight.BackColor = System.Drawing.SystemColors.Control
+        Me.ChkPrintRight.Cursor = System.Windows.Forms.Cursors.Default
+        Me.ChkPrintRight.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.ChkPrintRight.Location = New System.Drawing.Point(36, 62)
+        Me.ChkPrintRight.Name = "ChkPrintRight"
+        Me.ChkPrintRight.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.ChkPrintRight.Size = New System.Drawing.Size(196, 28)
+        Me.ChkPrintRight.TabIndex = 26
+        Me.ChkPrintRight.Text = "Print Item on the right"
+        Me.ChkPrintRight.UseVisualStyleBackColor = False
+        '
+        'ChkNewPageGroup
+        '
+        Me.ChkNewPageGroup.BackColor = System.Drawing.SystemColors.Control
+        Me.ChkNewPageGroup.Cursor = System.Windows.Forms.Cursors.Default
+        Me.ChkNewPageGroup.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.ChkNewPageGroup.Location = New System.Drawing.Point(36, 27)
+        Me.ChkNewPageGroup.Name = "ChkNewPageGroup"
+        Me.ChkNewPageGroup.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.ChkNewPageGroup.Size = New System.Drawing.Size(196, 28)
+        Me.ChkNewPageGroup.TabIndex = 25
+        Me.ChkNewPageGroup.Text = "New page for each Group"
+        Me.ChkNewPageGroup.UseVisualStyleBackColor = False
+        '
+        'Frame8
+        '
+        Me.Frame8.BackColor = System.Drawing.SystemColors.Control
+        Me.Frame8.Controls.Add(Me.OptSortSuppl)
+        Me.Frame8.Controls.Add(Me.OptSortItem)
+        Me.Frame8.Controls.Add(Me.OptSortGroup)
+        Me.Frame8.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Frame8.Location = New System.Drawing.Point(36, 124)
+        Me.Frame8.Name = "Frame8"
+        Me.Frame8.Padding = New System.Windows.Forms.Padding(0)
+        Me.Frame8.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Frame8.Size = New System.Drawing.Size(240, 143)
+        Me.Frame8.TabIndex = 19
+        Me.Frame8.TabStop = False
+        Me.Frame8.Text = "Sorting"
+        '
+        'OptSortSuppl
+        '
+        Me.OptSortSuppl.BackColor = System.Drawing.SystemColors.Control
+        Me.OptSortSuppl.Cursor = System.Windows.Forms.Cursors.Default
+        Me.OptSortSuppl.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.OptSortSuppl.Location = New System.Drawing.Point(36, 98)
+        Me.OptSortSuppl.Name = "OptSortSuppl"
+        Me.OptSortSuppl.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.OptSortSuppl.Size = New System.Drawing.Size(152, 28)
+        Me.OptSortSuppl.TabIndex = 34
+        Me.OptSortSuppl.TabStop = True
+        Me.OptSortSuppl.Text = "Sort by Supplier"
+        Me.OptSortSuppl.UseVisualStyleBackColor = False
+        '
+        'OptSortItem
+        '
+        Me.OptSortItem.BackColor = System.Drawing.SystemColors.Control
+        Me.OptSortItem.Cursor = System.Windows.Forms.Cursors.Default
+        Me.OptSortItem.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.OptSortItem.Location = New System.Drawing.Point(36, 27)
+        Me.OptSortItem.Name = "OptSortItem"
+        Me.OptSortItem.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.OptSortItem.Size = New System.Drawing.Size(152, 28)
+        Me.OptSortItem.TabIndex = 21
+        Me.OptSortItem.TabStop = True
+        Me.OptSortItem.Text = "Sort by Item"
+        Me.OptSortItem.UseVisualStyleBackColor = False
+        '
+        'OptSortGroup
+        '
+        Me.OptSortGroup.BackColor = System.Drawing.SystemColors.Control
+        Me.OptSortGroup.Cursor = System.Windows.Forms.Cursors.Default
+        Me.OptSortGroup.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.OptSortGroup.Location = New System.Drawing.Point(36, 62)
+        Me.OptSortGroup.Name = "OptSortGroup"
+        Me.OptSortGroup.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.OptSortGroup.Size = New System.Drawing.Size(152, 28)
+        Me.OptSortGroup.TabIndex = 20
+        Me.OptSortGroup.TabStop = True
+        Me.OptSortGroup.Text = "Sort by Item Group"
+        Me.OptSortGroup.UseVisualStyleBackColor = False
+        '
+        'Frame2
+        '
+        Me.Frame2.BackColor = System.Drawing.SystemColors.Control
+        Me.Frame2.Controls.Add(Me.Command1)
+        Me.Frame2.Controls.Add(Me.Exit_Renamed)
+        Me.Frame2.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.830189!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Frame2.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Frame2.Location = New System.Drawing.Point(54, 578)
+        Me.Frame2.Name = "Frame2"
+        Me.Frame2.Padding = New System.Windows.Forms.Padding(0)
+        Me.Frame2.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Frame2.Size = New System.Drawing.Size(659, 72)
+        Me.Frame2.TabIndex = 1
+        Me.Frame2.TabStop = False
+        '
+        'Command1
+        '
+        Me.Command1.BackColor = System.Drawing.SystemColors.Control
+        Me.Command1.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Command1.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.Command1.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Command1.Location = New System.Drawing.Point(80, 27)
+        Me.Command1.Name = "Command1"
+        Me.Command1.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Command1.Size = New System.Drawing.Size(89, 28)
+        Me.Command1.TabIndex = 3
+        Me.Command1.Text = "Cancel"
+        Me.Command1.UseVisualStyleBackColor = False
+        '
+        'Exit_Renamed
+        '
+        Me.Exit_Renamed.BackColor = System.Drawing.SystemColors.Control
+        Me.Exit_Renamed.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Exit_Renamed.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Exit_Renamed.Location = New System.Drawing.Point(509, 26)
+        Me.Exit_Renamed.Name = "Exit_Renamed"
+        Me.Exit_Renamed.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Exit_Renamed.Size = New System.Drawing.Size(89, 28)
+        Me.Exit_Renamed.TabIndex = 2
+        Me.Exit_Renamed.Text = "&OK"
+        Me.Exit_Renamed.UseVisualStyleBackColor = False
+        '
+        'Frame1
+        '
+        Me.Frame1.BackColor = System.Drawing.SystemColors.Control
+        Me.Frame1.Controls.Add(Me.FrameSort)
+        Me.Frame1.Controls.Add(Me.CmbList3)
+        Me.Frame1.Controls.Add(Me.CmbList2)
+        Me.Frame1.Controls.Add(Me.CmbList1)
+        Me.Frame1.Controls.Add(Me.Frame6)
+        Me.Frame1.Controls.Add(Me.LblList1)
+        Me.Frame1.Controls.Add(Me.LblList2)
+        Me.Frame1.Controls.Add(Me.LblList3)
+        Me.Frame1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.830189!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Frame1.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Frame1.Location = New System.Drawing.Point(53, 337)
+        Me.Frame1.Name = "Frame1"
+        Me.Frame1.Padding = New System.Windows.Forms.Padding(0)
+        Me.Frame1.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Frame1.Size = New System.Drawing.Size(660, 231)
+        Me.Frame1.TabIndex = 0
+        Me.Frame1.TabStop = False
+        Me.Frame1.Text = "Item Filters"
+        '
+        'FrameSort
+        '
+        Me.FrameSort.BackColor = System.Drawing.SystemColors.Control
+        Me.FrameSort.Controls.Add(Me.OptSortNone)
+        Me.FrameSort.Controls.Add(Me.OptSortCat3)
+        Me.FrameSort.Controls.Add(Me.OptSortCat2)
+        Me.FrameSort.Controls.Add(Me.OptSortCat1)
+        Me.FrameSort.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.FrameSort.Location = New System.Drawing.Point(532, 36)
+        Me.FrameSort.Name = "FrameSort"
+        Me.FrameSort.Padding = New System.Windows.Forms.Padding(0)
+        Me.FrameSort.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.FrameSort.Size = New System.Drawing.Size(67, 178)
+        Me.FrameSort.TabIndex = 15
+        Me.FrameSort.TabStop = False
+        Me.FrameSort.Text = "Sort by"
+        '
+        'OptSortNone
+        '
+        Me.OptSortNone.BackColor = System.Drawing.SystemColors.Control
+        Me.OptSortNone.Cursor = System.Windows.Forms.Cursors.Default
+        Me.OptSortNone.Enabled = False
+        Me.OptSortNone.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.OptSortNone.Location = New System.Drawing.Point(21, 142)
+        Me.OptSortNone.Name = "OptSortNone"
+        Me.OptSortNone.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.OptSortNone.Size = New System.Drawing.Size(19, 28)
+        Me.OptSortNone.TabIndex = 19
+        Me.OptSortNone.TabStop = True
+        Me.OptSortNone.UseVisualStyleBackColor = False
+        '
+        'OptSortCat3
+        '
+        Me.OptSortCat3.BackColor = System.Drawing.SystemColors.Control
+        Me.OptSortCat3.Cursor = System.Windows.Forms.Cursors.Default
+        Me.OptSortCat3.Enabled = False
+        Me.OptSortCat3.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.OptSortCat3.Location = New System.Drawing.Point(21, 104)
+        Me.OptSortCat3.Name = "OptSortCat3"
+        Me.OptSortCat3.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.OptSortCat3.Size = New System.Drawing.Size(19, 28)
+        Me.OptSortCat3.TabIndex = 18
+        Me.OptSortCat3.TabStop = True
+        Me.OptSortCat3.UseVisualStyleBackColor = False
+        '
+        'OptSortCat2
+        '
+        Me.OptSortCat2.BackColor = System.Drawing.SystemColors.Control
+        Me.OptSortCat2.Cursor = System.Windows.Forms.Cursors.Default
+        Me.OptSortCat2.Enabled = False
+        Me.OptSortCat2.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.OptSortCat2.Location = New System.Drawing.Point(21, 68)
+        Me.OptSortCat2.Name = "OptSortCat2"
+        Me.OptSortCat2.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.OptSortCat2.Size = New System.Drawing.Size(19, 28)
+        Me.OptSortCat2.TabIndex = 17
+        Me.OptSortCat2.TabStop = True
+        Me.OptSortCat2.UseVisualStyleBackColor = False
+        '
+        'OptSortCat1
+        '
+        Me.OptSortCat1.BackColor = System.Drawing.SystemColors.Control
+        Me.OptSortCat1.Cursor = System.Windows.Forms.Cursors.Default
+        Me.OptSortCat1.Enabled = False
+        Me.OptSortCat1.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.OptSortCat1.Location = New System.Drawing.Point(21, 33)
+        Me.OptSortCat1.Name = "OptSortCat1"
+        Me.OptSortCat1.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.OptSortCat1.Size = New System.Drawing.Size(19, 28)
+        Me.OptSortCat1.TabIndex = 16
+        Me.OptSortCat1.TabStop = True
+        Me.OptSortCat1.UseVisualStyleBackColor = False
+        '
+        'CmbList3
+        '
+        Me.CmbList3.BackColor = System.Drawing.SystemColors.Window
+        Me.CmbList3.Cursor = System.Windows.Forms.Cursors.Default
+        Me.CmbList3.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.CmbList3.Location = New System.Drawing.Point(293, 142)
+        Me.CmbList3.Name = "CmbList3"
+        Me.CmbList3.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.CmbList3.Size = New System.Drawing.Size(214, 23)
+        Me.CmbList3.Sorted = True
+        Me.CmbList3.TabIndex = 11
+        '
+        'CmbList2
+        '
+        Me.CmbList2.BackColor = System.Drawing.SystemColors.Window
+        Me.CmbList2.Cursor = System.Windows.Forms.Cursors.Default
+        Me.CmbList2.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.CmbList2.Location = New System.Drawing.Point(293, 106)
+        Me.CmbList2.Name = "CmbList2"
+        Me.CmbList2.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.CmbList2.Size = New System.Drawing.Size(214, 23)
+        Me.CmbList2.Sorted = True
+        Me.CmbList2.TabIndex = 10
+        '
+        'CmbList1
+        '
+        Me.CmbList1.BackColor = System.Drawing.SystemColors.Window
+        Me.CmbList1.Cursor = System.Windows.Forms.Cursors.Default
+        Me.CmbList1.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.CmbList1.Location = New System.Drawing.Point(293, 71)
+        Me.CmbList1.Name = "CmbList1"
+        Me.CmbList1.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.CmbList1.Size = New System.Drawing.Size(214, 23)
+        Me.CmbList1.Sorted = True
+        Me.CmbList1.TabIndex = 9
+        '
+        'Frame6
+        '
+        Me.Frame6.BackColor = System.Drawing.SystemColors.Control
+        Me.Frame6.Controls.Add(Me.OptSelectNone)
+        Me.Frame6.Controls.Add(Me.Opt1)
+        Me.Frame6.Controls.Add(Me.Opt2)
+        Me.Frame6.Controls.Add(Me.Opt3)
+        Me.Frame6.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Frame6.Location = New System.Drawing.Point(214, 36)
+        Me.Frame6.Name = "Frame6"
+        Me.Frame6.Padding = New System.Windows.Forms.Padding(0)
+        Me.Frame6.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Frame6.Size = New System.Drawing.Size(62, 178)
+        Me.Frame6.TabIndex = 5
+        Me.Frame6.TabStop = False
+        Me.Frame6.Text = "Select"
+        '
+        'OptSelectNone
+        '
+        Me.OptSelectNone.BackColor = System.Drawing.SystemColors.Control
+        Me.OptSelectNone.Cursor = System.Windows.Forms.Cursors.Default
+        Me.OptSelectNone.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.OptSelectNone.Location = New System.Drawing.Point(21, 142)
+        Me.OptSelectNone.Name = "OptSelectNone"
+        Me.OptSelectNone.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.OptSelectNone.Size = New System.Drawing.Size(19, 28)
+        Me.OptSelectNone.TabIndex = 22
+        Me.OptSelectNone.TabStop = True
+        Me.OptSelectNone.UseVisualStyleBackColor = False
+        '
+        'Opt1
+        '
+        Me.Opt1.BackColor = System.Drawing.SystemColors.Control
+        Me.Opt1.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Opt1.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Opt1.Location = New System.Drawing.Point(21, 33)
+        Me.Opt1.Name = "Opt1"
+        Me.Opt1.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Opt1.Size = New System.Drawing.Size(19, 28)
+        Me.Opt1.TabIndex = 8
+        Me.Opt1.TabStop = True
+        Me.Opt1.UseVisualStyleBackColor = False
+        '
+        'Opt2
+        '
+        Me.Opt2.BackColor = System.Drawing.SystemColors.Control
+        Me.Opt2.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Opt2.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Opt2.Location = New System.Drawing.Point(21, 70)
+        Me.Opt2.Name = "Opt2"
+        Me.Opt2.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Opt2.Size = New System.Drawing.Size(19, 28)
+        Me.Opt2.TabIndex = 7
+        Me.Opt2.TabStop = True
+        Me.Opt2.UseVisualStyleBackColor = False
+        '
+        'Opt3
+        '
+        Me.Opt3.BackColor = System.Drawing.SystemColors.Control
+        Me.Opt3.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Opt3.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Opt3.Location = New System.Drawing.Point(21, 104)
+        Me.Opt3.Name = "Opt3"
+        Me.Opt3.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Opt3.Size = New System.Drawing.Size(19, 28)
+        Me.Opt3.TabIndex = 6
+        Me.Opt3.TabStop = True
+        Me.Opt3.UseVisualStyleBackColor = False
+        '
+        'LblList1
+        '
+        Me.LblList1.BackColor = System.Drawing.SystemColors.Control
+        Me.LblList1.Cursor = System.Windows.Forms.Cursors.Default
+        Me.LblList1.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.LblList1.Location = New System.Drawing.Point(38, 71)
+        Me.LblList1.Name = "LblList1"
+        Me.LblList1.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.LblList1.Size = New System.Drawing.Size(148, 20)
+        Me.LblList1.TabIndex = 14
+        '
+        'LblList2
+        '
+        Me.LblList2.BackColor = System.Drawing.SystemColors.Control
+        Me.LblList2.Cursor = System.Windows.Forms.Cursors.Default
+        Me.LblList2.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.LblList2.Location = New System.Drawing.Point(38, 110)
+        Me.LblList2.Name = "LblList2"
+        Me.LblList2.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.LblList2.Size = New System.Drawing.Size(148, 20)
+        Me.LblList2.TabIndex = 13
+        '
+        'LblList3
+        '
+        Me.LblList3.BackColor = System.Drawing.SystemColors.Control
+        Me.LblList3.Cursor = System.Windows.Forms.Cursors.Default
+        Me.LblList3.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.LblList3.Location = New System.Drawing.Point(38, 146)
+        Me.LblList3.Name = "LblList3"
+        Me.LblList3.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.LblList3.Size = New System.Drawing.Size(148, 20)
+        Me.LblList3.TabIndex = 12
+        '
+        'FilterINVCS
+        '
+        Me.AcceptButton = Me.Exit_Renamed
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.BackColor = System.Drawing.SystemColors.Control
+        Me.CancelButton = Me.Command1
+        Me.ClientSize = New System.Drawing.Size(745, 672)
+        Me.ControlBox = False
+        Me.Controls.Add(Me.Frame3)
+        Me.Controls.Add(Me.Frame2)
+        Me.Controls.Add(Me.Frame1)
+        Me.Cursor = System.Windows.Forms.Cursors.Default
+        Me.KeyPreview = True
+        Me.Location = New System.Drawing.Point(5, 26)
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "FilterINVCS"
+        Me.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "Inventory Status Options"
+        Me.Frame3.ResumeLayout(False)
+        Me.Frame9.ResumeLayout(False)
+        Me.Frame4.ResumeLayout(False)
+        Me.Frame8.ResumeLayout(False)
+        Me.Frame2.ResumeLayout(False)
+        Me.Frame1.ResumeLayout(False)
+        Me.FrameSort.ResumeLayout(False)
+        Me.Frame6.ResumeLayout(False)
+        Me.ResumeLayout(False)
+    End Sub
+#End Region 
+End Class

@@ -1,0 +1,55 @@
+Partial Class Main_Form
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents ToolTip1 As ToolTip
+    Public WithEvents MnuRptSPSalesItem As ToolStripMenuItem
+    Public WithEvents MnuRptSPCustomer As ToolStripMenuItem
+    Public WithEvents MnuRptSPHdg As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuRptSPSummary As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuRptSPSalesUnits As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuHelp As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents Help As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuDiag As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuAbout As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuToolLoanCalc As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents CdlPrint As PrintDialog
+    Public WithEvents Frame3 As GroupBox
+    Public WithEvents CmdExit As System.Windows.Forms.Button
+    Public WithEvents Frame2 As GroupBox
+    Public WithEvents LblUser As Label
+    Public WithEvents Command2 As System.Windows.Forms.Button
+    Public WithEvents CmdReports As System.Windows.Forms.Button
+    Public WithEvents Command1 As System.Windows.Forms.Button
+    Public WithEvents Frame1 As GroupBox
+    Public WithEvents MnuToolsRawData As ToolStripMenuItem
+    Public WithEvents MnuRptOtherHdg As ToolStripMenuItem
+    Public WithEvents MnuSearches As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuSearchFindDescr As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuSearchChkGST As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuSearchJobSearch As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuSearchCategory As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuToolInterest As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuToolConversions As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuTools As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuRptOtherCDList As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuRptCustHdg As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuRptCustDetail As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuRptBudgetForeCastTA As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuRptBudgetFCastCats As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuRptBudgetForeCast As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuRptBudgetFCastJobs As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuRptGLDetail As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuRptGLHdg As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuRptGLTradAc As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuRptBudgetCompLScape As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents Setup As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuCompInfo As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuMyobFile As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuPrefs As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuReg As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuUser As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuRptBudgetCompJobsPL As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuExit As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuPrintSetup As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MainMenu1 As MenuStrip
+End Class

@@ -1,0 +1,52 @@
+Partial Class Main_Form
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents MnuFile As Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuFileOpen As Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuReports As Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuRptBudgetHdg As Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuRptBudgetCompCatPL As Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuRptInvHdg As Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuRptInventoryST As Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuRptInventorySO As Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuRptPurchHdg As Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuRptPurchSumm As Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuRptJobHdg As Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuRptJobBgtCompPL As Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuRptJobBgFCast As Windows.Forms.ToolStripMenuItem
+    Public WithEvents MnuRptJobPLJobMP As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuRptJobPLJob As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuRptJobComp As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuRptSPCommission As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuRptInventoryCompSum As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuRptGLConsBS As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuRptGLConsPL As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PayrollReportsToolStripMenuItem As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuPayTS As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StatusBar1 As Windows.Forms.StatusBar
+    Friend WithEvents StatusBarPanel1 As Windows.Forms.StatusBarPanel
+    Friend WithEvents StatusBarPanel2 As Windows.Forms.StatusBarPanel
+    Friend WithEvents StatusBarPanel3 As Windows.Forms.StatusBarPanel
+    Friend WithEvents StatusBarPanel4 As Windows.Forms.StatusBarPanel
+    Friend WithEvents HelpProvider1 As Windows.Forms.HelpProvider
+    Friend WithEvents Timer1 As Windows.Forms.Timer
+    Friend WithEvents MnuRptJobRslts As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuRptSPCust As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuRptSPSalesItemGroups As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuRptJobOrders As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuRptBudgetCompJobsOrd As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuToolsMail As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuToolsValidate As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuRptInvStkAlert As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TimeBillingToolStripMenuItem As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuRptTBJob As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuRptOtherTBInvSum As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuRptBgtCompPT As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuRptJobAlert As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CategoryReportsToolStripMenuItem As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuCatgyPL As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuCatgyPLMulti As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuCatgyBgtComp As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuCatgyBgtFcst As Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SalespersonSalesMonthlyToolStripMenuItem As Windows.Forms.ToolStripMenuItem
+End Class
