@@ -453,7 +453,7 @@ Partial Module AllCommonStuff
 
         'New Dotnet framework code
         AutoColor = System.Drawing.Color.LightBlue
-        LockTest = 0
+        RegNbr.LockTest = 0
 
         'N.B. All of the Registration reading and decrypting has been moved to
         'function RegistrationRead 

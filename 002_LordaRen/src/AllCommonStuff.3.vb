@@ -6,7 +6,6 @@ Imports MYOB.AccountRight.SDK.Services
 
 Partial Module AllCommonStuff
 
-    Public Const HH_HELP_CONTEXT As Integer = 15 'display topic in Data
 
     ''' <summary>
     ''' Id: Module_Main.LoadReportTitles

@@ -4,7 +4,7 @@ Imports MYOB.AccountRight.SDK
 Imports MYOB.AccountRight.SDK.Contracts
 Imports MYOB.AccountRight.SDK.Services
 
-Module DataTransfer
+Partial Module DataTransfer
 
     ''' <summary>
     ''' Location and linked control accounts of one company file. Company holds the one currently in
@@ -28,7 +28,6 @@ Module DataTransfer
 
     Public UserUID As String
     Public UserLogin As String
-    Public UserName As String
     Public UserType As String
     Public UserDateFormat As String
     Public UserDatePresentation As String
@@ -45,47 +44,14 @@ Module DataTransfer
     Public Printer_RightMargin As Long
     Public Printer_TopMargin As Long
 
-    ''' <summary>
-    ''' Staging record for one account read from the company file. Ac is overwritten for each
-    ''' account, then its fields are copied into the Ac* arrays at the next free subscript.
-    ''' </summary>
-    Public Structure cAccount
-        Public UID As String
-        Public Code As String
-        Public Name As String
-        Public Type As String
-        Public SubType As String
-        Public Level As Short
-        Public ParentID As Integer
-        Public ParentCode As String
-        Public ClassType As String 'Capital Name Assignment
-        Public PrintMethod As String
-        Public AcExchID As Integer
-    End Structure
     'New code to save Lkup_Accounts for Multi Company Version
-    Public Ac As cAccount
 
-    ''' <summary>
-    ''' The Ac* arrays are parallel and share one subscript per account. Loops run from 1, so
-    ''' element 0 is left unused. Any resize must be applied to every array that is read with the
-    ''' same subscript, or the entries stop lining up.
-    ''' </summary>
-    Public AcUID() As String
 
-    Public AcCode() As String
     'string so always > ""
-    Public AcName() As String
     Public AcNameUC() As String
-    Public AcType() As String
-    Public AcSubType() As String
-    Public AcLevel() As Short
-    Public AcClassType() As String 'Capital Name Assignment
-    Public AcParentCode() As String
     Public AcGroupCode() As String
     'GST
-    Public AcGSTCode() As String
     Public AcDeleted() As String
-    Public AcOpBal() As Decimal
     Public AcCreditTermDays() As Short
 
     Public AcLinkGroup As Short
@@ -107,70 +73,24 @@ Module DataTransfer
     End Structure
     Public Cy As cCurrencyFile
     Public GSTCodes As Short
-    Public MaxCurrencySub As Short
 
     'Bank Reports
     Public BCode() As String
     Public BRef() As String
     Public BPaymnt() As String
     Public BDesc() As String
-    Public BX As W_Stmt
 
-    ''' <summary>
-    ''' Maps a report row to an account subscript in the Ac* arrays. A value of 0 means the row has
-    ''' no account yet.
-    ''' </summary>
-    Public RptAcSub() As Short
-    ''' <summary>
-    ''' Indexed (month, report row). The first index is the calendar month 1 to 12 taken from the
-    ''' transaction date, not the column position in the report, and index 0 is not used. The second
-    ''' index is a report row, mapped to an account through RptAcSub.
-    ''' </summary>
-    Public RptAct12Mths(,) As Decimal
-    ''' <summary>
-    ''' Same layout as RptAct12Mths, holding budget figures per calendar month and report row.
-    ''' </summary>
-    Public RptBgt12Mths(,) As Decimal
 
-    Public AryAcSub() As Short
     Public AcCodeAdded() As Boolean
 
     'Percent column now added to financial statements
     'Arrays used to hold the base information
-    Public RptBgtTot() As Decimal
-    Public RptLastMth() As Decimal
-    Public RptLastYtd() As Decimal
-    Public RptLastAnn() As Decimal
-    Public RptActPd() As Decimal
-    Public RptActYtd() As Decimal
-    Public RptBgtPd() As Decimal
-    Public RptBgtYtd() As Decimal
 
     'cash basis actuals now stored in array
-    Public AryRef() As String
-    Public ArySrc() As String
-    Public AryAcSrcID() As String 'Transaction AccountID
-    Public AryDate() As String
-    Public AryInvAmt() As Decimal
-    Public AryAmtAlloc() As Decimal
-    Public AryGSTAmt() As Decimal
-    Public AryGSTCode() As String
-    Public AryCatgyUID() As String
-    Public AryJobUID() As String
-    Public AryIsCredit() As String
-    Public AryAmtPaid() As Decimal
-    Public AryDatePaid() As String
-    Public AryPrePeriod() As Decimal
     Public AryTranType() As String
-    Public AryMemo() As String
-    Public AryLineMemo() As String
-    Public AryExchAcCode() As String
-    Public AryJobCode() As String
-    Public AryTaxReportingMthd() As String
     Public AryInventoryItemUID() As String
 
     'Selected entries of the tick box lists
-    Public AryTBItemSelected() As Short
 
 
     'Order modules created and processed in
@@ -302,19 +222,5 @@ Module DataTransfer
     Public TotMapAcs As Integer
     Public FirstColumn As Integer
 
-    'List entry holding a display text and its index
-    Public Class CLstItem
-        Public ItemText As String
-        Public ItemData As Integer
-
-        Public Sub New(ByVal sText As String, ByVal iData As Integer)
-            ItemText = sText
-            ItemData = iData
-        End Sub
-
-        Public Overrides Function ToString() As String
-            Return ItemText
-        End Function
-    End Class
 
 End Module

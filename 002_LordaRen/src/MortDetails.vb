@@ -256,7 +256,7 @@ Friend Class MortDetails
                         InstlmtInt = (CrtLoan * (CrtRate / 100)) / BasePmts
                         ' Rounds to the cent with halves going away from zero, so negative values
                         ' round the same way as positive ones.
-                        InstlmtInt = Sgn(InstlmtInt) * Int(Math.Abs(InstlmtInt * 100) + 0.5) / 100
+                        InstlmtInt = Math.Sign(InstlmtInt) * Int(Math.Abs(InstlmtInt * 100) + 0.5) / 100
                         Flag = False
                     End If
                     If (BaseCalcs * CMonth) < BasePmts Then
@@ -276,7 +276,7 @@ Friend Class MortDetails
                             Else
                                 LoanInt = LoanInt - (InstlmtAmt - (InstlmtInt * (BasePmts / BaseCalcs)))
                                 InstlmtInt = LoanInt * (CrtRate / 100) / BasePmts
-                                InstlmtInt = Sgn(InstlmtInt) * Int(Math.Abs(InstlmtInt * 100) + 0.5) / 100
+                                InstlmtInt = Math.Sign(InstlmtInt) * Int(Math.Abs(InstlmtInt * 100) + 0.5) / 100
                             End If
                         End If
                     Else

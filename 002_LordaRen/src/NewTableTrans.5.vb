@@ -1,7 +1,6 @@
 Partial Module NewTableTrans
 
-    Private TranInc_ItemUID() As String, TranInc_Code() As String, TranInc_Amt() As Decimal, TranInc_AmtForeign() As Decimal,
-        TranInc_GSTAmt() As Decimal, TranInc_GSTAmtForeign() As Decimal, TranInc_TaxCode() As String
+    Private TranInc_ItemUID() As String
 
     Public Sub NT_Get_ItemAccounts(ByRef sCrtItemUID As String, ByRef InvItemUID() As String,
                                    ByRef XInventoryAcCode As String, ByRef XIncomeAcCode As String,

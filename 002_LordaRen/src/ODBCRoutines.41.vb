@@ -152,7 +152,7 @@ Partial Module ODBCRoutines
                     CurrencyIsLocal = True
                     XExchRate = 1
                 End If
-                BaseCurrency = ECurrency.Kiwi
+                BaseCurrency = ECurrency.NZD
                 sCrtBaseCode = "NZD"
             End If
             If UserCountry = "AUS" Then
@@ -160,24 +160,24 @@ Partial Module ODBCRoutines
                     CurrencyIsLocal = True
                     XExchRate = 1
                 End If
-                BaseCurrency = ECurrency.Aussie
+                BaseCurrency = ECurrency.AUD
                 sCrtBaseCode = "AUD"
             End If
             ' Codes not listed here leave RequestedCurrency at its previous value.
-            If sCrtForeignCode = "AUD" Then RequestedCurrency = ECurrency.Aussie
-            If sCrtForeignCode = "CAD" Then RequestedCurrency = ECurrency.Canadian
-            If sCrtForeignCode = "CHF" Then RequestedCurrency = ECurrency.Swiss
-            If sCrtForeignCode = "CNY" Then RequestedCurrency = ECurrency.Yuan
-            If sCrtForeignCode = "EUR" Then RequestedCurrency = ECurrency.Euro
-            If sCrtForeignCode = "FJD" Then RequestedCurrency = ECurrency.Fijian
-            If sCrtForeignCode = "GBP" Then RequestedCurrency = ECurrency.Stirling
-            If sCrtForeignCode = "HKD" Then RequestedCurrency = ECurrency.HongKong
-            If sCrtForeignCode = "JPY" Then RequestedCurrency = ECurrency.Yen
-            If sCrtForeignCode = "NZD" Then RequestedCurrency = ECurrency.Kiwi
-            If sCrtForeignCode = "SGD" Then RequestedCurrency = ECurrency.Singaporean
-            If sCrtForeignCode = "USD" Then RequestedCurrency = ECurrency.USDollar
-            If sCrtForeignCode = "VND" Then RequestedCurrency = ECurrency.Viet
-            If sCrtForeignCode = "WST" Then RequestedCurrency = ECurrency.Samoa
+            If sCrtForeignCode = "AUD" Then RequestedCurrency = ECurrency.AUD
+            If sCrtForeignCode = "CAD" Then RequestedCurrency = ECurrency.CAD
+            If sCrtForeignCode = "CHF" Then RequestedCurrency = ECurrency.CHF
+            If sCrtForeignCode = "CNY" Then RequestedCurrency = ECurrency.CNY
+            If sCrtForeignCode = "EUR" Then RequestedCurrency = ECurrency.EUR
+            If sCrtForeignCode = "FJD" Then RequestedCurrency = ECurrency.FJD
+            If sCrtForeignCode = "GBP" Then RequestedCurrency = ECurrency.GBP
+            If sCrtForeignCode = "HKD" Then RequestedCurrency = ECurrency.HKD
+            If sCrtForeignCode = "JPY" Then RequestedCurrency = ECurrency.JPY
+            If sCrtForeignCode = "NZD" Then RequestedCurrency = ECurrency.NZD
+            If sCrtForeignCode = "SGD" Then RequestedCurrency = ECurrency.SGD
+            If sCrtForeignCode = "USD" Then RequestedCurrency = ECurrency.USD
+            If sCrtForeignCode = "VND" Then RequestedCurrency = ECurrency.VND
+            If sCrtForeignCode = "WST" Then RequestedCurrency = ECurrency.WST
             If CurrencyIsLocal = False Then
                 ' Historical rates use the date in sYY, sMM and sDD, which must already be set.
                 If ExchangeRateType = "Historical" Then
@@ -201,29 +201,29 @@ Partial Module ODBCRoutines
                     CurrencyIsLocal = True
                     XExchRate = 1
                 End If
-                RequestedCurrency = ECurrency.Kiwi
+                RequestedCurrency = ECurrency.NZD
             End If
             If UserCountry = "AUS" Then
                 If sCrtForeignCode = "AUD" Then
                     CurrencyIsLocal = True
                     XExchRate = 1
                 End If
-                RequestedCurrency = ECurrency.Aussie
+                RequestedCurrency = ECurrency.AUD
             End If
-            If sCrtForeignCode = "AUD" Then BaseCurrency = ECurrency.Aussie
-            If sCrtForeignCode = "CAD" Then BaseCurrency = ECurrency.Canadian
-            If sCrtForeignCode = "CHF" Then BaseCurrency = ECurrency.Swiss
-            If sCrtForeignCode = "CNY" Then BaseCurrency = ECurrency.Yuan
-            If sCrtForeignCode = "EUR" Then BaseCurrency = ECurrency.Euro
-            If sCrtForeignCode = "FJD" Then BaseCurrency = ECurrency.Fijian
-            If sCrtForeignCode = "GBP" Then BaseCurrency = ECurrency.Stirling
-            If sCrtForeignCode = "HKD" Then BaseCurrency = ECurrency.HongKong
-            If sCrtForeignCode = "JPY" Then BaseCurrency = ECurrency.Yen
-            If sCrtForeignCode = "NZD" Then BaseCurrency = ECurrency.Kiwi
-            If sCrtForeignCode = "SGD" Then BaseCurrency = ECurrency.Singaporean
-            If sCrtForeignCode = "USD" Then BaseCurrency = ECurrency.USDollar
-            If sCrtForeignCode = "VND" Then BaseCurrency = ECurrency.Viet
-            If sCrtForeignCode = "WST" Then BaseCurrency = ECurrency.Samoa
+            If sCrtForeignCode = "AUD" Then BaseCurrency = ECurrency.AUD
+            If sCrtForeignCode = "CAD" Then BaseCurrency = ECurrency.CAD
+            If sCrtForeignCode = "CHF" Then BaseCurrency = ECurrency.CHF
+            If sCrtForeignCode = "CNY" Then BaseCurrency = ECurrency.CNY
+            If sCrtForeignCode = "EUR" Then BaseCurrency = ECurrency.EUR
+            If sCrtForeignCode = "FJD" Then BaseCurrency = ECurrency.FJD
+            If sCrtForeignCode = "GBP" Then BaseCurrency = ECurrency.GBP
+            If sCrtForeignCode = "HKD" Then BaseCurrency = ECurrency.HKD
+            If sCrtForeignCode = "JPY" Then BaseCurrency = ECurrency.JPY
+            If sCrtForeignCode = "NZD" Then BaseCurrency = ECurrency.NZD
+            If sCrtForeignCode = "SGD" Then BaseCurrency = ECurrency.SGD
+            If sCrtForeignCode = "USD" Then BaseCurrency = ECurrency.USD
+            If sCrtForeignCode = "VND" Then BaseCurrency = ECurrency.VND
+            If sCrtForeignCode = "WST" Then BaseCurrency = ECurrency.WST
             If CurrencyIsLocal = False Then
                 XExchRate = GetTodaysExchangeRate(RequestedCurrency, BaseCurrency)
                 Roundup(XExchRate, 2)

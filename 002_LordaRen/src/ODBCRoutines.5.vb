@@ -227,14 +227,14 @@ Partial Module ODBCRoutines
             ' The loop does not stop at a match, so the last matching entry in 1 to TotListSub
             ' wins.
             For AllCommonStuff.I = 1 To AllCommonStuff.TotListSub
-                If AllCommonStuff.CustomListText.Item(AllCommonStuff.I) = AllCommonStuff.sList1Text Then
-                    AllCommonStuff.XList1ID = AllCommonStuff.CustomListID.Item(AllCommonStuff.I)
+                If AllCommonStuff.CustomListText(AllCommonStuff.I) = AllCommonStuff.sList1Text Then
+                    AllCommonStuff.XList1ID = AllCommonStuff.CustomListID(AllCommonStuff.I)
                 End If
-                If AllCommonStuff.CustomListText.Item(AllCommonStuff.I) = AllCommonStuff.sList2Text Then
-                    AllCommonStuff.XList2ID = AllCommonStuff.CustomListID.Item(AllCommonStuff.I)
+                If AllCommonStuff.CustomListText(AllCommonStuff.I) = AllCommonStuff.sList2Text Then
+                    AllCommonStuff.XList2ID = AllCommonStuff.CustomListID(AllCommonStuff.I)
                 End If
-                If AllCommonStuff.CustomListText.Item(AllCommonStuff.I) = AllCommonStuff.sList3Text Then
-                    AllCommonStuff.XList3ID = AllCommonStuff.CustomListID.Item(AllCommonStuff.I)
+                If AllCommonStuff.CustomListText(AllCommonStuff.I) = AllCommonStuff.sList3Text Then
+                    AllCommonStuff.XList3ID = AllCommonStuff.CustomListID(AllCommonStuff.I)
                 End If
             Next AllCommonStuff.I
 

@@ -198,12 +198,12 @@ Partial Module ReportCBS
         ReDim ICAsset(MaxFiles), ICLiability(MaxFiles), ICEquity(MaxFiles)
         Dim ICAcctCode(MaxFiles) As String
 
-        sSavedODBC(1) = ODBCMode
-        sSavedODBC(2) = ODBCUserID
-        sSavedODBC(3) = ODBCPassword
-        sSavedODBC(4) = ODBCDataFile
-        sSavedODBC(5) = ODBCDriver
-        sSavedODBC(6) = ODBCProduct
+        sSavedODBC(1) = DataSource.ODBCMode
+        sSavedODBC(2) = DataSource.ODBCUserID
+        sSavedODBC(3) = DataSource.ODBCPassword
+        sSavedODBC(4) = DataSource.ODBCDataFile
+        sSavedODBC(5) = DataSource.ODBCDriver
+        sSavedODBC(6) = DataSource.ODBCProduct
         FileAcSub = 0
         CompanyFilesOpen = True
         NbrFiles = 0

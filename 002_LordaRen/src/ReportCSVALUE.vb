@@ -1,3 +1,5 @@
+Imports Microsoft.Office.Interop.Excel
+
 Module ReportCSVALUE
 
     Dim CustSales() As Decimal

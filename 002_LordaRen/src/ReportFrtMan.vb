@@ -169,8 +169,6 @@ Module ReportFrtMan
         End If
 
         ConversionFld = ConversionField
-        SelectedList = CType(FilterFRGT.PnlSelect.Tag, Short)
-        SelectedListID = CType(FilterFRGT.PnlHideNoAlloc.Tag, Short)
         sPackingDate = FilterFRGT.PackingDate
         FilterFRGT.Dispose()
         If DebugMode = "ON" Then

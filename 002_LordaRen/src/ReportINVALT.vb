@@ -392,8 +392,8 @@ TryAgain:
                 Next I%
                 FilterTickBoxes.Text = "Groups"
                 FilterTickBoxes.LblHeading.Text = "Select your Groups"
-                FilterTickBoxes.CanPreSelect% = 0
-                FilterTickBoxes.Showing% = 0 'Set this flag so that each TickBox selection can turn on the displayed flag
+                FilterTickBoxes.CanPreSelect = 0
+                FilterTickBoxes.Showing = 0 'Set this flag so that each TickBox selection can turn on the displayed flag
                 FilterTickBoxes.ShowDialog()
                 If ExitOkay = False Then
                     Call MainWrapup()
@@ -426,8 +426,8 @@ TryAgain:
                 Next I%
                 FilterTickBoxes.Text = "Locations"
                 FilterTickBoxes.LblHeading.Text = "Select your Locations"
-                FilterTickBoxes.CanPreSelect% = 0
-                FilterTickBoxes.Showing% = 0 'Set this flag so that each TickBox selection can turn on the displayed flag
+                FilterTickBoxes.CanPreSelect = 0
+                FilterTickBoxes.Showing = 0 'Set this flag so that each TickBox selection can turn on the displayed flag
                 FilterTickBoxes.ShowDialog()
                 If ExitOkay = False Then
                     Call MainWrapup()
@@ -466,8 +466,8 @@ TryAgain:
                 Next I%
                 FilterTickBoxes.Text = "Suppliers"
                 FilterTickBoxes.LblHeading.Text = "Select your Suppliers"
-                FilterTickBoxes.CanPreSelect% = 0
-                FilterTickBoxes.Showing% = 0 'Set this flag so that each TickBox selection can turn on the displayed flag
+                FilterTickBoxes.CanPreSelect = 0
+                FilterTickBoxes.Showing = 0 'Set this flag so that each TickBox selection can turn on the displayed flag
                 FilterTickBoxes.ShowDialog()
                 If ExitOkay = False Then
                     Call MainWrapup()
@@ -518,8 +518,8 @@ TryAgain:
                 Next I%
                 FilterTickBoxes.Text = "Items"
                 FilterTickBoxes.LblHeading.Text = "Select your Items"
-                FilterTickBoxes.CanPreSelect% = -1
-                FilterTickBoxes.Showing% = -1
+                FilterTickBoxes.CanPreSelect = -1
+                FilterTickBoxes.Showing = -1
 
                 FilterTickBoxes.FilterTickBoxes_Load(Nothing, New System.EventArgs)                 'in case it was already loaded - will add
 

@@ -573,4 +573,18 @@ Module ReportINVCBT
         ReDim Preserve RptSortCode4(MaxRptSub)
 
     End Sub
+    ''' <summary>
+    ''' A built item whose bill-of-materials lines all failed to match an item has no component
+    ''' entry; it loses its "B" type so it is neither offered nor reported.
+    ''' </summary>
+    Private Sub CheckComponents()
+        For ItemSubInAry = 1 To TotItemSubInAry
+            If AryItemTypeB(ItemSubInAry) <> "B" Then Continue For
+            Okay = False
+            For CompSub = 1 To CompTotSub
+                If CompBuiltItemSubInAry(CompSub) = ItemSubInAry Then Okay = True : Exit For
+            Next
+            If Not Okay Then AryItemTypeB(ItemSubInAry) = ""
+        Next
+    End Sub
 End Module

@@ -1,8 +1,5 @@
 Partial Module ReportITP
 
-    Private sShipLine3 As String
-    Private sShipLine4 As String
-
     Private Sub PrepareSalesDetails()
 
         ' Returns before any state changes, so under ClosedSalesOnlyITP a sale only goes on if

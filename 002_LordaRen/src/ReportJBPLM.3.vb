@@ -62,7 +62,7 @@ Partial Module ReportJBPLM
                     Else
                         FmtDecimals = -1
                     End If
-                    PrepareFigs(FmtStr, FmtDecimals, FmtLen, NbrWdth, FmtDlsn, , FmtBrktFound)
+                    PrepareFigs(FmtStr, FmtDecimals, FmtLen, NbrWdth, FmtDlsn, "", FmtBrktFound)
                     If PrintLevel > 1 Or PrintingGPOPEB Then
                         If iNbr < 13 Then
                             If IncludeCents Then
@@ -151,7 +151,7 @@ Partial Module ReportJBPLM
                     Else
                         FmtDecimals = -1
                     End If
-                    PrepareFigs(FmtStr, FmtDecimals, FmtLen, NbrWdth, FmtDlsn, , FmtBrktFound)
+                    PrepareFigs(FmtStr, FmtDecimals, FmtLen, NbrWdth, FmtDlsn, "", FmtBrktFound)
                     If PrintLevel > 1 Or PrintingGPOPEB Then
                         If iNbr < 13 Then
                             If IncludeCents Then
@@ -263,7 +263,7 @@ Partial Module ReportJBPLM
                         Else
                             FmtDecimals = -1
                         End If
-                        PrepareFigs(FmtStr, FmtDecimals, FmtLen, NbrWdth, FmtDlsn, , FmtBrktFound)
+                        PrepareFigs(FmtStr, FmtDecimals, FmtLen, NbrWdth, FmtDlsn, "", FmtBrktFound)
                         sLastYear = FmtStr
                         ' Income types 4 and 8, gross profit, "Operating Profit" and "P" take
                         ' current minus last year. Every other type takes last year minus current.
@@ -288,7 +288,7 @@ Partial Module ReportJBPLM
                         Else
                             FmtDecimals = -1
                         End If
-                        PrepareFigs(FmtStr, FmtDecimals, FmtLen, NbrWdth, FmtDlsn, , FmtBrktFound)
+                        PrepareFigs(FmtStr, FmtDecimals, FmtLen, NbrWdth, FmtDlsn, "", FmtBrktFound)
                         sDiff = FmtStr
                         If NeedRGB Then
                             XLWS.Range(XLWS.Cells(XLRow, LastYearCol), XLWS.Cells(XLRow, LastYearCol)).Interior.Color = RGB(RGBC1, RGBC2, RGBC3)
@@ -341,7 +341,7 @@ Partial Module ReportJBPLM
             Else
                 FmtDecimals = -1
             End If
-            PrepareFigs(FmtStr, FmtDecimals, FmtLen, NbrWdth, FmtDlsn, , FmtBrktFound)
+            PrepareFigs(FmtStr, FmtDecimals, FmtLen, NbrWdth, FmtDlsn, "", FmtBrktFound)
             sActPd = FmtStr
             ' A zero amount is shown blank only when SpacesforZeroValues is set; otherwise the
             ' formatted zero is written.
@@ -359,7 +359,7 @@ Partial Module ReportJBPLM
             Else
                 FmtDecimals = -1
             End If
-            PrepareFigs(FmtStr, FmtDecimals, FmtLen, NbrWdth, FmtDlsn, , FmtBrktFound)
+            PrepareFigs(FmtStr, FmtDecimals, FmtLen, NbrWdth, FmtDlsn, "", FmtBrktFound)
             sActYtd = FmtStr
             If PLSGroupTotActYtd = 0 And SpacesforZeroValues Then
                 sActYtd = ""
@@ -376,7 +376,7 @@ Partial Module ReportJBPLM
                 Else
                     FmtDecimals = -1
                 End If
-                PrepareFigs(FmtStr, FmtDecimals, FmtLen, NbrWdth, FmtDlsn, , FmtBrktFound)
+                PrepareFigs(FmtStr, FmtDecimals, FmtLen, NbrWdth, FmtDlsn, "", FmtBrktFound)
                 sActLastYear = FmtStr
                 If PLSGroupTotActLastYr = 0 And SpacesforZeroValues Then
                     sActLastYear = ""

@@ -48,7 +48,7 @@ Partial Module ReportJBPLM
             For iNbr = 1 To 12
                 TotV += PLMLevelTotal(CrtLevel, iNbr)
             Next iNbr
-            If Not IncludeCents Then Roundup(TotV)
+            If Not IncludeCents Then Roundup(TotV, 0)
             ' Index 13 holds the year total, so the total column goes through the same MthNbr
             ' lookup as the months.
             PLMLevelTotal(CrtLevel, 13) = TotV
@@ -76,7 +76,7 @@ Partial Module ReportJBPLM
                 End If
 
                 If OkayToPrint Then
-                    If Not IncludeCents Then Roundup(PLMLevelTotal(CrtLevel, MthNbr))
+                    If Not IncludeCents Then Roundup(PLMLevelTotal(CrtLevel, MthNbr), 0)
 
                     FmtStr = Str(PLMLevelTotal(CrtLevel, MthNbr))
                     If sLastAcType = "P" Then FmtDlsn = True Else FmtDlsn = False

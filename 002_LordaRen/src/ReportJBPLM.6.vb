@@ -41,7 +41,7 @@ Partial Module ReportJBPLM
             If PrintOneLastYear Then sX = LastYearCol : If IncludePercentCols Then sX = LastYearPCCol
             ' Asc reads only the first character, so only that letter is stepped on, e.g. "H"
             ' becomes "I".
-            N = Asc(sX) : N = N + 1 : sX = Chr$(N)
+            N = Asc(sX) : N = N + 1 : sX = Chr(N)
         End If
         If RptNo = "JBPLS" Or RptNo = "CTPLS" Then
             ' The selected period layout always merges B through E, whatever the month count.
@@ -54,7 +54,7 @@ Partial Module ReportJBPLM
             End If
             If Consolidate Then HdgText = ConsolidateReportHeading
             HdgTabs = 3
-            N = Asc(sRightCol) : N = N + 1 : sX = Chr$(N)
+            N = Asc(sRightCol) : N = N + 1 : sX = Chr(N)
         End If
         If Not NeedHdg Then
             ' No heading is due, so nothing is written and NewPage is cleared.
@@ -63,7 +63,7 @@ Partial Module ReportJBPLM
             ' A break goes in only when something is already printed, so the first page never
             ' starts with one.
             If NewPageFlag And SomethingPrinted Then
-                N = Asc(sRightCol) : N = N + 1 : sX = Chr$(N)
+                N = Asc(sRightCol) : N = N + 1 : sX = Chr(N)
                 XLWS.HPageBreaks.Add(Before:=XLWS.Cells(XLRow, sX))
                 ' Excel applies FitToPagesWide only while Zoom is False. FitToPagesTall = False
                 ' lets the length run over as many pages as needed.

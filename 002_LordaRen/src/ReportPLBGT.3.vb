@@ -11,8 +11,7 @@ Imports MYOB.AccountRight.SDK.Services.GeneralLedger
 
 Partial Module ReportPLBGT
 
-   Dim sActPd, sActYtd, sBgtPd, sBgtYtd, sDiffPd, sDiffYtd, sInDent, sLyMth, sLyYtd, sLyAnn,
-      sPCentPD, sPCentYtd, sPCentBgt, sTotBgt, sFCast As String
+   Dim sActPd As String
 
    Private Sub DrawExcelLine()
 

@@ -4,60 +4,17 @@ Imports Microsoft.Office.Interop.Excel
 
 Partial Module ReportSPSN
 
-    Dim LastSPSub As Short,
-        NbrRates As Short,
-        Portion As Double,
-        TotSPNItemSub As Integer
+    Dim LastSPSub As Short
 
-    Dim SPInvAmt As Decimal,
-        SPPaidAmt As Decimal,
-        SPApplied As Decimal,
-        SPRate1 As Decimal,
-        SPRate2 As Decimal,
-        SPTax As Decimal,
-        SPFreight As Decimal,
-        SPNetAmt As Decimal,
-        SPComm As Decimal,
-        FCComm As Decimal,
-        GRComm As Decimal,
-        GRGST As Decimal,
-        sCrtInvAmt As String,
-        sCrtNetAmt As String,
-        sCrtPmtAmt As String,
-        sCrtRate1 As String,
-        sCrtRate2 As String
+    Dim SPInvAmt As Decimal
 
-    Dim ArySPersonUID() As String,
-        ArySPersonRate() As Decimal,
-        ArySPersonGSTRate() As Decimal,
-        SpcItemUID() As String,
-        SpcItemCode() As String,
-        SpcItemCommRate() As Double,
-        ItemRate() As Double
+    Dim ArySPersonUID() As String
 
-    Dim sAmtCol As String,
-        sTaxCol As String,
-        sFgtCol As String,
-        sNetCol As String,
-        sComCol As String,
-        sRate1Col As String,
-        sRate2Col As String
+    Dim sAmtCol As String
 
-    Dim CrtInvAmt As Decimal,
-        CrtPaidAmt As Decimal,
-        CrtApplied As Decimal,
-        CrtRate1 As Decimal,
-        CrtRate2 As Decimal,
-        CrtTax As Decimal,
-        CrtFreight As Decimal,
-        CrtNetAmt As Decimal,
-        CrtComm As Decimal
+    Dim CrtInvAmt As Decimal
 
-    Dim sCrtAppliedAmt As String,
-        sCrtComm As String,
-        sCrtFreight As String,
-        sCrtIncl As String,
-        sCrtTaxAmt As String
+    Dim sCrtAppliedAmt As String
 
     Private Sub PrintTotals()
         ' Print Totals for the Salesperson

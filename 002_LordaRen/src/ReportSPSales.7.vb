@@ -13,14 +13,14 @@ Partial Module ReportSPSales
     Public Sub PrintSPDetails _
    (ByRef sCrtCustName As String, ByRef RptCustNameLen As Short, _
     ByRef sCrtItemCode As String, ByRef RptItemCodeLen As Short, _
-    ByRef sCrtItemName As String, ByRef RptItemNameLen, _
+    ByRef sCrtItemName As String, ByRef RptItemNameLen As Short, _
     ByRef sXInvNo As String, ByRef sXInvDate As String, _
-    ByRef BudgetMth, ByRef BudgetYtd, _
-    ByRef TotSales As Decimal, ByRef TotCost, ByRef TotProfit As Decimal, _
-    ByRef TotQtySold, ByRef TotAmtPd, ByRef sLastCustName As String, ByRef sLastItemCode As String, _
-    ByRef sCrtJob, ByRef IncludeInvNo, ByRef NewSPerson, _
+    ByRef BudgetMth As Decimal, ByRef BudgetYtd As Decimal, _
+    ByRef TotSales As Decimal, ByRef TotCost As Decimal, ByRef TotProfit As Decimal, _
+    ByRef TotQtySold As Double, ByRef TotAmtPd As Decimal, ByRef sLastCustName As String, ByRef sLastItemCode As String, _
+    ByRef sCrtJob As String, ByRef IncludeInvNo As Short, ByRef NewSPerson As Short, _
     ByRef SomethingPrinted As Short, ByRef TotLines As Short, _
-    ByRef NoCostCols, ByRef UnitsOnly As Short, ByRef sCrtStatus As String, ByRef PrtCancelled)
+    ByRef NoCostCols As Short, ByRef UnitsOnly As Short, ByRef sCrtStatus As String, ByRef PrtCancelled As Short)
         ' Any failing statement jumps to the handler, which shows the error and resumes at the
         ' next statement, so one bad cell write does not stop the rest of the line.
         On Error GoTo L_6700

@@ -88,7 +88,7 @@ Friend Class Tools
 
         ' Entries are fixed width: a 7-character code, a 3-character number at ToolRptNbrPos, and
         ' the name from ToolRptNamePos to the end. Val turns "012" into 12.
-        RptNo = RTrim(Left(ToolNames(RNbr), 7))               'the code itself
+        RptNo = RTrim(Strings.Left(ToolNames(RNbr), 7))               'the code itself
         RptNbr = Val(Mid(ToolNames(RNbr), ToolRptNbrPos, 3))    'the report number (#)
         RptName = RTrim(Mid(ToolNames(RNbr), (ToolRptNamePos)))  'rest of report name
 
@@ -178,7 +178,7 @@ Friend Class Tools
 
         If (N < 1) Then Exit Sub
         RNbr = RptNameSub(N) 'zero start
-        RptNo = RTrim(Left(ToolNames(RNbr), 7))               'the code itself
+        RptNo = RTrim(Strings.Left(ToolNames(RNbr), 7))               'the code itself
 
         'show help 
         HelpIDAllocate.AssignHelpID(HelpContextID)

@@ -74,7 +74,7 @@ Friend Class TradingAcs
                 ' FillGridCells skips it because its first character matches no digit.
                 N = InStr(sGroup, ",")
                 If N > 0 Then                 ' multiple accounts in group
-                    sX = Left(sGroup, N - 1)     ' from start up to comma
+                    sX = Strings.Left(sGroup, N - 1)     ' from start up to comma
                     sGroup = RTrim(Mid(sGroup, N + 1))  ' from after comma till end
                 Else
                     sX = sGroup
@@ -128,7 +128,7 @@ RePeat:
             ' Unfilled array entries are Nothing, which compares equal to "" in VB, so the row
             ' ends at the first unfilled entry.
             If sX = "" Then GoTo AddRows       ' Exit once empty elements
-            sFstDigit = Left(sX, 1)            ' 1st digit of account
+            sFstDigit = Strings.Left(sX, 1)            ' 1st digit of account
 
             ' Put number of first type of account to be listed in col 1
             ' 4-1000 Income
@@ -212,7 +212,7 @@ AddRows:
                     Next ColNbr
                     If Not Started Then
                         sTxt = ColText(1)
-                        sX = Left(sTxt, 2)
+                        sX = Strings.Left(sTxt, 2)
                         ' Heading rows are skipped until column A starts with "4-" or "5-". From
                         ' then on every row is parsed. -1 is True in VB.
                         If sX = "4-" Or sX = "5-" Then Started = -1
