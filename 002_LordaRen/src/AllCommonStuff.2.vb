@@ -474,7 +474,7 @@ Partial Module AllCommonStuff
             ' Excel is quit and its COM object released, so the instance started for this check
             ' does not stay running in the background.
             XLAPP.Quit()
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(XLAPP)
+            If System.Runtime.InteropServices.Marshal.IsComObject(XLAPP) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(XLAPP)
             XLAPP = Nothing
         Catch er As Exception
             N = MsgBox("We may have a problem here: Microsoft Excel is not responding.")

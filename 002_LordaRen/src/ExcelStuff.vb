@@ -177,10 +177,10 @@ Module ExcelStuff
                 iMsgR = MsgBox(sTxt, 0, sHdg)
             End If
             ' The COM objects are released and Excel quit so no Excel process is left running.
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(XLWS)
-            XLWB.Close() : System.Runtime.InteropServices.Marshal.ReleaseComObject(XLWB)
+            If System.Runtime.InteropServices.Marshal.IsComObject(XLWS) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(XLWS)
+            XLWB.Close() : If System.Runtime.InteropServices.Marshal.IsComObject(XLWB) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(XLWB)
             XLWB = Nothing : XLAPP.Quit()
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(XLAPP)
+            If System.Runtime.InteropServices.Marshal.IsComObject(XLAPP) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(XLAPP)
             XLAPP = Nothing
             ExcelFileOpen = False
         End If
@@ -257,11 +257,11 @@ L0:
         If OutputFileAction = "PRINTER" Then XLZ.PrintOut()
         If OutputFileAction = "PREVIEW" Then XLZ.PrintPreview()
         XLWB.Close()
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(XLWS)
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(XLWB)
+        If System.Runtime.InteropServices.Marshal.IsComObject(XLWS) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(XLWS)
+        If System.Runtime.InteropServices.Marshal.IsComObject(XLWB) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(XLWB)
         XLWS = Nothing : XLWB = Nothing
         XLAPP.Quit()
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(XLAPP)
+        If System.Runtime.InteropServices.Marshal.IsComObject(XLAPP) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(XLAPP)
         XLAPP = Nothing
         ExcelFileOpen = False
 

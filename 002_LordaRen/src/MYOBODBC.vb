@@ -6,6 +6,7 @@ Module MYOBODBC
     Public SwitchedToDemo As Short
 
     Public Windows64Bit As Boolean
+    Private BatchMode As Boolean
 
 
     Private Declare Function IsWow64Process Lib "kernel32" Alias "IsWow64Process" (ByVal hProc As Integer, ByRef bWow64Process As Boolean) As Integer

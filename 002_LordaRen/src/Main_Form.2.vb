@@ -287,7 +287,7 @@ Partial Class Main_Form
         End If
 
     End Sub
-    Private Sub MnuRptInvBTC_Click(sender As Object, e As EventArgs)
+    Private Sub MnuRptInvBTC_Click(sender As Object, e As EventArgs) Handles MnuRptInvBTC.Click
         RptNo = "INVBTC"
         Call InitialiseReport(RptNo, ReportIsValid)
         If ReportIsValid = True Then
@@ -426,21 +426,16 @@ Partial Class Main_Form
 #End Region
 #Region "Purchases Reports"
     ''' <summary>
-    ''' PCHPAY is also the code used by the payables handler below. Both get the same
-    ''' InitialiseReport setup, and only the module called separates the currency output from the
-    ''' payables output.
+    ''' PCHCRY (#086) is this report's own code, so the licence and user-access checks and the
+    ''' status bar use Purchases by Currency, not Purchases Payable (PCHPAY, #082).
     ''' </summary>
     Private Sub MnuRptPurchCurrency_Click(sender As Object, e As EventArgs) Handles MnuRptPurchCurrency.Click
-        RptNo = "PCHPAY"
+        RptNo = "PCHCRY"
         Call InitialiseReport(RptNo, ReportIsValid)
         If ReportIsValid = True Then
             Call ReportPCHCRY.PURCHCRYReport(RptNo)
         End If
     End Sub
-    ''' <summary>
-    ''' Shares the PCHPAY setup with the currency handler above. Changing the code here also changes
-    ''' what InitialiseReport prepares for that report.
-    ''' </summary>
     Private Sub MnuRptPurchPayable_Click(sender As Object, e As EventArgs) Handles MnuRptPurchPayable.Click
         RptNo = "PCHPAY"
         Call InitialiseReport(RptNo, ReportIsValid)

@@ -271,4 +271,79 @@ Partial Public Class Main_Form
         End Select
     End Sub
 
+    Private Sub Main_Form_Load(sender As Object, e As EventArgs) Handles Me.Load
+        ' The start-up: settings folder, ini file, report titles and system details (the licence
+        ' mode starts as Demo until Setup > MYOB Connection runs CheckRegistration).
+        AMod1_Startup()
+        sCallingForm = "MAIN"
+        ' The help file the Notes buttons open, so Help > Contents and F1 have one from the start.
+        HelpFileName = FixPath(My.Application.Info.DirectoryPath) & "SK2Help.CHM"
+        ReSetPanelZero()
+        StatusBar1.Panels(2).Text = Today
+        LblUser.Text = Replace(ReportCompany, "&", "&&")
+    End Sub
+
+    ' The Reports, Searches and Tools windows hide this form on load and show it again on close.
+    Private Sub CmdReports_Click(sender As Object, e As EventArgs) Handles CmdReports.Click
+        Reports.Show()
+    End Sub
+
+    Private Sub Command2_Click(sender As Object, e As EventArgs) Handles Command2.Click
+        Searches.Show()
+    End Sub
+
+    Private Sub Command1_Click(sender As Object, e As EventArgs) Handles Command1.Click
+        Tools.Show()
+    End Sub
+
+    Private Sub MnuChartCustMargins_Click(sender As Object, e As EventArgs) Handles MnuChartCustMargins.Click
+        RptNo = "CSMGN"
+        InitialiseReport(RptNo, ReportIsValid)
+        MakeChart = True
+        If ReportIsValid = True Then CustMarginReport(RptNo)
+    End Sub
+
+    Private Sub MnuExit_Click(sender As Object, e As EventArgs) Handles MnuExit.Click, CmdExit.Click
+        Closedown()
+        Me.Close()
+    End Sub
+
+    Private Sub MnuPrintSetup_Click(sender As Object, e As EventArgs) Handles MnuPrintSetup.Click
+        CdlPrint.ShowDialog()
+    End Sub
+
+    Private Sub MnuCompInfo_Click(sender As Object, e As EventArgs) Handles MnuCompInfo.Click
+        CompanyInfo.ShowDialog()
+    End Sub
+
+    ' File > Open and Setup > MYOB Connection both open the company file connection.
+    Private Sub MnuMyobFile_Click(sender As Object, e As EventArgs) Handles MnuMyobFile.Click, MnuFileOpen.Click
+        DataSource.ShowDialog()
+        LblUser.Text = Replace(ReportCompany, "&", "&&")
+    End Sub
+
+    Private Sub MnuPrefs_Click(sender As Object, e As EventArgs) Handles MnuPrefs.Click
+        Preferences.ShowDialog()
+    End Sub
+
+    Private Sub MnuReg_Click(sender As Object, e As EventArgs) Handles MnuReg.Click
+        RegOpts.ShowDialog()
+    End Sub
+
+    Private Sub MnuHelp_Click(sender As Object, e As EventArgs) Handles MnuHelp.Click
+        HtmlHelp(0, HelpFileName, 15, 1100)
+    End Sub
+
+    Private Sub MnuDiag_Click(sender As Object, e As EventArgs) Handles MnuDiag.Click
+        sTxt = "Version " & My.Application.Info.Version.ToString & vbCrLf & "Settings folder " & ProgramDataFolder & vbCrLf
+        sTxt = sTxt & "Company file " & ReportCompany & " " & APIFileUID & vbCrLf
+        sTxt = sTxt & "API location " & APILocation & " " & APIServerName & PortNumber & ", user " & APIUserID & vbCrLf
+        sTxt = sTxt & "Licence " & SKRunMode & " " & SKVersionType & vbCrLf & "Debug mode " & DebugMode
+        MsgBox(sTxt, vbOKOnly, "Diagnostics")
+    End Sub
+
+    Private Sub MnuAbout_Click(sender As Object, e As EventArgs) Handles MnuAbout.Click
+        AboutForm.ShowDialog()
+    End Sub
+
 End Class

@@ -367,7 +367,7 @@ Partial Public Class Main_Form
         If ReportIsValid = True Then GSTEXCReportModule(RptNo)
     End Sub
 #End Region
-    Private Sub MnuRptInvAB_Click(sender As Object, e As EventArgs)
+    Private Sub MnuRptInvAB_Click(sender As Object, e As EventArgs) Handles MnuRptInvAB.Click
 
         RptNo = "INVAB"
         InitialiseReport(RptNo, ReportIsValid)

@@ -1047,4 +1047,41 @@ OldErrorHandler:
 
     End Sub
 
+    ''' <summary>
+    ''' Reads one customer card and leaves its name ("Last, First" for individuals), first street
+    ''' address and city, identifiers, custom list texts and list IDs in the shared sCrt/sList/XList
+    ''' fields. A card that cannot be read leaves them blank.
+    ''' </summary>
+    Private Sub ReadCardBasic(ByRef sCrtUID As String, ByRef sCrtName As String)
+        Dim CardService As New MYOB.AccountRight.SDK.Services.Contact.CustomerService(APIConfig, Nothing, APITokens)
+        Dim CardPage As PagedCollection(Of MYOB.AccountRight.SDK.Contracts.Version2.Contact.Customer)
+        Dim ListNbr As Integer
+
+        sCrtName = "" : sCrtAddress = "" : sCrtCity = "" : sCrtIdentifiers = ""
+        sList1Text = "" : sList2Text = "" : sList3Text = "" : XList1ID = 0 : XList2ID = 0 : XList3ID = 0
+        Try
+            CardPage = CardService.GetRange(APIDataFile, "?$filter=UID eq guid'" & sCrtUID & "'", APICredentials)
+        Catch ex As Exception
+            Exit Sub
+        End Try
+        For Each Card As MYOB.AccountRight.SDK.Contracts.Version2.Contact.Customer In CardPage.Items
+            If Card.IsIndividual Then sCrtName = Card.LastName & ", " & Card.FirstName Else sCrtName = Card.CompanyName
+            sCrtName = Trim(sCrtName)
+            If Card.Addresses IsNot Nothing AndAlso Card.Addresses.Count > 0 Then
+                sCrtAddress = Card.Addresses(0).Street : sCrtCity = Card.Addresses(0).City
+            End If
+            If Card.Identifiers IsNot Nothing Then
+                For Each Ident In Card.Identifiers
+                    If Ident.Value IsNot Nothing Then sCrtIdentifiers &= Ident.Value.ToString
+                Next
+            End If
+            Try : sList1Text = Card.CustomList1.Value : Catch ex As Exception : End Try
+            Try : sList2Text = Card.CustomList2.Value : Catch ex As Exception : End Try
+            Try : sList3Text = Card.CustomList3.Value : Catch ex As Exception : End Try
+            ListNbr = 1 : If sList1Text <> "" Then FindCustomerCustomListID(ListNbr, sList1Text, XList1ID)
+            ListNbr = 2 : If sList2Text <> "" Then FindCustomerCustomListID(ListNbr, sList2Text, XList2ID)
+            ListNbr = 3 : If sList3Text <> "" Then FindCustomerCustomListID(ListNbr, sList3Text, XList3ID)
+        Next
+    End Sub
+
 End Module

@@ -6,6 +6,7 @@ Imports Microsoft.Office.Interop.Excel
 ''' currency and grand totals.
 ''' </summary>
 Module ReportITMPUR
+    Private ZeroValue As Short
 
     ''' <summary>
     ''' Indexed by item position, the same index as InvItemCode; element 0 is never filled because

@@ -102,6 +102,7 @@ Module ReportITMWLY
     Private Nx As Int16
     Private PrintCustomer As Int16
     Private PrintDollars As Int16
+    Private OptionBracketNegatives As Short
     Private PrintTheLine As Int16
     Private COSV As Decimal  'Added v2.4
     Private ValueV As Decimal
@@ -1549,7 +1550,7 @@ NextSubP:
                     ' the value and margin slots, 2, 3, 5 and 6.
                     FmtStr = ShowBothVal(ShowSub)
                     If ShowSub = 2 Or ShowSub = 3 Or ShowSub = 5 Or ShowSub = 6 Then
-                        FmtDlsn = OptionPrintDollars
+                        FmtDlsn = PrintDollars
                     Else
                         FmtDlsn = 0
                     End If
@@ -1952,4 +1953,18 @@ DontCont:
 
     End Sub
 
+    ''' <summary>
+    ''' Gives an Excel number format a one-space left margin, so figures in narrow columns do not
+    ''' run into the column to their left.
+    ''' </summary>
+    Private Function LeftPad(ByVal sFormat As String) As String
+        Return " " & sFormat
+    End Function
+
+    ''' <summary>
+    ''' Kept for the printed layout, where totals take a double page-number margin. The report now
+    ''' goes to Excel, which sets its own margins, so there is nothing to adjust.
+    ''' </summary>
+    Private Sub DoublePageNbrMargin(ByVal Extra As Short)
+    End Sub
 End Module

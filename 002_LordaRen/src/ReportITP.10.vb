@@ -255,6 +255,7 @@ Partial Module ReportITP
                             Call Roundup(TrnExclAmt, 2)
                             XGST = TrnInclAmt - TrnExclAmt
 
+                            XCOS = 0
                             If TargetTable = "ORD" And SetOrderCOS Then
                                 ' Cost priority is last cost, then standard cost, then average
                                 ' value on hand. For example, 500 on hand over 20 units gives 25

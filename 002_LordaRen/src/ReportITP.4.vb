@@ -118,13 +118,13 @@ Partial Module ReportITP
         FilterTickBoxes.LstGroup.Items.Clear()
         For ListSub = 1 To TotGroupSub
             If AryGroupName(ListSub) <> "" Then
-                FilterTickBoxes.LstGroup.Items.Add(AryGroupName(ListSub))
                 If AryGroupID(ListSub) = 0 Then
                     N = 0
                 Else
                     sX = Left(AryGroupName(ListSub), 1)
                     N = Asc(sX) - 64
                 End If
+                FilterTickBoxes.LstGroup.Items.Add(New CLstItem(AryGroupName(ListSub), N))
             End If
         Next ListSub
         ' Every identifier starts ticked.

@@ -2052,12 +2052,12 @@ NextSortLine:
         End If
 
         ' Releases the COM objects and quits the Excel instance started above.
-        Marshal.ReleaseComObject(XLWS)
+        If Marshal.IsComObject(XLWS) Then Marshal.ReleaseComObject(XLWS)
         XLWB.Close()
-        Marshal.ReleaseComObject(XLWB)
+        If Marshal.IsComObject(XLWB) Then Marshal.ReleaseComObject(XLWB)
         XLWB = Nothing
         XLAPP.Quit()
-        Marshal.ReleaseComObject(XLAPP)
+        If Marshal.IsComObject(XLAPP) Then Marshal.ReleaseComObject(XLAPP)
         XLAPP = Nothing
 
     End Sub

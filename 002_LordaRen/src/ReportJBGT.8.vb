@@ -472,12 +472,12 @@ Next_Row:
 
         ' The sheet, workbook and application COM references are released in that order, after
         ' Close and before and after Quit, so this code holds no reference to the Excel process.
-        Marshal.ReleaseComObject(XLWS)
+        If Marshal.IsComObject(XLWS) Then Marshal.ReleaseComObject(XLWS)
         XLWB.Close()
-        Marshal.ReleaseComObject(XLWB)
+        If Marshal.IsComObject(XLWB) Then Marshal.ReleaseComObject(XLWB)
         XLWB = Nothing
         XLAPP.Quit()
-        Marshal.ReleaseComObject(XLAPP)
+        If Marshal.IsComObject(XLAPP) Then Marshal.ReleaseComObject(XLAPP)
         XLAPP = Nothing
 
 Exit_Sub:

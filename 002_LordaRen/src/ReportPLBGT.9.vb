@@ -208,14 +208,14 @@ Partial Module ReportPLBGT
         End If
 
         ' Releasing each COM reference before and after Quit lets the Excel process exit.
-        Marshal.ReleaseComObject(XLWS)
+        If Marshal.IsComObject(XLWS) Then Marshal.ReleaseComObject(XLWS)
 
         XLWB.Close()
-        Marshal.ReleaseComObject(XLWB)
+        If Marshal.IsComObject(XLWB) Then Marshal.ReleaseComObject(XLWB)
         XLWB = Nothing
 
         XLAPP.Quit()
-        Marshal.ReleaseComObject(XLAPP)
+        If Marshal.IsComObject(XLAPP) Then Marshal.ReleaseComObject(XLAPP)
         XLAPP = Nothing
 
         Exit Sub

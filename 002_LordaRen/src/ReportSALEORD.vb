@@ -2081,12 +2081,12 @@ NextSort:
         ' Each COM object is released and Excel is quit so that no hidden Excel process keeps the
         ' workbook open. The sheet is released first, then the workbook is closed and released,
         ' then the application is quit.
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(XLWS)
+        If System.Runtime.InteropServices.Marshal.IsComObject(XLWS) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(XLWS)
         XLWB.Close()
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(XLWB)
+        If System.Runtime.InteropServices.Marshal.IsComObject(XLWB) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(XLWB)
         XLWB = Nothing
         XLAPP.Quit()
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(XLAPP)
+        If System.Runtime.InteropServices.Marshal.IsComObject(XLAPP) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(XLAPP)
         XLAPP = Nothing
 
     End Sub

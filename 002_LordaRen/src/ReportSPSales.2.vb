@@ -140,7 +140,7 @@ Partial Module ReportSPSales
             ' for the one company serial number matched here. Otherwise profit is 0, so a line
             ' with no cost never shows its whole sale as profit. For example, sales 100 and cost
             ' 60 give profit 40, but sales 100 and cost 0 give profit 0.
-            If (TotMthCost <> 0 And InvceType(CrtSaleSub) = "I") Or (CompanySerialNumber = "616033120093") Then
+            If (TotMthCost <> 0 And AryInvType(CrtSPSub) = "I") Or (CompanySerialNumber = "616033120093") Then
                 TotMthProfit = TotMthSales - TotMthCost
             Else
                 TotMthProfit = 0
@@ -149,7 +149,7 @@ Partial Module ReportSPSales
             TotMthFreight = AryMthFreight(CrtSPSub)
             TotSales = ArySales(CrtSPSub)
             TotCost = AryCost(CrtSPSub)
-            If (TotCost <> 0 And InvceType(CrtSaleSub) = "I") Or (CompanySerialNumber = "616033120093") Then
+            If (TotCost <> 0 And AryInvType(CrtSPSub) = "I") Or (CompanySerialNumber = "616033120093") Then
                 TotProfit = TotSales - TotCost
             Else
                 TotProfit = 0
@@ -582,7 +582,7 @@ Partial Module ReportSPSales
                 NeedRGB = True
                 PrintSPDTotals()
                 If Left(UCase(ReportCompany), 9) = "ALSAVIK" Or CompanySerialNumber = "647243218130" Then
-                    PrintAlsaVikSPTotals(TotSPersons)
+                    PrintImageTextSPTotals(TotSPersons)
                 End If
                 SPMthSales = 0
                 SPMthCost = 0
@@ -596,7 +596,7 @@ Partial Module ReportSPSales
                 SPFreight = 0
                 sTotalName = ""
                 TotalType = ""
-                AlsaVikType = ""
+                ImageTextType = ""
                 SomethingPrinted = True
             End If
         End If

@@ -166,12 +166,12 @@ Partial Module ReportSPSales
                 ArySalesPerson(TotSalesPersonSub) = EmplName(EmplSub)
                 '20 Dec 2024
                 ArySalesPersonUID(TotSalesPersonSub) = EmplCardUID(EmplSub)
-                If RptNo = "ITSSPC" Then
+                If RptNo <> "ITSSPS" Then
+                    Dim SPCombo As ComboBox = If(RptNo = "ITSSPC", FilterITSSPC.CmbSP, FilterSPD.CmbSP)
                     If TotSalesPersonSub = 1 Then
-                        FilterSPD.CmbSP.Items.Add(New CLstItem(" All salespersons", CISNo))
-                    Else
-                        FilterITSSPC.CmbSP.Items.Add(New CLstItem(ArySalesPerson(TotSalesPersonSub), EmplSub))
+                        SPCombo.Items.Add(New CLstItem(" All salespersons", CISNo))
                     End If
+                    SPCombo.Items.Add(New CLstItem(ArySalesPerson(TotSalesPersonSub), EmplSub))
                 End If
             Next EmplSub
             ArySalesPerson(CISNo) = "No Salesperson" ' 4 Dec 2014

@@ -1703,7 +1703,7 @@ Partial Module ReportTRDAC
                                         If JallaraSub = 2 Then Jallara_CrtAcName = "Legends and Pavilion Food COS"
                                         If JallaraSub = 3 Then Jallara_CrtAcName = "Legends and Pavilion Food Expenses"
                                     End If
-                                    PrintTorvetraBFLine()
+                                    PrintHornbyBFLine()
                                     If JallaraSub < 4 Then XLRow += 1 : TotLines += 1                                          'R2.4
 
                                     If JallaraSub = 2 Then

@@ -226,7 +226,7 @@ Partial Friend Class Reports
         If RptNo = "INVSFM" Then ReportINVSFM.MakeInvSalesOrderForm(RptNo)
         If RptNo = "INVST" Then ReportINVS.INVAVLReportModule(RptNo)
 
-        If RptNo = "INUSE" Then ReportINVUSAGE.INVUSEReportModule(RptNo)
+        If RptNo = "INVUSE" Then ReportINVUSAGE.INVUSEReportModule(RptNo)
         If RptNo = "INVVAL" Then ReportINVVAL.INVVALReportModule(RptNo)
         If RptNo = "ITMCMC" Then
         End If
@@ -473,6 +473,9 @@ Partial Friend Class Reports
     End Sub
 
     Private Sub Reports_FormClosed(eventSender As Object, eventArgs As FormClosedEventArgs) Handles Me.FormClosed
+        ' Esc and the close box end here too: bring back the main form that Reports_Load hid.
+        sCallingForm = "MAIN"
+        Main_Form.Show()
     End Sub
 
     Public Sub CountReports()

@@ -126,7 +126,7 @@ Friend Class Searches
     End Sub
 
     Private Sub Searches_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-
+        Main_Form.Show() ' the close box too brings back the main form Searches_Load hid
 
     End Sub
 

@@ -596,12 +596,12 @@ NextCustRecord:
 
         ' Each COM object is released and Excel is quit, so no hidden Excel process is left
         ' running after the read.
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(XLWS)
+        If System.Runtime.InteropServices.Marshal.IsComObject(XLWS) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(XLWS)
         XLWB.Close()
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(XLWB)
+        If System.Runtime.InteropServices.Marshal.IsComObject(XLWB) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(XLWB)
         XLWB = Nothing
         XLAPP.Quit()
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(XLAPP)
+        If System.Runtime.InteropServices.Marshal.IsComObject(XLAPP) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(XLAPP)
         XLAPP = Nothing
 
         TotTranSub = TranSub

@@ -739,12 +739,12 @@ NextPass:
         If sTxt <> "" Then iMsgR = MsgBox(sTxt, MsgBoxStyle.OkOnly, sX)
         ' Releasing the COM objects and quitting closes the Excel instance opened to read the
         ' file.
-        Runtime.InteropServices.Marshal.ReleaseComObject(XLWS)
+        If Runtime.InteropServices.Marshal.IsComObject(XLWS) Then Runtime.InteropServices.Marshal.ReleaseComObject(XLWS)
         XLWB.Close()
-        Runtime.InteropServices.Marshal.ReleaseComObject(XLWB)
+        If Runtime.InteropServices.Marshal.IsComObject(XLWB) Then Runtime.InteropServices.Marshal.ReleaseComObject(XLWB)
         XLWB = Nothing
         XLAPP.Quit()
-        Runtime.InteropServices.Marshal.ReleaseComObject(XLAPP)
+        If Runtime.InteropServices.Marshal.IsComObject(XLAPP) Then Runtime.InteropServices.Marshal.ReleaseComObject(XLAPP)
         XLAPP = Nothing
     End Sub
 

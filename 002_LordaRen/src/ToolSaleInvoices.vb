@@ -1390,12 +1390,12 @@ NextLine:
 
         ' The worksheet, workbook and application are released and Excel is quit on every path
         ' that opened them, so no hidden Excel process is left running.
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(XLWS)
+        If System.Runtime.InteropServices.Marshal.IsComObject(XLWS) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(XLWS)
         XLWB.Close(System.Reflection.Missing.Value, System.Reflection.Missing.Value, System.Reflection.Missing.Value)
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(XLWB)
+        If System.Runtime.InteropServices.Marshal.IsComObject(XLWB) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(XLWB)
         XLWB = Nothing
         XLAPP.Quit()
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(XLAPP)
+        If System.Runtime.InteropServices.Marshal.IsComObject(XLAPP) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(XLAPP)
         XLAPP = Nothing
 
 

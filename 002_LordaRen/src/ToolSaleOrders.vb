@@ -40,6 +40,7 @@ Module ToolSaleOrders
     Dim BarCodeAlpha As String, ItemCodeAlpha As String, OrderBarCodeCol As Short = 0, OrderItemCodeCol As Short, OrderQtyCol As Short = 0
     Dim OrderPriceCol As Short, CodeColumn As Short, FoundAA As Short, FoundZZ As Short
     Dim GSTInclusiveSetting As Boolean, NbrItemsIncl As Short, NbrItemsExcl As Short, OrderRows As Short
+    Private Const MaxAddrSub As Short = 5  ' Address slots per card, as Addr_* are declared
     Dim NoteCol As String, UsingColumn As String, sBarCode As String, sLastStatus As String
 
     ''' <summary>
@@ -988,14 +989,56 @@ Module ToolSaleOrders
         End If
         '
         '
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(XLWS)
+        If System.Runtime.InteropServices.Marshal.IsComObject(XLWS) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(XLWS)
         XLWB.Close()
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(XLWB)
+        If System.Runtime.InteropServices.Marshal.IsComObject(XLWB) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(XLWB)
         XLWB = Nothing
         XLAPP.Quit()
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(XLAPP)
+        If System.Runtime.InteropServices.Marshal.IsComObject(XLAPP) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(XLAPP)
         XLAPP = Nothing
         '
+    End Sub
+
+    ''' <summary>
+    ''' Fills the Addr_ arrays from every customer card: slot N holds the card's Nth address (slot 2
+    ''' is the shipping address), at the card's subscript in the DT_ customer tables.
+    ''' </summary>
+    Private Sub ReadCustomerAddresses()
+        Dim CardService As New MYOB.AccountRight.SDK.Services.Contact.CustomerService(APIConfig, Nothing, APITokens)
+        Dim CardPage As PagedCollection(Of Customer)
+        Dim SkipV As Integer = 0
+        Dim CardSub, Slot As Integer
+
+        Do
+            Try
+                CardPage = CardService.GetRange(APIDataFile, "?$orderby=UID&$top=400&$skip=" & SkipV, APICredentials)
+            Catch ex As Exception
+                MessageBox.Show("Error while reading Customer addresses: " & vbNewLine & InterpretMYOBException(ex), "An Error has occured ")
+                Exit Sub
+            End Try
+            If CardPage.Items.Count = 0 Then Exit Do
+            For Each Card As Customer In CardPage.Items
+                CardSub = BinarySearch(DT_CardUID, Card.UID.ToString, TotCustSub)
+                If CardSub < 1 Or Card.Addresses Is Nothing Then Continue For
+                For Slot = 1 To Math.Min(Card.Addresses.Count, MaxAddrSub)
+                    With Card.Addresses(Slot - 1)
+                        Addr_RecUID(Slot, CardSub) = Card.UID.ToString
+                        Addr_LastName(Slot, CardSub) = Card.LastName
+                        Addr_FirstName(Slot, CardSub) = Card.FirstName
+                        Addr_Salut(Slot, CardSub) = .Salutation
+                        Addr_Address(Slot, CardSub) = .Street
+                        Addr_City(Slot, CardSub) = .City
+                        Addr_State(Slot, CardSub) = .State
+                        Addr_PostCode(Slot, CardSub) = .PostCode
+                        Addr_Phone1(Slot, CardSub) = .Phone1
+                        Addr_Phone2(Slot, CardSub) = .Phone2
+                        Addr_Email(Slot, CardSub) = .Email
+                        Addr_Contact(Slot, CardSub) = .ContactName
+                    End With
+                Next
+            Next
+            SkipV += 400
+        Loop
     End Sub
 
 End Module

@@ -13,6 +13,7 @@ Module ToolVerify
     ''' MaxProbSub is the allocated size of the problem tables and TotProbSub the number used.
     ''' </summary>
     Private MaxProbSub As Short, ProblemFound As Short, TotProbSub As Short, RecsRead As Integer
+    Private PrtLoc As Single
     Private sCrtSalutation As String, sDataRec As String, sFileType As String, sFileFormat As String, sXCardIdents As String
     Private sXIdents As String, sSupplInvNbr As String, sPrice As String
 

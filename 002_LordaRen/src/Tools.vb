@@ -72,6 +72,7 @@ Friend Class Tools
     End Sub
 
     Private Sub Tools_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        Main_Form.Show() ' Esc and the close box too bring back the main form Tools_Load hid
     End Sub
     Public Sub CmdSelect_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CmdSelect.Click
         If AllCommonStuff.AutoRunIndex = 0 Or AutoRunType <> "Tools" Then

@@ -1,0 +1,83 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FilterCSP
+    Inherits System.Windows.Forms.Form
+#Region "Windows Form Designer generated code "
+    <System.Diagnostics.DebuggerNonUserCode()> Public Sub New()
+        MyBase.New()
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+    End Sub
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> Protected Overloads Overrides Sub Dispose(ByVal Disposing As Boolean)
+        If Disposing Then
+            If Not components Is Nothing Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(Disposing)
+    End Sub
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+    Public WithEvents Label1 As System.Windows.Forms.Label
+    Public WithEvents CmbCust As System.Windows.Forms.ComboBox
+    Public WithEvents Exit_Renamed As System.Windows.Forms.Button
+    Public WithEvents Command1 As System.Windows.Forms.Button
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.CmbCust = New System.Windows.Forms.ComboBox()
+        Me.Exit_Renamed = New System.Windows.Forms.Button()
+        Me.Command1 = New System.Windows.Forms.Button()
+        Me.SuspendLayout()
+        '
+        'Label1
+        '
+        Me.Label1.Location = New System.Drawing.Point(12, 15)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(336, 20)
+        Me.Label1.Text = "Customer"
+        '
+        'CmbCust
+        '
+        Me.CmbCust.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CmbCust.Location = New System.Drawing.Point(12, 38)
+        Me.CmbCust.Name = "CmbCust"
+        Me.CmbCust.Size = New System.Drawing.Size(336, 21)
+        Me.CmbCust.TabIndex = 0
+        '
+        'Exit_Renamed
+        '
+        Me.Exit_Renamed.Location = New System.Drawing.Point(168, 90)
+        Me.Exit_Renamed.Name = "Exit_Renamed"
+        Me.Exit_Renamed.Size = New System.Drawing.Size(85, 28)
+        Me.Exit_Renamed.TabIndex = 1
+        Me.Exit_Renamed.Text = "&OK"
+        '
+        'Command1
+        '
+        Me.Command1.Location = New System.Drawing.Point(263, 90)
+        Me.Command1.Name = "Command1"
+        Me.Command1.Size = New System.Drawing.Size(85, 28)
+        Me.Command1.TabIndex = 2
+        Me.Command1.Text = "Cancel"
+        '
+        'FilterCSP
+        '
+        Me.AcceptButton = Me.Exit_Renamed
+        Me.CancelButton = Me.Command1
+        Me.ClientSize = New System.Drawing.Size(360, 130)
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.CmbCust)
+        Me.Controls.Add(Me.Exit_Renamed)
+        Me.Controls.Add(Me.Command1)
+        Me.ControlBox = False
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "FilterCSP"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "Production Schedule"
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+    End Sub
+#End Region
+End Class

@@ -1,0 +1,141 @@
+Option Strict Off
+Option Explicit On
+
+Imports MYOB.AccountRight.SDK
+Imports MYOB.AccountRight.SDK.Contracts.Version2
+
+Partial Module NewTableTrans
+
+    ' Spend Money: each line is a debit to its account and the bank account is credited with the
+    ' amount paid; on a cash basis the caller supplies the entry's UID in XSourceUID.
+    Private Sub ReadSpendMoney()
+        Dim Svc As New Services.Banking.SpendMoneyTxnService(APIConfig, Nothing, APITokens)
+        NT_ReadBankEntries(Svc, "SM", "MS", False)
+    End Sub
+
+    ' Receive Money: each line is a credit to its account and the bank account is debited.
+    Private Sub ReadReceiveMoney()
+        Dim Svc As New Services.Banking.ReceiveMoneyTxnService(APIConfig, Nothing, APITokens)
+        NT_ReadBankEntries(Svc, "RM", "MR", True)
+    End Sub
+
+    Private Sub NT_ReadBankEntries(ByVal Svc As Object, ByVal sSrce As String, ByVal sTypeID As String, ByVal IsReceipt As Boolean)
+        Dim Entries As New Collection
+        Dim TaxAmt() As Decimal
+        Dim TaxFound As Boolean
+        Try
+            If CashBasis <> True Then
+                sX = "?$filter=Date gt datetime'" + sAPIFromDateLessOne + "' and Date lt datetime'" + sAPIToDatePlusOne + "'"
+            Else
+                sX = "?$filter=UID eq guid'" + XSourceUID + "'"
+            End If
+            Dim Page = Svc.GetRange(APIDataFile, sX, APICredentials)
+            Do
+                For Each Entry In Page.Items
+                    Entries.Add(Entry)
+                Next
+                If Page.NextPageLink Is Nothing Then Exit Do
+                Page = Svc.GetRange(APIDataFile, Page.NextPageLink.Query, APICredentials)
+            Loop
+            Progress.Text = If(IsReceipt, "Reading Receive Money", "Reading Spend Money")
+        Catch ex As Exception
+            Okay = False
+            Return
+        End Try
+        If Not TaxCodesRead Then ReadTaxCodes(TotLinkedTaxSub)
+
+        For Each Entry In Entries
+            sXSrce = sSrce : sXTypeID = sTypeID
+            sXRef = If(IsReceipt, Entry.ReceiptNumber, Entry.PaymentNumber)
+            sXDate = Left(Entry.Date, 10)
+            sCashDate = sXDate : sXDatePaid = sXDate
+            Try
+                sCardUID = Entry.Contact.UID.ToString
+            Catch ex As Exception
+                sCardUID = ""
+            End Try
+            If CashBasis <> True Then XSourceUID = Entry.UID.ToString()
+            sXDescr = Entry.Memo : sXMemo = Entry.Memo : sTrnMemo = Entry.Memo
+            XTaxRMthd = If(IsReceipt, "S", "P")
+            XExchRate = 1
+            ReDim TaxAmt(TotLinkedTaxSub)
+            ReDim TranTaxAmtForeign(TotLinkedTaxSub)
+            If Entry.Lines Is Nothing Then Continue For
+            For LineNbr = 0 To Entry.Lines.Count - 1
+                With Entry.Lines(LineNbr)
+                    If .Amount = 0 Then Continue For
+                    Try
+                        sCrtAcUID = .Account.UID.ToString
+                        sCrtAcCode = .Account.DisplayID
+                    Catch ex As Exception
+                        Continue For
+                    End Try
+                    CheckGSTAccount()
+                    XLineID = LineNbr + 1
+                    Try
+                        sCrtJobCode = UCase(.Job.Number)
+                    Catch ex As Exception
+                        sCrtJobCode = ""
+                    End Try
+                    Try
+                        sCrtTaxCode = .TaxCode.Code
+                        GetTaxRate(sCrtTaxCode, XTaxRate, TrnTaxCode)
+                    Catch ex As Exception
+                        sCrtTaxCode = ""
+                        XTaxRate = 0
+                    End Try
+                    TrnTotal = .Amount
+                End With
+                If Entry.IsTaxInclusive Then
+                    TrnInclAmt = TrnTotal
+                    TrnExclAmt = TrnInclAmt / (100 + XTaxRate) * 100
+                Else
+                    TrnInclAmt = TrnTotal * (100 + XTaxRate) / 100
+                    TrnExclAmt = TrnTotal
+                End If
+                Roundup(TrnInclAmt, 2)
+                Roundup(TrnExclAmt, 2)
+                XTrnAmt = TrnExclAmt
+                XGSTAmt = TrnInclAmt - TrnExclAmt
+                ' Same sign rule as the general journal: a credit to an asset or expense account,
+                ' or a debit to a liability, equity or income account, is negative.
+                sCrtLD = Left(sCrtAcCode, 1)
+                If IsReceipt Then
+                    If InStr("1569", sCrtLD) > 0 Then sCreditDebit = "C" Else sCreditDebit = ""
+                Else
+                    If InStr("2348", sCrtLD) > 0 Then sCreditDebit = "C" Else sCreditDebit = ""
+                End If
+                UpdateInvoiceLine()
+                For I = 1 To TotLinkedTaxSub
+                    If LinkedGSTCode(I) = sCrtTaxCode Then
+                        TaxAmt(I) = TaxAmt(I) + XGSTAmt
+                        LinkedGSTFound(I) = True
+                        Exit For
+                    End If
+                Next I
+            Next LineNbr
+
+            ' The bank account takes the whole amount, on the other side from the lines.
+            sCrtAcUID = Entry.Account.UID.ToString
+            sCrtAcCode = Entry.Account.DisplayID
+            sCrtJobCode = "" : sCrtTaxCode = ""
+            XTrnAmt = If(IsReceipt, Entry.AmountReceived, Entry.AmountPaid)
+            XGSTAmt = 0
+            sCrtLD = Left(sCrtAcCode, 1)
+            If IsReceipt Then
+                If InStr("2348", sCrtLD) > 0 Then sCreditDebit = "C" Else sCreditDebit = ""
+            Else
+                If InStr("1569", sCrtLD) > 0 Then sCreditDebit = "C" Else sCreditDebit = ""
+            End If
+            UpdateInvoiceLine()
+
+            TaxFound = False
+            For LinkedTaxSub = 1 To TotLinkedTaxSub
+                If TaxAmt(LinkedTaxSub) <> 0 Then TaxFound = True
+            Next LinkedTaxSub
+            sCreditDebit = ""
+            If TaxFound Then API_PostGST_Account(If(IsReceipt, "C", "P"), TaxAmt)
+        Next Entry
+    End Sub
+
+End Module

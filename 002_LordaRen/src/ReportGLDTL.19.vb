@@ -1,0 +1,259 @@
+Option Strict Off
+Option Explicit On
+
+Imports MYOB.AccountRight.SDK
+Imports MYOB.AccountRight.SDK.Contracts.Version2
+Imports MYOB.AccountRight.SDK.Services.Sale
+Imports MYOB.AccountRight.SDK.Contracts.Version2.Sale
+
+Partial Module ReportGLDTL
+
+    ''' <summary>
+    ''' Posts the time billing sales in the range as API_SaleItem does for item sales: each line to
+    ''' its activity's income account (or its item's, for an item line), freight to the linked
+    ''' freight account, the total to receivables and the tax per linked tax code.
+    ''' </summary>
+    Private Sub API_SaleTimeBilling()
+        Dim IsPageValid As PagedCollection(Of TimeBillingInvoice)
+        Dim IsService As TimeBillingInvoiceService
+
+        Dim AllInvoices As Collection
+        Dim Invvv, ThisInvoice As TimeBillingInvoice
+
+        IsService = New TimeBillingInvoiceService(APIConfig, Nothing, APITokens)
+        AllInvoices = New Collection
+        ThisInvoice = New TimeBillingInvoice
+
+        Try
+            ' The range is half-open, from the start date up to but not including the day after
+            ' the end date, so the whole last day is read.
+            sX = "?$filter=Date ge datetime'" & sODBCFromDate & "'" &
+                     " and Date lt datetime'" & sAPIToDatePlusOne & "'"
+            IsPageValid = IsService.GetRange(APIDataFile, sX, APICredentials)
+            For Each Invvv In IsPageValid.Items
+                AllInvoices.Add(Invvv)
+            Next
+            ' Every page is gathered before anything is posted, so a read failure part way through
+            ' posts nothing for the period.
+            While IsPageValid.NextPageLink IsNot Nothing
+                IsPageValid = IsService.GetRange(APIDataFile, IsPageValid.NextPageLink.Query, APICredentials)
+                For Each Invvv In IsPageValid.Items
+                    AllInvoices.Add(Invvv)
+                Next
+            End While
+            Progress.Text = "Reading Time Billing Sales"
+        Catch Ex As Exception
+            sX = "Error while reading Time Billing Sales: " & vbCrLf
+            sX += SelreliaExceptionInterpreter.InterpretMYOBException(Ex)
+            MessageBox.Show(sX, "An Error has occured ")
+            Okay = False
+            ReadingDBase.Close()
+            Exit Sub
+        End Try
+
+        'Process valid data
+        For Each ThisInvoice In AllInvoices
+            Okay = True
+
+            sTrnSrce = "SJ"
+            sTrnDate = Left(ThisInvoice.Date, 10)
+            sTrnRef = ThisInvoice.Number
+            sTrnMemo = ThisInvoice.JournalMemo
+            sTrnCardName = ThisInvoice.Customer.Name
+            sXStatus = ThisInvoice.Status.ToString
+
+            N = RecCount
+            sCategoryCode = ""
+            If sJobCatFlag = "C" Or GSTReport Then
+                Try
+                    sCategoryCode = CObj(ThisInvoice).Category.DisplayID ' read late-bound
+                Catch ex2 As Exception
+                End Try
+            End If
+
+            ' The GLCAT report keeps only invoices with no category and skips all others.
+            If RptNo = "GLCAT" Then
+                If (APIDriver And sCategoryCode = "") Or ((Not APIDriver) And XCostCentreID = 0) Then
+                    BlankCategory = True
+                Else
+                    GoTo NxtInvc
+                End If
+            End If
+
+            ' A memo match qualifies every line. Otherwise a line qualifies only if its own
+            ' description matches.
+            If RptNo = "GLDSC" Then
+                FoundInMemo = False
+                If InStr(UCase(sTrnMemo), sUserSrchDscr) > 0 Then
+                    SearchTargetFound = True
+                    FoundInMemo = True
+                Else
+                    Okay = False
+                End If
+            End If
+
+            ' Tax totals are indexed 1 to TotLinkedTaxSub and restart at zero for each invoice.
+            Dim TaxSub As Decimal() = New Decimal(TotLinkedTaxSub) {}
+
+            TrnInclValue = New Decimal(200) {}
+            TrnExclValue = New Decimal(200) {}
+            TrnGSTValue = New Decimal(200) {}
+            TrnLineVal = New Double(10, 200) {}
+
+            ' This first pass covers every line, including lines skipped below, so the value
+            ' arrays stay aligned with line numbers in the second pass.
+            For LineNbr = 0 To ThisInvoice.Lines.Count - 1
+                TrnTotal4Digs = ThisInvoice.Lines(LineNbr).Total
+                If ThisInvoice.IsTaxInclusive Then
+                    TotalIsInclusive = True
+                Else
+                    TotalIsInclusive = False
+                End If
+                Try
+                    sCrtTaxCode = ThisInvoice.Lines(LineNbr).TaxCode.Code
+                Catch ex As Exception
+                    sCrtTaxCode = ""
+                End Try
+                GLD_GetValuesForThisLine(LineNbr, TrnTotal4Digs, sCrtTaxCode, TotalIsInclusive)
+            Next
+
+            If Not ActivitiesRead Then ReadActiviesByID()
+            ' Lines with no account found and zero-total lines are skipped entirely, so they add no
+            ' GST to the tax totals either.
+            For LineNbr = 0 To ThisInvoice.Lines.Count - 1
+                If ThisInvoice.Lines(LineNbr).Total = 0 Then Continue For
+                XLineNbr = LineNbr
+
+                TrnTotal = ThisInvoice.Lines(LineNbr).Total
+                TrnInclAmt = TrnInclValue(LineNbr)
+                TrnExclAmt = TrnExclValue(LineNbr)
+                XGSTAmt = TrnInclAmt - TrnExclAmt
+                ' The line's GST is kept here for the tax-code totals after the postings below.
+                XGSTCopy = XGSTAmt
+
+                CreditEntry = True
+                DebitEntry = False
+
+                sCrtAcCode = "" : sCrtItemUID = ""
+                Try
+                    sX = ThisInvoice.Lines(LineNbr).Activity.UID.ToString
+                    For I = 1 To TotActivitySub
+                        If DT_ActivityUID(I) = sX Then sCrtAcCode = DT_ActivityAccountCode(I) : Exit For
+                    Next
+                Catch ex As Exception
+                End Try
+                If sCrtAcCode = "" Then
+                    Try
+                        sCrtItemUID = ThisInvoice.Lines(LineNbr).Item.UID.ToString
+                        GLD_GetItemAccount(sCrtItemUID, sIncomeAcCode, sExpenseAcCode, sInventoryAcCode)
+                        sCrtAcCode = sIncomeAcCode
+                    Catch ex As Exception
+                    End Try
+                End If
+                If sCrtAcCode = "" Then Continue For
+                Try
+                    sCrtTaxCode = ThisInvoice.Lines(LineNbr).TaxCode.Code
+                Catch ex As Exception
+                    sCrtTaxCode = ""
+                End Try
+                Try
+                    sCrtJobCode = UCase(ThisInvoice.Lines(LineNbr).Job.Number)
+                Catch ex As Exception
+                    sCrtJobCode = ""
+                End Try
+                If RptNo = "GLJOB" Then
+                    GLD_CheckJobCode(XTrnJobUID, sCrtJobCode)
+                    If Not BlankJob Then Okay = False
+                End If
+
+                sTrnLineMemo = ThisInvoice.Lines(LineNbr).Description
+                If RptNo = "GLDSC" Then
+                    If InStr(UCase(sTrnLineMemo), sUserSrchDscr) > 0 Then
+                        SearchTargetFound = True
+                        Okay = True
+                    Else
+                        If Not FoundInMemo Then Okay = False
+                    End If
+                End If
+
+                If Okay Then
+                    GotTrn = True
+                    CommonLineUpdate()
+                    sLastAcCode = sCrtAcCode
+                End If
+
+                ' GST is added to the tax totals even when the line fails the report filter, and
+                ' only under the first matching code.
+                If Not TaxCodesRead Then ReadTaxCodes(TotLinkedTaxSub)
+                For I = 1 To TotLinkedTaxSub
+                    If LinkedGSTCode(I) = sCrtTaxCode Then
+                        TaxSub(I) = TaxSub(I) + XGSTCopy
+                        Exit For
+                    End If
+                Next
+            Next
+
+            TrnTotal = ThisInvoice.Freight
+            ' Freight is posted only when it is non-zero, and it bypasses the category, job and
+            ' description filters.
+            If TrnTotal <> 0 Then GoTo 10
+            GoTo 20
+10:
+            Try
+                sCrtTaxCode = ThisInvoice.FreightTaxCode.Code
+                GetTaxRate(sCrtTaxCode, XTaxRate, TrnTaxCode)
+            Catch ex As Exception
+                sCrtTaxCode = ""
+                ' With no freight tax code the rate is zero, so inclusive and exclusive amounts
+                ' are equal.
+                XTaxRate = 0
+            End Try
+
+            If ThisInvoice.IsTaxInclusive Then
+                TrnInclAmt = TrnTotal
+                ' At 10%, an inclusive 110 gives exclusive 100 and GST 10. An exclusive 100 gives
+                ' inclusive 110.
+                TrnExclAmt = (TrnInclAmt / (100 + XTaxRate)) * 100
+            Else
+                TrnInclAmt = (TrnTotal * (100 + XTaxRate)) / 100
+                TrnExclAmt = TrnTotal
+            End If
+            Roundup(TrnInclAmt, 2)
+            Roundup(TrnExclAmt, 2)
+
+            sCrtAcCode = CompanyInfo.LinkedReceivablesFreightAcCode
+            XGSTAmt = TrnInclAmt - TrnExclAmt
+            Roundup(XGSTAmt, 2)
+            sCrtJobCode = ""
+            sCrtItemUID = ""
+            DebitEntry = False
+            CreditEntry = True
+            GotTrn = True
+            CommonLineUpdate()
+
+20:
+            If Not LinkedAccountsRead Then ReadLinkedAccounts()
+            sCrtAcCode = CompanyInfo.LinkedReceivablesAcCode
+            AcSub = BinarySearch(AcCode, sCrtAcCode, TotAcSub)
+            ' Receivables are debited with the invoice total only when the linked receivables
+            ' account exists in the account list.
+            If AcSub > 0 Then
+                TrnTaxCode = AcGSTCode(AcSub)
+                TrnInclAmt = ThisInvoice.TotalAmount
+                TrnExclAmt = ThisInvoice.TotalAmount
+                sCrtJobCode = ""
+                DebitEntry = True
+                CreditEntry = False
+                GotTrn = True
+                CommonLineUpdate()
+            End If
+            CreditEntry = True
+            DebitEntry = False
+            ' The invoice's accumulated GST per tax code is posted as a credit.
+            API_PostGST_Account("C", TaxSub)
+
+NxtInvc:
+        Next
+    End Sub
+
+End Module

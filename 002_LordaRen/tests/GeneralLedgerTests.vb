@@ -1,0 +1,94 @@
+Imports System.Windows.Forms
+Imports LordaRen
+
+' Jobs GLDTL, GLDSC, GLGST, GLJOB and GLCAT (issue 11) against the sample company file, April 2025
+' to March 2026, profit and loss accounts. The trial refuses the four searches, so their tests run
+' GLReportModule as the search handlers do after InitialiseReport.
+Public Class GeneralLedgerTests
+
+    ' The GL options (Excel output), the financial year and, for GLDSC, the description to find.
+    Private Shared Function Answers(fill As Action(Of FilterBSPL)) As Dictionary(Of String, Action(Of Form))
+        Return New Dictionary(Of String, Action(Of Form)) From {
+            {"FilterBSPL", Sub(f)
+                               Dim b = CType(f, FilterBSPL)
+                               b.PlAcs.Checked = True
+                               b.ChkExcelFile.Checked = True
+                               If fill IsNot Nothing Then fill(b)
+                               Harness.Click(f, "Exit_Renamed")
+                           End Sub},
+            {"Form", Sub(f)
+                         f.Controls.OfType(Of TextBox)().First().Text = "salary"
+                         CType(f.AcceptButton, Button).PerformClick()
+                     End Sub},
+            {"DateRangeMth", Sub(f)
+                                 Dim d = CType(f, DateRangeMth)
+                                 d.CmbFinYear.SelectedIndex = d.CmbFinYear.Items.Cast(Of Object).ToList().FindIndex(Function(x) CStr(x).EndsWith("2026"))
+                                 d.FromMth.SelectedIndex = 0
+                                 d.ToMth.SelectedIndex = 11
+                                 d.CmdOkay.PerformClick()
+                             End Sub}}
+    End Function
+
+    ' Each job gets a new options window: the harness answers a window once, and the closed window
+    ' would otherwise come back as the same default instance.
+    Private Shared Function Run(job As Action, fill As Action(Of FilterBSPL)) As Workbook
+        Return Harness.RunJob(Sub()
+                                  Harness.Forms.FilterBSPL = Nothing
+                                  job()
+                              End Sub, Answers(fill))
+    End Function
+
+    Private Shared Function Search(code As String, Optional fill As Action(Of FilterBSPL) = Nothing) As Workbook
+        Return Run(Sub()
+                       RptNo = code
+                       InitialiseReport(RptNo, ReportIsValid)
+                       ReportGLDTL.GLReportModule(RptNo)
+                   End Sub, fill)
+    End Function
+
+    <Fact>
+    Public Sub GeneralLedgerDetailListsEachAccountsLinesAndBalance()
+        Dim wb = Run(Sub() Harness.Forms.Main_Form.MnuRptGLDetail.PerformClick(), Sub(b) b.OptPortrait.Checked = True)
+        ' Sales - Goods: item invoice 00000001 credits 400 + 190; invoice 00000003 takes it to 4,750.
+        ' (A reference such as 00000001 is itself the first number of its row.)
+        Assert.Equal({1D, 590D, 590D}, wb.NumbersIn(wb.RowOf("00000001")))
+        Assert.Equal({3D, 3800D, 4750D}, wb.NumbersIn(wb.RowOf("00000003")))
+    End Sub
+
+    <Fact>
+    Public Sub FindADescriptionListsTheMatchingLines()
+        Dim wb = Search("GLDSC", Sub(b) b.OptPortrait.Checked = True)
+        ' Spend money SM000001 and SM000002: line memo "Salary April" on Wages & Salaries.
+        Assert.Contains("Description Search for 'salary'", wb.Text)
+        Assert.Equal({1200D}, wb.NumbersIn(wb.RowOf("SM000001")))
+        Assert.Equal({1000D}, wb.NumbersIn(wb.RowOf("SM000002")))
+        Assert.DoesNotContain("Sales - Services", wb.Text)
+    End Sub
+
+    <Fact>
+    Public Sub FindGSTExceptionsListsLinesCodedUnlikeTheirAccount()
+        Dim wb = Search("GLGST")
+        ' Wages & Salaries is a GST account; the pay lines are N-T. Service sales are all GST.
+        Assert.Contains("N-T", wb.RowOf("SM000001"))
+        Assert.Equal({1200D, 1200D}, wb.NumbersIn(wb.RowOf("SM000001")))
+        Assert.DoesNotContain("Sales - Services", wb.Text)
+    End Sub
+
+    <Fact>
+    Public Sub FindJobExceptionsListsLinesWithoutAJob()
+        Dim wb = Search("GLJOB", Sub(b) b.OptGST.Checked = True)
+        ' Sundry Sales: invoice 00000010's line has no job (100 + GST 15); every service sale has one.
+        Assert.Equal({10D, 115D, 100D, 15D}, wb.NumbersIn(wb.RowOf("00000010")))
+        Assert.DoesNotContain("Sales - Services", wb.Text)
+    End Sub
+
+    <Fact>
+    Public Sub FindCategoryExceptionsListsTransactionsWithoutACategory()
+        Dim wb = Search("GLCAT", Sub(b) b.OptGST.Checked = True)
+        ' Item invoice 00000003 has no category; service invoice and bill 00000004 have one.
+        Assert.Contains("Z", wb.RowOf("00000003"))
+        Assert.Equal({3D, 3800D, 3800D}, wb.NumbersIn(wb.RowOf("00000003")))
+        Assert.DoesNotContain("00000004", wb.Text)
+    End Sub
+
+End Class

@@ -1,0 +1,251 @@
+Imports System.Collections.Concurrent
+Imports System.IO
+Imports System.Threading
+Imports System.Windows.Forms
+Imports LordaRen
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' The job-test harness. It starts the AccountRight API stand-in in-process with a copy of the
+''' sample company file, starts the program's main window and connects it as Setup > MYOB
+''' Connection does, then runs jobs on one UI thread while a timer answers the modal dialogs as a
+''' user would: message boxes get their first button, file dialogs a path in the output folder,
+''' and the other forms whatever the test asked for. The workbook the Excel stand-in saved is read
+''' back as its CSV text.
+''' </summary>
+Public Module Harness
+
+    Public ReadOnly OutputFolder As String = Path.Combine(Path.GetTempPath(), "lordaren-tests-" & Process.GetCurrentProcess().Id)
+    Public Messages As New List(Of String)
+    Private Answers As New Dictionary(Of String, Action(Of Form))(StringComparer.OrdinalIgnoreCase)
+    Private ReadOnly Handled As New HashSet(Of Form)
+    Private ReadOnly Unanswered As New List(Of String)
+    Private ReadOnly Work As New BlockingCollection(Of Action)
+    Private UiThread As Thread
+    Private Server As AccountRightApi.ApiServer
+    Private OutputName As String
+
+    ''' <summary>The program's default form instances (My.Forms) of the UI thread.</summary>
+    Friend ReadOnly Property Forms As LordaRen.My.MyProject.MyForms
+        Get
+            Return LordaRen.My.MyProject.Forms
+        End Get
+    End Property
+
+    ''' <summary>Runs a job on the UI thread with the given answers and returns the saved workbook.</summary>
+    Public Function RunJob(job As Action, Optional answers As Dictionary(Of String, Action(Of Form)) = Nothing) As Workbook
+        EnsureStarted()
+        OutputName = "job" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        OnUi(Sub()
+                 Messages.Clear() : Unanswered.Clear()
+                 Harness.Answers = If(answers, New Dictionary(Of String, Action(Of Form)))
+                 job()
+             End Sub)
+        Assert.True(Unanswered.Count = 0, "Unanswered dialogs: " & String.Join(", ", Unanswered) & " / messages: " & String.Join(" | ", Messages))
+        Dim saved = Directory.GetFiles(OutputFolder, OutputName & ".*")
+        Assert.True(saved.Length = 1, "No workbook saved; messages: " & String.Join(" | ", Messages))
+        Return New Workbook(saved(0))
+    End Function
+
+    ''' <summary>Runs a job that saves nothing; returns the texts of the message boxes it showed.</summary>
+    Public Function RunDialogJob(job As Action, Optional answers As Dictionary(Of String, Action(Of Form)) = Nothing) As List(Of String)
+        EnsureStarted()
+        OnUi(Sub()
+                 Messages.Clear() : Unanswered.Clear()
+                 Harness.Answers = If(answers, New Dictionary(Of String, Action(Of Form)))
+                 job()
+             End Sub)
+        Assert.True(Unanswered.Count = 0, "Unanswered dialogs: " & String.Join(", ", Unanswered))
+        Return New List(Of String)(Messages)
+    End Function
+
+    ''' <summary>Clicks the named button of a form (OK buttons are often named CmdOK, Command1 ...).</summary>
+    Public Sub Click(f As Form, buttonName As String)
+        CType(f.Controls.Find(buttonName, True)(0), Button).PerformClick()
+    End Sub
+
+    Public Sub OnUi(action As Action)
+        EnsureStarted()
+        Dim failure As Exception = Nothing
+        Dim done As New ManualResetEventSlim()
+        Work.Add(Sub()
+                     Try
+                         action()
+                     Catch ex As Exception
+                         failure = ex
+                     Finally
+                         done.Set()
+                     End Try
+                 End Sub)
+        If Not done.Wait(TimeSpan.FromSeconds(120)) Then
+            ' A job that never ends takes its UI thread with it; the next job starts a new one.
+            Dim open = String.Join(", ", Application.OpenForms.Cast(Of Form).Select(Function(f) f.GetType().Name & "(" & f.Text & ")"))
+            UiThread.Abort()
+            UiThread = Nothing
+            Throw New TimeoutException("Job did not end; open forms: " & open & " / messages: " & String.Join(" | ", Messages))
+        End If
+        If failure IsNot Nothing Then Throw New Exception("Job failed: " & failure.ToString())
+    End Sub
+
+    Private Sub EnsureStarted()
+        SyncLock Work
+            If UiThread IsNot Nothing Then Return
+            If Server Is Nothing Then
+                Directory.CreateDirectory(OutputFolder)
+                Dim data = Path.Combine(OutputFolder, "data")
+                CopyFolder(Path.Combine(RepoRoot(), "stubs", "AccountRightApi", "data"), data)
+                Server = AccountRightApi.ApiServer.Start(data, 0)
+            End If
+            UiThread = New Thread(AddressOf UiLoop) With {.IsBackground = True}
+            UiThread.SetApartmentState(ApartmentState.STA)
+            UiThread.Start()
+        End SyncLock
+        OnUi(AddressOf StartProgram)
+    End Sub
+
+    Private Sub UiLoop()
+        ' The program expects a New Zealand or Australian user's day/month/year dates.
+        Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-NZ")
+        Dim ticker As New System.Windows.Forms.Timer With {.Interval = 50}
+        AddHandler ticker.Tick, AddressOf AnswerDialogs
+        ticker.Start()
+        For Each a In Work.GetConsumingEnumerable()
+            a()
+        Next
+    End Sub
+
+    ''' <summary>The program's start and Setup > MYOB Connection with the sample file's user.</summary>
+    Private Sub StartProgram()
+        Forms.Main_Form.Show()
+        Application.DoEvents()
+        PortNumber = ":" & Server.Port
+        APILocation = "L"
+        Answers = New Dictionary(Of String, Action(Of Form)) From {
+            {"DataSource", Sub(f)
+                               Dim ds = CType(f, DataSource)
+                               ds.LstFiles.SelectedIndex = 0
+                               ds.APIUser_ID.Text = "Administrator"
+                               ds.APIUserPW.Text = ""
+                               ds.Exit_Renamed.PerformClick()
+                           End Sub}}
+        Forms.DataSource.ShowDialog()
+        If APIDataFile Is Nothing Then Throw New Exception("Not connected: " & String.Join(" | ", Messages))
+    End Sub
+
+    ''' <summary>
+    ''' The answers a user gives the dialogs many jobs share: the sample file's financial year (1 April
+    ''' 2025 to 31 March 2026), output to Excel, and every box ticked.
+    ''' </summary>
+    Public ReadOnly DefaultAnswers As New Dictionary(Of String, Action(Of Form)) From {
+        {"DateRange", Sub(f)
+                          Dim d = CType(f, DateRange)
+                          d.TxtFromDate.Text = "01/04/2025"
+                          d.TxtToDate.Text = "31/03/2026"
+                          d.CmdOkay.PerformClick()
+                      End Sub},
+        {"DateRangeMth", Sub(f)
+                             Dim d = CType(f, DateRangeMth)
+                             d.CmbFinYear.SelectedIndex = d.CmbFinYear.Items.Cast(Of Object).ToList().FindIndex(Function(i) CStr(i.ToString()).EndsWith("2026"))
+                             d.CmdOkay.PerformClick()
+                         End Sub},
+        {"PrintOptions", Sub(f) Click(f, "Exit_Renamed")},
+        {"FilterTickBoxes", Sub(f)
+                                Click(f, "CmdAll")
+                                Click(f, "Exit_Renamed")
+                            End Sub}}
+
+    ' Each answer runs after the timer's tick has returned (BeginInvoke): under Mono the timer
+    ' doesn't tick again while its handler runs, and an answer often opens the job's next dialog.
+    Private Sub AnswerDialogs(sender As Object, e As EventArgs)
+        Handled.RemoveWhere(Function(x) Not x.Visible)
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If Not f.Visible OrElse Handled.Contains(f) OrElse f Is Forms.Main_Form Then Continue For
+            Dim name = f.GetType().Name
+            Dim answer As Action(Of Form) = Nothing
+            If name = "MessageBoxForm" Then
+                Messages.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+                answer = Sub(m) CType(m.Controls(0), Button).PerformClick()
+            ElseIf name = "DialogForm" Then
+                answer = AddressOf AnswerFileDialog
+            ElseIf Answers.ContainsKey(name) AndAlso f.Modal Then
+                answer = Answers(name)
+            ElseIf DefaultAnswers.ContainsKey(name) AndAlso f.Modal Then
+                answer = DefaultAnswers(name)
+            ElseIf f.Modal Then
+                Unanswered.Add(name)
+                answer = Sub(m) m.Close()
+            Else
+                Continue For
+            End If
+            Handled.Add(f)
+            f.BeginInvoke(answer, f)
+        Next
+    End Sub
+
+    Private Sub AnswerFileDialog(f As Form)
+        Dim file = (OutputFolder & "\" & OutputName & ".xlsx").Replace("/", "\")
+        Dim label = f.Controls.Cast(Of Control).First(Function(c) c.Text = "File name:")
+        f.Controls.Cast(Of Control).First(Function(c) TypeOf c Is ComboBox AndAlso Math.Abs(c.Top - label.Top) < 10).Text = file
+        CType(f.Controls.Cast(Of Control).First(Function(c) TypeOf c Is Button AndAlso (c.Text = "Save" OrElse c.Text = "Open")), Button).PerformClick()
+    End Sub
+
+    Public Function RepoRoot() As String
+        Dim d = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        Do Until File.Exists(Path.Combine(d.FullName, "LordaRen.sln"))
+            d = d.Parent
+        Loop
+        Return d.FullName
+    End Function
+
+    Private Sub CopyFolder(source As String, target As String)
+        For Each f In Directory.GetFiles(source, "*", SearchOption.AllDirectories)
+            Dim t = Path.Combine(target, f.Substring(source.Length + 1))
+            Directory.CreateDirectory(Path.GetDirectoryName(t))
+            File.Copy(f, t, True)
+        Next
+    End Sub
+
+End Module
+
+''' <summary>A workbook the Excel stand-in saved: "[Sheet]" lines, each followed by its CSV rows.</summary>
+Public Class Workbook
+    Public ReadOnly Sheets As New Dictionary(Of String, List(Of String()))
+    Public ReadOnly Text As String
+
+    Public Sub New(file As String)
+        Text = IO.File.ReadAllText(file)
+        Dim rows As List(Of String()) = Nothing
+        Using parser As New Microsoft.VisualBasic.FileIO.TextFieldParser(file)
+            parser.SetDelimiters(",")
+            parser.HasFieldsEnclosedInQuotes = True
+            Do Until parser.EndOfData
+                Dim fields = parser.ReadFields()
+                If fields.Length = 1 AndAlso fields(0).StartsWith("[") AndAlso fields(0).EndsWith("]") Then
+                    rows = New List(Of String())
+                    Sheets(fields(0).Trim("["c, "]"c)) = rows
+                Else
+                    rows.Add(fields)
+                End If
+            Loop
+        End Using
+    End Sub
+
+    ''' <summary>The first row of the first sheet holding a cell equal to the text.</summary>
+    Public Function RowOf(cellText As String) As String()
+        For Each r In Sheets.Values.First()
+            If r.Any(Function(c) c.Trim() = cellText) Then Return r
+        Next
+        Throw New Exception("No row with " & cellText & " in" & vbLf & Text)
+    End Function
+
+    ''' <summary>The numbers in a row, as written.</summary>
+    Public Function NumbersIn(row As String()) As List(Of Decimal)
+        Dim result As New List(Of Decimal)
+        Dim d As Decimal
+        For Each c In row
+            If Decimal.TryParse(c, Globalization.NumberStyles.Any, Globalization.CultureInfo.InvariantCulture, d) Then result.Add(d)
+        Next
+        Return result
+    End Function
+End Class

@@ -1,0 +1,110 @@
+Imports System.Windows.Forms
+Imports LordaRen
+
+' Jobs ITSCIT, ITSITM, ITSSPC, ITSSPD, ITSSPS (report and chart) and ITSSPU (issue 12), each run
+' from its menu item against the sample company file, April 2025 to March 2026.
+Public Class SalesItemAndSalespersonTests
+
+    ' Excel output, the financial year, the report's options and its item list (all ticked).
+    Private Shared Function Answers(filter As String, Optional fill As Action(Of Form) = Nothing) As Dictionary(Of String, Action(Of Form))
+        Return New Dictionary(Of String, Action(Of Form)) From {
+            {filter, Sub(f)
+                         If fill IsNot Nothing Then fill(f)
+                         ' OK opens PrintOptions, so it is clicked after this answer returns.
+                         f.BeginInvoke(New Action(Sub() Harness.Click(f, "Exit_Renamed")))
+                     End Sub},
+            {"PrintOptions", Sub(f)
+                                 CType(f.Controls.Find("OptExcel", True)(0), RadioButton).Checked = True
+                                 Harness.Click(f, "Exit_Renamed")
+                             End Sub},
+            {"FilterTickBoxes", Sub(f)
+                                    Harness.Click(f, "CmdAll")
+                                    Harness.Click(f, "Exit_Renamed")
+                                End Sub},
+            {"ChartTypes", Sub(f) Harness.Click(f, "Exit_Renamed")},
+            {"DateRangeMth", Sub(f)
+                                 Dim d = CType(f, DateRangeMth)
+                                 d.CmbFinYear.SelectedIndex = d.CmbFinYear.Items.Cast(Of Object).ToList().FindIndex(Function(x) CStr(x).EndsWith("2026"))
+                                 d.FromMth.SelectedIndex = 0
+                                 d.ToMth.SelectedIndex = 11
+                                 d.CmdOkay.PerformClick()
+                             End Sub}}
+    End Function
+
+    ' Ticks the named boxes and buttons of a form and clears the others named, so a test does not
+    ' depend on the options an earlier job left behind.
+    Private Shared Function Choose(tick As String, clear As String) As Action(Of Form)
+        Return Sub(f As Form)
+                   For Each n As String In clear.Split(","c)
+                       CType(f.Controls.Find(n, True)(0), CheckBox).Checked = False
+                   Next
+                   For Each n As String In tick.Split(","c)
+                       Dim c As Control = f.Controls.Find(n, True)(0)
+                       If TypeOf c Is RadioButton Then CType(c, RadioButton).Checked = True Else CType(c, CheckBox).Checked = True
+                   Next
+               End Sub
+    End Function
+
+    ' The figures of the first row (of the sheet) holding the text; "$" signs are dropped.
+    Private Shared Function Figures(wb As Workbook, text As String, Optional sheet As String = Nothing) As List(Of Decimal)
+        Dim rows = If(sheet Is Nothing, wb.Sheets.Values.First(), wb.Sheets(sheet))
+        Dim row = rows.First(Function(r) r.Any(Function(c) c.Trim() = text))
+        Return wb.NumbersIn(row.Select(Function(c) c.Replace("$", "")).ToArray())
+    End Function
+
+    <Fact>
+    Public Sub SalesByCustomerItemListsEachCustomersItemsAndOtherSales()
+        Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptSalesSBCItem2.PerformClick(),
+                                Answers("FilterITSC", Choose("ChkInvoices,ChkOther,SrtName", "ChkOrders,ChkRetain,ChkInvNo,ChkNoCost,ChkInvoiceOnly,ChkMergeCust,ChkShipAddr,ChkDeduction,ChkPeriod,ChkFilterGrp,ChkCustGroup,ChkItemGroup")))
+        ' Invoice 00000001: 10 WIDGET-A for 400 at a cost of 200, to Harbour Cafe.
+        Assert.Equal({400D, 200D, 200D, 10D, 20D}, Figures(wb, "Widget Standard"))
+        Assert.Equal({2500D}, Figures(wb, "Professional sales"))
+        Assert.Equal({9420D, 2490D, 2260D}, Figures(wb, "Total all Customers").Take(3))
+    End Sub
+
+    <Fact>
+    Public Sub SalesByItemCustomerListsEachItemsCustomers()
+        Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptSalesSBItem2.PerformClick(),
+                                Answers("FilterITSM", Choose("ChkInvoices,OptSortItem", "ChkOrders,ChkNoCost,ChkTotalsOnly,ChkClosed,ChkShipAddr,ChkDeduction,ChkPeriod,ChkFilterGrp,ChkCustGroup,ChkItemGroup")))
+        Assert.Equal({160D, 90D, 70D, 1D, 90D}, Figures(wb, "KIT-1"))
+        Assert.Equal({400D, 200D, 200D, 10D, 20D}, Figures(wb, "Harbour Cafe Ltd"))
+    End Sub
+
+    <Fact>
+    Public Sub SalespersonSalesByCustomerListsEachSalespersonsCustomers()
+        Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptSPCustomer.PerformClick(),
+                                Answers("FilterITSSPC", Choose("OptAll,OptInvoice,OptDetail,OptSortCust,OptSPInv", "ChkMthCols,ChkInvNo,ChkTotalsOnly,ChkNoCost,ChkMerge,ChkShipAddr,ChkBgtCol,ChkClosed,ChkNewPage")))
+        ' Under Jones, Mary: Harbour Cafe's item invoice (590, cost 300), then its other sales.
+        Assert.Equal({590D, 300D, 290D}, Figures(wb, "Harbour Cafe Ltd"))
+        Assert.Contains("Totals for Jones, Mary", wb.Text)
+    End Sub
+
+    Private Shared ReadOnly ByCustomer As Action(Of Form) = Choose("OPtShowCust,SrtName,OptInv", "ChkMthCols,ChkInvNo,ChkNoCost,ChkUnits,ChkShipAddr,ChkJob,ChkNewPage")
+
+    <Fact>
+    Public Sub SalespersonSalesByItemShowsUnitsAndAverageCost()
+        Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptSPSalesItem.PerformClick(), Answers("FilterSPD", ByCustomer))
+        Assert.Contains("SalesPerson Sales (Item)", wb.Text)
+        Assert.Equal({400D, 200D, 200D, 10D, 20D}, Figures(wb, "Widget Standard"))
+    End Sub
+
+    <Fact>
+    Public Sub SalespersonSalesUnitsListsTheUnitsSold()
+        Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptSPSalesUnits.PerformClick(), Answers("FilterSPD", ByCustomer))
+        Assert.Contains("SalesPerson Sales (Units)", wb.Text)
+        Assert.Equal({160D, 90D, 70D, 1D, 90D}, Figures(wb, "Widget Kit (2 Standard + 1 D"))
+    End Sub
+
+    <Fact>
+    Public Sub SalespersonSummaryGivesALinePerSalespersonAndAChart()
+        Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptSPSummary.PerformClick(),
+                                Answers("FilterSPS", Choose("OptAll,OptMargin,SrtName,OptSPInv", "ChkMthCols,ChkBgtCol")))
+        Assert.Equal(1450D, Figures(wb, "Taylor, John").First())
+        ' The chart uses the invoice format: sales, open and closed invoices, orders, balance owing.
+        Dim chart = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuChartSPSumm.PerformClick(),
+                                   Answers("FilterSPS", Choose("OptAll,SrtName,OptSPInv", "ChkIncludeNoSP")))
+        Assert.True(chart.Sheets.ContainsKey("Chart Sheet"))
+        Assert.Equal({1450D, 1000D, 450D, 1110D, 1150D}, Figures(chart, "Taylor, John", "Data Sheet"))
+    End Sub
+
+End Class

@@ -1,0 +1,71 @@
+Imports System.Windows.Forms
+Imports LordaRen
+
+' Jobs ASJD, PAYTS, INVCSO and INVLCN (issue 14), each run from its menu item against the sample
+' company file.
+Public Class TimeBillingAndBuiltItemTests
+
+    ' Excel output, then the financial year April 2025 to March 2026. OK is clicked after the
+    ' answer returns, so the timer answering dialogs is free to answer PrintOptions, which OK opens.
+    Private Shared Function Answers(filter As String, fill As Action(Of Form)) As Dictionary(Of String, Action(Of Form))
+        Return New Dictionary(Of String, Action(Of Form)) From {
+            {filter, Sub(f)
+                         fill(f)
+                         f.BeginInvoke(Sub() Harness.Click(f, "Exit_Renamed"))
+                     End Sub},
+            {"PrintOptions", Sub(f)
+                                 CType(f.Controls.Find("OptExcel", True)(0), RadioButton).Checked = True
+                                 Harness.Click(f, "Exit_Renamed")
+                             End Sub},
+            {"DateRangeMth", Sub(f)
+                                 Dim d = CType(f, DateRangeMth)
+                                 d.CmbFinYear.SelectedIndex = d.CmbFinYear.Items.Cast(Of Object).ToList().FindIndex(Function(x) CStr(x).EndsWith("2026"))
+                                 d.FromMth.SelectedIndex = 0
+                                 d.ToMth.SelectedIndex = 11
+                                 d.CmdOkay.PerformClick()
+                             End Sub}}
+    End Function
+
+    <Fact>
+    Public Sub TimeBillingJobDetailListsEachSlipUnderItsJob()
+        Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptTBJob.PerformClick(),
+                                Answers("FilterASD", Sub(f) CType(f, FilterASD).OptJobNbr.Checked = True))
+        Assert.Contains("Taylor, John", wb.RowOf("AS000001"))
+        Assert.Equal({5D, 80D, 400D, 400D}, wb.NumbersIn(wb.RowOf("AS000001")))
+        Assert.Equal({8D, 760D, 640D}, wb.NumbersIn(wb.RowOf("Grand Total")))
+    End Sub
+
+    <Fact>
+    Public Sub PayrollTimesheetSummaryTotalsEachEmployeesHours()
+        Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuPayTS.PerformClick(),
+                                Answers("FilterPTS", Sub(f) CType(f, FilterPTS).OptSummary.Checked = True))
+        Assert.Equal({3D, 360D, 240D}, wb.NumbersIn(wb.RowOf("Jones, Mary")))
+        Assert.Equal({8D, 760D, 640D}, wb.NumbersIn(wb.RowOf("Grand Total")))
+    End Sub
+
+    <Fact>
+    Public Sub ComponentsBySalesOrderListsTheKitsComponents()
+        Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.RptMnuINVCSO.PerformClick(), Answers("FilterINVBM2", Sub(f) f.Tag = Nothing))
+        ' Order 00000021 wants 1 KIT-1: 2 x WIDGET-A (158 on hand, 30 on order, 4 committed, 154 available).
+        Assert.Contains("00000021", wb.Text)
+        Assert.Equal({2D, 158D, 30D, 4D, 154D, 2D, 0D}, wb.NumbersIn(wb.RowOf("WIDGET-A")))
+    End Sub
+
+    <Fact>
+    Public Sub InventoryLocationsShowsStockAndOrdersByLocation()
+        Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptInvLcn.PerformClick(),
+                                Answers("FilterINVLCN", Sub(f)
+                                                            Dim l = CType(f, FilterINVLCN)
+                                                            l.OptSortLocn.Checked = True
+                                                            l.OptToday.Checked = True
+                                                            l.OptAvail.Checked = True
+                                                            l.CmbLocn.SelectedIndex = 0
+                                                            l.CmbLstLevel.SelectedIndex = 0
+                                                        End Sub))
+        ' Main Warehouse: WIDGET-A bought 50 + 25, adjusted -2, sold 10 + 5; 4 on sales order, 30 on purchase order.
+        Assert.Equal({58D, 4D, 30D, 84D}, wb.NumbersIn(wb.RowOf("WIDGET-A")))
+        ' The 100 of opening stock no line places.
+        Assert.Contains("Not Allocated", wb.Text)
+    End Sub
+
+End Class
