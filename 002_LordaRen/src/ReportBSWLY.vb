@@ -207,10 +207,11 @@ Module ReportBSWLY
         N = NoTotals
 
         'Read the Account Master to get account data, sorted by ID
-        If AccountsLoadedByID = False Then
-            Call ReadAccountsByID(AcCode, AcName, AcType, AcSubType, AcLevel, TotAcSub, MaxAcSub)
-            If EscapeKeyPressed Then Exit Sub
-        End If
+        ' An earlier report may have loaded only its own accounts (and set AccountsLoadedByID), so
+        ' every account is read here.
+        LowestAcLD = "" : sLastDigit = ""
+        Call ReadAccountsByID(AcCode, AcName, AcType, AcSubType, AcLevel, TotAcSub, MaxAcSub)
+        If EscapeKeyPressed Then Exit Sub
         ' These arrays are sized by MaxAcSub and indexed by AcSub from 1.
         ReDim AryThisMth(MaxAcSub), AryLastMth(MaxAcSub), AryThisYtd(MaxAcSub), AryLastYtd(MaxAcSub), AryLastEnd(MaxAcSub)
         'Set up special arrays for P&L accounts for Last End

@@ -733,7 +733,7 @@ Module ReportCSTRN
             sCrtRef = CrtSaleInv.Number.ToString
             ' Left converts the Date to text using the current culture, and the parsing below
             ' assumes dd/mm/yyyy. For example, 15/03/2025 gives day 15, YearMth 202503 and week 3.
-            sXDate = Left(CrtSaleInv.Date, 10)
+            sXDate = Format(CrtSaleInv.Date, "dd/MM/yyyy")
             sDateFlipped = sXDate : FlipDateNZ(sDateFlipped)
             sDD = Left(sXDate, 2) : DD = CShort(Val(sDD))
             sMM = Mid(sXDate, 4, 2) : MM = CShort(Val(sMM))
@@ -850,7 +850,7 @@ Module ReportCSTRN
                 If UCase(MainCrdList1Text(CustSub)).Contains("WHOL") Then sSaleArea = "W"
                 If sSaleArea = "" Then sSaleArea = "R"
             End If
-            sXDate = Left(CrtOrder.Date, 10)
+            sXDate = Format(CrtOrder.Date, "dd/MM/yyyy")
             sDD = Left(sXDate, 2) : DD = CShort(Val(sDD))
             sMM = Mid(sXDate, 4, 2) : MM = CShort(Val(sMM))
             sYY = Mid(sXDate, 7, 4) : YY = CShort(Val(sYY))

@@ -660,10 +660,8 @@ L4:         Progress.PBar.Value = SortSub : System.Windows.Forms.Application.DoE
 
             End If
             sX = CardRecord.Number
-            ' The invoice date is turned into text using the current culture, and the positions
-            ' read below take it as dd/mm/yyyy, so this report needs a day-month-year short date
-            ' setting.
-            sXDate = Left(CardRecord.Date, 10)
+            ' The invoice date is written as dd/mm/yyyy, the positions read below.
+            sXDate = Format(CardRecord.Date, "dd/MM/yyyy")
             sSaleUID = CardRecord.UID.ToString
             sCardUID = CardRecord.Customer.UID.ToString
 
@@ -746,7 +744,7 @@ L4:         Progress.PBar.Value = SortSub : System.Windows.Forms.Application.DoE
                 Progress.PBar.Minimum = 0 : Progress.PBar.Maximum = InvoiceList.Count
                 Progress.Text = "Reading Item Sales Invoices ..." : Progress.Show() : ProgressShowing = True
             End If
-            sXDate = Left(CardRecord.Date, 10)
+            sXDate = Format(CardRecord.Date, "dd/MM/yyyy")
 
             For LineNbr = 0 To CardRecord.Lines.Count - 1
                 sCrtRef = CardRecord.Number

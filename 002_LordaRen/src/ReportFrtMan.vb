@@ -258,16 +258,16 @@ Module ReportFrtMan
                 End If
                 If GroupByList <> 0 Then
                     If SelectedList = 1 Then
-                        sX = MainCrdList1Text(CustSub)
-                        XListID = MainCrdList1ID(CustSub)
+                        sX = AryCustList1Text(CustSub)
+                        XListID = AryCustList1ID(CustSub)
                     End If
                     If SelectedList = 2 Then
-                        sX = MainCrdList2Text(CustSub)
-                        XListID = MainCrdList2ID(CustSub)
+                        sX = AryCustList2Text(CustSub)
+                        XListID = AryCustList2ID(CustSub)
                     End If
                     If SelectedList = 3 Then
-                        sX = MainCrdList3Text(CustSub)
-                        XListID = MainCrdList3ID(CustSub)
+                        sX = AryCustList3Text(CustSub)
+                        XListID = AryCustList3ID(CustSub)
                     End If
                     AryCustRunName(CustSub) = sX
                     ' With no fixed list ID, every distinct list ID found gets one tick-box. Its

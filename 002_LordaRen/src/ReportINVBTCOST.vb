@@ -382,7 +382,7 @@ NextBItem:
             sCrtRef = RptOrderRef(RptSub)
             sCrtItemCode = RptItemCode(RptSub)
             sCrtItemName = RptItemName(RptSub)
-            SupplSub = AryItemSupplierSub(ItemSubInAry)
+            SupplSub = AryItemSupplierSub(ItemSub)
             XLWS.Range(XLWS.Cells(XLRow, "B"), XLWS.Cells(XLRow, "D")).Font.Bold = False
 
             If RptIsPrimaryItem(RptSub) Then
@@ -404,7 +404,7 @@ NextBItem:
                 XLWS.Range(XLWS.Cells(XLRow, "A"), XLWS.Cells(XLRow, "B")).Font.Bold = True
                 XLWS.Cells(XLRow, "A").value = sCrtItemCode
                 XLWS.Cells(XLRow, "B").value = sCrtItemName
-                PrimaryItemsRequired = AryQtyBuilt(ItemSubInAry)
+                PrimaryItemsRequired = AryQtyBuilt(ItemSub)
                 ' The build quantity comes from MYOB unless BuiltItemMYOBQty is off, in which case
                 ' the user's quantity applies to every item.
                 If Not BuiltItemMYOBQty Then PrimaryItemsRequired = BuiltItemUserQty

@@ -35,7 +35,6 @@ Module ReportINVCBT
         sSumType = ""
         ItemSub = 0                                         'Clear sub used in sorting routines
         TotRptSub = 0                                       'Reset number of rows in report array
-        TotItemSub = 0                                      'Reset total number of items
         TotSortSub = 0                                      'Reset number of lines to sort  
         TotTBItems = 0                                      'Resest number of tickbox items                            
         FilterINVBM2.ShowDialog()                           'All but the last filter screen

@@ -60,7 +60,7 @@ Module ReportINVPFM
         '  Select the desired Supplier
         '
         '=======================================================================================
-        If SortBySupplier Then
+        If SortBySupplItem Then
             ' This loop only ends once exactly one supplier is ticked. With none ticked, the
             ' dialog is shown again.
             Do

@@ -586,7 +586,7 @@ NextItem:
 
                 ' *** NOW TICK BOX THE SUPPLIERS THAT ARE TO BE SELECTED
 
-                ReDim AryTBListSelected(TotCSItemSub)
+                ReDim AryTBListSelected(TotSupplSub)
                 ReDim TickBoxUID(TotCSItemSub)
                 FilterTickBoxes.LstGroup.Items.Clear()
                 TickBoxEntries = 0

@@ -97,7 +97,6 @@ Module ReportINVUSAGE
         'subscripts
         ItemSub = 0
         TotRptSub = 0
-        TotItemSub = 0
         TotSortSub = 0
         TotTBItems = 0
         TotNextLevelSub = 0
@@ -164,6 +163,7 @@ Module ReportINVUSAGE
             MainWrapup()
             Exit Sub
         Else
+            If Not CustLoadedByID Then ReadCustomersByID(MaxCustSub, TotCustSub, List1ID, List2ID, List3ID)
             ReadSimpleSaleItemInvoice()
 
             If TotSimpleSub = 0 Then

@@ -131,6 +131,7 @@ Module ReportITMSALE
         ' *************************************************************
         FilterITMSAL.ShowDialog()
         If Not ExitOkay Then Exit Sub
+        TotInvceSub = 0
 
         ' The two reads differ only in TargetTable: invoice lines or order lines.
         If Not UseOrders Then

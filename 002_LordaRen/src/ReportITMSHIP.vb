@@ -113,7 +113,7 @@ Module ReportITMSHIP
         DontNeedSP = True
         IncludeNoSP = True
         SalesByDate = True
-        SalesBySource = False
+        SalesBySource = False : TotInvceSub = 0
         Call ReadAPI_Item_Sales_Entries()
 
         If TotInvceSub = 0 Then

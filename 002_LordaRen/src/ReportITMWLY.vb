@@ -592,7 +592,7 @@ Module ReportITMWLY
                 ProgressShowing = True
             End If
 
-            sXDate = oItemInvoice.Date
+            sXDate = Format(oItemInvoice.Date, "dd/MM/yyyy")
 
             ' Lines.Count - 1 is the upper bound, so an invoice with no lines gives -1 and the
             ' loop body never runs.

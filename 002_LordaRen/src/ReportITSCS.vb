@@ -172,6 +172,7 @@ Module ReportITSCS
         LongestCustName = 0
         LongestItemCode = 0
         MaxInvceSub = 0
+        TotInvceSub = 0
         NbrCustomers = 0
         NbrCustPrinted = 0
         NbrWdth = 14

@@ -13,7 +13,7 @@ Module ReportITSVOL
 
     ' One line per customer and item; per customer only with OneLinePerCustomer, per item only
     ' (customer 0) under group sort.
-    Private VolCust(), VolItem() As Integer, VolQty(), VolVolume(), VolSales(), VolCost() As Decimal
+    Private VolCust(), VolItem() As Integer, VolQty(), VolVolume(), VolSales(), VolGST(), VolCost() As Decimal
     Private TotVolSub As Integer
 
     Public Sub ITSVOLModule(ByRef RptNo As String)
@@ -92,7 +92,7 @@ Module ReportITSVOL
         If Not ExitOkay Then MainWrapup() : Exit Sub
 
         TotVolSub = 0
-        ReDim VolCust(TotInvceSub), VolItem(TotInvceSub), VolQty(TotInvceSub), VolVolume(TotInvceSub), VolSales(TotInvceSub), VolCost(TotInvceSub)
+        ReDim VolCust(TotInvceSub), VolItem(TotInvceSub), VolQty(TotInvceSub), VolVolume(TotInvceSub), VolSales(TotInvceSub), VolGST(TotInvceSub), VolCost(TotInvceSub)
         For L = 1 To TotInvceSub
             ItemSub = InvceItemSub(L)
             If ItemSub < 1 OrElse Not AryTBItemSelected(ItemSub) Then Continue For
@@ -113,7 +113,7 @@ Module ReportITSVOL
             VolQty(V) += InvceQty(L)
             VolVolume(V) += InvceQty(L) * CDec(VolumeMultiplier)
             VolSales(V) += InvceExclSales(L)
-            If GSTInclusive Then VolSales(V) += InvceGST(L)
+            If GSTInclusive Then VolGST(V) += InvceGST(L)
             VolCost(V) += InvceCOS(L)
         Next
         If TotVolSub = 0 Then
@@ -126,12 +126,12 @@ Module ReportITSVOL
         For V = 1 To TotVolSub
             sX = VolHeading(V)
             If Not HdgSales.ContainsKey(sX) Then HdgSales(sX) = 0 : HdgVolume(sX) = 0
-            HdgSales(sX) += VolSales(V) : HdgVolume(sX) += VolVolume(V)
+            HdgSales(sX) += VolSales(V) + VolGST(V) : HdgVolume(sX) += VolVolume(V)
         Next
         ReDim SortArray(TotVolSub)
         For V = 1 To TotVolSub
             sX = VolHeading(V)
-            SortArray(V) = VolRank(sX, HdgSales(sX), HdgVolume(sX), V, True) & VolRank(VolLine(V), VolSales(V), VolVolume(V), V, False) & Format(V, "00000")
+            SortArray(V) = VolRank(sX, HdgSales(sX), HdgVolume(sX), V, True) & VolRank(VolLine(V), VolSales(V) + VolGST(V), VolVolume(V), V, False) & Format(V, "00000")
         Next
         TotSortSub = TotVolSub
         QSort(SortArray, 1, TotSortSub, sSortOrder)
@@ -169,7 +169,7 @@ Module ReportITSVOL
         XLRow += 1
 
         ' Slot 0 of the totals is the current heading, slot 1 the whole report.
-        Dim TQ(1), TV(1), TS(1), TC(1) As Decimal, LastHdg As String = Nothing
+        Dim TQ(1), TV(1), TS(1), TG(1), TC(1) As Decimal, LastHdg As String = Nothing
         For SortSub = 1 To TotSortSub
             If SKRunMode = "Demo" And (TotLines > 30 Or XLRow > 30) And Not Lorlaro Then
                 XLRow += 1
@@ -180,28 +180,28 @@ Module ReportITSVOL
             V = CInt(Val(Right(SortArray(SortSub), 5)))
             sX = VolHeading(V)
             If Not (SortbyCustomer And OneLinePerCustomer) AndAlso sX <> LastHdg Then
-                If LastHdg IsNot Nothing Then WriteVolLine("Total " & LastHdg, "", "", TQ(0), TV(0), TS(0), TC(0))
+                If LastHdg IsNot Nothing Then WriteVolLine("Total " & LastHdg, "", "", TQ(0), TV(0), TS(0), TG(0), TC(0))
                 XLWS.Cells(XLRow, 1).Value = sX : XLWS.Cells(XLRow, 1).Font.Bold = True
                 XLRow += 1
-                TQ(0) = 0 : TV(0) = 0 : TS(0) = 0 : TC(0) = 0
+                TQ(0) = 0 : TV(0) = 0 : TS(0) = 0 : TG(0) = 0 : TC(0) = 0
                 LastHdg = sX
             End If
             If SortbyCustomer And OneLinePerCustomer Then
-                WriteVolLine(sX, "", "", VolQty(V), VolVolume(V), VolSales(V), VolCost(V))
+                WriteVolLine(sX, "", "", VolQty(V), VolVolume(V), VolSales(V), VolGST(V), VolCost(V))
             ElseIf SortbyItem Then
-                WriteVolLine("", VolLine(V), "", VolQty(V), VolVolume(V), VolSales(V), VolCost(V))
+                WriteVolLine("", VolLine(V), "", VolQty(V), VolVolume(V), VolSales(V), VolGST(V), VolCost(V))
             Else
-                WriteVolLine("", InvItemCode(VolItem(V)), InvItemName(VolItem(V)), VolQty(V), VolVolume(V), VolSales(V), VolCost(V))
+                WriteVolLine("", InvItemCode(VolItem(V)), InvItemName(VolItem(V)), VolQty(V), VolVolume(V), VolSales(V), VolGST(V), VolCost(V))
             End If
             For K = 0 To 1
-                TQ(K) += VolQty(V) : TV(K) += VolVolume(V) : TS(K) += VolSales(V) : TC(K) += VolCost(V)
+                TQ(K) += VolQty(V) : TV(K) += VolVolume(V) : TS(K) += VolSales(V) : TG(K) += VolGST(V) : TC(K) += VolCost(V)
             Next
             TotLines += 1
         Next
         If Not PrtCancelled Then
-            If LastHdg IsNot Nothing Then WriteVolLine("Total " & LastHdg, "", "", TQ(0), TV(0), TS(0), TC(0))
+            If LastHdg IsNot Nothing Then WriteVolLine("Total " & LastHdg, "", "", TQ(0), TV(0), TS(0), TG(0), TC(0))
             XLWS.Range(XLWS.Cells(XLRow, 1), XLWS.Cells(XLRow, 9)).Font.Bold = True
-            WriteVolLine("Grand Total", "", "", TQ(1), TV(1), TS(1), TC(1))
+            WriteVolLine("Grand Total", "", "", TQ(1), TV(1), TS(1), TG(1), TC(1))
         End If
         SomethingPrinted = True
         MainWrapup()
@@ -239,15 +239,16 @@ Module ReportITSVOL
         Return Rank & Left(UCase(Text) & Space(60), 60)
     End Function
 
-    Private Sub WriteVolLine(ColA As String, ColB As String, ColC As String, Qty As Decimal, Volume As Decimal, Sales As Decimal, Cost As Decimal)
+    ' Sales are shown with their GST when GSTInclusive; the margin is always on the sales without it.
+    Private Sub WriteVolLine(ColA As String, ColB As String, ColC As String, Qty As Decimal, Volume As Decimal, Sales As Decimal, GST As Decimal, Cost As Decimal)
         XLWS.Cells(XLRow, 1).Value = ColA : XLWS.Cells(XLRow, 2).Value = ColB : XLWS.Cells(XLRow, 3).Value = ColC
-        XLWS.Cells(XLRow, 4).Value = Qty : XLWS.Cells(XLRow, 5).Value = Volume : XLWS.Cells(XLRow, 6).Value = Sales
+        XLWS.Cells(XLRow, 4).Value = Qty : XLWS.Cells(XLRow, 5).Value = Volume : XLWS.Cells(XLRow, 6).Value = Sales + GST
         If IncludeMargins Then
             XLWS.Cells(XLRow, 7).Value = Cost : XLWS.Cells(XLRow, 8).Value = Sales - Cost
             If Sales <> 0 Then XLWS.Cells(XLRow, 9).Value = Math.Round((Sales - Cost) / Sales * 100, 2)
         Else
-            If Qty <> 0 Then XLWS.Cells(XLRow, 7).Value = Math.Round(Sales / Qty, 2)
-            If Volume <> 0 Then XLWS.Cells(XLRow, 8).Value = Math.Round(Sales / Volume, 2)
+            If Qty <> 0 Then XLWS.Cells(XLRow, 7).Value = Math.Round((Sales + GST) / Qty, 2)
+            If Volume <> 0 Then XLWS.Cells(XLRow, 8).Value = Math.Round((Sales + GST) / Volume, 2)
         End If
         XLRow += 1
     End Sub

@@ -173,7 +173,7 @@ Module ReportJBACT
 
         sFirstDigit = "1"
         sLastDigit = ""
-        If Not AccountsLoadedByID Then
+        If Not AccountsLoadedByID Or TotAcSub = 0 Then
             ODBCRoutines.ReadAccountsByID(AcCode, AcName, AcType, AcSubType, AcLevel, TotAcSub, MaxAcSub)
             If EscapeKeyPressed Then Exit Sub
         End If
@@ -1408,14 +1408,16 @@ Module ReportJBACT
 
                     ' For sales, a positive amount is stored as a credit. For purchases, a
                     ' positive amount is stored as a debit and a negative one as a credit.
-                    If sJournalType = "Sale" Or sJournalType = "Cash Receipt" Then
+                    ' Other journals keep the line's own flag.
+                    IsCreditValue = TrnItem.Lines(LineNbr).IsCredit
+                    If sJournalType = "Sale" Or sJournalType = "CashReceipt" Then
                         If XAmount > 0 Then
                             IsCreditValue = True
                         Else
                             IsCreditValue = False
                         End If
                     End If
-                    If sJournalType = "Purchase" Or sJournalType = "Cash Payment" Then
+                    If sJournalType = "Purchase" Or sJournalType = "CashPayment" Then
                         If XAmount > 0 Then
                             IsCreditValue = False
                         Else

@@ -61,7 +61,7 @@ Module ReportSALECUSTDTL
         sInvoiceType = "I" : TargetTable = "INV"
 
         '***start: set values for call to ReadAPI_Item_Sales_Entries
-        DontNeedSP = True : IncludeNoSP = True : SalesByDate = True : SalesBySource = False
+        DontNeedSP = True : IncludeNoSP = True : SalesByDate = True : SalesBySource = False : TotInvceSub = 0
         '***end: set values for call to ReadAPI_Item_Sales_Entries
         Call ReadAPI_Item_Sales_Entries()
         ' Exits before any Excel file is opened when there are no sales lines.

@@ -141,7 +141,7 @@ Module ReportSALECustINV
         DontNeedSP = True
         IncludeNoSP = True
         SalesByDate = True
-        SalesBySource = False
+        SalesBySource = False : TotInvceSub = 0
         ReadAPI_Item_Sales_Entries()
 
         ' "A" reads all five sale kinds: item, service, professional, time billing and
@@ -153,7 +153,7 @@ Module ReportSALECustINV
             IncludeNoSP = True
             SalesByDate = True
             SalesBySource = False
-            ReadAPI_Item_Sales_Entries()
+            ReadAPI_Service_Sales_Entries(SalesBySource, SalesByDate, sSaleUID, sInvoiceType, sInvoiceStatus, XSaleID, XExchRate, CustSub, sXDate, sXInvNo, sXPONbr, sXPrmDate, sXComment, sXMemo, sXSalesPerson, XBalance)
         End If
 
         If sInvType = "A" Then

@@ -361,10 +361,10 @@ Partial Module ReportSALEItemDtl
     ' Select from the list of customers if not all
 
     If SortbyName Then
-      ReDim AryTBItemSelected(TotCardSub)
-      ReDim TickBoxUID(TotCardSub)
-      ' CustSub indexes both this array and AryTBItemSelected, so it must not exceed TotCardSub.
-      Dim CustAdded(TotCardSub) As Short
+      ReDim AryTBItemSelected(TotCustSub)
+      ReDim TickBoxUID(TotCustSub)
+      ' CustSub indexes both this array and AryTBItemSelected, so it must not exceed TotCustSub.
+      Dim CustAdded(TotCustSub) As Short
       FilterTickBoxes.CurrentArray = "INVOD"
       FilterTickBoxes.LstGroup.Items.Clear()
       For TranSub = 1 To TotInvceSub

@@ -99,7 +99,7 @@ Module ReportSALELCN
         UseOrders = 0 'Temporarily turn off UseOrders flag
         If Not UseOrders Then
             'Read invoice data
-            sInvoiceType = "I" : TargetTable = "INV" : DontNeedSP = True : IncludeNoSP = True : SalesByDate = True : SalesBySource = False
+            sInvoiceType = "I" : TargetTable = "INV" : DontNeedSP = True : IncludeNoSP = True : SalesByDate = True : SalesBySource = False : TotInvceSub = 0
             ODBCRoutines.ReadAPI_Item_Sales_Entries()
         End If
 

@@ -278,6 +278,8 @@ Module ReportSBS
             TargetTable = "INV"
             DontNeedSP = 0
             IncludeNoSP = True
+            ' The sales read looks customers up in the ID-ordered customer table.
+            If Not CustomersHaveBeenReadByID Then ReadCustomersByID(MaxCustSub, TotCustSub, List1ID, List2ID, List3ID)
 
             SalesByDate = True
             SalesBySource = False
@@ -636,7 +638,7 @@ NextInvoiceLine:
                     ' A blank group still gets a label, so its lines get a heading and totals.
                     If sItemGroup = "" Then sItemGroup = "No Group allocated"
 
-                    If Not (SelectedListText = "") Then
+                    If SelectedListID <> 0 Then
                         If sListText <> SelectedListText Then Continue For
                     End If
 

@@ -706,7 +706,7 @@ NextFile:
             End If
 
             sX = SaleInvc.Number
-            sXDate = Left(SaleInvc.Date, 10)
+            sXDate = Format(SaleInvc.Date, "dd/MM/yyyy")
             ' The month is read from the date text before it is flipped, as characters 4-5 of
             ' dd/mm/yyyy.
             MM = Val(Mid(sXDate, 4, 2))
@@ -809,7 +809,7 @@ NextFile:
             If sCrtStatus = "ConvertedToInvoice" Then Continue For
 
             sX = SaleInvc.Number
-            sXDate = Left(SaleInvc.Date, 10)
+            sXDate = Format(SaleInvc.Date, "dd/MM/yyyy")
             MM = Val(Mid(sXDate, 4, 2))
             FlipDateNZ(sXDate)
             If sXDate >= sFlippedPrevFromDate And sXDate <= sFlippedPrevToDate Then
@@ -898,7 +898,7 @@ NextFile:
             End If
 
             sX = SaleInvc.Number
-            sXDate = Left(SaleInvc.Date, 10)
+            sXDate = Format(SaleInvc.Date, "dd/MM/yyyy")
             MM = Val(Mid(sXDate, 4, 2))
             FlipDateNZ(sXDate)
             If sXDate >= sFlippedPrevFromDate And sXDate <= sFlippedPrevToDate Then

@@ -29,26 +29,17 @@ Public Class GeneralLedgerTests
                              End Sub}}
     End Function
 
-    ' Each job gets a new options window: the harness answers a window once, and the closed window
-    ' would otherwise come back as the same default instance.
-    Private Shared Function Run(job As Action, fill As Action(Of FilterBSPL)) As Workbook
-        Return Harness.RunJob(Sub()
-                                  Harness.Forms.FilterBSPL = Nothing
-                                  job()
-                              End Sub, Answers(fill))
-    End Function
-
     Private Shared Function Search(code As String, Optional fill As Action(Of FilterBSPL) = Nothing) As Workbook
-        Return Run(Sub()
-                       RptNo = code
-                       InitialiseReport(RptNo, ReportIsValid)
-                       ReportGLDTL.GLReportModule(RptNo)
-                   End Sub, fill)
+        Return Harness.RunJob(Sub()
+                                  RptNo = code
+                                  InitialiseReport(RptNo, ReportIsValid)
+                                  ReportGLDTL.GLReportModule(RptNo)
+                              End Sub, Answers(fill))
     End Function
 
     <Fact>
     Public Sub GeneralLedgerDetailListsEachAccountsLinesAndBalance()
-        Dim wb = Run(Sub() Harness.Forms.Main_Form.MnuRptGLDetail.PerformClick(), Sub(b) b.OptPortrait.Checked = True)
+        Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptGLDetail.PerformClick(), Answers(Sub(b) b.OptPortrait.Checked = True))
         ' Sales - Goods: item invoice 00000001 credits 400 + 190; invoice 00000003 takes it to 4,750.
         ' (A reference such as 00000001 is itself the first number of its row.)
         Assert.Equal({1D, 590D, 590D}, wb.NumbersIn(wb.RowOf("00000001")))

@@ -38,7 +38,7 @@ Public Module Harness
         EnsureStarted()
         OutputName = "job" & Guid.NewGuid().ToString("N").Substring(0, 8)
         OnUi(Sub()
-                 Messages.Clear() : Unanswered.Clear()
+                 Messages.Clear() : Unanswered.Clear() : Handled.Clear()
                  Harness.Answers = If(answers, New Dictionary(Of String, Action(Of Form)))
                  job()
              End Sub)
@@ -52,7 +52,7 @@ Public Module Harness
     Public Function RunDialogJob(job As Action, Optional answers As Dictionary(Of String, Action(Of Form)) = Nothing) As List(Of String)
         EnsureStarted()
         OnUi(Sub()
-                 Messages.Clear() : Unanswered.Clear()
+                 Messages.Clear() : Unanswered.Clear() : Handled.Clear()
                  Harness.Answers = If(answers, New Dictionary(Of String, Action(Of Form)))
                  job()
              End Sub)
@@ -107,6 +107,8 @@ Public Module Harness
     Private Sub UiLoop()
         ' The program expects a New Zealand or Australian user's day/month/year dates.
         Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-NZ")
+        ' An error inside an answer or a job's event handler fails the job instead of opening a dialog.
+        AddHandler Application.ThreadException, Sub(sender, e) Unanswered.Add("error: " & e.Exception.ToString())
         Dim ticker As New System.Windows.Forms.Timer With {.Interval = 50}
         AddHandler ticker.Tick, AddressOf AnswerDialogs
         ticker.Start()
@@ -116,7 +118,7 @@ Public Module Harness
     End Sub
 
     ''' <summary>The program's start and Setup > MYOB Connection with the sample file's user.</summary>
-    Private Sub StartProgram()
+    Public Sub StartProgram()
         Forms.Main_Form.Show()
         Application.DoEvents()
         PortNumber = ":" & Server.Port
@@ -147,9 +149,14 @@ Public Module Harness
         {"DateRangeMth", Sub(f)
                              Dim d = CType(f, DateRangeMth)
                              d.CmbFinYear.SelectedIndex = d.CmbFinYear.Items.Cast(Of Object).ToList().FindIndex(Function(i) CStr(i.ToString()).EndsWith("2026"))
+                             d.FromMth.SelectedIndex = 0
+                             d.ToMth.SelectedIndex = 11
                              d.CmdOkay.PerformClick()
                          End Sub},
-        {"PrintOptions", Sub(f) Click(f, "Exit_Renamed")},
+        {"PrintOptions", Sub(f)
+                             CType(f.Controls.Find("OptExcel", True)(0), RadioButton).Checked = True
+                             Click(f, "Exit_Renamed")
+                         End Sub},
         {"FilterTickBoxes", Sub(f)
                                 Click(f, "CmdAll")
                                 Click(f, "Exit_Renamed")
@@ -166,7 +173,7 @@ Public Module Harness
             If name = "MessageBoxForm" Then
                 Messages.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
                 answer = Sub(m) CType(m.Controls(0), Button).PerformClick()
-            ElseIf name = "DialogForm" Then
+            ElseIf name = "DialogForm" AndAlso Not Answers.ContainsKey(name) Then
                 answer = AddressOf AnswerFileDialog
             ElseIf Answers.ContainsKey(name) AndAlso f.Modal Then
                 answer = Answers(name)
@@ -179,11 +186,19 @@ Public Module Harness
                 Continue For
             End If
             Handled.Add(f)
-            f.BeginInvoke(answer, f)
+            ' Once answered, the window may be shown again (the same default instance) and answered again.
+            f.BeginInvoke(New Action(Sub()
+                                         answer(f)
+                                         Handled.Remove(f)
+                                     End Sub))
         Next
     End Sub
 
     Private Sub AnswerFileDialog(f As Form)
+        If Not f.Controls.Cast(Of Control).Any(Function(c) c.Text = "File name:") Then
+            f.Close() ' the print dialog: cancelled
+            Return
+        End If
         Dim file = (OutputFolder & "\" & OutputName & ".xlsx").Replace("/", "\")
         Dim label = f.Controls.Cast(Of Control).First(Function(c) c.Text = "File name:")
         f.Controls.Cast(Of Control).First(Function(c) TypeOf c Is ComboBox AndAlso Math.Abs(c.Top - label.Top) < 10).Text = file

@@ -24,7 +24,7 @@ Namespace MYOB.AccountRight.SDK.Contracts.Version2.GeneralLedger
     Public Class AccountBudget
         Inherits ContractBase
         Public Property FinancialYear As Integer
-        Public Property Budgets As IList(Of AccountBudgetLine)
+        Public Property Budgets As AccountBudgetLine()
     End Class
 
     Public Class AccountBudgetLine

@@ -1,0 +1,235 @@
+Imports System.Windows.Forms
+Imports LordaRen
+
+' Sales and Salesperson report jobs (issue 19), each run from its menu item against the sample
+' company file, April 2025 to March 2026, with the filter forms' own options.
+Public Class SalesReportTests
+
+    ' Runs the job; the filter form gets the named boxes and buttons ticked and the others named
+    ' cleared first, as the forms start from options that earlier jobs left behind.
+    Private Shared Function Run(menu As Func(Of Main_Form, ToolStripMenuItem), Optional tick As String = "", Optional clear As String = "") As Workbook
+        Return Harness.RunJob(Sub() menu(Harness.Forms.Main_Form).PerformClick(), Answers(tick, clear))
+    End Function
+
+    ' OK on each filter form after the ticks, Excel output, and the financial year by months.
+    Private Shared Function Answers(Optional tick As String = "", Optional clear As String = "") As Dictionary(Of String, Action(Of Form))
+        Dim d As New Dictionary(Of String, Action(Of Form))
+        For Each nm As String In "FilterITSCS FilterITSCT FilterSALEDTL FilterSALEINV FilterCSDMC FilterSALEBacKOrder FilterCSTRN FilterCSSAL FilterCSVAR FilterITMSAL FilterCSDMI FilterITMSHIP FilterITMVAR FilterITMWLY FilterSALEJOB FIlterSALELCN FilterSALSPL FilterINV FilterSALEOC FilterSALEOITM FilterSALER FilterINVSUM FilterSPComm FilterSPCust FilterSBSGP FilterSPRate FilterCurrency ChartTypes".Split(" "c)
+            d(nm) = Sub(f)
+                        For Each c In clear.Split({","c}, StringSplitOptions.RemoveEmptyEntries).SelectMany(Function(x) f.Controls.Find(x, True))
+                            CType(c, CheckBox).Checked = False
+                        Next
+                        For Each c In tick.Split({","c}, StringSplitOptions.RemoveEmptyEntries).SelectMany(Function(x) f.Controls.Find(x, True))
+                            If TypeOf c Is RadioButton Then CType(c, RadioButton).Checked = True Else CType(c, CheckBox).Checked = True
+                        Next
+                        f.BeginInvoke(New Action(Sub() Harness.Click(f, "Exit_Renamed")))
+                    End Sub
+        Next
+        d("PrintOptions") = Sub(f)
+                                CType(f.Controls.Find("OptExcel", True)(0), RadioButton).Checked = True
+                                Harness.Click(f, "Exit_Renamed")
+                            End Sub
+        d("DateRangeMth") = Sub(f)
+                                Dim m = CType(f, DateRangeMth)
+                                m.CmbFinYear.SelectedIndex = m.CmbFinYear.Items.Cast(Of Object).ToList().FindIndex(Function(x) CStr(x).EndsWith("2026"))
+                                m.FromMth.SelectedIndex = 0
+                                m.ToMth.SelectedIndex = 11
+                                m.CmdOkay.PerformClick()
+                            End Sub
+        Return d
+    End Function
+
+    ' The figures of the first row (of the sheet) holding the text; "$" signs are dropped.
+    Private Shared Function Figures(wb As Workbook, text As String, Optional sheet As String = Nothing) As List(Of Decimal)
+        Dim rows = If(sheet Is Nothing, wb.Sheets.Values.First(), wb.Sheets(sheet))
+        Dim row = rows.First(Function(r) r.Any(Function(c) c.Trim() = text))
+        Return wb.NumbersIn(row.Select(Function(c) c.Replace("$", "")).ToArray())
+    End Function
+
+    ' All sales (not item sales only), ex freight, open and closed invoices, a line per customer.
+    Private Const ItscsTicks = "OptCust,SrtName,OptSales,OptNone"
+    Private Const ItscsClears = "OptItemOnly,OptFreight,ChkSalesOnly,ChkClosed,ChkTotalsOnly,ChkRetain,ChkNewPage,ChkShipAddr"
+
+    <Fact>
+    Public Sub SalesByCustomerTotalsEachCustomer()
+        Dim wb = Run(Function(m) m.MnuRptSalesSBC2, ItscsTicks, ItscsClears)
+        ' Harbour Cafe: invoices 1, 4, 6, 8, 10 (4,040 ex GST); cost and margin from its item lines.
+        Assert.Equal({4040D, 300D, 290D}, Figures(wb, "Harbour Cafe Ltd").Take(3))
+        Assert.Equal(9420D, Figures(wb, "Total Customer Sales").First())
+    End Sub
+
+    <Fact>
+    Public Sub CustomerSalesChartHasItsDataSheet()
+        ' The chart's options form has no sales choices: they are those last given for the report.
+        Run(Function(m) m.MnuRptSalesSBC2, ItscsTicks, ItscsClears)
+        Dim wb = Run(Function(m) m.MnuChartCustSales)
+        Assert.True(wb.Sheets.ContainsKey("Chart Sheet"))
+        Assert.Equal(9420D, Figures(wb, "Total Customer Sales", "Data Sheet").First())
+    End Sub
+
+    <Fact>
+    Public Sub SalesByCustomerItemDetailListsEachItemLine()
+        Dim wb = Run(Function(m) m.MnuRptSalesSBCItemDtl2)
+        Assert.Equal({40D, 3800D, 2000D, 1800D}, Figures(wb, "Sydney Imports Pty Ltd").Skip(2))
+    End Sub
+
+    <Fact>
+    Public Sub SalesByCustomerInvoiceListsEachInvoiceOnce()
+        Dim wb = Run(Function(m) m.MnuRptSalesItemInvoice2, "OptSummary,OptAll,OptSortCust", "ChkLink,ChkDisplayPurch,ChkNoTotals")
+        ' Invoice amounts ex GST and balances owing; service invoice 00000004 is read as a service sale.
+        Assert.Equal({3D, 3800D, 1900D}, Figures(wb, "00000003"))
+        Assert.Equal({4D, 450D, 0D}, Figures(wb, "00000004"))
+    End Sub
+
+    <Fact>
+    Public Sub SalesByCustomerMonthlyItemsTotalsTheMonths()
+        Dim wb = Run(Function(m) m.MnuRptSalesSBCustMonthly2, "OptValue,SortName,OptSortCustItem", "ChkSummary,ChkSummGrp,ChkExclItem,ChkExclCust")
+        Assert.Equal({590D, 360D, 3800D, 4750D, 396D}, Figures(wb, "Monthly Totals"))
+    End Sub
+
+    <Fact>
+    Public Sub SalesByCustomerOrdersListsOpenOrders()
+        Dim wb = Run(Function(m) m.MnuRptSaleBackOrders)
+        ' Order 00000021: 4 WIDGET-A, of 158 on hand.
+        Assert.Equal({21D, 4D, 158D}, Figures(wb, "WIDGET-A").Take(3))
+    End Sub
+
+    <Fact>
+    Public Sub SalesByCustomerValueListsEachCustomer()
+        Dim wb = Run(Function(m) m.MnuRptSalesValue2)
+        Assert.Equal({4040D}, Figures(wb, "Harbour Cafe Ltd"))
+        Assert.Equal({9420D}, Figures(wb, "Grand Total"))
+    End Sub
+
+    <Fact>
+    Public Sub SalesByItemTotalsEachItem()
+        Dim wb = Run(Function(m) m.MnuRptSalesItem2, "OptSummary,OptInvoices,OptSortItemNbr,OptSelectNone", "ChkNoTotals,ChkRetain")
+        Assert.Equal({42D, 95D, 3990D, 2100D, 1890D}, Figures(wb, "WIDGET-B"))
+    End Sub
+
+    <Fact>
+    Public Sub SalesByItemMonthlyTotalsTheMonths()
+        Dim wb = Run(Function(m) m.MnuRptSalesSBItemMonthly2, "OptValue,SortName,OptSortItemCust", "ChkSummary,ChkSummGrp,ChkExclCust,ChkInclOrders")
+        Assert.Equal({590D, 360D, 3800D, 4750D, 396D}, Figures(wb, "Monthly Totals"))
+    End Sub
+
+    <Fact>
+    Public Sub SalesByItemShippingListsEachInvoiceLine()
+        Dim wb = Run(Function(m) m.MnuRptItemShip2)
+        Assert.Equal({3D, 40D, 3800D}, Figures(wb, "00000003"))
+    End Sub
+
+    <Fact>
+    Public Sub SalesByJobListsTheJobsInvoices()
+        Dim wb = Run(Function(m) m.MnuRptSalesJob, "OptSummary,Open")
+        ' Job J100: professional invoice 00000006, 2,875 incl GST, unpaid.
+        Assert.Equal({2875D, 2875D}, Figures(wb, "Harbour Cafe Ltd"))
+    End Sub
+
+    <Fact>
+    Public Sub SalesByLocationListsEachInvoiceLine()
+        Dim wb = Run(Function(m) m.MnuRptSalesLocn, "OptDetail,OptSortLocation")
+        Assert.Equal({3D, 40D, 95D, 3800D, 2000D, 1800D}, Figures(wb, "00000003"))
+    End Sub
+
+    <Fact>
+    Public Sub SalesBySupplierListsItemsBoughtFromSuppliers()
+        Dim wb = Run(Function(m) m.MnuRptSaleSuppl)
+        Assert.Equal({40D, 3800D}, Figures(wb, "CUS003"))
+    End Sub
+
+    <Fact>
+    Public Sub SalesReceivableGivesEachCustomersBalance()
+        Dim wb = Run(Function(m) m.MnuRptSalesRecv)
+        Assert.Equal({6D, 2875D}, Figures(wb, "00000006").Take(2))
+        Assert.Equal({3D, 1900D}, Figures(wb, "00000003").Take(2))
+    End Sub
+
+    <Fact>
+    Public Sub SalespersonCommissionTotalsEachSalesperson()
+        Dim wb = Run(Function(m) m.MnuRptSPCommission)
+        Assert.Equal({8561D, 621D, 20D, 7920D}, Figures(wb, "Totals for Jones, Mary"))
+    End Sub
+
+    <Fact>
+    Public Sub SalespersonCustomerDetailsGivesEachCustomersSales()
+        Dim wb = Run(Function(m) m.MnuRptSPCust)
+        Assert.Equal(3800D, Figures(wb, "Sydney Imports Pty Ltd").First())
+        Assert.Equal(3190D, Figures(wb, "Harbour Cafe Ltd").First())
+    End Sub
+
+    <Fact>
+    Public Sub SalesByCustomerTurnoverStopsAfterLastYearInTheTrial()
+        Dim wb = Run(Function(m) m.MnuRptSBCTurn2)
+        Assert.Equal({2025D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D}, Figures(wb, "2025"))
+        Assert.Contains("Printing ceased for unregistered version", wb.Text)
+    End Sub
+
+    <Fact>
+    Public Sub CustomerTurnoverChartGivesThisYearsMonths()
+        Dim wb = Run(Function(m) m.MnuChartCustTurnover)
+        ' The chart's figures follow the last row of month names: invoices ex GST, by invoice date.
+        Dim rows = wb.Sheets.Values.First()
+        Dim months = rows.FindLastIndex(Function(r) r.Contains("Apr"))
+        Assert.Equal({0D, 590D, 450D, 100D, 360D, 2500D, 400D, 3800D, 50D, 600D, 250D, 320D}, wb.NumbersIn(rows(months + 1)))
+    End Sub
+
+    <Fact>
+    Public Sub SalesByCustomerVarianceComparesWithLastYear()
+        Dim wb = Run(Function(m) m.MnuRptSalesVar2)
+        ' Invoice 00000003 of 5 November (a one-digit day) counts in its month.
+        Assert.Equal({0D, 3800D, 3800D, 0D, 3800D, 3800D}, Figures(wb, "Sydney Imports Pty Ltd"))
+        Assert.Equal({4040D, 4040D}, Figures(wb, "Harbour Cafe Ltd").Skip(1).Take(2))
+    End Sub
+
+    <Fact>
+    Public Sub SalesByItemVarianceComparesWithLastYear()
+        Dim wb = Run(Function(m) m.MnuRptSalesItmVar2)
+        Assert.Equal({0D, 3990D, 3990D, 0D, 3990D, 3990D}, Figures(wb, "WIDGET-B"))
+    End Sub
+
+    <Fact>
+    Public Sub SalesByItemWithLastYearGivesThisYearsSales()
+        Dim wb = Run(Function(m) m.MnuRptItemWLY2, "OptValue,OptSortItem,OptSelectNone", "ChkCustomer,ChkSummGrp,ChkVar")
+        Assert.Equal({3990D}, Figures(wb, "WIDGET-B"))
+    End Sub
+
+    <Fact>
+    Public Sub SalespersonStrikeRateCountsEachMonth()
+        Dim wb = Run(Function(m) m.MnuRptSPRate)
+        ' Mary Jones in November: invoice 00000003 (3,800) and an order.
+        Assert.Equal({0D, 4120D, 1D, 1D, 2D, 0D, 2D, 0D}, Figures(wb, "Nov"))
+    End Sub
+
+    <Fact>
+    Public Sub SalesDetailsListsEachInvoice()
+        Dim wb = Run(Function(m) m.MnuRptSalesDetails)
+        Assert.Equal({3D, 40D, 3800D, 1900D}, Figures(wb, "00000003"))
+    End Sub
+
+    <Fact>
+    Public Sub SalesSummaryGivesEachInvoicesTotals()
+        Dim wb = Run(Function(m) m.MnuRptSalesSummary)
+        Assert.Equal({1D, 610D, 91.5D, 701.5D}, Figures(wb, "00000001"))
+    End Sub
+
+    <Fact>
+    Public Sub SalesOrdersListsTheOrders()
+        Dim wb = Run(Function(m) m.MnuRptSalesOrders, "OptCust,Opt1")
+        ' Order 00000022: 2 WIDGET-B for Jane Smith.
+        Assert.Equal({2D}, Figures(wb, "Widget Deluxe"))
+    End Sub
+
+    <Fact>
+    Public Sub SalespersonItemGroupsTotalsEachItem()
+        Dim wb = Run(Function(m) m.MnuRptSPSalesItemGroups, "Opt1")
+        Assert.Contains("WIDGET-B", wb.Text)
+    End Sub
+
+    <Fact>
+    Public Sub SalespersonMonthlyItemsTotalsTheSalesperson()
+        Dim wb = Run(Function(m) m.SalespersonSalesMonthlyToolStripMenuItem, "OptValue,SortName,OptSortCustItem", "ChkSummary,ChkSummGrp,ChkExclItem,ChkExclCust")
+        Assert.Equal({590D, 360D, 3800D, 4750D, 396D}, Figures(wb, "Total Jones, Mary"))
+    End Sub
+
+End Class
