@@ -7,7 +7,8 @@ Imports MYOB.AccountRight.SDK.Contracts.Version2
 Partial Module NewTableTrans
 
     ' Spend Money: each line is a debit to its account and the bank account is credited with the
-    ' amount paid; on a cash basis the caller supplies the entry's UID in XSourceUID.
+    ' amount paid. Entries are read by date, or by UID when the caller supplies one in XSourceUID
+    ' on a cash basis.
     Private Sub ReadSpendMoney()
         Dim Svc As New Services.Banking.SpendMoneyTxnService(APIConfig, Nothing, APITokens)
         NT_ReadBankEntries(Svc, "SM", "MS", False)
@@ -23,8 +24,9 @@ Partial Module NewTableTrans
         Dim Entries As New Collection
         Dim TaxAmt() As Decimal
         Dim TaxFound As Boolean
+        Dim ByDate As Boolean = (CashBasis <> True Or XSourceUID = "")
         Try
-            If CashBasis <> True Then
+            If ByDate Then
                 sX = "?$filter=Date gt datetime'" + sAPIFromDateLessOne + "' and Date lt datetime'" + sAPIToDatePlusOne + "'"
             Else
                 sX = "?$filter=UID eq guid'" + XSourceUID + "'"
@@ -54,7 +56,7 @@ Partial Module NewTableTrans
             Catch ex As Exception
                 sCardUID = ""
             End Try
-            If CashBasis <> True Then XSourceUID = Entry.UID.ToString()
+            If ByDate Then XSourceUID = Entry.UID.ToString()
             sXDescr = Entry.Memo : sXMemo = Entry.Memo : sTrnMemo = Entry.Memo
             XTaxRMthd = If(IsReceipt, "S", "P")
             XExchRate = 1

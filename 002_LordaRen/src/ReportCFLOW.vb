@@ -980,8 +980,8 @@ LoopEng:
                 sTxt = "No output to print for Report "
                 iMsgR = MsgBox(sTxt, , "No data for report")
             End If
-            MainWrapup()
         End If
+        MainWrapup()
 
     End Sub
 

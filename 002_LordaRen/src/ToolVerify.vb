@@ -81,7 +81,8 @@ Module ToolVerify
             End If
         End If
         If sFileType = "IS" Or sFileType = "SS" Then
-            ReportCSTLST.CSTLST_ReadCardDetails(TotCardSub)
+            ' The reader counts the cards in its module's CLstTotCardSub, so that count is passed and copied.
+            ReportCSTLST.CSTLST_ReadCardDetails(ReportCSTLST.CLstTotCardSub) : TotCardSub = ReportCSTLST.CLstTotCardSub
             ReadEmployeeCardsByID(EmplCardUID, EmplFirstName, EmplLastName, EmplName, TotEmplSub, MaxEmplSub)
         End If
         If sFileType = "SP" Or sFileType = "SS" Then

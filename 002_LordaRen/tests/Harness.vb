@@ -78,7 +78,7 @@ Public Module Harness
                          done.Set()
                      End Try
                  End Sub)
-        If Not done.Wait(TimeSpan.FromSeconds(120)) Then
+        If Not done.Wait(TimeSpan.FromSeconds(60)) Then
             ' A job that never ends takes its UI thread with it; the next job starts a new one.
             Dim open = String.Join(", ", Application.OpenForms.Cast(Of Form).Select(Function(f) f.GetType().Name & "(" & f.Text & ")"))
             UiThread.Abort()
