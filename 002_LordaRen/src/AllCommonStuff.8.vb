@@ -80,6 +80,7 @@ Partial Module AllCommonStuff
 		OutputFileAction = ""
 		PrintToPrinter = 0
 		PrintToFile = -1
+		PrtCancelled = 0
 		' ReportIsValid starts True, and later checks only ever clear it.
 		ReportIsValid = True
 		TotArySub = 0

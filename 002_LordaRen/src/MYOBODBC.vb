@@ -485,6 +485,7 @@ L8:
         MainItemsHaveBeenRead = False
         MainJobsHaveBeenRead = False
         CustomersHaveBeenReadByID = False
+        CustLoadedByID = False
         SuppliersHaveBeenReadByID = False
         FullItemsHaveBeenRead = False
         ItemsPriceMatrixHasBeenRead = False

@@ -166,8 +166,7 @@ Partial Module ODBCRoutines
             For LineNbr = 0 To ThisSale.Lines.Count - 1
                 With ThisSale.Lines(LineNbr)
                     If Left(.Type.ToString, 1) <> "T" Then Continue For
-                    XQty = .ShipQuantity
-                    If .Total = 0 And XQty = 0 And Not IncludeZeroLines Then Continue For
+                    If .Total = 0 And .ShipQuantity = 0 And Not IncludeZeroLines Then Continue For
                     Try
                         sCrtItemUID = .Item.UID.ToString
                     Catch ex As Exception
@@ -179,6 +178,7 @@ Partial Module ODBCRoutines
                         sXJobNbr = ""
                     End Try
                     GLD_GetItemAccount(sCrtItemUID, sIncomeAcCode, sExpenseAcCode, sInventoryAcCode)
+                    XQty = .ShipQuantity
                     XItemUID = sCrtItemUID
                     sXItemCode = sXItemNbr
                     sXAcCode = sIncomeAcCode

@@ -52,7 +52,7 @@ Module ReportINVPL
         If ItemsPriceMatrixHasBeenRead = False Then Call ReadItemPriceMatrix()
         If ExitOkay = False Then Exit Sub
         Call ReadPriceLevelNames()
-        ReDim AryTBItemSelected(TotItemSub) : Dim AryMonTBIncl(TotItemSub) As Short
+        ReDim AryTBItemSelected(TotItemSub) : Dim AryMonTBIncl(TotItemSub) As Short : ReDim TickBoxUID(TotItemSub)
         With FilterTickBoxes : .CurrentArray = "INVPL" : TickBoxEntries = 0 : .LstGroup.Items.Clear()
             For ItemSub = 1 To TotItemSub
                 If SelectedList = 1 Then XListID = InvItemList1ID(ItemSub)
@@ -60,6 +60,7 @@ Module ReportINVPL
                 If SelectedList = 3 Then XListID = InvItemList3ID(ItemSub)
                 ' A SelectedListID of 0 means no list filter, so every item is offered.
                 If SelectedListID > 0 And Not XListID = SelectedListID Then Continue For
+                TickBoxUID(ItemSub) = InvItemUID(ItemSub)
                 .LstGroup.Items.Add(New CLstItem(InvItemCode(ItemSub) & "   " & InvItemName(ItemSub), ItemSub))
                 TickBoxEntries += 1
             Next

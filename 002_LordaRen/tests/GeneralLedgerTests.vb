@@ -5,6 +5,7 @@ Imports LordaRen
 ' to March 2026, profit and loss accounts. The trial refuses the four searches, so their tests run
 ' GLReportModule as the search handlers do after InitialiseReport.
 Public Class GeneralLedgerTests
+    Inherits JobTest
 
     ' The GL options (Excel output), the financial year and, for GLDSC, the description to find.
     Private Shared Function Answers(fill As Action(Of FilterBSPL)) As Dictionary(Of String, Action(Of Form))

@@ -83,7 +83,7 @@ Public Module Harness
             Dim open = String.Join(", ", Application.OpenForms.Cast(Of Form).Select(Function(f) f.GetType().Name & "(" & f.Text & ")"))
             UiThread.Abort()
             UiThread = Nothing
-            Throw New TimeoutException("Job did not end; open forms: " & open & " / messages: " & String.Join(" | ", Messages))
+            Throw New TimeoutException("Job did not end; open forms: " & open & " / messages: " & String.Join(" | ", Messages) & " / " & String.Join(" | ", Unanswered))
         End If
         If failure IsNot Nothing Then Throw New Exception("Job failed: " & failure.ToString())
     End Sub
@@ -93,11 +93,17 @@ Public Module Harness
             If UiThread IsNot Nothing Then Return
             If Server Is Nothing Then
                 Directory.CreateDirectory(OutputFolder)
+                ' The program keeps its settings beside itself: each test run starts as a fresh install.
+                For Each pattern In {"SK2Settings.Ini", "SKDataSet-*", "*TBSettings*", "SKUserAccess.txt", "SK2LabelSettings*"}
+                    For Each f In Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, pattern)
+                        File.Delete(f)
+                    Next
+                Next
                 Dim data = Path.Combine(OutputFolder, "data")
                 CopyFolder(Path.Combine(RepoRoot(), "stubs", "AccountRightApi", "data"), data)
                 Server = AccountRightApi.ApiServer.Start(data, 0)
             End If
-            UiThread = New Thread(AddressOf UiLoop) With {.IsBackground = True}
+            UiThread = New Thread(AddressOf UiLoop, 256 * 1024 * 1024) With {.IsBackground = True} ' dialogs nest deeply: a large stack
             UiThread.SetApartmentState(ApartmentState.STA)
             UiThread.Start()
         End SyncLock
@@ -105,8 +111,10 @@ Public Module Harness
     End Sub
 
     Private Sub UiLoop()
-        ' The program expects a New Zealand or Australian user's day/month/year dates.
-        Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-NZ")
+        ' The program expects a New Zealand or Australian user's dd/MM/yyyy dates.
+        Dim nz = New Globalization.CultureInfo("en-NZ")
+        nz.DateTimeFormat.ShortDatePattern = "dd/MM/yyyy"
+        Thread.CurrentThread.CurrentCulture = nz
         ' An error inside an answer or a job's event handler fails the job instead of opening a dialog.
         AddHandler Application.ThreadException, Sub(sender, e) Unanswered.Add("error: " & e.Exception.ToString())
         Dim ticker As New System.Windows.Forms.Timer With {.Interval = 50}
@@ -121,16 +129,27 @@ Public Module Harness
     Public Sub StartProgram()
         Forms.Main_Form.Show()
         Application.DoEvents()
+        Connect()
+    End Sub
+
+    ''' <summary>Opens the sample company file again, as a user does before a job: its data is read afresh.</summary>
+    Public Sub OpenCompanyFile()
+        If UiThread Is Nothing Then EnsureStarted() Else RunDialogJob(Sub() Forms.Main_Form.MnuFileOpen.PerformClick(), SignIn)
+    End Sub
+
+    Private ReadOnly SignIn As New Dictionary(Of String, Action(Of Form)) From {
+        {"DataSource", Sub(f)
+                           Dim ds = CType(f, DataSource)
+                           ds.LstFiles.SelectedIndex = 0
+                           ds.APIUser_ID.Text = "Administrator"
+                           ds.APIUserPW.Text = ""
+                           ds.Exit_Renamed.PerformClick()
+                       End Sub}}
+
+    Private Sub Connect()
         PortNumber = ":" & Server.Port
         APILocation = "L"
-        Answers = New Dictionary(Of String, Action(Of Form)) From {
-            {"DataSource", Sub(f)
-                               Dim ds = CType(f, DataSource)
-                               ds.LstFiles.SelectedIndex = 0
-                               ds.APIUser_ID.Text = "Administrator"
-                               ds.APIUserPW.Text = ""
-                               ds.Exit_Renamed.PerformClick()
-                           End Sub}}
+        Answers = SignIn
         Forms.DataSource.ShowDialog()
         If APIDataFile Is Nothing Then Throw New Exception("Not connected: " & String.Join(" | ", Messages))
     End Sub
@@ -188,7 +207,11 @@ Public Module Harness
             Handled.Add(f)
             ' Once answered, the window may be shown again (the same default instance) and answered again.
             f.BeginInvoke(New Action(Sub()
-                                         answer(f)
+                                         Try
+                                             answer(f)
+                                         Catch ex As Exception
+                                             Unanswered.Add("error in " & name & ": " & ex.ToString())
+                                         End Try
                                          Handled.Remove(f)
                                      End Sub))
         Next
@@ -222,6 +245,13 @@ Public Module Harness
     End Sub
 
 End Module
+
+''' <summary>A job test: each test starts with the sample company file just opened.</summary>
+Public MustInherit Class JobTest
+    Protected Sub New()
+        OpenCompanyFile()
+    End Sub
+End Class
 
 ''' <summary>A workbook the Excel stand-in saved: "[Sheet]" lines, each followed by its CSV rows.</summary>
 Public Class Workbook

@@ -5,6 +5,7 @@ Imports LordaRen
 ' sample company file for job J100 (Harbour Cafe Fitout), over the financial year April 2025 to
 ' March 2026 unless a test ends it earlier.
 Public Class JobReportsTests
+    Inherits JobTest
 
     ''' <summary>The dates, the report's own options (then OK), and J100 and category NTH ticked.</summary>
     Private Shared Function Answers(filter As String, fill As Action(Of Form), Optional toMonth As Integer = 11) As Dictionary(Of String, Action(Of Form))

@@ -4,6 +4,7 @@ Imports LordaRen
 ' Jobs of issue 13: margins (CSMGN, SPMGN and its chart), sales volumes (ITSVOL) and sales by
 ' currency details (SALCRD), each run from its menu item over the sample's year to March 2026.
 Public Class MarginVolumeCurrencyTests
+    Inherits JobTest
 
     ' The months April 2025 to March 2026, the chart type and the job's filter (the harness answers
     ' the print options and the tick boxes).

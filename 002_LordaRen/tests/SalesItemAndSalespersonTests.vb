@@ -4,6 +4,7 @@ Imports LordaRen
 ' Jobs ITSCIT, ITSITM, ITSSPC, ITSSPD, ITSSPS (report and chart) and ITSSPU (issue 12), each run
 ' from its menu item against the sample company file, April 2025 to March 2026.
 Public Class SalesItemAndSalespersonTests
+    Inherits JobTest
 
     ' Excel output, the financial year, the report's options and its item list (all ticked).
     Private Shared Function Answers(filter As String, Optional fill As Action(Of Form) = Nothing) As Dictionary(Of String, Action(Of Form))

@@ -4,6 +4,7 @@ Imports LordaRen
 ' Sales and Salesperson report jobs (issue 19), each run from its menu item against the sample
 ' company file, April 2025 to March 2026, with the filter forms' own options.
 Public Class SalesReportTests
+    Inherits JobTest
 
     ' Runs the job; the filter form gets the named boxes and buttons ticked and the others named
     ' cleared first, as the forms start from options that earlier jobs left behind.

@@ -4,6 +4,7 @@ Imports LordaRen
 ' Jobs ASJD, PAYTS, INVCSO and INVLCN (issue 14), each run from its menu item against the sample
 ' company file.
 Public Class TimeBillingAndBuiltItemTests
+    Inherits JobTest
 
     ' Excel output, then the financial year April 2025 to March 2026. OK is clicked after the
     ' answer returns, so the timer answering dialogs is free to answer PrintOptions, which OK opens.

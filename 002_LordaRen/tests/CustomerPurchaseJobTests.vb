@@ -1,0 +1,127 @@
+Imports System.Windows.Forms
+Imports LordaRen
+
+' Jobs of issue 18 (Customer, Currency, Purchases, Job, Time Billing and Other reports), each run
+' from its menu item against the sample company file.
+Public Class CustomerPurchaseJobTests
+    Inherits JobTest
+
+    ' The filter's answer, then OK after it returns (OK often opens PrintOptions); Excel output,
+    ' every currency/customer and the financial year to March 2026.
+    Private Shared Function Answers(filter As String, Optional fill As Action(Of Form) = Nothing) As Dictionary(Of String, Action(Of Form))
+        Return New Dictionary(Of String, Action(Of Form)) From {
+            {filter, Sub(f)
+                         If fill IsNot Nothing Then fill(f)
+                         f.BeginInvoke(New Action(Sub() Harness.Click(f, "Exit_Renamed")))
+                     End Sub},
+            {"PrintOptions", Sub(f)
+                                 CType(f.Controls.Find("OptExcel", True)(0), RadioButton).Checked = True
+                                 Harness.Click(f, "Exit_Renamed")
+                             End Sub},
+            {"FilterCurrency", Sub(f) Harness.Click(f, "Exit_Renamed")},
+            {"FilterCSP", Sub(f) Harness.Click(f, "Exit_Renamed")},
+            {"ChartTypes", Sub(f) Harness.Click(f, "Exit_Renamed")},
+            {"DateRangeMth", Sub(f)
+                                 Dim d = CType(f, DateRangeMth)
+                                 d.CmbFinYear.SelectedIndex = d.CmbFinYear.Items.Cast(Of Object).ToList().FindIndex(Function(x) CStr(x).EndsWith("2026"))
+                                 d.FromMth.SelectedIndex = 0
+                                 d.ToMth.SelectedIndex = 11
+                                 d.CmdOkay.PerformClick()
+                             End Sub}}
+    End Function
+
+    Private Shared Function Run(item As ToolStripMenuItem, filter As String, Optional fill As Action(Of Form) = Nothing) As Workbook
+        Return Harness.RunJob(Sub() item.PerformClick(), Answers(filter, fill))
+    End Function
+
+    ' The figures of the first row holding the text, "$" signs dropped.
+    Private Shared Function Figures(wb As Workbook, text As String) As List(Of Decimal)
+        Return wb.NumbersIn(wb.RowOf(text).Select(Function(c) c.Replace("$", "")).ToArray())
+    End Function
+
+    Private Shared Sub Tick(f As Form, ParamArray names As String())
+        For Each name As String In names
+            Dim c = f.Controls.Find(name, True)(0)
+            If TypeOf c Is RadioButton Then CType(c, RadioButton).Checked = True Else CType(c, CheckBox).Checked = True
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub CustomerDetailsListsEachCustomersAddress()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptCustDetail, "FilterTALVILIX2")
+        Assert.Contains("200 George Street, Sydney, 2000", wb.RowOf("Sydney Imports Pty Ltd"))
+        Assert.Contains("12 Queens Wharf, Wellington, 6011", wb.RowOf("Harbour Cafe Ltd"))
+    End Sub
+
+    <Fact>
+    Public Sub CustomerPaymentsListsEachPaymentAgainstItsInvoices()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptCustPmts, "FilterCPTHL", Sub(f) Tick(f, "OptSortCust"))
+        ' CR000002 of 632.50 paid invoices 00000004 (517.50) and 00000010 (115).
+        Assert.Equal({632.5D, 4D, 517.5D}, Figures(wb, "00000004"))
+        Assert.Equal({10D, 115D}, Figures(wb, "00000010"))
+    End Sub
+
+    <Fact>
+    Public Sub PurchasesDetailListsEachItemLineOfEachBill()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptPurchPaid, "FilterINVP", Sub(f) Tick(f, "SrtItem"))
+        Assert.Equal({20D, 1000D}, Figures(wb, "20/10/2025").Skip(1).ToList())
+        Assert.Equal({3000D}, Figures(wb, "Grand Total"))
+    End Sub
+
+    <Fact>
+    Public Sub PurchasesPayableAgesEachOpenBill()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptPurchPayable, "FilterPCHPAY", Sub(f) Tick(f, "OptDetail", "SrtName"))
+        ' Bill 00000006 of 345 dated 28 February 2026, due 20 March: 11 days overdue on 31 March.
+        Assert.Equal({6D, 345D, 0D, 345D, 0D, 0D, 11D}, Figures(wb, "00000006"))
+        Dim total = wb.Sheets.Values.First().Last(Function(r) r(0) = "Total Due")
+        Assert.Equal({2622D, 345D, 2277D}, wb.NumbersIn(total.Select(Function(c) c.Replace("$", "")).ToArray()))
+    End Sub
+
+    <Fact>
+    Public Sub PurchasesSummaryTotalsEachBill()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptPurchSumm, "FilterINVP", Sub(f) Tick(f, "SrtItem"))
+        Assert.Equal({1000D}, Figures(wb, "20/10/2025").Skip(1).ToList())
+        Assert.Equal({3000D}, Figures(wb, "Grand Total"))
+    End Sub
+
+    <Fact>
+    Public Sub JobBudgetAlertComparesEachJobWithItsBudget()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptJobAlert, "FilterJBALT")
+        Assert.Equal({2395D, 3400D, 1005D}, Figures(wb, "J100").Take(3).ToList())
+        Assert.Equal({1165D, 1500D, 335D}, Figures(wb, "J200").Take(3).ToList())
+    End Sub
+
+    <Fact>
+    Public Sub TimeBillingActivitySummaryTotalsEachActivity()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptOtherTBActSum, "FilterTBACT")
+        Assert.Equal({3D, 120D, 360D, 240D, 120D}, Figures(wb, "AS000002"))
+        Assert.Equal({8D, 760D, 640D, 120D}, Figures(wb, "Grand totals"))
+    End Sub
+
+    <Fact>
+    Public Sub TimeBillingInvoiceSummaryTotalsTheBilledSlips()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptOtherTBInvSum, "FilterTBINV", Sub(f) Tick(f, "OptDetail"))
+        ' Invoice 00000008 bills 5 hours of INSTALL at 80; 00000009 bills 240 + 80.
+        Assert.Equal({8D, 5D, 80D, 400D}, Figures(wb, "00000008"))
+        Assert.Equal({8D, 720D}, Figures(wb, "Grand totals"))
+    End Sub
+
+    <Fact>
+    Public Sub FreightManifestListsTheUnitsOnEachInvoice()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptOtherFrt, "FilterFRGT", Sub(f) Tick(f, "OptList", "Opt1"))
+        ' Invoice 00000001: 10 WIDGET-A and 2 WIDGET-B; 00000003: 40 WIDGET-B; 58 in all.
+        Assert.Equal({1D, 12D}, Figures(wb, "Wellington").Take(2).ToList())
+        Assert.Equal({3D, 40D}, Figures(wb, "Sydney"))
+        Assert.Contains("Delivery Run:  North", wb.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ProductionScheduleListsOrderedItemsByPromisedDate()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptProdSch, "FilterPRDSCH", Sub(f) Tick(f, "SrtItem"))
+        ' WIDGET-B: 2 on J100's order for Harbour Cafe and 40 on Sydney Imports' order.
+        Assert.Contains("SI-4471", wb.RowOf("Sydney Imports Pty Ltd"))
+        Assert.Equal({40D}, Figures(wb, "Sydney Imports Pty Ltd"))
+        Assert.Equal({10D}, Figures(wb, "HC-100").Take(1).ToList())
+    End Sub
+
+End Class

@@ -1,0 +1,182 @@
+Imports System.Windows.Forms
+Imports LordaRen
+
+' The Inventory reports (issue 17), each run from its menu item against the sample company file.
+Public Class InventoryTests
+    Inherits JobTest
+
+    ' The filter form's answer, then OK once the answer has returned; output to Excel; the
+    ' financial year April 2025 to March 2026; every box ticked in the tick lists.
+    Private Shared Function Answers(filter As String, Optional fill As Action(Of Form) = Nothing, Optional year As Integer = 3) As Dictionary(Of String, Action(Of Form))
+        Return New Dictionary(Of String, Action(Of Form)) From {
+            {filter, Sub(f)
+                         If fill IsNot Nothing Then fill(f)
+                         f.BeginInvoke(Sub() Harness.Click(f, "Exit_Renamed"))
+                     End Sub},
+            {"FilterTickBoxWide", Sub(f)
+                                      Harness.Click(f, "CmdAll")
+                                      Harness.Click(f, "Exit_Renamed")
+                                  End Sub},
+            {"PrintOptions", Sub(f)
+                                 CType(f.Controls.Find("OptExcel", True)(0), RadioButton).Checked = True
+                                 Harness.Click(f, "Exit_Renamed")
+                             End Sub},
+            {"DateRangeMth", Sub(f)
+                                 Dim d = CType(f, DateRangeMth)
+                                 d.CmbFinYear.SelectedIndex = year
+                                 If d.FromMth.Enabled Then d.FromMth.SelectedIndex = 0
+                                 d.ToMth.SelectedIndex = 11
+                                 d.CmdOkay.PerformClick()
+                             End Sub}}
+    End Function
+
+    Private Shared Function Run(item As ToolStripMenuItem, filter As String, Optional fill As Action(Of Form) = Nothing) As Workbook
+        Return Harness.RunJob(Sub() item.PerformClick(), Answers(filter, fill))
+    End Function
+
+    ' Ticks every entry, or only the named supplier. The form then shows its item list at once,
+    ' often before the timer answering dialogs sees it closed, so that list is answered here too.
+    Private Shared Function TickBoxes(Optional supplier As String = Nothing) As Action(Of Form)
+        Return Sub(f)
+                   Dim l = CType(f, FilterTickBoxes).LstGroup
+                   If supplier Is Nothing OrElse f.Text <> "Suppliers" Then Harness.Click(f, "CmdAll") Else l.SetItemChecked(l.Items.Cast(Of Object).ToList().FindIndex(Function(x) x.ToString() = supplier), True)
+                   Dim next_ = f.Text = "Suppliers"
+                   Harness.Click(f, "Exit_Renamed")
+                   If Not next_ Then Return
+                   Dim t As New Timer With {.Interval = 50}
+                   Dim n = 0
+                   AddHandler t.Tick, Sub()
+                                          n += 1
+                                          If n > 100 Then t.Stop()
+                                          If Not (f.Visible AndAlso f.Text = "Items") Then Return
+                                          t.Stop()
+                                          f.BeginInvoke(Sub()
+                                                            Harness.Click(f, "CmdAll")
+                                                            Harness.Click(f, "Exit_Renamed")
+                                                        End Sub)
+                                      End Sub
+                   t.Start()
+               End Sub
+    End Function
+
+    <Fact>
+    Public Sub AgedBalancesShowsEachItemsStockAndValue()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptInvAB, "FilterITSAB", Sub(f) CType(f, FilterITSAB).OptOnHand.Checked = True)
+        Assert.Equal({158D, 3160D}, wb.NumbersIn(wb.RowOf("WIDGET-A")).Take(2))
+        Assert.Equal({190D, 4920D}, wb.NumbersIn(wb.RowOf("Grand Totals")).Take(2))
+    End Sub
+
+    <Fact>
+    Public Sub AvailabilityShowsSalesStockAndOrders()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptInventorySO, "FilterINVAVL", Sub(f) CType(f, FilterINVAVL).OptSales.Checked = True)
+        ' WIDGET-A: 15 sold for 600, 158 on hand, 30 on order less 4 committed, 184 available.
+        Assert.Equal({600D, 15D, 1D, 158D, 158D, 26D, 184D, 20D, 50D}, wb.NumbersIn(wb.RowOf("WIDGET-A")))
+    End Sub
+
+    <Fact>
+    Public Sub AvailabilityMonthlyShowsStockForTheMonthsAhead()
+        ' The months run from today to the end of the last year offered.
+        Dim fill As Action(Of Form) = Sub(f)
+                                          CType(f, FilterINVAVM).OptQty.Checked = True
+                                          CType(f, FilterINVAVM).OptCode.Checked = True
+                                      End Sub
+        Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptInvAVM.PerformClick(), Answers("FilterINVAVM", fill, 0))
+        Assert.Equal({158D, 158D, 158D, 158D}, wb.NumbersIn(wb.RowOf("WIDGET-A")).Take(4))
+        Assert.Equal({28D, 28D}, wb.NumbersIn(wb.RowOf("WIDGET-B")).Take(2))
+    End Sub
+
+    <Fact>
+    Public Sub BuiltItemCostCostsTheKitFromItsComponents()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptInvBTC, "FilterINVBTCOST", Sub(f) CType(f, FilterINVBTCOST).OptMYOB.Checked = True)
+        ' KIT-1: 2 x WIDGET-A at 20 + 1 x WIDGET-B at 50 = 90, sold at 160.
+        Assert.Equal({1D, 4D, 90D, 160D, 70D}, wb.NumbersIn(wb.RowOf("KIT-1")))
+        Assert.Equal({2D, 158D, 20D, 40D}, wb.NumbersIn(wb.RowOf("'WIDGET-A")))
+    End Sub
+
+    <Fact>
+    Public Sub ComponentsForBuiltItemsListsTheKitsComponents()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptINVCBT, "FilterINVBM2")
+        Assert.Contains("KIT-1 - Widget Kit (2 Standard + 1 Deluxe)", wb.Text)
+        Assert.Equal({1D, 28D}, wb.NumbersIn(wb.RowOf("'WIDGET-B")).Take(2))
+        Assert.Equal({2D, 158D}, wb.NumbersIn(wb.RowOf("'WIDGET-A")).Take(2))
+    End Sub
+
+    <Fact>
+    Public Sub StockTurnShowsSalesAndStock()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptInventoryST, "FilterITST", Sub(f) CType(f, FilterITST).OptSales.Checked = True)
+        Assert.Equal({600D, 15D, 1D, 158D, 3160D}, wb.NumbersIn(wb.RowOf("WIDGET-A")))
+        Assert.Equal({160D, 1D, 4D, 360D}, wb.NumbersIn(wb.RowOf("KIT-1")))
+    End Sub
+
+    <Fact>
+    Public Sub ComponentUsageCountsComponentsOfKitsSold()
+        ' Invoice 00000002 sold 1 KIT-1: 2 x WIDGET-A used; 30 on order, 158 on hand.
+        Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptInvUse.PerformClick(), Answers("none"))
+        Assert.Equal({1D, 1D, 1D, 4D, 0D}, wb.NumbersIn(wb.RowOf("KIT-1")))
+        Assert.Equal({2D, 30D, 158D, 2D, 188D, 0D}, wb.NumbersIn(wb.RowOf("WIDGET-A")))
+    End Sub
+
+    <Fact>
+    Public Sub ItemDetailsShowsStockPricesAndCosts()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptInvDetail, "FilterINVDTL")
+        Assert.Equal({158D, 3160D, 40D, 20D, 20D, 20D}, wb.NumbersIn(wb.RowOf("WIDGET-A")))
+        Assert.Contains("AC-WIDGET-B", wb.RowOf("WIDGET-B"))
+    End Sub
+
+    <Fact>
+    Public Sub FreightAdjustmentsSpreadsABillsFreightOverItsItems()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptInvFreightAdj, "FilterINVLDCST")
+        ' Bill AC-5531: freight 30 over 50 x 20 of WIDGET-A and 10 x 50 of WIDGET-B.
+        Assert.Contains("$20.00", wb.RowOf("WIDGET-A")(2))
+        Assert.Contains("$10.00", wb.RowOf("WIDGET-B")(2))
+        Assert.Contains("NOT been updated", wb.Text)
+    End Sub
+
+    <Fact>
+    Public Sub PriceListShowsEachLevelsPriceBreaks()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptInvPrices, "FilterINVPL")
+        Assert.Equal({95D, 90D}, wb.NumbersIn(wb.Sheets.First().Value.First(Function(r) r(3) = "LevelA" AndAlso r.Any(Function(c) c.Contains("95")))))
+        Assert.Equal({39D, 37D}, wb.NumbersIn(wb.RowOf("Current Stock = 158")))
+    End Sub
+
+    <Fact>
+    Public Sub SalesOrderFormListsTheItems()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuInvSaleForm, "FilterINVSFM")
+        Assert.Contains("Widget Deluxe", wb.RowOf("WIDGET-B"))
+        Assert.Contains("Widget Kit (2 Standard + 1 Deluxe)", wb.RowOf("KIT-1"))
+    End Sub
+
+    <Fact>
+    Public Sub PurchasesOrderFormListsTheChosenSuppliersItems()
+        Dim a = Answers("FilterINVPFM", Sub(f)
+                                            CType(f, FilterINVPFM).OptSortSuppl.Checked = True
+                                            CType(f, FilterINVPFM).ChkSupplItem.Checked = True
+                                        End Sub)
+        a("FilterTickBoxes") = TickBoxes("Acme Wholesale Ltd")
+        Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptInvOrderForm.PerformClick(), a)
+        Assert.Contains("Supplier:  Acme Wholesale Ltd", wb.Text)
+        Assert.Contains("AC-WIDGET-A", wb.RowOf("WIDGET-A"))
+        Assert.Contains("Widget Deluxe", wb.RowOf("WIDGET-B"))
+        Assert.DoesNotContain("KIT-1", wb.Text)
+    End Sub
+
+    <Fact>
+    Public Sub StatusReportShowsMonthlySalesAndAvailability()
+        Dim a = Answers("FilterINVCS")
+        a("FilterTickBoxes") = TickBoxes()
+        Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptInventoryCompSum.PerformClick(), a)
+        ' WIDGET-A: 10 sold in May and 5 in August; 158 on hand + 30 on order - 4 committed.
+        Dim r = wb.NumbersIn(wb.RowOf("WIDGET-A"))
+        Assert.Equal({10D, 5D, 15D}, r.Take(3))
+        Assert.Equal({184D, 92D, 4D}, r.Skip(4))
+        Assert.Equal(1D, wb.NumbersIn(wb.RowOf("KIT-1"))(0))
+    End Sub
+
+    <Fact>
+    Public Sub ValuationValuesStockAtAverageCost()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptInventoryVal, "FilterINVVAL", Sub(f) CType(f, FilterINVVAL).OptAvCost.Checked = True)
+        Assert.Equal({158D, 20D, 3160D}, wb.NumbersIn(wb.RowOf("WIDGET-A")))
+        Assert.Equal({4D, 90D, 360D}, wb.NumbersIn(wb.RowOf("KIT-1")))
+    End Sub
+
+End Class
