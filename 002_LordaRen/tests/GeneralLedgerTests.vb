@@ -7,7 +7,8 @@ Imports LordaRen
 Public Class GeneralLedgerTests
     Inherits JobTest
 
-    ' The GL options (Excel output), the financial year and, for GLDSC, the description to find.
+    ' The GL options (Excel output) and, for GLDSC, the description to find; the financial year is
+    ' the harness's default answer.
     Private Shared Function Answers(fill As Action(Of FilterBSPL)) As Dictionary(Of String, Action(Of Form))
         Return New Dictionary(Of String, Action(Of Form)) From {
             {"FilterBSPL", Sub(f)
@@ -20,14 +21,7 @@ Public Class GeneralLedgerTests
             {"Form", Sub(f)
                          f.Controls.OfType(Of TextBox)().First().Text = "salary"
                          CType(f.AcceptButton, Button).PerformClick()
-                     End Sub},
-            {"DateRangeMth", Sub(f)
-                                 Dim d = CType(f, DateRangeMth)
-                                 d.CmbFinYear.SelectedIndex = d.CmbFinYear.Items.Cast(Of Object).ToList().FindIndex(Function(x) CStr(x).EndsWith("2026"))
-                                 d.FromMth.SelectedIndex = 0
-                                 d.ToMth.SelectedIndex = 11
-                                 d.CmdOkay.PerformClick()
-                             End Sub}}
+                     End Sub}}
     End Function
 
     Private Shared Function Search(code As String, Optional fill As Action(Of FilterBSPL) = Nothing) As Workbook

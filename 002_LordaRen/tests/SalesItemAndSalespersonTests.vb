@@ -6,7 +6,8 @@ Imports LordaRen
 Public Class SalesItemAndSalespersonTests
     Inherits JobTest
 
-    ' Excel output, the financial year, the report's options and its item list (all ticked).
+    ' The report's options; Excel output, the financial year and the item list (all ticked) are the
+    ' harness's default answers.
     Private Shared Function Answers(filter As String, Optional fill As Action(Of Form) = Nothing) As Dictionary(Of String, Action(Of Form))
         Return New Dictionary(Of String, Action(Of Form)) From {
             {filter, Sub(f)
@@ -14,22 +15,7 @@ Public Class SalesItemAndSalespersonTests
                          ' OK opens PrintOptions, so it is clicked after this answer returns.
                          f.BeginInvoke(New Action(Sub() Harness.Click(f, "Exit_Renamed")))
                      End Sub},
-            {"PrintOptions", Sub(f)
-                                 CType(f.Controls.Find("OptExcel", True)(0), RadioButton).Checked = True
-                                 Harness.Click(f, "Exit_Renamed")
-                             End Sub},
-            {"FilterTickBoxes", Sub(f)
-                                    Harness.Click(f, "CmdAll")
-                                    Harness.Click(f, "Exit_Renamed")
-                                End Sub},
-            {"ChartTypes", Sub(f) Harness.Click(f, "Exit_Renamed")},
-            {"DateRangeMth", Sub(f)
-                                 Dim d = CType(f, DateRangeMth)
-                                 d.CmbFinYear.SelectedIndex = d.CmbFinYear.Items.Cast(Of Object).ToList().FindIndex(Function(x) CStr(x).EndsWith("2026"))
-                                 d.FromMth.SelectedIndex = 0
-                                 d.ToMth.SelectedIndex = 11
-                                 d.CmdOkay.PerformClick()
-                             End Sub}}
+            {"ChartTypes", Sub(f) Harness.Click(f, "Exit_Renamed")}}
     End Function
 
     ' Ticks the named boxes and buttons of a form and clears the others named, so a test does not

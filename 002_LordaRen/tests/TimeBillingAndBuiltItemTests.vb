@@ -6,25 +6,15 @@ Imports LordaRen
 Public Class TimeBillingAndBuiltItemTests
     Inherits JobTest
 
-    ' Excel output, then the financial year April 2025 to March 2026. OK is clicked after the
-    ' answer returns, so the timer answering dialogs is free to answer PrintOptions, which OK opens.
+    ' The report's options; OK is clicked after the answer returns, so the timer answering dialogs is
+    ' free to answer PrintOptions, which OK opens (Excel output and the financial year are the
+    ' harness's default answers).
     Private Shared Function Answers(filter As String, fill As Action(Of Form)) As Dictionary(Of String, Action(Of Form))
         Return New Dictionary(Of String, Action(Of Form)) From {
             {filter, Sub(f)
                          fill(f)
                          f.BeginInvoke(Sub() Harness.Click(f, "Exit_Renamed"))
-                     End Sub},
-            {"PrintOptions", Sub(f)
-                                 CType(f.Controls.Find("OptExcel", True)(0), RadioButton).Checked = True
-                                 Harness.Click(f, "Exit_Renamed")
-                             End Sub},
-            {"DateRangeMth", Sub(f)
-                                 Dim d = CType(f, DateRangeMth)
-                                 d.CmbFinYear.SelectedIndex = d.CmbFinYear.Items.Cast(Of Object).ToList().FindIndex(Function(x) CStr(x).EndsWith("2026"))
-                                 d.FromMth.SelectedIndex = 0
-                                 d.ToMth.SelectedIndex = 11
-                                 d.CmdOkay.PerformClick()
-                             End Sub}}
+                     End Sub}}
     End Function
 
     <Fact>
