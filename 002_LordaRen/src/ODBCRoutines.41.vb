@@ -138,8 +138,7 @@ Partial Module ODBCRoutines
 
     ''' <summary>
     ''' Sets XExchRate for sCrtForeignCode, rounded to XDec places going to foreign or 2 places
-    ''' going to local. For the local currency it ends at 0, because the 1 set on detection is
-    ''' overwritten in the Else branch.
+    ''' going to local. For the local currency it is 1.
     ''' </summary>
     Public Sub GetCurrencyRate(XDec As Integer)
         CurrencyIsLocal = False
@@ -188,7 +187,7 @@ Partial Module ODBCRoutines
                     Roundup(XExchRate, XDec)
                 End If
             Else
-                XExchRate = 0
+                XExchRate = 1
             End If
         End If
         ' Going to local, the foreign currency becomes the base and the local currency is
@@ -228,7 +227,7 @@ Partial Module ODBCRoutines
                 XExchRate = GetTodaysExchangeRate(RequestedCurrency, BaseCurrency)
                 Roundup(XExchRate, 2)
             Else
-                XExchRate = 0
+                XExchRate = 1
             End If
         End If
     End Sub

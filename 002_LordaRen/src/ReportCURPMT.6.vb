@@ -171,7 +171,7 @@ Partial Module ReportCURPMT
                 TotV = THIS.BalanceDueAmountForeign.Value
                 BalanceDue = THIS.BalanceDueAmountForeign.Value
             Catch ex As Exception
-                ForeignTotal = 0
+                TotV = AmtV
                 BalanceDue = AmtV
             End Try
 

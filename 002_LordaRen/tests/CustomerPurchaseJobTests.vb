@@ -124,4 +124,29 @@ Public Class CustomerPurchaseJobTests
         Assert.Equal({10D}, Figures(wb, "HC-100").Take(1).ToList())
     End Sub
 
+    <Fact>
+    Public Sub SalesByCurrencyValuesForeignSalesAtTodaysRate()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptSalesbyCurrency, "FilterCRYFormat", Sub(f) Tick(f, "OptSummary"))
+        ' Invoice 00000003: AUD 3,496 booked as 3,800 at 0.92; today 1 NZD = 0.90 AUD makes it 3,884.44.
+        Assert.Equal({3496D, 3800D, 3884.44D, -84.44D, 0.92D}, Figures(wb, "Sydney Imports Pty Ltd").Take(5).ToList())
+    End Sub
+
+    <Fact>
+    Public Sub PurchasesByCurrencyValuesForeignBillsAtTodaysRate()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptPurchCurrency, "FilterCRYFormat", Sub(f) Tick(f, "OptSummary"))
+        ' Bill 00000009: USD 290 booked as 500 at 0.58; today's 1 NZD = 0.625 USD, taken to two
+        ' places (0.63), makes it 460.32.
+        Assert.Equal({290D, 500D, 460.32D, 39.68D, 0.58D}, Figures(wb, "Shenzhen Parts Co").Take(5).ToList())
+    End Sub
+
+    <Fact>
+    Public Sub CurrencyPaymentAnalysisListsEachOpenInvoiceInItsCurrency()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptOtherCurrency, "FilterCURPMT", Sub(f) Tick(f, "OptSales", "OptCurrency"))
+        ' Invoice 00000003 owes AUD 1,748; 00000006, read after it, owes its own 2,875 NZD.
+        ' Amount, foreign amount and currency of each:
+        Dim owed = Function(invoice As String) wb.RowOf(invoice).Where(Function(c, i) i = 5 OrElse i >= 8)
+        Assert.Equal({"1748", "1748", "AUD"}, owed("00000003"))
+        Assert.Equal({"2875", "2875", "NZD"}, owed("00000006"))
+    End Sub
+
 End Class

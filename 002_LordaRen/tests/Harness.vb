@@ -102,6 +102,9 @@ Public Module Harness
                 Dim data = Path.Combine(OutputFolder, "data")
                 CopyFolder(Path.Combine(RepoRoot(), "stubs", "AccountRightApi", "data"), data)
                 Server = AccountRightApi.ApiServer.Start(data, 0)
+                ' Today's and past exchange rates come from the rates stand-in, not the web service.
+                ExchangeRateApi.Forwarder.Target = ExchangeRateApi.RateServer.Start(Path.Combine(RepoRoot(), "stubs", "ExchangeRateApi", "data", "rates.csv"), 0).BaseUri
+                Net.WebRequest.RegisterPrefix("https://v6.exchangerate-api.com/", New ExchangeRateApi.Forwarder)
             End If
             UiThread = New Thread(AddressOf UiLoop, 256 * 1024 * 1024) With {.IsBackground = True} ' dialogs nest deeply: a large stack
             UiThread.SetApartmentState(ApartmentState.STA)

@@ -166,4 +166,27 @@ Public Class ToolsTests
         Assert.Equal({"Record 3", "", "Customer not in MYOB", "NOBODY", ""}, wb.RowOf("NOBODY"))
         Assert.Equal({"Record 3", "", "Account Code not in MYOB", "4-9999", ""}, wb.RowOf("4-9999"))
     End Sub
+    <Fact>
+    Public Sub ConvertForeignValuesUsesTodaysRate()
+        Dim shown As New List(Of Decimal) ' each converted 100 and its rate
+        Harness.RunDialogJob(Sub()
+                                 Refused("CYRATE")
+                                 Harness.Forms.ToolCurrencyRate.ShowDialog()
+                             End Sub, New Dictionary(Of String, Action(Of Form)) From {
+                                 {"ToolCurrencyRate", Sub(f)
+                                                          Dim t = CType(f, ToolCurrencyRate)
+                                                          t.TxtAmount.Text = "100"
+                                                          For Each c In {"USD", "NZD"}
+                                                              t.CmbCodes.SelectedIndex = t.CmbCodes.Items.Cast(Of Object).ToList().FindIndex(Function(x) x.ToString().StartsWith(c))
+                                                              For Each direction In {t.OptLocalToOther, t.OptOtherToLocal}
+                                                                  direction.Checked = True
+                                                                  t.CmdConvert.PerformClick()
+                                                                  shown.AddRange({CDec(t.LblAmount.Text.Replace("$", "")), CDec(t.LblRate.Text)})
+                                                              Next
+                                                          Next
+                                                          t.Exit_Renamed.PerformClick()
+                                                      End Sub}})
+        ' Today 1 NZD = 0.625 USD and 1 USD = 1.60 NZD; the home currency converts at 1.
+        Assert.Equal({62.5D, 0.625D, 160D, 1.6D, 100D, 1D, 100D, 1D}, shown)
+    End Sub
 End Class
