@@ -339,6 +339,8 @@ TryAgain:
                 InvItemQtyAvailable@(ItemSub&) = InvItemQtyOH@(ItemSub&) - InvItemQtyCommitted@(ItemSub&) + InvItemQtyOnOrder@(ItemSub&)
                 sX$ = InvItemCode$(ItemSub&)
             Next ItemSub&
+            ' The item file's own figures are replaced above, so the next report reads the items afresh.
+            HaveReadInventoryItems = False : FullItemsHaveBeenRead = False
 
             FilterTickBoxes.LstGroup.Items.Clear()
 

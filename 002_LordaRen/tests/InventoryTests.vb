@@ -179,4 +179,92 @@ Public Class InventoryTests
         Assert.Equal({4D, 90D, 360D}, wb.NumbersIn(wb.RowOf("KIT-1")))
     End Sub
 
+    <Fact>
+    Public Sub StockAlertShowsStockLevelsAndLeavesTheItemFiguresForTheNextReport()
+        ' Component usage reads the item file's committed and on-order figures; the alert counts
+        ' its own from recent orders and must not leave them in place of the file's.
+        Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptInvUse.PerformClick(), Answers("none"))
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptInvStkAlert, "FilterINVALT", Sub(f)
+                                                                                 CType(f, FilterINVALT).OptSortItem.Checked = True
+                                                                                 CType(f, FilterINVALT).OptAll.Checked = True
+                                                                             End Sub)
+        ' WIDGET-A: 158 on hand, minimum level 20, re-order 50.
+        Dim r = wb.RowOf("WIDGET-A")
+        Assert.Equal({158D, 20D, 50D}, wb.NumbersIn({r(2), r(6), r(7)}))
+        Assert.Equal(190D, wb.NumbersIn(wb.RowOf("Grand Totals"))(0))
+        Dim usage = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptInvUse.PerformClick(), Answers("none"))
+        Assert.Equal({2D, 30D, 158D, 2D, 188D, 0D}, usage.NumbersIn(usage.RowOf("WIDGET-A")))
+    End Sub
+
+    ' Ticks the broker bill, and of the import bills all but 00000001.
+    Private Shared ReadOnly LandedCostBills As Action(Of Form) =
+        Sub(f)
+            Dim l = CType(f, FilterTickBoxWide).LstGroup
+            For i = 0 To l.Items.Count - 1
+                l.SetItemChecked(i, Not l.Items(i).ToString().Contains("00000001"))
+            Next
+            Harness.Click(f, "Exit_Renamed")
+        End Sub
+
+    <Fact>
+    Public Sub LandedCostsSpreadsABrokerBillOverTheChosenImportBills()
+        Dim a = Answers("FilterINVLDCST")
+        a("FilterTickBoxWide") = LandedCostBills
+        Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptInvCosts.PerformClick(), a)
+        ' Bill AC-6188: freight 40 over bill 00000002 (WIDGET-B 1000) and 00000009 (WIDGET-A 500).
+        Assert.Contains("$26.67", wb.RowOf("WIDGET-B")(2))
+        Assert.Contains("$13.33", wb.RowOf("WIDGET-A")(2))
+        Assert.Contains("Acme Wholesale Ltd  00000010  25/10/2025", wb.Text)
+        Assert.Contains("NOT been updated", wb.Text)
+    End Sub
+
+    <Fact>
+    Public Sub FreightAndLandedCostUpdatesPostAdjustmentsAndMarkTheBills()
+        ' The trial turns the Update option off; ticked behind that check, both jobs post to a copy of
+        ' the company file, and what they wrote is read back from it.
+        Dim enabled = True
+        Dim update As Action(Of Form) = Sub(f)
+                                            enabled = CType(f, FilterINVLDCST).OptUpdate.Enabled
+                                            CType(f, FilterINVLDCST).OptUpdate.Checked = True
+                                        End Sub
+        Dim a = Answers("FilterINVLDCST", update)
+        a("FilterTickBoxWide") = LandedCostBills
+        OnACopy(Sub()
+                    Run(Harness.Forms.Main_Form.MnuRptInvFreightAdj, "FilterINVLDCST", update)
+                    Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptInvCosts.PerformClick(), a)
+                    Dim adjustments = New MYOB.AccountRight.SDK.Services.Inventory.InventoryAdjustmentService(APIConfig, Nothing, APITokens).GetRange(APIDataFile, "", APICredentials).Items
+                    Dim amounts = Function(start As String) adjustments.Single(Function(j) j.Memo.StartsWith(start)).Lines.Select(Function(l) l.Amount.Value)
+                    Assert.Equal({20D, 10D}, amounts("Sidekick Freight Adjustment for PCH AC-5531"))
+                    Assert.Equal({26.67D, 13.33D}, amounts("Sidekick Landed Cost Adjustment from 00000010"))
+                    Dim bills = New MYOB.AccountRight.SDK.Services.Purchase.BillService(APIConfig, Nothing, APITokens).GetRange(APIDataFile, "", APICredentials).Items
+                    Dim memo = Function(number As String) bills.Single(Function(b) b.Number = number).JournalMemo
+                    Assert.Equal("Freight has been Allocated to Inventory ", memo("00000001"))
+                    Assert.Equal("UPDATED for Landed Costs Freight; Acme Wholesale Ltd", memo("00000010"))
+                    Assert.Equal("UPDATED for Landed Costs Purchase; Shenzhen Parts Co", memo("00000009"))
+                End Sub)
+        Assert.False(enabled)
+    End Sub
+
+    ' Runs the jobs against a copy of the sample company file on its own port, so that what they
+    ' write reaches no other test.
+    Private Shared Sub OnACopy(jobs As Action)
+        Dim source = IO.Path.Combine(Harness.RepoRoot(), "stubs", "AccountRightApi", "data")
+        Dim copy = IO.Path.Combine(Harness.OutputFolder, "copy")
+        For Each f In IO.Directory.GetFiles(source, "*", IO.SearchOption.AllDirectories)
+            IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(copy & f.Substring(source.Length)))
+            IO.File.Copy(f, copy & f.Substring(source.Length), True)
+        Next
+        Dim port = PortNumber
+        Using server = AccountRightApi.ApiServer.Start(copy, 0)
+            Try
+                PortNumber = ":" & server.Port
+                Harness.OpenCompanyFile()
+                Assert.Equal(server.Port, APIDataFile.Uri.Port)
+                jobs()
+            Finally
+                PortNumber = port
+            End Try
+        End Using
+    End Sub
+
 End Class
