@@ -239,7 +239,7 @@ Public Module Harness
         Return d.FullName
     End Function
 
-    Private Sub CopyFolder(source As String, target As String)
+    Public Sub CopyFolder(source As String, target As String)
         For Each f In Directory.GetFiles(source, "*", SearchOption.AllDirectories)
             Dim t = Path.Combine(target, f.Substring(source.Length + 1))
             Directory.CreateDirectory(Path.GetDirectoryName(t))

@@ -250,10 +250,7 @@ Public Class InventoryTests
     Private Shared Sub OnACopy(jobs As Action)
         Dim source = IO.Path.Combine(Harness.RepoRoot(), "stubs", "AccountRightApi", "data")
         Dim copy = IO.Path.Combine(Harness.OutputFolder, "copy")
-        For Each f In IO.Directory.GetFiles(source, "*", IO.SearchOption.AllDirectories)
-            IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(copy & f.Substring(source.Length)))
-            IO.File.Copy(f, copy & f.Substring(source.Length), True)
-        Next
+        Harness.CopyFolder(source, copy)
         Dim port = PortNumber
         Using server = AccountRightApi.ApiServer.Start(copy, 0)
             Try
