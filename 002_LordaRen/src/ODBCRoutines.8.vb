@@ -147,6 +147,9 @@ Partial Module ODBCRoutines
 
 		' Every page is gathered before processing so the progress bar maximum is the full item
 		' count.
+		' Tax codes are read first: read by GetTaxRate inside the loop, they overwrite the first item's
+		' sTaxCode and sCrtUID.
+		If TaxCodesRead = False Then MYOBODBC.ReadTaxCodes(TotLinkedTaxSub)
 		For Each Item In APIItem
 			If EscapeKeyPressed = True Then Exit For
 			' The progress form replaces the request message on the first item only; RecCount is

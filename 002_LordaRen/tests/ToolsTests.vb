@@ -96,7 +96,7 @@ Public Class ToolsTests
                                                    End Sub}})
         Assert.Equal({"CUS001", "Tom", "", "Harbour Cafe Ltd", "12 Queens Wharf"}, wb.RowOf("CUS001").Take(5))
         Assert.Equal("jane.smith@example.co.nz", wb.RowOf("CUS002")(12))
-        Assert.Equal(4, wb.Sheets("Sheet1").Count)
+        Assert.Equal(5, wb.Sheets("Sheet1").Count) ' a heading and the four customers
     End Sub
 
     <Fact>
@@ -165,5 +165,94 @@ Public Class ToolsTests
         Dim wb = Harness.RunJob(Sub() VerifyFile("VAL"), Verify("Smith,12/05/2025,4-1000" & vbCrLf & "Nobody,13/05/2025,4-9999" & vbCrLf))
         Assert.Equal({"Record 3", "", "Customer not in MYOB", "NOBODY", ""}, wb.RowOf("NOBODY"))
         Assert.Equal({"Record 3", "", "Account Code not in MYOB", "4-9999", ""}, wb.RowOf("4-9999"))
+    End Sub
+
+    <Fact>
+    Public Sub AccUploadFileListsTheTimeBillingLines()
+        Harness.RunDialogJob(Sub()
+                                 Refused("ACCUPL")
+                                 CreateFileForACC("ACCUPL")
+                             End Sub, New Dictionary(Of String, Action(Of Form)) From {
+                                 {"FilterUPLACC", Sub(f)
+                                                      ACCUploadPath = Harness.OutputFolder & "/" : ACCUploadFile = "acc.csv" : ACTCodeFile = ""
+                                                      Harness.Click(f, "Exit_Renamed")
+                                                  End Sub}})
+        ' Time billing invoices 00000008 (5 hours' installation, 400 + GST) and 00000009 (2 hours'
+        ' consulting, 240 + GST, and one unit of the item SVC-INSTALL, 80 + GST).
+        Assert.Equal({"ProviderID,ClaimNumber,FirstName,FamilyName,ServiceDate,ClaimAmount,HoursClaimed,MinutesClaimed,DistanceClaimed,UnitsClaimed,LineComment,ServiceCode1,InvoiceID",
+                      "J100,,,Harbour Cafe Ltd,28/09/2025,460.00,5,0,0,,CUS001,INSTALL,00000008",
+                      "J200,,Jane,Smith,03/03/2026,276.00,2,0,0,,CUS002,CONSULT,00000009",
+                      "J200,,Jane,Smith,03/03/2026,92.00,1,0,0,,CUS002,SVC-INSTALL,00000009"},
+                     File.ReadAllLines(Path.Combine(Harness.OutputFolder, "acc.csv")))
+    End Sub
+
+    <Fact>
+    Public Sub FoodstuffsUploadFileListsTheOpenInvoices()
+        Harness.RunDialogJob(Sub()
+                                 Refused("FSTUPL")
+                                 FoodStuffs_CSV("FSTUPL")
+                             End Sub, New Dictionary(Of String, Action(Of Form)) From {
+                                 {"DateRangeMth", Sub(f)
+                                                      Dim d = CType(f, DateRangeMth)
+                                                      d.CmbFinYear.SelectedIndex = d.CmbFinYear.Items.Cast(Of Object).ToList().FindIndex(Function(i) CStr(i.ToString()).EndsWith("2027"))
+                                                      d.FromMth.SelectedIndex = 0 : d.ToMth.SelectedIndex = 0
+                                                      d.CmdOkay.PerformClick()
+                                                  End Sub},
+                                 {"FilterUPLFST", Sub(f)
+                                                      FSTUploadPath = Harness.OutputFolder & "/" : FSTUploadFile = "fst.csv"
+                                                      CType(f, FilterUPLFST).TxtID.Text = "FS1234"
+                                                      Harness.Click(f, "Exit_Renamed")
+                                                  End Sub}})
+        ' Foodstuffs North Island's open service invoices of April 2026, by date: 00000013 (115)
+        ' and 00000012 (230).
+        Assert.Equal({"CUSTOMER_COMPANY,SUPPLIER_COMPANY,GST_NUMBER,CURRENCY,STMT_DATE,OPENING_BALANCE,CLOSING_BALANCE,STMT_REFERENCE",
+                      "123,FS1234,123-456-789,NZD,30/04/2026,0,345,Apr-2026",
+                      "TRANSACTION_TYPE,TRANSACTION_REFERENCE,TRANSACTION_DATE,SUB_STMT,SUPPLIER_STORE_CODE,PO_NO,REFERENCE2,TRANSACTION_NET_AMOUNT,TRANSACTION_GST,TRANSACTION_TOTAL,TRANSACTION_OUTSTANDING_BALANCE,LINETEXT",
+                      ",00000013,08/04/2026,,,,00000013,,,115.00,115.00, ",
+                      ",00000012,20/04/2026,,,,00000012,,,230.00,230.00, "},
+                     File.ReadAllLines(Path.Combine(Harness.OutputFolder, "fst.csv")))
+    End Sub
+
+    <Fact>
+    Public Sub ItemLabelsArePrintedForTheChosenItems()
+        ' The stand-in label printer is the CUPS queue PDF (cups-pdf, see the README): each label
+        ' printed becomes a PDF in the user's PDF folder. The labels' font, Arial, is not on Linux.
+        Dim pdfs = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Dim before = If(Directory.Exists(pdfs), Directory.GetFiles(pdfs), {})
+        LP_BarCodeFontName = "DejaVu Sans"
+        Harness.RunDialogJob(Sub()
+                                 Refused("INVLBL")
+                                 PrintItemLabels("INVLBL")
+                             End Sub, New Dictionary(Of String, Action(Of Form)) From {
+                                 {"LabelSelectItem", Sub(f)
+                                                         Dim l = CType(f, LabelSelectItem)
+                                                         Harness.Click(f, "Button1")
+                                                         For i = 0 To l.LstGroup.Items.Count - 1
+                                                             l.LstGroup.SetItemChecked(i, l.LstGroup.Items(i).ToString().StartsWith("WIDGET-"))
+                                                         Next
+                                                         l.TxtPerItem.Text = "2"
+                                                         Harness.Click(f, "Exit_Renamed")
+                                                     End Sub},
+                                 {"LabelPrefs", Sub(f)
+                                                    ' Format 3 on the label printer: item number, name and price.
+                                                    Dim p = CType(f, LabelPrefs)
+                                                    p.CmbFormat.SelectedIndex = 2 : p.OptLabel.Checked = True
+                                                    p.TxtPerRow.Text = "1" : p.TxtPerColumn.Text = "1" : p.TxtLblHeight.Text = "30" : p.TxtLblWidth.Text = "60"
+                                                    p.TxtPSWidth.Text = "105" : p.TxtPSHeight.Text = "148" : p.TxtPrinterName.Text = "PDF" : p.TxtPaperSize.Text = "A6"
+                                                    p.TxtItemNbr.Text = "1" : p.TxtItemName.Text = "2" : p.TxtItemPrice.Text = "3"
+                                                    p.TxtGap.Text = "20" : p.TxtIndent.Text = "10" : p.ChkPriceIncl.Checked = True
+                                                    Harness.Click(f, "Exit_Renamed")
+                                                End Sub}})
+        ' Two labels each for WIDGET-A (40 + GST) and WIDGET-B (95 + GST); CUPS prints them in a while.
+        Dim printed As String() = {}
+        For wait = 1 To 60
+            If Directory.Exists(pdfs) Then printed = Directory.GetFiles(pdfs).Except(before).ToArray()
+            If printed.Length >= 4 Then Exit For
+            Threading.Thread.Sleep(500)
+        Next
+        Dim texts = printed.Select(Function(x) Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & x & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd()).ToList()
+        Assert.Equal(4, texts.Count)
+        Assert.Equal(2, texts.Where(Function(t) t.Contains("WIDGET-A") AndAlso t.Contains("Widget Standard") AndAlso t.Contains("$46")).Count())
+        Assert.Equal(2, texts.Where(Function(t) t.Contains("WIDGET-B") AndAlso t.Contains("Widget Deluxe") AndAlso t.Contains("$109.25")).Count())
     End Sub
 End Class
