@@ -309,13 +309,15 @@ Partial Public Class FilterITMPUR
 	
 	''' <summary>
 	''' OptSortItem is checked first because its handler re-enables date and reference. The disables
-	''' in the summary branch must come after it.
+	''' in the summary branch must come after it; then, as at load, a summary left without an item
+	''' number or name order takes item number.
 	''' </summary>
 	Private Sub OptSummary_CheckedChanged_1(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles OptSummary.CheckedChanged
 		If OptSummary.Checked = True Then
 			OptSortItem.Checked = True
 			OptSortDate.Enabled = False
 			OptSortRef.Enabled = False
+			If Not OptSortItemNbr.Checked And Not OptSortItemName.Checked Then OptSortItemNbr.Checked = True
 		Else
 			OptSortItem.Checked = True
 			OptSortDate.Enabled = True

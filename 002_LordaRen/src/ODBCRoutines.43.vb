@@ -36,6 +36,8 @@ Partial Module ODBCRoutines
         Dim OrdService As New ItemPurchaseOrderService(APIConfig, Nothing, APITokens)
         Dim BillService As New ItemBillService(APIConfig, Nothing, APITokens)
         If Orders Then What = "Orders"
+        TotPurchSub = 0 ' the tables hold this read only, not an earlier report's
+        If Not SuppliersHaveBeenReadByID Then ReadSuppliersByID(ArySupplUID, ArySupplName, TotSupplSub, MaxSupplSub) ' each line's supplier is looked up
 
         ReadingDBase.Msg.Text = "Requesting Item Purchase " & What & " ..."
         ReadingDBase.Show()

@@ -197,7 +197,9 @@ Partial Module ODBCRoutines
         If EscapeKeyPressed Then
             Exit Sub
         End If
-        AccountsLoadedByID = True
+        ' A LowestAcLD bound holds for this read only; the list it gives is not the whole ledger.
+        AccountsLoadedByID = (LowestAcLD = "")
+        LowestAcLD = ""
     End Sub
 
 

@@ -207,8 +207,7 @@ Module ReportBSWLY
         N = NoTotals
 
         'Read the Account Master to get account data, sorted by ID
-        ' An earlier report may have loaded only its own accounts (and set AccountsLoadedByID), so
-        ' every account is read here.
+        ' An earlier report may have loaded only its own accounts, so every account is read here.
         LowestAcLD = "" : sLastDigit = ""
         Call ReadAccountsByID(AcCode, AcName, AcType, AcSubType, AcLevel, TotAcSub, MaxAcSub)
         If EscapeKeyPressed Then Exit Sub

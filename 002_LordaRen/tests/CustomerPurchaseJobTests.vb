@@ -85,6 +85,111 @@ Public Class CustomerPurchaseJobTests
     End Sub
 
     <Fact>
+    Public Sub CustomerCardListGroupsTheCustomersByIdentifier()
+        Dim answers = CustomerPurchaseJobTests.Answers("FilterTALVILIX1", Sub(f) Tick(f, "OptIdent"))
+        answers.Add("FilterTALVILIXIdent", Sub(f)
+                                              CType(f, FilterTALVILIXIdent).TxtIdents.Text = "AB"
+                                              Harness.Click(f, "Exit_Renamed")
+                                          End Sub)
+        Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptOtherCDList.PerformClick(), answers)
+        ' Identifier A is "Trade" (CUS001, CUS003) and B "Retail" (CUS002).
+        Dim firstCells = wb.Sheets.Values.First().Select(Function(r) r(0).Split(","c)(0)).Where(Function(c) c <> "")
+        Assert.Equal({"TRADE", "HARBOUR CAFE LTD", "SYDNEY IMPORTS PTY LTD", "RETAIL", "SMITH"}, firstCells.SkipWhile(Function(c) c <> "Name").Skip(1))
+    End Sub
+
+    <Fact>
+    Public Sub JobProfitAndLossGivesEachJobsAccounts()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptJobPLJob, "FilterJBPLS", Sub(f)
+                                                                           CType(f, FilterJBPLS).ChkCons.Checked = False
+                                                                           Tick(f, "OptNoCol")
+                                                                       End Sub)
+        ' J100: services 450 + 2500 + 400; sales 3940 less costs 340 and expenses 1080.
+        Assert.Equal({3350D}, Figures(wb, "4-2000"))
+        Assert.Equal({2520D}, Figures(wb, "Operating Profit"))
+    End Sub
+
+    <Fact>
+    Public Sub JobProfitAndLossMultiPeriodGivesEachMonth()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptJobPLJobMP, "FilterJBPLM", Sub(f) CType(f, FilterJBPLM).ChkCons.Checked = False)
+        ' J100's services: June 450, September 2500, October 400.
+        Assert.Equal({450D, 2500D, 400D, 3350D}, Figures(wb, "4-2000"))
+        Assert.Equal({170D, 450D, 2440D, 360D, -900D, 2520D}, Figures(wb, "Operating Profit"))
+    End Sub
+
+    <Fact>
+    Public Sub JobActivityListsEachJobsIncomeByAccount()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptJobActivity, "FilterJBACT", Sub(f) Tick(f, "OptAccount", "OptIncome"))
+        ' Sales - Goods: J100 400 + 190 and J200 160 + 200 on their invoices.
+        Assert.Equal({950D}, Figures(wb, "Account totals"))
+        Assert.Equal({2500D}, Figures(wb, "10/09/2025"))
+    End Sub
+
+    <Fact>
+    Public Sub PurchasesByItemTotalsEachItemBought()
+        ' Run twice: the second run reads the bills afresh, not on top of the first run's lines.
+        For n = 1 To 2
+            Dim wb = Run(Harness.Forms.Main_Form.MnuRptPurchItem, "FilterITMPUR", Sub(f) Tick(f, "OptSummary", "OptInvoices", "OptSortItem"))
+            ' WIDGET-A: 50 on bill 00000001 and 25 on 00000009, at 20.
+            Assert.Equal({75D, 20D, 1500D}, Figures(wb, "WIDGET-A"))
+            Assert.Equal({105D, 28.57D, 3000D}, Figures(wb, "Grand Totals"))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub JobComparisonSetsTheJobsSideBySide()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptJobComp, "FilterJBCOL", Sub(f)
+                                                                         CType(f, FilterJBCOL).CmbLevel.SelectedIndex = 3
+                                                                         CType(f, FilterJBCOL).ChkPercent.Checked = False
+                                                                         Tick(f, "SrtJBNbr")
+                                                                     End Sub)
+        Assert.Equal({"J100", "J200", "Total"}, wb.RowOf("J100").Skip(2))
+        Assert.Equal({250D, 250D}, Figures(wb, "4-4000"))
+        Assert.Equal({2395D, 1165D, 3560D}, Figures(wb, "Net Surplus"))
+    End Sub
+
+    ' The job list's layout and every figure category, jobs in order of their numbers.
+    Private Shared Sub AllJobFigures(f As Form)
+        Tick(f, "OptTotals", "SrtJBNbr", "ChkCode", "ChkName", "ChkInc", "ChkCos", "ChkGP", "ChkExp", "ChkNP", "ChkOInc", "ChkOExp", "ChkSurplus")
+    End Sub
+
+    <Fact>
+    Public Sub JobListGivesEachJobsFiguresInItsColumn()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptJobList, "FilterJBList", Sub(f)
+                                                                           Tick(f, "OptCol")
+                                                                           AllJobFigures(f)
+                                                                       End Sub)
+        Assert.Equal({"", "J100", "J200", "Total"}, wb.RowOf("J100"))
+        Assert.Equal({2395D, 1165D, 3560D}, Figures(wb, "Surplus"))
+        Assert.Equal({125D, 125D, 250D}, Figures(wb, "Other Expenses"))
+    End Sub
+
+    <Fact>
+    Public Sub JobListChartComesFromARowPerJob()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuChartJobList, "FilterJBList", AddressOf AllJobFigures)
+        Assert.DoesNotContain("We have a problem finalising the chart", Harness.Messages)
+        Assert.True(wb.Sheets.ContainsKey("Chart Sheet"))
+        Dim data = wb.Sheets("Data Sheet")
+        Assert.Equal({"Job No", "Job Name", "Income", "COS", "Gross Profit", "Expenses", "Net Profit", "Other Income", "Other Expenses", "Surplus"}, data.First(Function(r) r(0) = "Job No"))
+        Assert.Equal({1780D, 190D, 1590D, 300D, 1290D, 0D, 125D, 1165D}, wb.NumbersIn(data.First(Function(r) r(0) = "J200")))
+    End Sub
+
+    ' The comparison reads the profit and loss accounts only (from 4); a job after it that reads the
+    ' accounts gets the whole ledger again.
+    <Fact>
+    Public Sub JobComparisonLeavesTheWholeLedgerToTheNextJob()
+        Run(Harness.Forms.Main_Form.MnuRptJobComp, "FilterJBCOL")
+        Dim wb = Harness.RunJob(Sub()
+                                    InitialiseReport("RAWDATA", False)
+                                    RawData("RAWDATA")
+                                End Sub, New Dictionary(Of String, Action(Of Form)) From {
+                                    {"FilterRAW", Sub(f)
+                                                      CType(f, FilterRAW).CmbFormat.SelectedIndex = 0
+                                                      Harness.Click(f, "Exit_Renamed")
+                                                  End Sub}})
+        Assert.Contains(wb.Sheets.First().Value, Function(r) r.Contains("SM000001") AndAlso r(5) = "1-1100")
+    End Sub
+
+    <Fact>
     Public Sub JobBudgetAlertComparesEachJobWithItsBudget()
         Dim wb = Run(Harness.Forms.Main_Form.MnuRptJobAlert, "FilterJBALT")
         Assert.Equal({2395D, 3400D, 1005D}, Figures(wb, "J100").Take(3).ToList())
@@ -100,7 +205,7 @@ Public Class CustomerPurchaseJobTests
 
     <Fact>
     Public Sub TimeBillingInvoiceSummaryTotalsTheBilledSlips()
-        Dim wb = Run(Harness.Forms.Main_Form.MnuRptOtherTBInvSum, "FilterTBINV", Sub(f) Tick(f, "OptDetail"))
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptOtherTBInvSum, "FilterTBINV", Sub(f) Tick(f, "OptDetail", "SrtAct", "SSCust"))
         ' Invoice 00000008 bills 5 hours of INSTALL at 80; 00000009 bills 240 + 80.
         Assert.Equal({8D, 5D, 80D, 400D}, Figures(wb, "00000008"))
         Assert.Equal({8D, 720D}, Figures(wb, "Grand totals"))
