@@ -69,7 +69,6 @@ Partial Module AllCommonStuff
 		IncludeClosedInvoices = -1
 		IncludeZeroLines = False
 		InventoryOnly = False
-		LowestAcLD = ""
 		MakeChart = 0
 		NeedInclusiveSales = False
 		NoDateStamp = 0

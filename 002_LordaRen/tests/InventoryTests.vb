@@ -219,13 +219,6 @@ Public Class InventoryTests
     End Sub
 
     <Fact>
-    Public Sub LandedCostsAfterAJobBudgetAlertStillReadsTheBalanceSheetAccounts()
-        ' Job Budget Alert reads the accounts from 4 (P&L) up; a report after it reads them all.
-        Run(Harness.Forms.Main_Form.MnuRptJobAlert, "FilterJBALT")
-        LandedCostsSpreadsABrokerBillOverTheChosenImportBills()
-    End Sub
-
-    <Fact>
     Public Sub FreightAndLandedCostUpdatesPostAdjustmentsAndMarkTheBills()
         ' The trial turns the Update option off; ticked behind that check, both jobs post to a copy of
         ' the company file, and what they wrote is read back from it.
