@@ -241,7 +241,7 @@ Public Class FilterPurchOrders
             If TotLocnSub > 0 Then
                 ' Find out if the location we want has been found on MYOB
                 iListIndex = CmbLocn.SelectedIndex
-                If iListIndex < 1 Then
+                If iListIndex < 0 Then
                     'No location selected - if only one, use it, else select one
                     iListIndex = 0
                     LocnSub = 1
@@ -255,8 +255,8 @@ Public Class FilterPurchOrders
             If CategoryTracking <> "OFF" And TotCatgySub > 0 Then
                 ' Find out if the category we want has been found on MYOB
                 iListIndex = CmbCategory.SelectedIndex
-                ' An index of 0 or -1 is taken as CatgySub 1.
-                If iListIndex < 1 Then
+                ' No selection (-1) is taken as CatgySub 1.
+                If iListIndex < 0 Then
                     'No category selected - if only one, use it, else select one
                     CatgySub = 1
                 Else

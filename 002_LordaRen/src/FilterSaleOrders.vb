@@ -199,8 +199,8 @@ Public Class FilterSaleOrders
             LocnSub = 0
             If TotLocnSub > 0 Then
                 iListIndex = CmbLocn.SelectedIndex
-                ' Both no selection (-1) and the first entry give location 1.
-                If iListIndex < 1 Then
+                ' No selection (-1) gives location 1.
+                If iListIndex < 0 Then
                     iListIndex = 0
                     LocnSub = 1
                 Else

@@ -293,7 +293,7 @@ NextPass:
             PO_Date = sOrderDate
             PO_Number = sOrderPONbr
             PO_SupplInvNbr = sSupplOrdNbr
-            sOrderComment = "Created by Sidekick " & Left(Today, 10)
+            PO_Comment = "Created by Sidekick " & Left(Today, 10)
             GSTInclusiveSetting = False
             If NbrItemsIncl > NbrItemsExcl > 0 Then
                 GSTInclusiveSetting = True

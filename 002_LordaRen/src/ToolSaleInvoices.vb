@@ -430,7 +430,7 @@ Module ToolSaleInvoices
                     ' GST.
                     GSTInclusiveSetting = False
 
-                    XCatgyGUID = Nothing
+                    XCatgyGUID = Nothing : CatgySub = 0
                     SetupHeader()
 
                     ReadingDBase.Msg.Text = "Creating a new Sales Invoice ..."

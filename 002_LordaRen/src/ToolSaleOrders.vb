@@ -88,6 +88,7 @@ Module ToolSaleOrders
                 If EscapeKeyPressed = True Or ExitOkay = False Then Exit Sub
                 If TimeOutError = 0 Then Exit Do													'Keep looping until no timeout error
             Loop
+        End If
             ' Address arrays are sized by address slot × customer. Slot 2 is read below as the
             ' shipping address.
             ReDim Addr_RecUID(MaxAddrSub, TotCustSub)											'Dimension the Customer Address arrays
@@ -96,7 +97,6 @@ Module ToolSaleOrders
             ReDim Addr_PostCode(MaxAddrSub, TotCustSub), Addr_Phone1(MaxAddrSub, TotCustSub), Addr_Phone2(MaxAddrSub, TotCustSub), Addr_Phone3(MaxAddrSub, TotCustSub), Addr_Email(MaxAddrSub, TotCustSub), Addr_Ident(MaxAddrSub, TotCustSub)
             ReDim Addr_List1(MaxAddrSub, TotCustSub), Addr_List2(MaxAddrSub, TotCustSub), Addr_List3(MaxAddrSub, TotCustSub), Addr_ListText1(MaxAddrSub, TotCustSub), Addr_ListText2(MaxAddrSub, TotCustSub), Addr_ListText3(MaxAddrSub, TotCustSub), Addr_Contact(MaxAddrSub, TotCustSub)
             ReadCustomerAddresses()																'Read the customer shipping address(es)
-        End If
         '
         If EmployeeCardsRead = False Then														'Read Employee card IDs if necessary
             ReadEmployeeCardsByID(EmplCardUID, EmplFirstName, EmplLastName, EmplName, TotEmplSub, MaxEmplSub)

@@ -166,4 +166,97 @@ Public Class ToolsTests
         Assert.Equal({"Record 3", "", "Customer not in MYOB", "NOBODY", ""}, wb.RowOf("NOBODY"))
         Assert.Equal({"Record 3", "", "Account Code not in MYOB", "4-9999", ""}, wb.RowOf("4-9999"))
     End Sub
+
+    ' The input files of the tools that post records, as the Excel stand-in or the program reads them.
+    Private Shared ReadOnly DataFolder As String = Path.Combine(Harness.RepoRoot(), "002_LordaRen", "tests", "data") & "/"
+
+    Private Const MainWarehouse As String = "d2384698-26a1-535d-a396-4803757a7832"
+
+    Private Shared Sub Pick(c As ComboBox, text As String)
+        c.SelectedIndex = c.Items.Cast(Of Object).ToList().FindIndex(Function(i) i.ToString() = text)
+    End Sub
+
+    <Fact>
+    Public Sub CreatePurchaseOrdersPostsTheOrder()
+        Dim wb = Harness.RunJob(Sub()
+                                    Refused("PORDEXL")
+                                    CreatePurchaseOrders("PORDEXL")
+                                End Sub, New Dictionary(Of String, Action(Of Form)) From {
+                                    {"FilterPurchOrders", Sub(f)
+                                                              Dim m = CType(f, FilterPurchOrders)
+                                                              If StepFlag = 1 Then
+                                                                  SupplOrderPath = DataFolder : SupplOrderFile = "purchase-order.csv"
+                                                              Else
+                                                                  Pick(m.CmbSuppl, "Acme Wholesale Ltd")
+                                                                  m.TxtDate.Text = "30/06/2027" : m.TxtOrderNo.Text = "00000091" : m.TxtSupplNo.Text = "ACME-77"
+                                                                  m.OptFormPrice.Checked = True : m.OptPreview.Checked = True
+                                                              End If
+                                                              m.Exit_Renamed.PerformClick()
+                                                              If StepFlag = 2 Then UpdateMYOB = True ' "Upload - With Report", which a trial refuses
+                                                          End Sub}})
+        Assert.Equal({"WIDGET-A", "Widget Standard", "10", "19.5", "195"}, wb.RowOf("WIDGET-A").Skip(1).Take(5))
+        Assert.Contains("The Report Result is: Your MYOB file has been UPDATED", wb.Text)
+        ' The records posted are dated after the sample year, so no other job's figures change.
+        Dim po = New MYOB.AccountRight.SDK.Services.Purchase.ItemPurchaseOrderService(APIConfig, Nothing, APITokens).GetRange(APIDataFile, "?$filter=Number eq '00000091'", APICredentials).Items.Single()
+        Assert.Equal({"SUP001", "ACME-77", "2027-06-30"}, {po.Supplier.DisplayID, po.SupplierInvoiceNumber, po.Date.ToString("yyyy-MM-dd")})
+        Assert.StartsWith("Created by Sidekick", po.Comment)
+        Assert.Null(po.Category) ' the dialog showed "Category Not required"
+        Dim line = po.Lines.Single()
+        Assert.Equal({"WIDGET-A", "10", "19.5", "195"}, {line.Item.Number, line.BillQuantity.ToString("0.##"), line.UnitPrice.ToString("0.##"), line.Total.ToString("0.##")})
+        Assert.Equal(MainWarehouse, line.Location.UID.ToString()) ' the location the dialog showed
+    End Sub
+
+    <Fact>
+    Public Sub CreateSaleOrdersPostsTheOrder()
+        Dim wb = Harness.RunJob(Sub()
+                                    Refused("SORDEXL")
+                                    ReadCustomersByID(MaxCustSub, TotCustSub, List1ID, List2ID, List3ID) ' as a customer report run before would
+                                    CreateSaleOrders("SORDEXL")
+                                End Sub, New Dictionary(Of String, Action(Of Form)) From {
+                                    {"FilterSaleOrders", Sub(f)
+                                                             Dim m = CType(f, FilterSaleOrders)
+                                                             If StepFlag = 1 Then
+                                                                 CUSTORDERPath = DataFolder : CUSTORDERFile = "sale-order.csv"
+                                                             Else
+                                                                 Pick(m.CmbCust, "Smith, Jane")
+                                                                 m.TxtDate.Text = "30/06/2027" : m.TxtOrderNo.Text = "SO-TEST-1"
+                                                                 m.OptUpdateReport.Checked = True
+                                                             End If
+                                                             m.Exit_Renamed.PerformClick()
+                                                         End Sub}})
+        ' Jane Smith buys at price level B: 12 is over the second break (10), so 37 each.
+        Assert.Equal({"WIDGET-A", "Widget Standard", "12", "37", "444"}, wb.RowOf("WIDGET-A").Skip(1).Take(5))
+        Dim so = New MYOB.AccountRight.SDK.Services.Sale.ItemOrderService(APIConfig, Nothing, APITokens).GetRange(APIDataFile, "?$filter=CustomerPurchaseOrderNumber eq 'SO-TEST-1'", APICredentials).Items.Single()
+        Assert.Equal({"CUS002", "2027-06-30"}, {so.Customer.DisplayID, so.Date.ToString("yyyy-MM-dd")})
+        Dim line = so.Lines.Single()
+        Assert.Equal({"WIDGET-A", "12", "37", "444"}, {line.Item.Number, line.ShipQuantity.ToString("0.##"), line.UnitPrice.ToString("0.##"), line.Total.ToString("0.##")})
+        Assert.Equal(MainWarehouse, line.Location.UID.ToString())
+    End Sub
+
+    <Fact>
+    Public Sub CreateSaleInvoicesPostsTheInvoice()
+        Dim wb = Harness.RunJob(Sub()
+                                    Refused("SALETXT")
+                                    CatgySub = 1 ' a category chosen in an earlier job
+                                    CreateSaleInvoices("SALETXT")
+                                End Sub, New Dictionary(Of String, Action(Of Form)) From {
+                                    {"FilterSALECreate", Sub(f)
+                                                             Dim m = CType(f, FilterSALECreate)
+                                                             If StepFlag = 1 Then
+                                                                 m.OptCSV.Checked = True
+                                                                 CustSalesPath = DataFolder : CustSalesFile = "sale-invoices.txt"
+                                                             Else
+                                                                 m.OptPreview.Checked = True
+                                                             End If
+                                                             m.Exit_Renamed.PerformClick()
+                                                             If StepFlag = 2 Then UpdateMYOB = True ' "Upload - With Report", which a trial refuses
+                                                         End Sub}})
+        Assert.Equal({"Deluxe widgets", "J200", "3", "95", "285", "327.75"}, wb.RowOf("00000091").Skip(4).Take(6))
+        Dim inv = New MYOB.AccountRight.SDK.Services.Sale.ItemInvoiceService(APIConfig, Nothing, APITokens).GetRange(APIDataFile, "?$filter=Number eq '00000091'", APICredentials).Items.Single()
+        Assert.Equal({"CUS002", "PO-77", "2027-06-30"}, {inv.Customer.DisplayID, inv.CustomerPurchaseOrderNumber, inv.Date.ToString("yyyy-MM-dd")})
+        Assert.Null(inv.Category)
+        Dim line = inv.Lines.Single()
+        Assert.Equal({"3", "95", "285"}, {line.ShipQuantity.ToString("0.##"), line.UnitPrice.ToString("0.##"), line.Total.ToString("0.##")})
+        Assert.Equal("d8fc10a6-48ca-5eef-8d48-6af1dfc1513e", line.Item.UID.ToString()) ' WIDGET-B
+    End Sub
 End Class
