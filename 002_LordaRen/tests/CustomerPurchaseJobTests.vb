@@ -6,28 +6,17 @@ Imports LordaRen
 Public Class CustomerPurchaseJobTests
     Inherits JobTest
 
-    ' The filter's answer, then OK after it returns (OK often opens PrintOptions); Excel output,
-    ' every currency/customer and the financial year to March 2026.
+    ' The filter's answer, then OK after it returns (OK often opens PrintOptions); every
+    ' currency/customer (Excel output and the financial year are the harness's default answers).
     Private Shared Function Answers(filter As String, Optional fill As Action(Of Form) = Nothing) As Dictionary(Of String, Action(Of Form))
         Return New Dictionary(Of String, Action(Of Form)) From {
             {filter, Sub(f)
                          If fill IsNot Nothing Then fill(f)
                          f.BeginInvoke(New Action(Sub() Harness.Click(f, "Exit_Renamed")))
                      End Sub},
-            {"PrintOptions", Sub(f)
-                                 CType(f.Controls.Find("OptExcel", True)(0), RadioButton).Checked = True
-                                 Harness.Click(f, "Exit_Renamed")
-                             End Sub},
             {"FilterCurrency", Sub(f) Harness.Click(f, "Exit_Renamed")},
             {"FilterCSP", Sub(f) Harness.Click(f, "Exit_Renamed")},
-            {"ChartTypes", Sub(f) Harness.Click(f, "Exit_Renamed")},
-            {"DateRangeMth", Sub(f)
-                                 Dim d = CType(f, DateRangeMth)
-                                 d.CmbFinYear.SelectedIndex = d.CmbFinYear.Items.Cast(Of Object).ToList().FindIndex(Function(x) CStr(x).EndsWith("2026"))
-                                 d.FromMth.SelectedIndex = 0
-                                 d.ToMth.SelectedIndex = 11
-                                 d.CmdOkay.PerformClick()
-                             End Sub}}
+            {"ChartTypes", Sub(f) Harness.Click(f, "Exit_Renamed")}}
     End Function
 
     Private Shared Function Run(item As ToolStripMenuItem, filter As String, Optional fill As Action(Of Form) = Nothing) As Workbook
@@ -178,15 +167,7 @@ Public Class CustomerPurchaseJobTests
     <Fact>
     Public Sub JobComparisonLeavesTheWholeLedgerToTheNextJob()
         Run(Harness.Forms.Main_Form.MnuRptJobComp, "FilterJBCOL")
-        Dim wb = Harness.RunJob(Sub()
-                                    InitialiseReport("RAWDATA", False)
-                                    RawData("RAWDATA")
-                                End Sub, New Dictionary(Of String, Action(Of Form)) From {
-                                    {"FilterRAW", Sub(f)
-                                                      CType(f, FilterRAW).CmbFormat.SelectedIndex = 0
-                                                      Harness.Click(f, "Exit_Renamed")
-                                                  End Sub}})
-        Assert.Contains(wb.Sheets.First().Value, Function(r) r.Contains("SM000001") AndAlso r(5) = "1-1100")
+        Assert.Contains(ToolsTests.RawDataWorkbook().Sheets.First().Value, Function(r) r.Contains("SM000001") AndAlso r(5) = "1-1100")
     End Sub
 
     <Fact>

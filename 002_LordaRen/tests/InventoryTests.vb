@@ -17,10 +17,6 @@ Public Class InventoryTests
                                       Harness.Click(f, "CmdAll")
                                       Harness.Click(f, "Exit_Renamed")
                                   End Sub},
-            {"PrintOptions", Sub(f)
-                                 CType(f.Controls.Find("OptExcel", True)(0), RadioButton).Checked = True
-                                 Harness.Click(f, "Exit_Renamed")
-                             End Sub},
             {"DateRangeMth", Sub(f)
                                  Dim d = CType(f, DateRangeMth)
                                  d.CmbFinYear.SelectedIndex = year

@@ -99,16 +99,21 @@ Public Class ToolsTests
         Assert.Equal(5, wb.Sheets("Sheet1").Count) ' a heading and the four customers
     End Sub
 
+    ' Create Raw Data in the general ledger format.
+    Friend Shared Function RawDataWorkbook() As Workbook
+        Return Harness.RunJob(Sub()
+                                  Refused("RAWDATA")
+                                  RawData("RAWDATA")
+                              End Sub, New Dictionary(Of String, Action(Of Form)) From {
+                                  {"FilterRAW", Sub(f)
+                                                    CType(f, FilterRAW).CmbFormat.SelectedIndex = 0
+                                                    Harness.Click(f, "Exit_Renamed")
+                                                End Sub}})
+    End Function
+
     <Fact>
     Public Sub RawDataWritesTheLedgerTransactions()
-        Dim wb = Harness.RunJob(Sub()
-                                    Refused("RAWDATA")
-                                    RawData("RAWDATA")
-                                End Sub, New Dictionary(Of String, Action(Of Form)) From {
-                                    {"FilterRAW", Sub(f)
-                                                      CType(f, FilterRAW).CmbFormat.SelectedIndex = 0
-                                                      Harness.Click(f, "Exit_Renamed")
-                                                  End Sub}})
+        Dim wb = RawDataWorkbook()
         ' Spend money SM000001 took 1,200 from the cheque account; customer payment CR000001 paid in
         ' 701.50. A trial stops the rows after a few and says so.
         Dim cheque = wb.Sheets.First().Value.First(Function(r) r.Contains("SM000001") AndAlso r(5) = "1-1100")
