@@ -5,8 +5,9 @@ Partial Module ReportINVPS
 
     Private Sub SetupOutPutFileName()
         OutputFilePath = PCHSUMPath & "\"
-        ' No extension is added here; EmailFile adds one to match the file type being emailed.
-        If OutputFileAction = "EXCEL" Then OutputFileName = ArySupplName(SupplSub) & "-" & Left(sToYMD, 6)
+        ' No extension is added here; EmailFile adds one to match the file type being emailed. The
+        ' action is still unset before the first file is closed, which saves it as Excel.
+        If OutputFileAction <> "PDF" Then OutputFileName = ArySupplName(SupplSub) & "-" & Left(sToYMD, 6)
         If OutputFileAction = "PDF" Then OutputFileName = ArySupplName(SupplSub) & "-" & Left(sToYMD, 6)
 
     End Sub

@@ -74,6 +74,33 @@ Public Class CustomerPurchaseJobTests
     End Sub
 
     <Fact>
+    Public Sub PurchasesSummaryEmailsEachSuppliersFile()
+        ' The settings file's EmailTheFile=1 and EmailFileType=EXCEL: one workbook a supplier, each
+        ' mailed through the Outlook stand-in. A trial turns separate files off; the supplier list
+        ' comes after that check, and there the test turns them on again.
+        Dim outbox = IO.Path.Combine(Harness.OutputFolder, "outbox-invps")
+        Environment.SetEnvironmentVariable("STANDIN_OUTBOX", outbox)
+        EmailTheFile = 1 : EmailFileType = "EXCEL"
+        Dim a = Answers("FilterINVP", Sub(f) Tick(f, "SrtSupplier", "ChkSeparate"))
+        a("FilterTickBoxes") = Sub(f)
+                                   SeparateOutputFiles = -1
+                                   Harness.Click(f, "CmdAll")
+                                   Harness.Click(f, "Exit_Renamed")
+                               End Sub
+        a("FrmGetPath") = Sub(f)
+                              CType(f, FrmGetPath).TxtPath.Text = Harness.OutputFolder
+                              Harness.Click(f, "Exit_Renamed")
+                          End Sub
+        Harness.RunDialogJob(Sub() Harness.Forms.Main_Form.MnuRptPurchSumm.PerformClick(), a)
+        EmailTheFile = 0
+        Environment.SetEnvironmentVariable("STANDIN_OUTBOX", Nothing)
+        Dim mails = IO.Directory.GetFiles(outbox).Select(Function(x) IO.File.ReadAllText(x)).ToList()
+        Assert.Contains(mails, Function(m) m.Contains("sales@acmewholesale.co.nz") AndAlso m.Contains("Acme Wholesale Ltd-202603.XLSX"))
+        Assert.Contains(mails, Function(m) m.Contains("sales@szparts.example.cn"))
+        Assert.Contains(Harness.Messages, Function(m) m.StartsWith(mails.Count & " files have now been emailed"))
+    End Sub
+
+    <Fact>
     Public Sub CustomerCardListGroupsTheCustomersByIdentifier()
         Dim answers = CustomerPurchaseJobTests.Answers("FilterTALVILIX1", Sub(f) Tick(f, "OptIdent"))
         answers.Add("FilterTALVILIXIdent", Sub(f)
