@@ -37,7 +37,7 @@ Partial Module NewTableTrans
 
     ''' <summary>
     ''' Posts sale invoices or purchase bills as ReadSaleProfessionalInvoices does: every non-zero
-    ''' transaction line to its account, then, once per document, the receivables (sales) or
+    ''' transaction line and the freight to its account, then, once per document, the receivables (sales) or
     ''' payables (purchases) account with the total and the tax collected or paid per linked tax
     ''' code. LineKind picks the line's account: "A" the line's own account, "I" the item's income
     ''' account (sales) or inventory/expense account (purchases), "T" the activity's income account
@@ -207,6 +207,23 @@ Partial Module NewTableTrans
                     End If
                 End If
             Next LineNbr
+
+            ' Freight posts to the linked freight income (sales) or freight paid (purchases) account
+            ' with the tax of its own code; documents without freight have none or no such member.
+            Try : TrnTotal = If(Doc.Freight, 0D) : sCrtTaxCode = Doc.FreightTaxCode.Code : Catch ex As Exception : TrnTotal = 0 : End Try
+            If TrnTotal <> 0 Then
+                If Not LinkedAccountsRead Then ReadLinkedAccounts()
+                If IsSale Then sCrtAcCode = CompanyInfo.LinkedReceivablesFreightAcCode Else sCrtAcCode = CompanyInfo.LinkedPayablesFreightAcCode
+                GetTaxRate(sCrtTaxCode, XTaxRate, TrnTaxCode)
+                If Doc.IsTaxInclusive Then TrnInclAmt = TrnTotal : TrnExclAmt = TrnTotal / (100 + XTaxRate) * 100 Else TrnInclAmt = TrnTotal * (100 + XTaxRate) / 100 : TrnExclAmt = TrnTotal
+                Roundup(TrnInclAmt, 2) : Roundup(TrnExclAmt, 2)
+                XTrnAmt = TrnExclAmt : XGSTAmt = TrnInclAmt - TrnExclAmt : XGSTTotal = XGSTTotal + XGSTAmt
+                XLineID = 0 : sXDescr = "Freight" : sXMemo = sXDescr : sCrtJobCode = "" : sCrtItemUID = "" : GSTAccount = 0 : sCreditDebit = ""
+                UpdateInvoiceLine()
+                For I = 1 To TotLinkedTaxSub
+                    If LinkedGSTCode(I) = sCrtTaxCode Then TaxAmt(I) = TaxAmt(I) + XGSTAmt : LinkedGSTFound(I) = True : Exit For
+                Next I
+            End If
 
             If LastSourceUID <> XSourceUID And Not GSTReport Then
                 If Not LinkedAccountsRead Then ReadLinkedAccounts()

@@ -171,7 +171,7 @@ Partial Module ODBCRoutines
 			sXItemName = Replace(sXItemName, vbTab, "")
 			sXItemName = Replace(sXItemName, vbLf, "")
 			sXItemName = Replace(sXItemName, vbCr, "")
-			sCrtDescr = Item.Description
+			sCrtItemDescr = Item.Description
 			BasePrice = Convert.ToDouble(Item.BaseSellingPrice)
 			XCrtBuyItem = ""
 			If Item.IsBought = True Then XCrtBuyItem = "Y"

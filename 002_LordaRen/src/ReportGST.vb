@@ -246,6 +246,7 @@ Module ReportGST
         End If
         AllCommonStuff.sFirstDigit = "1"
         AllCommonStuff.sLastDigit = ""
+        AllCommonStuff.LowestAcLD = "" ' a P&L-only report (e.g. the job budget alert) leaves "4"
         ODBCRoutines.ReadAccountsByID(DataTransfer.AcCode, DataTransfer.AcName, DataTransfer.AcType, DataTransfer.AcSubType, DataTransfer.AcLevel, AllCommonStuff.TotAcSub, AllCommonStuff.MaxAcSub)
         If AllCommonStuff.EscapeKeyPressed = True Then Exit Sub
         ReDim DataTransfer.RptAcSub(AllCommonStuff.MaxAcSub)
@@ -260,9 +261,8 @@ Module ReportGST
         Dim AcSubDone(AllCommonStuff.TotAcSub) As Short
         AllCommonStuff.GetActualsforLastYear = False
         AllCommonStuff.IncludeJournals = True
-        If GSTRptSortOption = "C" Then
-            AllCommonStuff.sJobCatFlag = ""
-        End If
+        ' Documents with no category are read too (a category search leaves "C", which skips them).
+        AllCommonStuff.sJobCatFlag = ""
         AllCommonStuff.GSTReport = True
         AllCommonStuff.sArrayType = "T"
         ' Only "I" gives invoice basis. Every other value is treated as cash basis.
@@ -271,6 +271,8 @@ Module ReportGST
         Else
             AllCommonStuff.CashBasis = True
         End If
+        ' Readers that take no currency from their records post in this one, so it starts local.
+        AllCommonStuff.sCrtCurrencyCode = ""
         NewTableTrans.ReadAPITableTrans(AllCommonStuff.TotArySub)
         If AllCommonStuff.EscapeKeyPressed = True Then Exit Sub
         ' Stops before any filter dialog when the period has no transactions.

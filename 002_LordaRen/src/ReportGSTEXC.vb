@@ -201,10 +201,11 @@ Module ReportGSTEXC
         sFirstDigit = "1"
         sLastDigit = ""
 
-        If Not AccountsLoadedByID Then
-            ReadAccountsByID(AcCode, AcName, AcType, AcSubType, AcLevel, TotAcSub, MaxAcSub)
-            If EscapeKeyPressed Then Exit Sub
-        End If
+        ' An earlier report may have loaded only its own accounts (and set AccountsLoadedByID), so
+        ' every account is read here.
+        LowestAcLD = ""
+        ReadAccountsByID(AcCode, AcName, AcType, AcSubType, AcLevel, TotAcSub, MaxAcSub)
+        If EscapeKeyPressed Then Exit Sub
 
         ' These arrays are indexed by account, so they are sized only after the accounts are
         ' loaded. ReDim also clears totals left from an earlier run.

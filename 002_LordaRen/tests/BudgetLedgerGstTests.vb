@@ -10,8 +10,9 @@ Public Class BudgetLedgerGstTests
 
     Private Shared ReadOnly FilterNames As String() = {"FilterPLALERT", "FilterJBGT", "FilterPLWLY", "FilterPLBGT", "FilterPLBFC", "FilterJBGTF", "FilterBGTFC", "FilterBFTRD", "FilterJBPLS", "FilterJBPLM", "FilterBSWLY", "FilterCons", "FilterPLItem", "FilterTRDAC", "FilterGSTEXC", "FilterGST", "FilterCurrency"}
 
-    ' Every options window is accepted as it comes (accrual basis where offered), the consolidated
-    ' ones with a holding company name and title; the dates are the whole financial year.
+    ' Every options window is accepted as it comes (accrual basis where offered, files consolidated
+    ' only by the consolidated jobs), the consolidated ones with a holding company name and title;
+    ' the dates are the whole financial year.
     Private Shared Function Run(item As ToolStripMenuItem, Optional fill As Tuple(Of String, Action(Of Form)) = Nothing) As Workbook
         Dim a As New Dictionary(Of String, Action(Of Form)) From {
             {"FilterCons", Sub(f)
@@ -33,9 +34,19 @@ Public Class BudgetLedgerGstTests
         If fill IsNot Nothing Then a(fill.Item1) = fill.Item2
         Return Harness.RunJob(Sub()
                                   CashBasis = 0
+                                  ConsolidateFiles = False
                                   item.PerformClick()
                               End Sub, a)
     End Function
+
+    ' The company files' tick list answered with only the first, Sample Trading Ltd.
+    Private Shared ReadOnly OnlyTheSampleFile As Tuple(Of String, Action(Of Form)) = Tuple.Create(Of String, Action(Of Form))("FilterTickBoxes", Sub(f)
+                                                                                                                                     Dim l = CType(f, FilterTickBoxes).LstGroup
+                                                                                                                                     For n = 0 To l.Items.Count - 1
+                                                                                                                                         l.SetItemChecked(n, n = 0)
+                                                                                                                                     Next
+                                                                                                                                     Harness.Click(f, "Exit_Renamed")
+                                                                                                                                 End Sub)
 
     Private Shared Sub AssertServices(wb As Workbook, ParamArray expected As Decimal())
         Assert.Equal(expected, wb.NumbersIn(wb.RowOf("Sales - Services")))
@@ -131,22 +142,27 @@ Public Class BudgetLedgerGstTests
 
     <Fact>
     Public Sub ConsolidatedBudgetComparisonOfTheOneFile()
-        Dim wb = Run(Menu.MnuRptGLConBgtComp)
+        Dim wb = Run(Menu.MnuRptGLConBgtComp, OnlyTheSampleFile)
         Assert.Contains("Group Report", wb.Text)
         AssertServices(wb, 4520D, 300D, 4220D, 4520D, 3600D, 920D)
     End Sub
 
     <Fact>
     Public Sub ProfitAndLossItemSplitsSalesByItem()
-        ' Sales - Goods 4,750 = kit 160 + standard 600 + deluxe 3,990, of income 9,640. (After some other
-        ' jobs the item names come out wrong: not yet mended, so only the figures are asserted.)
-        Dim wb = Run(Menu.MnuRptPlItem, Tuple.Create(Of String, Action(Of Form))("FilterPLItem", Sub(f)
-                                                                                                    CType(f, FilterPLItem).ChkSummary.Checked = False
-                                                                                                    Harness.Click(f, "Exit_Renamed")
-                                                                                                End Sub))
+        ' Sales - Goods 4,750 = kit 160 + standard 600 + deluxe 3,990, of income 9,640. Run twice, the
+        ' file opened again between: the item read kept each item's description under another name,
+        ' so the second run took the first run's last description for every item.
+        Dim detail = Tuple.Create(Of String, Action(Of Form))("FilterPLItem", Sub(f)
+                                                                                 CType(f, FilterPLItem).ChkSummary.Checked = False
+                                                                                 Harness.Click(f, "Exit_Renamed")
+                                                                             End Sub)
+        Run(Menu.MnuRptPlItem, detail)
+        OpenCompanyFile()
+        Dim wb = Run(Menu.MnuRptPlItem, detail)
         Dim rows = wb.Sheets.Values.First()
         Dim i = rows.FindIndex(Function(r) r(0) = "4-1000")
         Assert.Equal({160D, 600D, 3990D}, rows.Skip(i + 1).Take(3).Select(Function(r) wb.NumbersIn(r).Single()))
+        Assert.Equal({"Widget Kit (2 Standard + 1 Deluxe)", "Widget Standard", "Widget Deluxe"}, rows.Skip(i + 1).Take(3).Select(Function(r) r(1)))
         Assert.Equal("$4,750", rows(i + 4)(2).Trim())
         Assert.Contains("Percentage of Total Income ($9640)", wb.Text)
     End Sub
@@ -167,9 +183,119 @@ Public Class BudgetLedgerGstTests
 
     <Fact>
     Public Sub ConsolidatedBudgetForecastOfTheOneFile()
-        Dim wb = Run(Menu.RptMnuGLConBgtFCast)
+        Dim wb = Run(Menu.RptMnuGLConBgtFCast, OnlyTheSampleFile)
         Assert.Contains("Group Report", wb.Text)
         Assert.Equal({300D, 190D, 40D, 2000D}, wb.NumbersIn(wb.RowOf("Cost of Goods Sold")))
+    End Sub
+
+    <Fact>
+    Public Sub GstReportIncludesTheFreightsGst()
+        ' GST collected 876 and paid 943.50, as in 2-1200 and 2-1300, with 3 and 4.50 on the freight
+        ' of item invoice 00000001 (20) and item bill 00000001 (30).
+        Dim wb = Run(Menu.MnuRptOtherGST, GstOptions(True))
+        Assert.Equal({"$6,716.00", "$7,233.50", "$876.00", "$943.50"}, wb.RowOf("GST   Goods & Services Tax").Skip(1).Select(Function(c) c.Trim()))
+        Assert.Contains("GST Refund:           ($67.50)", wb.Text)
+    End Sub
+
+    <Fact>
+    Public Sub GstReportAfterAForeignSupplierPayment()
+        ' The payments-basis report reads the supplier payments, the last of them (SP000005) in US
+        ' dollars; the invoice-basis report then put every invoice line in that currency and found
+        ' none in local currency.
+        Run(Menu.MnuRptOtherGST, GstOptions(False))
+        Dim wb = Run(Menu.MnuRptOtherGST, GstOptions(True))
+        Assert.Equal({"$6,716.00", "$7,233.50", "$876.00", "$943.50"}, wb.RowOf("GST   Goods & Services Tax").Skip(1).Select(Function(c) c.Trim()))
+    End Sub
+
+    <Fact>
+    Public Sub GstReportAfterAJobBudgetAlert()
+        ' The job budget alert reads only the P&L accounts (from "4") and left that bound set; the
+        ' GST report then lost the inventory account 1-1400 and with it the item bills' lines.
+        Run(Menu.MnuRptJobAlert, Tuple.Create(Of String, Action(Of Form))("FilterJBALT", Sub(f) Harness.Click(f, "Exit_Renamed")))
+        Dim wb = Run(Menu.MnuRptOtherGST, GstOptions(True))
+        Assert.Equal({"$6,716.00", "$7,233.50", "$876.00", "$943.50"}, wb.RowOf("GST   Goods & Services Tax").Skip(1).Select(Function(c) c.Trim()))
+    End Sub
+
+    <Fact>
+    Public Sub GstReportAfterACategorySearch()
+        ' Find Category Exceptions (a search: its routine as the handler calls it) sets the flag that
+        ' skips documents without a category; the GST report then lost the closed bills 00000003,
+        ' 00000005 and 00000007 (2,420 + 363 GST).
+        Harness.RunJob(Sub()
+                           RptNo = "GLCAT"
+                           InitialiseReport(RptNo, ReportIsValid)
+                           ReportGLDTL.GLReportModule(RptNo)
+                       End Sub, New Dictionary(Of String, Action(Of Form)) From {{"FilterBSPL", Sub(f)
+                                                                                                    CType(f, FilterBSPL).PlAcs.Checked = True
+                                                                                                    CType(f, FilterBSPL).ChkExcelFile.Checked = True
+                                                                                                    Harness.Click(f, "Exit_Renamed")
+                                                                                                End Sub}})
+        Dim wb = Run(Menu.MnuRptOtherGST, GstOptions(True))
+        Assert.Equal({"$6,716.00", "$7,233.50", "$876.00", "$943.50"}, wb.RowOf("GST   Goods & Services Tax").Skip(1).Select(Function(c) c.Trim()))
+    End Sub
+
+    Private Shared Function GstOptions(invoiceBasis As Boolean) As Tuple(Of String, Action(Of Form))
+        Return Tuple.Create(Of String, Action(Of Form))("FilterGST", Sub(f)
+                                                                         CType(f, FilterGST).OptInvoice.Checked = invoiceBasis
+                                                                         CType(f, FilterGST).OptPayments.Checked = Not invoiceBasis
+                                                                         CType(f, FilterGST).OptSummary.Checked = True
+                                                                         CType(f, FilterGST).OptGST.Checked = True
+                                                                         Harness.Click(f, "Exit_Renamed")
+                                                                     End Sub)
+    End Function
+
+    <Fact>
+    Public Sub GstExceptionsShowsTheZeroRatedExportAgainstTheAccountsGst()
+        ' Sales - Goods 4,750 includes the zero-rated AUD invoice of 3,800, so its GST is 142.50
+        ' against the 712.50 of the account's GST code.
+        Dim wb = Run(Menu.MnuRptGSTExceptions, Tuple.Create(Of String, Action(Of Form))("FilterGSTEXC", Sub(f)
+                                                                                                          CType(f, FilterGSTEXC).OptFS.Checked = True
+                                                                                                          CType(f, FilterGSTEXC).OptAll.Checked = True
+                                                                                                          CType(f, FilterGSTEXC).OptPL.Checked = True
+                                                                                                          Harness.Click(f, "Exit_Renamed")
+                                                                                                      End Sub))
+        Assert.Equal({4750D, 712.5D, 142.5D, 570D}, wb.NumbersIn(wb.RowOf("Sales - Goods")))
+        Assert.Equal({4520D, 678D, 678D, 0D}, wb.NumbersIn(wb.RowOf("Sales - Services")))
+        Assert.Equal({9640D, 1446D, 876D, 570D}, wb.NumbersIn(wb.RowOf("Total Income")))
+    End Sub
+
+    <Fact>
+    Public Sub GstExceptionsAfterAProfitAndLossOnlyReport()
+        ' Budget Comparison (Portrait) loads only the P&L accounts and marks the accounts loaded; GST
+        ' Exceptions then took that list for the balance sheet too and stopped on a missing account.
+        Run(Menu.MnuRptBgtCompPT)
+        Dim wb = Run(Menu.MnuRptGSTExceptions, Tuple.Create(Of String, Action(Of Form))("FilterGSTEXC", Sub(f)
+                                                                                                          CType(f, FilterGSTEXC).OptFS.Checked = True
+                                                                                                          CType(f, FilterGSTEXC).OptAll.Checked = True
+                                                                                                          CType(f, FilterGSTEXC).OptBoth.Checked = True
+                                                                                                          Harness.Click(f, "Exit_Renamed")
+                                                                                                      End Sub))
+        Assert.Equal({876D, 0D, 0D, 0D}, wb.NumbersIn(wb.RowOf("GST Collected")))
+    End Sub
+
+    ' The consolidated reports take both company files: Sample Trading Ltd at 100% and Subsidiary
+    ' Services Ltd at 50% (Cheque Account 8,000 + 3,000 services - 1,000 rent = 10,000).
+    <Fact>
+    Public Sub ConsolidatedBalanceSheetAddsHalfTheSubsidiary()
+        Dim wb = Run(Menu.MnuRptGLConsBS)
+        Assert.Contains("Consolidated Balance Sheet", wb.Text)
+        Assert.Equal({18425D}, wb.NumbersIn(wb.RowOf("Cheque Account")))
+        Assert.Equal({47655.1D}, wb.NumbersIn(wb.RowOf("Total Assets")))
+    End Sub
+
+    <Fact>
+    Public Sub ConsolidatedProfitAndLossAddsHalfTheSubsidiary()
+        Dim wb = Run(Menu.MnuRptGLConsPL)
+        Assert.Equal({6020D}, wb.NumbersIn(wb.RowOf("Sales - Services")))
+        Assert.Equal({2300D}, wb.NumbersIn(wb.RowOf("Rent")))
+        Assert.Equal({11140D}, wb.NumbersIn(wb.RowOf("Total Income")))
+    End Sub
+
+    <Fact>
+    Public Sub ConsolidatedTrialBalanceAddsHalfTheSubsidiary()
+        Dim wb = Run(Menu.MnuRptGLConsTB)
+        Assert.Contains("Consolidated Trial Balance", wb.Text)
+        Assert.Equal({18425D}, wb.NumbersIn(wb.RowOf("Cheque Account")))
     End Sub
 
 End Class
