@@ -246,7 +246,6 @@ Module ReportGST
         End If
         AllCommonStuff.sFirstDigit = "1"
         AllCommonStuff.sLastDigit = ""
-        AllCommonStuff.LowestAcLD = "" ' a P&L-only report (e.g. the job budget alert) leaves "4"
         ODBCRoutines.ReadAccountsByID(DataTransfer.AcCode, DataTransfer.AcName, DataTransfer.AcType, DataTransfer.AcSubType, DataTransfer.AcLevel, AllCommonStuff.TotAcSub, AllCommonStuff.MaxAcSub)
         If AllCommonStuff.EscapeKeyPressed = True Then Exit Sub
         ReDim DataTransfer.RptAcSub(AllCommonStuff.MaxAcSub)

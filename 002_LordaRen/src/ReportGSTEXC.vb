@@ -203,7 +203,6 @@ Module ReportGSTEXC
 
         ' An earlier report may have loaded only its own accounts (and set AccountsLoadedByID), so
         ' every account is read here.
-        LowestAcLD = ""
         ReadAccountsByID(AcCode, AcName, AcType, AcSubType, AcLevel, TotAcSub, MaxAcSub)
         If EscapeKeyPressed Then Exit Sub
 

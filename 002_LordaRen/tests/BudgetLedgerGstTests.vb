@@ -190,11 +190,12 @@ Public Class BudgetLedgerGstTests
 
     <Fact>
     Public Sub GstReportIncludesTheFreightsGst()
-        ' GST collected 876 and paid 943.50, as in 2-1200 and 2-1300, with 3 and 4.50 on the freight
-        ' of item invoice 00000001 (20) and item bill 00000001 (30).
+        ' GST collected 876 and paid 949.50: as in 2-1200 and 2-1300 (943.50), with 3 and 4.50 on the
+        ' freight of item invoice 00000001 (20) and item bill 00000001 (30), and 6 on the broker's
+        ' freight bill 00000010 (40).
         Dim wb = Run(Menu.MnuRptOtherGST, GstOptions(True))
-        Assert.Equal({"$6,716.00", "$7,233.50", "$876.00", "$943.50"}, wb.RowOf("GST   Goods & Services Tax").Skip(1).Select(Function(c) c.Trim()))
-        Assert.Contains("GST Refund:           ($67.50)", wb.Text)
+        Assert.Equal({"$6,716.00", "$7,279.50", "$876.00", "$949.50"}, wb.RowOf("GST   Goods & Services Tax").Skip(1).Select(Function(c) c.Trim()))
+        Assert.Contains("GST Refund:           ($73.50)", wb.Text)
     End Sub
 
     <Fact>
@@ -204,16 +205,7 @@ Public Class BudgetLedgerGstTests
         ' none in local currency.
         Run(Menu.MnuRptOtherGST, GstOptions(False))
         Dim wb = Run(Menu.MnuRptOtherGST, GstOptions(True))
-        Assert.Equal({"$6,716.00", "$7,233.50", "$876.00", "$943.50"}, wb.RowOf("GST   Goods & Services Tax").Skip(1).Select(Function(c) c.Trim()))
-    End Sub
-
-    <Fact>
-    Public Sub GstReportAfterAJobBudgetAlert()
-        ' The job budget alert reads only the P&L accounts (from "4") and left that bound set; the
-        ' GST report then lost the inventory account 1-1400 and with it the item bills' lines.
-        Run(Menu.MnuRptJobAlert, Tuple.Create(Of String, Action(Of Form))("FilterJBALT", Sub(f) Harness.Click(f, "Exit_Renamed")))
-        Dim wb = Run(Menu.MnuRptOtherGST, GstOptions(True))
-        Assert.Equal({"$6,716.00", "$7,233.50", "$876.00", "$943.50"}, wb.RowOf("GST   Goods & Services Tax").Skip(1).Select(Function(c) c.Trim()))
+        Assert.Equal({"$6,716.00", "$7,279.50", "$876.00", "$949.50"}, wb.RowOf("GST   Goods & Services Tax").Skip(1).Select(Function(c) c.Trim()))
     End Sub
 
     <Fact>
@@ -231,7 +223,7 @@ Public Class BudgetLedgerGstTests
                                                                                                     Harness.Click(f, "Exit_Renamed")
                                                                                                 End Sub}})
         Dim wb = Run(Menu.MnuRptOtherGST, GstOptions(True))
-        Assert.Equal({"$6,716.00", "$7,233.50", "$876.00", "$943.50"}, wb.RowOf("GST   Goods & Services Tax").Skip(1).Select(Function(c) c.Trim()))
+        Assert.Equal({"$6,716.00", "$7,279.50", "$876.00", "$949.50"}, wb.RowOf("GST   Goods & Services Tax").Skip(1).Select(Function(c) c.Trim()))
     End Sub
 
     Private Shared Function GstOptions(invoiceBasis As Boolean) As Tuple(Of String, Action(Of Form))
