@@ -255,7 +255,6 @@ Partial Module NewTableTrans
         Dim JnlPage As PagedCollection(Of GeneralJournal)
         Dim Journals As New Collection
         Dim TaxAmt() As Decimal
-        Dim TaxFound As Boolean
         Try
             sX = "?$filter=DateOccurred gt datetime'" & sAPIFromDateLessOne & "' and DateOccurred lt datetime'" & sAPIToDatePlusOne & "'"
             JnlPage = JnlService.GetRange(APIDataFile, sX, APICredentials)
@@ -297,67 +296,13 @@ Partial Module NewTableTrans
             ReDim TranTaxAmtForeign(TotLinkedTaxSub)
             If Jnl.Lines Is Nothing Then Continue For
             For LineNbr = 0 To Jnl.Lines.Count - 1
-                With Jnl.Lines(LineNbr)
-                    If .Amount = 0 Then Continue For
-                    Try
-                        sCrtAcUID = .Account.UID.ToString
-                        sCrtAcCode = .Account.DisplayID
-                    Catch ex As Exception
-                        Continue For
-                    End Try
-                    CheckGSTAccount()
-                    XLineID = LineNbr + 1
-                    CreditEntry = .IsCredit
-                    DebitEntry = Not .IsCredit
-                    sXDescr = .Memo
-                    sXMemo = Jnl.Memo
-                    Try
-                        sCrtJobCode = UCase(.Job.Number)
-                    Catch ex As Exception
-                        sCrtJobCode = ""
-                    End Try
-                    Try
-                        sCrtTaxCode = .TaxCode.Code
-                        GetTaxRate(sCrtTaxCode, XTaxRate, TrnTaxCode)
-                    Catch ex As Exception
-                        sCrtTaxCode = ""
-                        XTaxRate = 0
-                    End Try
-                    TrnTotal = .Amount
-                End With
-                sCrtLD = Left(sCrtAcCode, 1)
-                If Jnl.IsTaxInclusive Then
-                    TrnInclAmt = TrnTotal
-                    TrnExclAmt = TrnInclAmt / (100 + XTaxRate) * 100
-                Else
-                    TrnInclAmt = TrnTotal * (100 + XTaxRate) / 100
-                    TrnExclAmt = TrnTotal
-                End If
-                Roundup(TrnInclAmt, 2)
-                Roundup(TrnExclAmt, 2)
-                XTrnAmt = TrnExclAmt
-                XGSTAmt = TrnInclAmt - TrnExclAmt
-                XGSTCopy = XGSTAmt
-                If CreditEntry Then
-                    If InStr("1569", sCrtLD) > 0 Then sCreditDebit = "C" Else sCreditDebit = ""
-                Else
-                    If InStr("2348", sCrtLD) > 0 Then sCreditDebit = "C" Else sCreditDebit = ""
-                End If
-                UpdateInvoiceLine()
-                For I = 1 To TotLinkedTaxSub
-                    If LinkedGSTCode(I) = sCrtTaxCode Then
-                        TaxAmt(I) = TaxAmt(I) + XGSTAmt
-                        LinkedGSTFound(I) = True
-                        Exit For
-                    End If
-                Next I
+                CreditEntry = Jnl.Lines(LineNbr).IsCredit
+                DebitEntry = Not CreditEntry
+                sXDescr = Jnl.Lines(LineNbr).Memo
+                sXMemo = Jnl.Memo
+                NT_PostLine(Jnl.Lines(LineNbr), LineNbr, Jnl.IsTaxInclusive, CreditEntry, TaxAmt)
             Next LineNbr
-            TaxFound = False
-            For LinkedTaxSub = 1 To TotLinkedTaxSub
-                If TaxAmt(LinkedTaxSub) <> 0 Then TaxFound = True
-            Next LinkedTaxSub
-            sCreditDebit = ""
-            If TaxFound Then API_PostGST_Account(If(XTaxRMthd = "S", "C", "P"), TaxAmt)
+            NT_PostTax(If(XTaxRMthd = "S", "C", "P"), TaxAmt)
         Next Jnl
         CreditEntry = 0 : DebitEntry = 0
     End Sub

@@ -23,7 +23,6 @@ Partial Module NewTableTrans
     Private Sub NT_ReadBankEntries(ByVal Svc As Object, ByVal sSrce As String, ByVal sTypeID As String, ByVal IsReceipt As Boolean)
         Dim Entries As New Collection
         Dim TaxAmt() As Decimal
-        Dim TaxFound As Boolean
         Dim ByDate As Boolean = (CashBasis <> True Or XSourceUID = "")
         Try
             If ByDate Then
@@ -64,57 +63,7 @@ Partial Module NewTableTrans
             ReDim TranTaxAmtForeign(TotLinkedTaxSub)
             If Entry.Lines Is Nothing Then Continue For
             For LineNbr = 0 To Entry.Lines.Count - 1
-                With Entry.Lines(LineNbr)
-                    If .Amount = 0 Then Continue For
-                    Try
-                        sCrtAcUID = .Account.UID.ToString
-                        sCrtAcCode = .Account.DisplayID
-                    Catch ex As Exception
-                        Continue For
-                    End Try
-                    CheckGSTAccount()
-                    XLineID = LineNbr + 1
-                    Try
-                        sCrtJobCode = UCase(.Job.Number)
-                    Catch ex As Exception
-                        sCrtJobCode = ""
-                    End Try
-                    Try
-                        sCrtTaxCode = .TaxCode.Code
-                        GetTaxRate(sCrtTaxCode, XTaxRate, TrnTaxCode)
-                    Catch ex As Exception
-                        sCrtTaxCode = ""
-                        XTaxRate = 0
-                    End Try
-                    TrnTotal = .Amount
-                End With
-                If Entry.IsTaxInclusive Then
-                    TrnInclAmt = TrnTotal
-                    TrnExclAmt = TrnInclAmt / (100 + XTaxRate) * 100
-                Else
-                    TrnInclAmt = TrnTotal * (100 + XTaxRate) / 100
-                    TrnExclAmt = TrnTotal
-                End If
-                Roundup(TrnInclAmt, 2)
-                Roundup(TrnExclAmt, 2)
-                XTrnAmt = TrnExclAmt
-                XGSTAmt = TrnInclAmt - TrnExclAmt
-                ' Same sign rule as the general journal: a credit to an asset or expense account,
-                ' or a debit to a liability, equity or income account, is negative.
-                sCrtLD = Left(sCrtAcCode, 1)
-                If IsReceipt Then
-                    If InStr("1569", sCrtLD) > 0 Then sCreditDebit = "C" Else sCreditDebit = ""
-                Else
-                    If InStr("2348", sCrtLD) > 0 Then sCreditDebit = "C" Else sCreditDebit = ""
-                End If
-                UpdateInvoiceLine()
-                For I = 1 To TotLinkedTaxSub
-                    If LinkedGSTCode(I) = sCrtTaxCode Then
-                        TaxAmt(I) = TaxAmt(I) + XGSTAmt
-                        LinkedGSTFound(I) = True
-                        Exit For
-                    End If
-                Next I
+                NT_PostLine(Entry.Lines(LineNbr), LineNbr, Entry.IsTaxInclusive, IsReceipt, TaxAmt)
             Next LineNbr
 
             ' The bank account takes the whole amount, on the other side from the lines.
@@ -130,14 +79,69 @@ Partial Module NewTableTrans
                 If InStr("1569", sCrtLD) > 0 Then sCreditDebit = "C" Else sCreditDebit = ""
             End If
             UpdateInvoiceLine()
-
-            TaxFound = False
-            For LinkedTaxSub = 1 To TotLinkedTaxSub
-                If TaxAmt(LinkedTaxSub) <> 0 Then TaxFound = True
-            Next LinkedTaxSub
-            sCreditDebit = ""
-            If TaxFound Then API_PostGST_Account(If(IsReceipt, "C", "P"), TaxAmt)
+            NT_PostTax(If(IsReceipt, "C", "P"), TaxAmt)
         Next Entry
+    End Sub
+
+    ' One line of a journal or bank entry: its account (a line without one is left out), job, tax
+    ' code and amount, split into the tax-exclusive amount and GST, posted to the account and its GST
+    ' added to the tax code's total in TaxAmt. A credit to an asset or expense account, or a debit
+    ' to a liability, equity or income account, is negative.
+    Private Sub NT_PostLine(ByVal Line As Object, ByVal LineNbr As Integer, ByVal IsTaxInclusive As Boolean, ByVal IsCredit As Boolean, ByRef TaxAmt() As Decimal)
+        If Line.Amount = 0 Then Return
+        Try
+            sCrtAcUID = Line.Account.UID.ToString
+            sCrtAcCode = Line.Account.DisplayID
+        Catch ex As Exception
+            Return
+        End Try
+        CheckGSTAccount()
+        XLineID = LineNbr + 1
+        Try
+            sCrtJobCode = UCase(Line.Job.Number)
+        Catch ex As Exception
+            sCrtJobCode = ""
+        End Try
+        Try
+            sCrtTaxCode = Line.TaxCode.Code
+            GetTaxRate(sCrtTaxCode, XTaxRate, TrnTaxCode)
+        Catch ex As Exception
+            sCrtTaxCode = ""
+            XTaxRate = 0
+        End Try
+        TrnTotal = Line.Amount
+        If IsTaxInclusive Then
+            TrnInclAmt = TrnTotal
+            TrnExclAmt = TrnInclAmt / (100 + XTaxRate) * 100
+        Else
+            TrnInclAmt = TrnTotal * (100 + XTaxRate) / 100
+            TrnExclAmt = TrnTotal
+        End If
+        Roundup(TrnInclAmt, 2)
+        Roundup(TrnExclAmt, 2)
+        XTrnAmt = TrnExclAmt
+        XGSTAmt = TrnInclAmt - TrnExclAmt
+        XGSTCopy = XGSTAmt
+        sCrtLD = Left(sCrtAcCode, 1)
+        If InStr(If(IsCredit, "1569", "2348"), sCrtLD) > 0 Then sCreditDebit = "C" Else sCreditDebit = ""
+        UpdateInvoiceLine()
+        For I = 1 To TotLinkedTaxSub
+            If LinkedGSTCode(I) = sCrtTaxCode Then
+                TaxAmt(I) = TaxAmt(I) + XGSTAmt
+                LinkedGSTFound(I) = True
+                Exit For
+            End If
+        Next I
+    End Sub
+
+    ' The entry's GST, by tax code, posted to the linked GST account ("C" collected, "P" paid).
+    Private Sub NT_PostTax(ByVal sMethod As String, ByRef TaxAmt() As Decimal)
+        Dim TaxFound As Boolean = False
+        For LinkedTaxSub = 1 To TotLinkedTaxSub
+            If TaxAmt(LinkedTaxSub) <> 0 Then TaxFound = True
+        Next LinkedTaxSub
+        sCreditDebit = ""
+        If TaxFound Then API_PostGST_Account(sMethod, TaxAmt)
     End Sub
 
 End Module
