@@ -207,17 +207,23 @@ Public Module Harness
             Else
                 Continue For
             End If
+            ' An answered window is answered again only once it has been hidden: the same default
+            ' instance may be shown again, but while its OK runs (a message box over it) it waits.
             Handled.Add(f)
-            ' Once answered, the window may be shown again (the same default instance) and answered again.
+            RemoveHandler f.VisibleChanged, AddressOf Hidden
+            AddHandler f.VisibleChanged, AddressOf Hidden
             f.BeginInvoke(New Action(Sub()
                                          Try
                                              answer(f)
                                          Catch ex As Exception
                                              Unanswered.Add("error in " & name & ": " & ex.ToString())
                                          End Try
-                                         Handled.Remove(f)
                                      End Sub))
         Next
+    End Sub
+
+    Private Sub Hidden(sender As Object, e As EventArgs)
+        If Not CType(sender, Form).Visible Then Handled.Remove(CType(sender, Form))
     End Sub
 
     Private Sub AnswerFileDialog(f As Form)
