@@ -163,24 +163,10 @@ Partial Module NewTableTrans
                 Catch ex As Exception
                     sCrtJobCode = ""
                 End Try
-                Try
-                    sCrtTaxCode = DocLine.TaxCode.Code
-                    GetTaxRate(sCrtTaxCode, XTaxRate, TrnTaxCode)
-                Catch ex As Exception
-                    sCrtTaxCode = ""
-                    XTaxRate = 0
-                End Try
+                ReadLineTaxCode(DocLine)
                 TrnTotal = DocLine.Total
                 sCrtLD = Left(sCrtAcCode, 1)
-                If Doc.IsTaxInclusive Then
-                    TrnInclAmt = TrnTotal
-                    TrnExclAmt = TrnInclAmt / (100 + XTaxRate) * 100
-                Else
-                    TrnInclAmt = TrnTotal * (100 + XTaxRate) / 100
-                    TrnExclAmt = TrnTotal
-                End If
-                Roundup(TrnInclAmt, 2)
-                Roundup(TrnExclAmt, 2)
+                SplitTrnTotal(Doc.IsTaxInclusive)
                 XTrnAmt = TrnExclAmt : XAmt = XTrnAmt
                 XGSTAmt = TrnInclAmt - TrnExclAmt
                 XGSTCopy = XGSTAmt
@@ -215,8 +201,7 @@ Partial Module NewTableTrans
                 If Not LinkedAccountsRead Then ReadLinkedAccounts()
                 If IsSale Then sCrtAcCode = CompanyInfo.LinkedReceivablesFreightAcCode Else sCrtAcCode = CompanyInfo.LinkedPayablesFreightAcCode
                 GetTaxRate(sCrtTaxCode, XTaxRate, TrnTaxCode)
-                If Doc.IsTaxInclusive Then TrnInclAmt = TrnTotal : TrnExclAmt = TrnTotal / (100 + XTaxRate) * 100 Else TrnInclAmt = TrnTotal * (100 + XTaxRate) / 100 : TrnExclAmt = TrnTotal
-                Roundup(TrnInclAmt, 2) : Roundup(TrnExclAmt, 2)
+                SplitTrnTotal(Doc.IsTaxInclusive)
                 XTrnAmt = TrnExclAmt : XGSTAmt = TrnInclAmt - TrnExclAmt : XGSTTotal = XGSTTotal + XGSTAmt
                 XLineID = 0 : sXDescr = "Freight" : sXMemo = sXDescr : sCrtJobCode = "" : sCrtItemUID = "" : GSTAccount = 0 : sCreditDebit = ""
                 UpdateInvoiceLine()

@@ -102,23 +102,9 @@ Partial Module NewTableTrans
         Catch ex As Exception
             sCrtJobCode = ""
         End Try
-        Try
-            sCrtTaxCode = Line.TaxCode.Code
-            GetTaxRate(sCrtTaxCode, XTaxRate, TrnTaxCode)
-        Catch ex As Exception
-            sCrtTaxCode = ""
-            XTaxRate = 0
-        End Try
+        ReadLineTaxCode(Line)
         TrnTotal = Line.Amount
-        If IsTaxInclusive Then
-            TrnInclAmt = TrnTotal
-            TrnExclAmt = TrnInclAmt / (100 + XTaxRate) * 100
-        Else
-            TrnInclAmt = TrnTotal * (100 + XTaxRate) / 100
-            TrnExclAmt = TrnTotal
-        End If
-        Roundup(TrnInclAmt, 2)
-        Roundup(TrnExclAmt, 2)
+        SplitTrnTotal(IsTaxInclusive)
         XTrnAmt = TrnExclAmt
         XGSTAmt = TrnInclAmt - TrnExclAmt
         XGSTCopy = XGSTAmt

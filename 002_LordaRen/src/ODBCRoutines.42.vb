@@ -183,13 +183,7 @@ Partial Module ODBCRoutines
                     sXItemCode = sXItemNbr
                     sXAcCode = sIncomeAcCode
                     sXDescr = .Description
-                    Try
-                        sCrtTaxCode = .TaxCode.Code
-                        GetTaxRate(sCrtTaxCode, XTaxRate, TrnTaxCode)
-                    Catch ex As Exception
-                        sCrtTaxCode = ""
-                        XTaxRate = 0
-                    End Try
+                    ReadLineTaxCode(ThisSale.Lines(LineNbr))
                     XPrice = .UnitPrice
                     XDiscount = .DiscountPercent
                     TrnTotal = .Total
@@ -342,23 +336,9 @@ NextSale:
                 XQty = SaleRec.Lines(LineNbr).ShipQuantity
                 sXDescr = SaleRec.Lines(LineNbr).Description
                 If sXDescr <> "" Then sXMemo = sXDescr
-                Try
-                    sCrtTaxCode = SaleRec.Lines(LineNbr).TaxCode.Code
-                    GetTaxRate(sCrtTaxCode, XTaxRate, TrnTaxCode)
-                Catch ex As Exception
-                    sCrtTaxCode = ""
-                    XTaxRate = 0
-                End Try
+                ReadLineTaxCode(SaleRec.Lines(LineNbr))
                 TrnTotal = SaleRec.Lines(LineNbr).Total
-                If SaleRec.IsTaxInclusive Then
-                    TrnInclAmt = TrnTotal
-                    TrnExclAmt = TrnInclAmt / (100 + XTaxRate) * 100
-                Else
-                    TrnInclAmt = TrnTotal * (100 + XTaxRate) / 100
-                    TrnExclAmt = TrnTotal
-                End If
-                Roundup(TrnInclAmt, 2)
-                Roundup(TrnExclAmt, 2)
+                SplitTrnTotal(SaleRec.IsTaxInclusive)
                 DT_UpdateSimpleArrays()
             Next LineNbr
 NextSale:
@@ -368,6 +348,36 @@ NextSale:
             If EscapeKeyPressed Then Exit For
         Next
         If ProgressShowing Then Progress.Hide() : Progress.Close() : ProgressShowing = False
+    End Sub
+
+    ''' <summary>
+    ''' The tax code of a sale, purchase, journal or bank line and its rate in XTaxRate; a line with
+    ''' no tax code has none and a rate of 0.
+    ''' </summary>
+    Public Sub ReadLineTaxCode(ByVal Line As Object)
+        Try
+            sCrtTaxCode = Line.TaxCode.Code
+            GetTaxRate(sCrtTaxCode, XTaxRate, TrnTaxCode)
+        Catch ex As Exception
+            sCrtTaxCode = ""
+            XTaxRate = 0
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Splits TrnTotal at XTaxRate into TrnInclAmt and TrnExclAmt, each rounded to cents. A
+    ''' tax-inclusive TrnTotal is the inclusive amount, otherwise the exclusive one.
+    ''' </summary>
+    Public Sub SplitTrnTotal(ByVal IsTaxInclusive As Boolean)
+        If IsTaxInclusive Then
+            TrnInclAmt = TrnTotal
+            TrnExclAmt = TrnInclAmt / (100 + XTaxRate) * 100
+        Else
+            TrnInclAmt = TrnTotal * (100 + XTaxRate) / 100
+            TrnExclAmt = TrnTotal
+        End If
+        Roundup(TrnInclAmt, 2)
+        Roundup(TrnExclAmt, 2)
     End Sub
 
 End Module

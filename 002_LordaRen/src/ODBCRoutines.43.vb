@@ -132,24 +132,11 @@ Partial Module ODBCRoutines
                         sCrtJobCode = ""
                     End Try
                     sXDescr = PurchRec.Lines(LineNbr).Description
-                    Try
-                        sCrtTaxCode = PurchRec.Lines(LineNbr).TaxCode.Code
-                        GetTaxRate(sCrtTaxCode, XTaxRate, TrnTaxCode)
-                    Catch ex As Exception
-                        sCrtTaxCode = "" : XTaxRate = 0
-                    End Try
+                    ReadLineTaxCode(PurchRec.Lines(LineNbr))
                     XQty = PurchRec.Lines(LineNbr).BillQuantity
                     XDiscount = 0
                     TrnTotal = PurchRec.Lines(LineNbr).Total
-                    If PurchRec.IsTaxInclusive Then
-                        TrnInclAmt = TrnTotal
-                        TrnExclAmt = TrnInclAmt / (100 + XTaxRate) * 100
-                    Else
-                        TrnInclAmt = TrnTotal * (100 + XTaxRate) / 100
-                        TrnExclAmt = TrnTotal
-                    End If
-                    Roundup(TrnInclAmt, 2)
-                    Roundup(TrnExclAmt, 2)
+                    SplitTrnTotal(PurchRec.IsTaxInclusive)
                     ' The ex-tax unit price, e.g. 3 units for 30.00 ex tax gives 10.00.
                     XPrice = 0
                     If XQty <> 0 Then XPrice = TrnExclAmt / XQty
@@ -252,23 +239,9 @@ Partial Module ODBCRoutines
                 XQty = PO.Lines(LineNbr).BillQuantity
                 sXDescr = PO.Lines(LineNbr).Description
                 If sXDescr <> "" Then sXMemo = sXDescr
-                Try
-                    sCrtTaxCode = PO.Lines(LineNbr).TaxCode.Code
-                    GetTaxRate(sCrtTaxCode, XTaxRate, TrnTaxCode)
-                Catch ex As Exception
-                    sCrtTaxCode = ""
-                    XTaxRate = 0
-                End Try
+                ReadLineTaxCode(PO.Lines(LineNbr))
                 TrnTotal = PO.Lines(LineNbr).Total
-                If PO.IsTaxInclusive Then
-                    TrnInclAmt = TrnTotal
-                    TrnExclAmt = TrnInclAmt / (100 + XTaxRate) * 100
-                Else
-                    TrnInclAmt = TrnTotal * (100 + XTaxRate) / 100
-                    TrnExclAmt = TrnTotal
-                End If
-                Roundup(TrnInclAmt, 2)
-                Roundup(TrnExclAmt, 2)
+                SplitTrnTotal(PO.IsTaxInclusive)
                 DT_UpdateSimpleArrays()
             Next LineNbr
 NextPO:
