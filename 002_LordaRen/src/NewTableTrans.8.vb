@@ -49,7 +49,6 @@ Partial Module NewTableTrans
         Dim Docs As New Collection
         Dim DocPage As Object
         Dim TaxAmt() As Decimal
-        Dim TaxFound As Boolean
         Try
             If Not CashBasis Then
                 sX = "?$filter=Date gt datetime'" & sAPIFromDateLessOne & "' and Date lt datetime'" & sAPIToDatePlusOne & "'"
@@ -219,12 +218,7 @@ Partial Module NewTableTrans
                 If IsSale Then sCreditDebit = "D" Else sCreditDebit = ""
                 UpdateInvoiceLine()
                 LastSourceUID = XSourceUID
-                TaxFound = False
-                For LinkedTaxSub = 1 To TotLinkedTaxSub
-                    If TaxAmt(LinkedTaxSub) <> 0 Then TaxFound = True
-                Next LinkedTaxSub
-                sCreditDebit = ""
-                If TaxFound Then API_PostGST_Account(If(IsSale, "C", "P"), TaxAmt)
+                NT_PostTax(If(IsSale, "C", "P"), TaxAmt)
             End If
         Next Doc
     End Sub
