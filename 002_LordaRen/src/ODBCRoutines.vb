@@ -197,8 +197,8 @@ Partial Module ODBCRoutines
         If EscapeKeyPressed Then
             Exit Sub
         End If
-        ' A LowestAcLD bound holds for this read only; the list it gives is not the whole ledger.
-        AccountsLoadedByID = (LowestAcLD = "")
+        ' A LowestAcLD bound holds for this read only; a bounded read is not the whole ledger.
+        AccountsLoadedByID = (LowestAcLD = "" And sLastDigit = "")
         LowestAcLD = ""
     End Sub
 

@@ -201,10 +201,10 @@ Module ReportGSTEXC
         sFirstDigit = "1"
         sLastDigit = ""
 
-        ' An earlier report may have loaded only its own accounts (and set AccountsLoadedByID), so
-        ' every account is read here.
-        ReadAccountsByID(AcCode, AcName, AcType, AcSubType, AcLevel, TotAcSub, MaxAcSub)
-        If EscapeKeyPressed Then Exit Sub
+        If Not AccountsLoadedByID Then
+            ReadAccountsByID(AcCode, AcName, AcType, AcSubType, AcLevel, TotAcSub, MaxAcSub)
+            If EscapeKeyPressed Then Exit Sub
+        End If
 
         ' These arrays are indexed by account, so they are sized only after the accounts are
         ' loaded. ReDim also clears totals left from an earlier run.

@@ -889,7 +889,8 @@ NoIncLine:
         Next
 
         If ProgressShowing Then Progress.Hide() : Progress.Close() : ProgressShowing = False
-        AccountsLoadedByID = True
+        ' Only a read from account 1 up holds the whole ledger.
+        AccountsLoadedByID = (sFirstDigit <= "1")
 
     End Sub
 
