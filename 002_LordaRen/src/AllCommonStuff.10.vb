@@ -209,8 +209,8 @@ Partial Module AllCommonStuff
         iii = Len(sXData)
         For I = iii To 1 Step -1
             sChr = Mid(sXData, I, 1)
-            If sChr = "\" Then
-                ' The path keeps its trailing backslash. With no backslash, both outputs are left
+            If sChr = "\" Or sChr = "/" Then
+                ' The path keeps its trailing "\" or "/". With neither, both outputs are left
                 ' unchanged.
                 sXPath = Left(sXData, I)
                 sXFile = Mid(sXData, I + 1)

@@ -337,11 +337,11 @@ Partial Module AllCommonStuff
             sNewFile = HelpIDAllocate.CDLSave.FileName
             Dim lenSNewFile As Short
             lenSNewFile = Len(sNewFile)
-            ' Searching backward for the last "\" leaves ChkPath at 0 when there is none, and then
-            ' the whole name is used.
+            ' Searching backward for the last "\" or "/" leaves ChkPath at 0 when there is none, and
+            ' then the whole name is used.
             For ChkPath = lenSNewFile To 1 Step -1
                 sX = Mid(sNewFile, ChkPath, 1)
-                If sX = "\" Then Exit For
+                If sX = "\" Or sX = "/" Then Exit For
             Next ChkPath
             If ChkPath Then
                 NewOutPath = Left(sNewFile, ChkPath)

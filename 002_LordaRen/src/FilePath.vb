@@ -69,11 +69,11 @@ Friend Class FilePath
 		If iRslt = 0 Then Exit Sub
 		SelFile = CdlOpen.FileName
 		FileFil = Len(SelFile)
-		' Scan back from the end for the last backslash. If there is none, the loop ends with Pos
+		' Scan back from the end for the last "\" or "/". If there is none, the loop ends with Pos
 		' at 0. Example: "C:\Rpt\out.csv" gives Pos 7, path "C:\Rpt\" and file "out.csv".
 		For Pos = FileFil To 1 Step -1
 			sX = Mid(SelFile, Pos, 1)
-			If sX = "\" Then
+			If sX = "\" Or sX = "/" Then
 				Exit For
 			End If
 		Next Pos
