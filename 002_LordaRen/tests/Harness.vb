@@ -231,7 +231,7 @@ Public Module Harness
             f.Close() ' the print dialog: cancelled
             Return
         End If
-        Dim file = (OutputFolder & "\" & OutputName & ".xlsx").Replace("/", "\")
+        Dim file = OutputFolder & "/" & OutputName & ".xlsx"
         Dim label = f.Controls.Cast(Of Control).First(Function(c) c.Text = "File name:")
         f.Controls.Cast(Of Control).First(Function(c) TypeOf c Is ComboBox AndAlso Math.Abs(c.Top - label.Top) < 10).Text = file
         CType(f.Controls.Cast(Of Control).First(Function(c) TypeOf c Is Button AndAlso (c.Text = "Save" OrElse c.Text = "Open")), Button).PerformClick()
