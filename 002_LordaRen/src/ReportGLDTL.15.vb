@@ -180,8 +180,8 @@ Partial Module ReportGLDTL
             AcSub = BinarySearch(AcCode, sCrtAcCode, TotAcSub)
 
             ' An index of 0 or less means the code was not found, and the paying account is then
-            ' not posted.
-            If AcSub > 0 Then
+            ' not posted; a description search posts it only when the memo matched.
+            If AcSub > 0 And (RptNo <> "GLDSC" Or FoundInMemo) Then
                 TrnTaxCode = AcGSTCode(AcSub)
                 ' The bank side is a credit of the full amount paid with no tax split, e.g. 110
                 ' paid gives -110 for both amounts.

@@ -194,8 +194,8 @@ NextLine:
             sCrtAccountUID = trn.Account.UID.ToString
             AcSub = BinarySearch(AcCode, sCrtAcCode, TotAcSub)
             ' AcSub > 0 means the account code was found. The receiving account is posted only
-            ' then, and the binary search relies on AcCode being sorted.
-            If AcSub > 0 Then
+            ' then, and in a description search only on a memo match; the search needs AcCode sorted.
+            If AcSub > 0 And (RptNo <> "GLDSC" Or FoundInMemo) Then
                 TrnTaxCode = AcGSTCode(AcSub)
                 ' The receiving account takes the negated amount received, with no tax split. For
                 ' example, 110 received posts as -110.
@@ -267,6 +267,7 @@ NextID:
                     SearchTargetFound = True
                     FoundInMemo = True
                 End If
+                If Not FoundInMemo Then Continue For ' A payment has no lines: no memo match, no posting
             End If
 
             XLineNbr = LineNbr
@@ -361,6 +362,7 @@ NextID:
                     SearchTargetFound = True
                     FoundInMemo = True
                 End If
+                If Not FoundInMemo Then Continue For ' A payment has no lines: no memo match, no posting
             End If
 
             XLineNbr = LineNbr

@@ -81,6 +81,7 @@ Partial Module ReportGLDTL
                     SearchTargetFound = TRUE
                     FoundInMemo = TRUE
                 End If
+                If Not FoundInMemo Then Continue For                'A transfer has no lines: no memo match, no posting
             End If
 
             ' Each transfer posts the same amount twice: a credit to FromAccount, then a debit to

@@ -24,12 +24,12 @@ Public Class GeneralLedgerTests
                      End Sub}}
     End Function
 
-    Private Shared Function Search(code As String, Optional fill As Action(Of FilterBSPL) = Nothing) As Workbook
+    Private Shared Function Search(code As String, Optional fill As Action(Of FilterBSPL) = Nothing, Optional given As Dictionary(Of String, Action(Of Form)) = Nothing) As Workbook
         Return Harness.RunJob(Sub()
                                   RptNo = code
                                   InitialiseReport(RptNo, ReportIsValid)
                                   ReportGLDTL.GLReportModule(RptNo)
-                              End Sub, Answers(fill))
+                              End Sub, If(given, Answers(fill)))
     End Function
 
     <Fact>
@@ -49,6 +49,27 @@ Public Class GeneralLedgerTests
         Assert.Equal({1200D}, wb.NumbersIn(wb.RowOf("SM000001")))
         Assert.Equal({1000D}, wb.NumbersIn(wb.RowOf("SM000002")))
         Assert.DoesNotContain("Sales - Services", wb.Text)
+    End Sub
+
+    <Fact>
+    Public Sub FindADescriptionLeavesOutBankSidesAndTransfersWithoutAMatch()
+        Dim a = Answers(Sub(b)
+                            b.BothAcs.Checked = True
+                            b.Choose_Renamed.Checked = True
+                        End Sub)
+        a("FilterTickBoxes") = Sub(f)
+                                   Dim l = CType(f, FilterTickBoxes).LstGroup
+                                   For i = 0 To l.Items.Count - 1
+                                       l.SetItemChecked(i, {"1-1100", "1-1200", "6-1000"}.Contains(Left(l.Items(i).ToString(), 6)))
+                                   Next
+                                   Harness.Click(f, "Exit_Renamed")
+                               End Sub
+        Dim wb = Search("GLDSC", given:=a)
+        ' Only the pay lines' memo "Salary April" matches: the pays' bank side, the transfers, the
+        ' receipts and the payments on the two bank accounts hold no "salary".
+        Assert.Equal({1200D, 1200D}, wb.NumbersIn(wb.RowOf("SM000001")))
+        Assert.DoesNotContain("Cheque Account", wb.Text)
+        Assert.DoesNotContain("Savings Account", wb.Text)
     End Sub
 
     <Fact>
