@@ -88,6 +88,7 @@ Partial Module ReportGLDTL
             ' ToAccount. A 500 transfer from A to B gives a credit of 500 on A, then a debit of
             ' 500 on B, and the change of account marks a split in CommonLineUpdate.
             TrnExclAmt = CDec(TransferMoneyTxn.Amount)          'Credit From Account
+            TrnInclAmt = TrnExclAmt                                 'No GST on a transfer; both sides post it
             sCrtAcCode = TransferMoneyTxn.FromAccount.DisplayID
             sCrtJobCode = ""
             GotTrn = TRUE

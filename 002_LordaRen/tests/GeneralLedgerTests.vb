@@ -73,6 +73,17 @@ Public Class GeneralLedgerTests
     End Sub
 
     <Fact>
+    Public Sub GeneralLedgerDetailShowsATransferWithoutGST()
+        Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptGLDetail.PerformClick(), Answers(Sub(b)
+                                                                                                        b.BsAcs.Checked = True
+                                                                                                        b.OptGST.Checked = True
+                                                                                                    End Sub))
+        ' Cheque Account: TR000001 moves 5,000 to savings: total and credit 5,000, balance
+        ' 16,201.50 - 5,000 = 11,201.50, no GST.
+        Assert.Equal({5000D, 5000D, 11201.5D}, wb.NumbersIn(wb.RowOf("TR000001")))
+    End Sub
+
+    <Fact>
     Public Sub FindGSTExceptionsListsLinesCodedUnlikeTheirAccount()
         Dim wb = Search("GLGST")
         ' Wages & Salaries is a GST account; the pay lines are N-T. Service sales are all GST.
