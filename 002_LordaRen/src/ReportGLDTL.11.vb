@@ -113,6 +113,8 @@ Partial Module ReportGLDTL   'API Version
                 End Try
                 DebitEntry = True : CreditEntry = False
                 TrnInclAmt = TrnInclValue(LineNbr) : TrnExclAmt = TrnExclValue(LineNbr) : XGSTAmt = TrnInclAmt - TrnExclAmt
+                sCrtTaxCode = "" : If item.Lines.ElementAtOrDefault(LineNbr).TaxCode IsNot Nothing Then sCrtTaxCode = item.Lines.ElementAtOrDefault(LineNbr).TaxCode.Code
+                GetTaxRate(sCrtTaxCode, XTaxRate, TrnTaxCode)
                 TotV = item.Subtotal
                 Try
                     sCrtJobCode = UCase(item.Lines.ElementAtOrDefault(LineNbr).Job.Number)

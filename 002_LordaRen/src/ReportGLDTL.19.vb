@@ -156,6 +156,7 @@ Partial Module ReportGLDTL
                 Catch ex As Exception
                     sCrtTaxCode = ""
                 End Try
+                GetTaxRate(sCrtTaxCode, XTaxRate, TrnTaxCode)
                 Try
                     sCrtJobCode = UCase(ThisInvoice.Lines(LineNbr).Job.Number)
                 Catch ex As Exception

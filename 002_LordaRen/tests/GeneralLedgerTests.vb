@@ -84,6 +84,22 @@ Public Class GeneralLedgerTests
     End Sub
 
     <Fact>
+    Public Sub FindGSTExceptionsChecksEachLinesOwnTaxCode()
+        Dim a = Answers(Sub(b) b.OptGST.Checked = True)
+        a("DateRangeMth") = Sub(f)
+                                Dim d = CType(f, DateRangeMth)
+                                d.CmbFinYear.SelectedIndex = d.CmbFinYear.Items.Cast(Of Object).ToList().FindIndex(Function(i) CStr(i).EndsWith("2027"))
+                                d.FromMth.SelectedIndex = 0 : d.ToMth.SelectedIndex = 11
+                                d.CmdOkay.PerformClick()
+                            End Sub
+        Dim wb = Search("GLGST", given:=a)
+        ' 2026/27: service invoice 00000014 has "Zebra mural painting" 425 (GST) and 175 (E) on the
+        ' GST account Sales - Services; only the E line is an exception.
+        Assert.Equal({14D, 175D, 175D}, wb.NumbersIn(wb.RowOf("00000014")))
+        Assert.Contains("E", wb.RowOf("00000014"))
+    End Sub
+
+    <Fact>
     Public Sub FindGSTExceptionsListsLinesCodedUnlikeTheirAccount()
         Dim wb = Search("GLGST")
         ' Wages & Salaries is a GST account; the pay lines are N-T. Service sales are all GST.
