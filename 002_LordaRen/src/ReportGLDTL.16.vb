@@ -136,6 +136,8 @@ Partial Module ReportGLDTL
                 CreditEntry = True
                 TrnInclAmt = TrnInclValue(LineNbr)
                 TrnExclAmt = TrnExclValue(LineNbr)
+                sCrtTaxCode = "" : If trn.Lines.ElementAtOrDefault(LineNbr).TaxCode IsNot Nothing Then sCrtTaxCode = trn.Lines.ElementAtOrDefault(LineNbr).TaxCode.Code
+                GetTaxRate(sCrtTaxCode, XTaxRate, TrnTaxCode)
                 ' The line's tax is inclusive minus exclusive. For example, 110 inclusive and 100
                 ' exclusive gives 10.
                 XGSTAmt = TrnInclAmt - TrnExclAmt
@@ -194,8 +196,8 @@ NextLine:
             sCrtAccountUID = trn.Account.UID.ToString
             AcSub = BinarySearch(AcCode, sCrtAcCode, TotAcSub)
             ' AcSub > 0 means the account code was found. The receiving account is posted only
-            ' then, and the binary search relies on AcCode being sorted.
-            If AcSub > 0 Then
+            ' then, and in a description search only on a memo match; the search needs AcCode sorted.
+            If AcSub > 0 And (RptNo <> "GLDSC" Or FoundInMemo) Then
                 TrnTaxCode = AcGSTCode(AcSub)
                 ' The receiving account takes the negated amount received, with no tax split. For
                 ' example, 110 received posts as -110.
@@ -267,6 +269,7 @@ NextID:
                     SearchTargetFound = True
                     FoundInMemo = True
                 End If
+                If Not FoundInMemo Then Continue For ' A payment has no lines: no memo match, no posting
             End If
 
             XLineNbr = LineNbr
@@ -361,6 +364,7 @@ NextID:
                     SearchTargetFound = True
                     FoundInMemo = True
                 End If
+                If Not FoundInMemo Then Continue For ' A payment has no lines: no memo match, no posting
             End If
 
             XLineNbr = LineNbr

@@ -81,12 +81,14 @@ Partial Module ReportGLDTL
                     SearchTargetFound = TRUE
                     FoundInMemo = TRUE
                 End If
+                If Not FoundInMemo Then Continue For                'A transfer has no lines: no memo match, no posting
             End If
 
             ' Each transfer posts the same amount twice: a credit to FromAccount, then a debit to
             ' ToAccount. A 500 transfer from A to B gives a credit of 500 on A, then a debit of
             ' 500 on B, and the change of account marks a split in CommonLineUpdate.
             TrnExclAmt = CDec(TransferMoneyTxn.Amount)          'Credit From Account
+            TrnInclAmt = TrnExclAmt                                 'No GST on a transfer; both sides post it
             sCrtAcCode = TransferMoneyTxn.FromAccount.DisplayID
             sCrtJobCode = ""
             GotTrn = TRUE

@@ -24,12 +24,12 @@ Public Class GeneralLedgerTests
                      End Sub}}
     End Function
 
-    Private Shared Function Search(code As String, Optional fill As Action(Of FilterBSPL) = Nothing) As Workbook
+    Private Shared Function Search(code As String, Optional fill As Action(Of FilterBSPL) = Nothing, Optional given As Dictionary(Of String, Action(Of Form)) = Nothing) As Workbook
         Return Harness.RunJob(Sub()
                                   RptNo = code
                                   InitialiseReport(RptNo, ReportIsValid)
                                   ReportGLDTL.GLReportModule(RptNo)
-                              End Sub, Answers(fill))
+                              End Sub, If(given, Answers(fill)))
     End Function
 
     <Fact>
@@ -49,6 +49,54 @@ Public Class GeneralLedgerTests
         Assert.Equal({1200D}, wb.NumbersIn(wb.RowOf("SM000001")))
         Assert.Equal({1000D}, wb.NumbersIn(wb.RowOf("SM000002")))
         Assert.DoesNotContain("Sales - Services", wb.Text)
+    End Sub
+
+    <Fact>
+    Public Sub FindADescriptionLeavesOutBankSidesAndTransfersWithoutAMatch()
+        Dim a = Answers(Sub(b)
+                            b.BothAcs.Checked = True
+                            b.Choose_Renamed.Checked = True
+                        End Sub)
+        a("FilterTickBoxes") = Sub(f)
+                                   Dim l = CType(f, FilterTickBoxes).LstGroup
+                                   For i = 0 To l.Items.Count - 1
+                                       l.SetItemChecked(i, {"1-1100", "1-1200", "6-1000"}.Contains(Left(l.Items(i).ToString(), 6)))
+                                   Next
+                                   Harness.Click(f, "Exit_Renamed")
+                               End Sub
+        Dim wb = Search("GLDSC", given:=a)
+        ' Only the pay lines' memo "Salary April" matches: the pays' bank side, the transfers, the
+        ' receipts and the payments on the two bank accounts hold no "salary".
+        Assert.Equal({1200D, 1200D}, wb.NumbersIn(wb.RowOf("SM000001")))
+        Assert.DoesNotContain("Cheque Account", wb.Text)
+        Assert.DoesNotContain("Savings Account", wb.Text)
+    End Sub
+
+    <Fact>
+    Public Sub GeneralLedgerDetailShowsATransferWithoutGST()
+        Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptGLDetail.PerformClick(), Answers(Sub(b)
+                                                                                                        b.BsAcs.Checked = True
+                                                                                                        b.OptGST.Checked = True
+                                                                                                    End Sub))
+        ' Cheque Account: TR000001 moves 5,000 to savings: total and credit 5,000, balance
+        ' 16,201.50 - 5,000 = 11,201.50, no GST.
+        Assert.Equal({5000D, 5000D, 11201.5D}, wb.NumbersIn(wb.RowOf("TR000001")))
+    End Sub
+
+    <Fact>
+    Public Sub FindGSTExceptionsChecksEachLinesOwnTaxCode()
+        Dim a = Answers(Sub(b) b.OptGST.Checked = True)
+        a("DateRangeMth") = Sub(f)
+                                Dim d = CType(f, DateRangeMth)
+                                d.CmbFinYear.SelectedIndex = d.CmbFinYear.Items.Cast(Of Object).ToList().FindIndex(Function(i) CStr(i).EndsWith("2027"))
+                                d.FromMth.SelectedIndex = 0 : d.ToMth.SelectedIndex = 11
+                                d.CmdOkay.PerformClick()
+                            End Sub
+        Dim wb = Search("GLGST", given:=a)
+        ' 2026/27: service invoice 00000014 has "Zebra mural painting" 425 (GST) and 175 (E) on the
+        ' GST account Sales - Services; only the E line is an exception.
+        Assert.Equal({14D, 175D, 175D}, wb.NumbersIn(wb.RowOf("00000014")))
+        Assert.Contains("E", wb.RowOf("00000014"))
     End Sub
 
     <Fact>
