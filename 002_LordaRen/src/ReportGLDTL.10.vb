@@ -143,8 +143,7 @@ Partial Module ReportGLDTL
                 TrnTotal = SviPageItem.Lines(LineNbr).Total
                 TrnInclAmt = TrnInclValue(LineNbr)
                 TrnExclAmt = TrnExclValue(LineNbr)
-                sCrtTaxCode = "" : If SviPageItem.Lines(LineNbr).TaxCode IsNot Nothing Then sCrtTaxCode = SviPageItem.Lines(LineNbr).TaxCode.Code
-                GetTaxRate(sCrtTaxCode, XTaxRate, TrnTaxCode)
+                ReadLineTaxCode(SviPageItem.Lines(LineNbr))
                 ' For example, 110.00 inclusive and 100.00 exclusive gives 10.00 tax.
                 XGSTAmt = TrnInclAmt - TrnExclAmt
 

@@ -113,8 +113,7 @@ Partial Module ReportGLDTL   'API Version
                 End Try
                 DebitEntry = True : CreditEntry = False
                 TrnInclAmt = TrnInclValue(LineNbr) : TrnExclAmt = TrnExclValue(LineNbr) : XGSTAmt = TrnInclAmt - TrnExclAmt
-                sCrtTaxCode = "" : If item.Lines.ElementAtOrDefault(LineNbr).TaxCode IsNot Nothing Then sCrtTaxCode = item.Lines.ElementAtOrDefault(LineNbr).TaxCode.Code
-                GetTaxRate(sCrtTaxCode, XTaxRate, TrnTaxCode)
+                ReadLineTaxCode(item.Lines.ElementAtOrDefault(LineNbr))
                 TotV = item.Subtotal
                 Try
                     sCrtJobCode = UCase(item.Lines.ElementAtOrDefault(LineNbr).Job.Number)

@@ -135,8 +135,7 @@ Partial Module ReportGLDTL
                 TrnTotal = IT.Lines(LineNbr).Total                  'TrnTotal is the line total
                 TrnInclAmt = TrnInclValue(LineNbr)                  'TrnInclAmt = line value inclusive of tax
                 TrnExclAmt = TrnExclValue(LineNbr)                  'TrnExclAmt = line value exclusive of tax
-                sCrtTaxCode = "" : If IT.Lines(LineNbr).TaxCode IsNot Nothing Then sCrtTaxCode = IT.Lines(LineNbr).TaxCode.Code
-                GetTaxRate(sCrtTaxCode, XTaxRate, TrnTaxCode)
+                ReadLineTaxCode(IT.Lines(LineNbr))
                 ' For example, 110.00 inclusive and 100.00 exclusive gives 10.00 tax.
                 XGSTAmt = TrnInclAmt - TrnExclAmt                   'XGSTAmt = amount of tax in the line
                 DebitEntry = -1

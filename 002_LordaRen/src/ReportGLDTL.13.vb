@@ -130,8 +130,7 @@ Partial Module ReportGLDTL
                 AllCommonStuff.TrnTotal = thisBill.Lines(AllCommonStuff.LineNbr).Total
                 AllCommonStuff.TrnInclAmt = DataTransfer.TrnInclValue(AllCommonStuff.LineNbr)
                 AllCommonStuff.TrnExclAmt = DataTransfer.TrnExclValue(AllCommonStuff.LineNbr)
-                AllCommonStuff.sCrtTaxCode = "" : If thisBill.Lines(AllCommonStuff.LineNbr).TaxCode IsNot Nothing Then AllCommonStuff.sCrtTaxCode = thisBill.Lines(AllCommonStuff.LineNbr).TaxCode.Code
-                AllCommonStuff.GetTaxRate(AllCommonStuff.sCrtTaxCode, AllCommonStuff.XTaxRate, AllCommonStuff.TrnTaxCode)
+                ReadLineTaxCode(thisBill.Lines(AllCommonStuff.LineNbr))
                 ' Tax is the difference, e.g. 110.00 inclusive less 100.00 exclusive gives 10.00.
                 AllCommonStuff.XGSTAmt = AllCommonStuff.TrnInclAmt - AllCommonStuff.TrnExclAmt
                 DebitEntry = -1

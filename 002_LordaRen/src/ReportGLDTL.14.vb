@@ -111,8 +111,7 @@ Partial Module ReportGLDTL
                 TrnTotal = API_OneMiscPurchaseRec.Lines(LineNbr).Total
                 TrnInclAmt = TrnInclValue(LineNbr)
                 TrnExclAmt = TrnExclValue(LineNbr)
-                sCrtTaxCode = "" : If API_OneMiscPurchaseRec.Lines(LineNbr).TaxCode IsNot Nothing Then sCrtTaxCode = API_OneMiscPurchaseRec.Lines(LineNbr).TaxCode.Code
-                GetTaxRate(sCrtTaxCode, XTaxRate, TrnTaxCode)
+                ReadLineTaxCode(API_OneMiscPurchaseRec.Lines(LineNbr))
                 ' The line's tax is its inclusive value minus its exclusive value, for example 110
                 ' − 100 = 10.
                 XGSTAmt = TrnInclAmt - TrnExclAmt

@@ -132,8 +132,7 @@ Partial Module ReportGLDTL
                 CreditEntry = 0
                 TrnInclAmt = DataTransfer.TrnInclValue(LineNbr)
                 TrnExclAmt = DataTransfer.TrnExclValue(LineNbr)
-                sCrtTaxCode = "" : If SpendRec.Lines(LineNbr).TaxCode IsNot Nothing Then sCrtTaxCode = SpendRec.Lines(LineNbr).TaxCode.Code
-                GetTaxRate(sCrtTaxCode, XTaxRate, TrnTaxCode)
+                ReadLineTaxCode(SpendRec.Lines(LineNbr))
                 ' For example, inclusive 110 and exclusive 100 give a tax of 10.
                 XGSTAmt = TrnInclAmt - TrnExclAmt
                 '== If processing requires exclusions by job, call the subroutine ====================

@@ -136,8 +136,7 @@ Partial Module ReportGLDTL
                 CreditEntry = True
                 TrnInclAmt = TrnInclValue(LineNbr)
                 TrnExclAmt = TrnExclValue(LineNbr)
-                sCrtTaxCode = "" : If trn.Lines.ElementAtOrDefault(LineNbr).TaxCode IsNot Nothing Then sCrtTaxCode = trn.Lines.ElementAtOrDefault(LineNbr).TaxCode.Code
-                GetTaxRate(sCrtTaxCode, XTaxRate, TrnTaxCode)
+                ReadLineTaxCode(trn.Lines.ElementAtOrDefault(LineNbr))
                 ' The line's tax is inclusive minus exclusive. For example, 110 inclusive and 100
                 ' exclusive gives 10.
                 XGSTAmt = TrnInclAmt - TrnExclAmt

@@ -277,8 +277,7 @@ Partial Module ReportGLDTL
                 TrnTotal = Item.Lines(LineNbr).Amount
                 TrnInclAmt = TrnInclValue(LineNbr)
                 TrnExclAmt = TrnExclValue(LineNbr)
-                sCrtTaxCode = "" : If Item.Lines(LineNbr).TaxCode IsNot Nothing Then sCrtTaxCode = Item.Lines(LineNbr).TaxCode.Code
-                GetTaxRate(sCrtTaxCode, XTaxRate, TrnTaxCode)
+                ReadLineTaxCode(Item.Lines(LineNbr))
 
                 ' Each line may have a different GST Code
                 XGSTAmt = TrnInclAmt - TrnExclAmt

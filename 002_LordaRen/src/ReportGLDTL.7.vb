@@ -186,8 +186,7 @@ Partial Module ReportGLDTL
 				
 				TrnInclAmt = TrnInclValue(LineNbr)
 				TrnExclAmt = TrnExclValue(LineNbr)
-				sCrtTaxCode = "" : If MySalesServiceInv.Lines(LineNbr).TaxCode IsNot Nothing Then sCrtTaxCode = MySalesServiceInv.Lines(LineNbr).TaxCode.Code
-				GetTaxRate(sCrtTaxCode, XTaxRate, TrnTaxCode)
+				ReadLineTaxCode(MySalesServiceInv.Lines(LineNbr))
 				
 				XGSTAmt = TrnInclAmt - TrnExclAmt
 				

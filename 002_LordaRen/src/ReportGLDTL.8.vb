@@ -135,8 +135,7 @@ Partial Module ReportGLDTL
                 TrnTotal = ThisInvoice.Lines(LineNbr).Total
                 TrnInclAmt = TrnInclValue(LineNbr)
                 TrnExclAmt = TrnExclValue(LineNbr)
-                sCrtTaxCode = "" : If ThisInvoice.Lines(LineNbr).TaxCode IsNot Nothing Then sCrtTaxCode = ThisInvoice.Lines(LineNbr).TaxCode.Code
-                GetTaxRate(sCrtTaxCode, XTaxRate, TrnTaxCode)
+                ReadLineTaxCode(ThisInvoice.Lines(LineNbr))
                 XGSTAmt = TrnInclAmt - TrnExclAmt
                 ' The line's GST is kept here for the tax-code totals after the postings below.
                 XGSTCopy = XGSTAmt

@@ -127,8 +127,7 @@ Partial Module ReportGLDTL
                 TrnTotal = ProfInv.Lines.ElementAtOrDefault(LineNbr).Total
                 TrnInclAmt = TrnInclValue(LineNbr)
                 TrnExclAmt = TrnExclValue(LineNbr)
-                sCrtTaxCode = "" : If ProfInv.Lines.ElementAtOrDefault(LineNbr).TaxCode IsNot Nothing Then sCrtTaxCode = ProfInv.Lines.ElementAtOrDefault(LineNbr).TaxCode.Code
-                GetTaxRate(sCrtTaxCode, XTaxRate, TrnTaxCode)
+                ReadLineTaxCode(ProfInv.Lines.ElementAtOrDefault(LineNbr))
                 ' Worked example: 110 inclusive less 100 exclusive gives 10 of tax for this line.
                 XGSTAmt = TrnInclAmt - TrnExclAmt               ' get diff
 
