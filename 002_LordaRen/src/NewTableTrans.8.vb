@@ -289,7 +289,7 @@ Partial Module NewTableTrans
     ''' <summary>
     ''' Adds XAmt, already signed, to the report row of account sCrtAcCode (the row whose RptAcSub
     ''' is the account's subscript) by sXDate, read in WinDateFormat order: the period column when
-    ''' the date is in the period (sPeriodFromYMD to sPeriodToYMD, or sFromYMD to sToYMD when no
+    ''' the date is in the period (sPeriodFromYMD to sPeriodToYMD, or the month of sToYMD when no
     ''' period is set), the year-to-date column from sStartYMD to sToYMD, and the calendar month
     ''' column of RptAct12Mths up to sEndYMD. While GetActualsforLastYear is set the same windows,
     ''' one year back, fill RptLastMth, RptLastYtd and RptLastAnn instead.
@@ -314,7 +314,7 @@ Partial Module NewTableTrans
         If Mth < 1 Or Mth > 12 Then Exit Sub
 
         If sPdFrom = "" Then
-            sPdFrom = sFromYMD : sPdTo = sToYMD
+            sPdFrom = Left(sToYMD, 6) & "01" : sPdTo = sToYMD
         ElseIf GetActualsforLastYear Then
             sPdFrom = (Val(Left(sPdFrom, 4)) - 1) & Mid(sPdFrom, 5)
             sPdTo = (Val(Left(sPdTo, 4)) - 1) & Mid(sPdTo, 5)

@@ -76,19 +76,21 @@ Public Class BudgetLedgerGstTests
         AssertServices(Run(Menu.MnuRptBudgetCompJobsPL), 208D, -208D, 3350D, 2500D, 850D, 2500D)
     End Sub
 
+    ' The month column is March's (actual 320, budget 300), not the year's 4,520: in Portrait,
+    ' Landscape, With Forecast, Consolidated Budget Comparison and Trading Accounts below.
     <Fact>
     Public Sub BudgetComparisonPortraitShowsYearToDateAndAnnualBudget()
-        AssertServices(Run(Menu.MnuRptBgtCompPT), 4520D, 4520D, 3600D, 920D, 3600D)
+        AssertServices(Run(Menu.MnuRptBgtCompPT), 320D, 4520D, 3600D, 920D, 3600D)
     End Sub
 
     <Fact>
     Public Sub BudgetComparisonLandscapeShowsPeriodAndYearToDate()
-        AssertServices(Run(Menu.MnuRptBudgetCompLScape), 4520D, 300D, 4220D, 4520D, 3600D, 920D)
+        AssertServices(Run(Menu.MnuRptBudgetCompLScape), 320D, 300D, 20D, 4520D, 3600D, 920D)
     End Sub
 
     <Fact>
     Public Sub BudgetComparisonWithForecastAddsForecastAndAnnualBudget()
-        AssertServices(Run(Menu.MnuRptPLBFC), 4520D, 300D, 4220D, 4520D, 3600D, 920D, 4520D, 3600D)
+        AssertServices(Run(Menu.MnuRptPLBFC), 320D, 300D, 20D, 4520D, 3600D, 920D, 4520D, 3600D)
     End Sub
 
     <Fact>
@@ -144,7 +146,7 @@ Public Class BudgetLedgerGstTests
     Public Sub ConsolidatedBudgetComparisonOfTheOneFile()
         Dim wb = Run(Menu.MnuRptGLConBgtComp, OnlyTheSampleFile)
         Assert.Contains("Group Report", wb.Text)
-        AssertServices(wb, 4520D, 300D, 4220D, 4520D, 3600D, 920D)
+        AssertServices(wb, 320D, 300D, 20D, 4520D, 3600D, 920D)
     End Sub
 
     <Fact>
@@ -170,8 +172,8 @@ Public Class BudgetLedgerGstTests
     <Fact>
     Public Sub ProfitAndLossTradingAccountsShowsActualsAndBudget()
         Dim wb = Run(Menu.MnuRptGLTradAc)
-        AssertServices(wb, 4520D, 300D, 4220D, 4520D, 3600D, 920D)
-        Assert.Equal({7080D, 800D, 6280D, 7080D, 9600D, -2520D}, wb.NumbersIn(wb.RowOf("GROSS PROFIT")))
+        AssertServices(wb, 320D, 300D, 20D, 4520D, 3600D, 920D)
+        Assert.Equal({320D, 800D, -480D, 7080D, 9600D, -2520D}, wb.NumbersIn(wb.RowOf("GROSS PROFIT")))
     End Sub
 
     <Fact>
