@@ -140,26 +140,28 @@ Module ReportJBRSLT
     End Function
 
     ''' <summary>
-    ''' Job Results' purchases (IncludePurchases) and bank entries (IncludeBankEntries): the journal
-    ''' lines of the range that carry a job, with the readers' account rule (codes below 4 and 5-
-    ''' cost of sales, 6- and 9- expenses, others sales, credited).
+    ''' Job Results' costs: the journal lines of the range that carry a job, purchases only with
+    ''' IncludePurchases and bank entries only with IncludeBankEntries; 5- cost of sales, 6- and 9-
+    ''' expenses, others sales, credited. Balance sheet lines (stock bought for a job is not yet its
+    ''' cost) and a sale's income lines (read with the invoices) are left out.
     ''' </summary>
     Private Sub ReadJobCosts()
         Dim Svc As New JournalTransactionService(APIConfig, Nothing, APITokens)
         Dim Pg As PagedCollection(Of JournalTransaction) = Svc.GetRange(APIDataFile, "?$filter=DateOccurred ge datetime'" & sODBCFromDate & "' and DateOccurred lt datetime'" & sAPIToDatePlusOne & "'", APICredentials)
         Do
             For Each JT As JournalTransaction In Pg.Items
-                If JT.Lines Is Nothing OrElse Not ((JT.JournalType = "Purchase" And IncludePurchases) Or ((JT.JournalType = "CashPayment" Or JT.JournalType = "CashReceipt") And IncludeBankEntries <> 0)) Then Continue For
+                If JT.Lines Is Nothing OrElse (JT.JournalType = "Purchase" And Not IncludePurchases) OrElse ((JT.JournalType = "CashPayment" Or JT.JournalType = "CashReceipt") And IncludeBankEntries = 0) Then Continue For
                 sX = "" : If JT.SourceTransaction IsNot Nothing Then sX = JT.SourceTransaction.TransactionType
                 ConvertAPIJournalTypeID(JT.JournalType, sX, sXSrce)
-                sXRef = JT.DisplayID : sXDate = CStr(JT.DateOccurred) : sXCatgyCode = ""
+                sXRef = JT.DisplayID : sXDate = CStr(JT.DateOccurred) : sXCatgyCode = "" : sCrtName = ""
                 For Each Ln As JournalTransactionLine In JT.Lines
                     If Ln.Job Is Nothing Then Continue For
                     sCrtJobCode = UCase(Ln.Job.Number) : JobSub = 0
                     sXMemo = If(Ln.LineDescription <> "", Ln.LineDescription, JT.Description)
                     sCrtLD = Left(Ln.Account.DisplayID, 1)
-                    COSFlag = sCrtLD < "4" Or sCrtLD = "5"
+                    COSFlag = sCrtLD = "5"
                     ExpenseFlag = sCrtLD = "6" Or sCrtLD = "9"
+                    If sCrtLD < "4" Or (JT.JournalType = "Sale" And Not COSFlag And Not ExpenseFlag) Then Continue For
                     TrnExclAmt = If(Ln.IsCredit, -Ln.Amount, Ln.Amount)
                     If Not COSFlag And Not ExpenseFlag Then TrnExclAmt = -TrnExclAmt
                     UpdateSaleStuff()

@@ -7,8 +7,8 @@ Imports LordaRen
 Public Class JobReportsTests
     Inherits JobTest
 
-    ''' <summary>The dates, the report's own options (then OK), and J100 and category NTH ticked.</summary>
-    Private Shared Function Answers(filter As String, fill As Action(Of Form), Optional toMonth As Integer = 11) As Dictionary(Of String, Action(Of Form))
+    ''' <summary>The dates, the report's own options (then OK), and the job (J100) and category NTH ticked.</summary>
+    Private Shared Function Answers(filter As String, fill As Action(Of Form), Optional toMonth As Integer = 11, Optional job As String = "J100") As Dictionary(Of String, Action(Of Form))
         Return New Dictionary(Of String, Action(Of Form)) From {
             {"DateRangeMth", Sub(f)
                                  Dim d = CType(f, DateRangeMth)
@@ -25,7 +25,7 @@ Public Class JobReportsTests
                                     Dim t = CType(f, FilterTickBoxes)
                                     For i = 0 To t.LstGroup.Items.Count - 1
                                         Dim s = t.LstGroup.Items(i).ToString()
-                                        t.LstGroup.SetItemChecked(i, s.StartsWith("J100") Or s.StartsWith("NTH"))
+                                        t.LstGroup.SetItemChecked(i, s.StartsWith(job) Or s.StartsWith("NTH"))
                                     Next
                                     Harness.Click(f, "Exit_Renamed")
                                 End Sub}}
@@ -56,9 +56,10 @@ Public Class JobReportsTests
     <Fact>
     Public Sub JobResultsSetsTheJobsExpensesAgainstItsSales()
         Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptJobRslts.PerformClick(),
-                                Answers("FilterJBRSLT", Sub(f) CType(f, FilterJBRSLT).OptJob.Checked = True))
-        ' Sales; no cost of sales; expenses: bills 00000003 (120) and 00000008 (900), SM000003 (60).
-        Assert.Equal({3940D, 0D, 1080D, 2860D}, wb.NumbersIn(wb.RowOf("Grand Total")))
+                                Answers("FilterJBRSLT", Sub(f) CType(f, FilterJBRSLT).OptJob.Checked = True, job:="J200"))
+        ' J200: sales 1,780; cost of sales the 190 of goods sold on invoice 00000002, not the 1,000 of
+        ' stock bill 00000002; expenses bill 00000006 (300) and the depreciation journal GJ000002 (125).
+        Assert.Equal({1780D, 190D, 425D, 1165D}, wb.NumbersIn(wb.RowOf("Grand Total")))
     End Sub
 
     <Fact>
