@@ -3,14 +3,17 @@ Option Explicit On
 
 Imports MYOB.AccountRight.SDK.Contracts.Version2
 Imports MYOB.AccountRight.SDK.Contracts.Version2.Sale
+Imports MYOB.AccountRight.SDK.Contracts.Version2.GeneralLedger
 Imports MYOB.AccountRight.SDK.Services.Sale
+Imports MYOB.AccountRight.SDK.Services.GeneralLedger
 
 Partial Module ReportCPTHL
 
     ''' <summary>
     ''' Reads the sale a payment was applied to and leaves its details in sCrtStatus (O, C or CR),
-    ''' sXInvNo, sXDate, XBalance, SPSub and the foreign currency fields. A sale that cannot be
-    ''' read leaves sCrtStatus empty and the other fields blank.
+    ''' sXInvNo, sXDate, XBalance, SPSub, the foreign currency fields and, with IncludeJobs, the job
+    ''' of its first journal line that carries one in sXJobCode. A sale that cannot be read leaves
+    ''' sCrtStatus empty and the other fields blank.
     ''' </summary>
     Private Sub ReadSaleInvoice(ByRef XSaleUID As String)
         Dim SaleService As New InvoiceService(APIConfig, Nothing, APITokens)
@@ -43,6 +46,12 @@ Partial Module ReportCPTHL
             Catch ex As Exception
                 ForeignCode = "" : ForeignBalanceDue = 0
             End Try
+        Next
+        If IncludeJobs = 0 Then Exit Sub
+        For Each JT As JournalTransaction In New JournalTransactionService(APIConfig, Nothing, APITokens).GetRange(APIDataFile, "?$filter=SourceTransaction/UID eq guid'" & XSaleUID & "'", APICredentials).Items
+            For Each Ln As JournalTransactionLine In JT.Lines
+                If sXJobCode = "" And Ln.Job IsNot Nothing Then sXJobCode = Ln.Job.Number
+            Next
         Next
     End Sub
 

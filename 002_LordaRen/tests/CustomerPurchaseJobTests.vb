@@ -51,6 +51,14 @@ Public Class CustomerPurchaseJobTests
     End Sub
 
     <Fact>
+    Public Sub CustomerPaymentsShowsTheJobOfEachInvoice()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptCustPmts, "FilterCPTHL", Sub(f) Tick(f, "OptSortCust", "ChkJobs"))
+        ' Invoices 00000001 and 00000004 (Harbour Cafe) carry job J100 on their lines; 00000010 none.
+        Assert.Equal("J100", wb.RowOf("00000001").Last().TrimStart("'"c))
+        Assert.Equal("J100", wb.RowOf("00000004").Last().TrimStart("'"c))
+    End Sub
+
+    <Fact>
     Public Sub PurchasesDetailListsEachItemLineOfEachBill()
         Dim wb = Run(Harness.Forms.Main_Form.MnuRptPurchPaid, "FilterINVP", Sub(f) Tick(f, "SrtItem"))
         Assert.Equal({20D, 1000D}, Figures(wb, "20/10/2025").Skip(1).ToList())
