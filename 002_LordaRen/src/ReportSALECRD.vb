@@ -6,7 +6,7 @@ Imports Microsoft.Office.Interop
 ''' <summary>
 ''' Sales by Currency (Details) SALCRD: the item lines of the foreign currency sales of the date
 ''' range, by currency and customer, with the foreign value, the local value at the sale, the local
-''' value at the company file's current rate and the difference. FilterCRYFormat chooses one row
+''' value at today's rate and the difference. FilterCRYFormat chooses one row
 ''' per item line ("D", with date and invoice) or per customer and item ("S"), and a new page for
 ''' each currency. The summary by customer is SALCRY (ReportSALECRY).
 ''' </summary>
@@ -155,7 +155,8 @@ Module ReportSALECRD
                     If NewPageFlag Then XLWS.HPageBreaks.Add(XLWS.Cells(XLRow, 1))
                 End If
                 GetCurrencyValues(sXCurrCode, sXCurrName, sXCurrSymbol, XCurrRate)
-                Rate = XCurrRate : If Rate = 0 Then Rate = 1
+                CurrencyToForeign = True : CurrencytoLocal = False : GetCurrencyRate(2)
+                Rate = XExchRate : If Rate = 0 Then Rate = 1
                 XLWS.Cells(XLRow, 1).Value = sXCurrCode & "   " & sXCurrName & "  " & Rate
                 XLWS.Cells(XLRow, 1).Font.Bold = True
                 XLRow += 1
@@ -170,7 +171,7 @@ Module ReportSALECRD
                 K = 3
             End If
             XLWS.Cells(XLRow, K + 1).Value = InvceItemCode(L)
-            ' The local value now is the foreign value at the currency's rate in the company file.
+            ' The local value now is the foreign value at today's rate, as in Sales by Currency.
             AmtV = Math.Round(RowForeign(R) / Rate, 2)
             WriteCurrencyFigures(RowForeign(R), RowLocal(R), AmtV, FirstFig)
             XLWS.Cells(XLRow, FirstFig - 1).Value = RowQty(R)

@@ -69,8 +69,9 @@ Public Class MarginVolumeCurrencyTests
     Public Sub SalesByCurrencyDetailsListTheForeignItemLines()
         Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptSalesbyCurrencyDetail.PerformClick(),
                                 Answers("FilterCRYFormat", Sub(f) CType(f, FilterCRYFormat).OptDetail.Checked = True))
-        ' Invoice 00000003: 40 WIDGET-B for AUD 3496, NZD 3800 then and at the file's rate 0.92.
-        Assert.Equal({3D, 40D, 3496D, 3800D, 3800D, 0D}, wb.NumbersIn(wb.RowOf("WIDGET-B")))
+        ' Invoice 00000003: 40 WIDGET-B for AUD 3496, NZD 3800 then (0.92) and 3884.44 at today's
+        ' rate from the rates service, 1 NZD = 0.90 AUD, as Sales by Currency values it.
+        Assert.Equal({3D, 40D, 3496D, 3800D, 3884.44D, -84.44D}, wb.NumbersIn(wb.RowOf("WIDGET-B")))
     End Sub
 
 End Class
