@@ -170,6 +170,8 @@ PRDSC_FormatOK:
 
                 sFilterCustomer = UCase(FilterCSP.Customer)
                 SelectedCardID = FilterCSP.CustItemData
+                ' The sale readers keep only the card of SelectedCardUID ("" for all customers).
+                SelectedCardUID = DT_CardUID(SelectedCardID)
             End If
 
 
@@ -323,6 +325,7 @@ PRDSC_FormatOK:
                 End If
             End If
         Next InvTypeNbr
+        SelectedCardUID = ""
 
         If TotInvceSub = 0 Then
             sTxt = "No Item sale records found "

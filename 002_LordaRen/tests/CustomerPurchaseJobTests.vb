@@ -246,6 +246,20 @@ Public Class CustomerPurchaseJobTests
     End Sub
 
     <Fact>
+    Public Sub ProductionScheduleKeepsOnlyThePickedCustomer()
+        Dim a = Answers("FilterPRDSCH", Sub(f) Tick(f, "SrtName"))
+        a("FilterCSP") = Sub(f)
+                             Dim c = CType(f, FilterCSP).CmbCust
+                             c.SelectedIndex = c.FindStringExact("Harbour Cafe Ltd")
+                             Harness.Click(f, "Exit_Renamed")
+                         End Sub
+        Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptProdSch.PerformClick(), a)
+        ' Harbour Cafe picked: its order HC-100 is listed, Sydney Imports' SI-4471 is not.
+        Assert.Contains("HC-100", wb.Text)
+        Assert.DoesNotContain("Sydney Imports", wb.Text)
+    End Sub
+
+    <Fact>
     Public Sub SalesByCurrencyValuesForeignSalesAtTodaysRate()
         Dim wb = Run(Harness.Forms.Main_Form.MnuRptSalesbyCurrency, "FilterCRYFormat", Sub(f) Tick(f, "OptSummary"))
         ' Invoice 00000003: AUD 3,496 booked as 3,800 at 0.92; today 1 NZD = 0.90 AUD makes it 3,884.44.
