@@ -25,7 +25,6 @@ Module ReportINVALT
     Dim GroupTotMinimum As Decimal, GroupTotReOrder As Decimal, GroupTotAvailable As Decimal
     Dim GroupTotPurchCost As Double, GroupTotPurchVal As Decimal, GroupTotSaleQty As Double, GroupTotSaleVal As Decimal, ShowPurchaseCols As Short, ShowSaleCols As Short						'Amount Group Totals
     Dim TotPurchCost As Double, TotPurchVal As Decimal, TotSalesQty As Double, TotSalesVal As Decimal
-    Dim StockAlertFormat As String, StockAlertReport As String
     Dim sCrtAvailableQty As String, sCrtGroup As String, sCrtOnHand As String, sCrtMinLevel As String
     Dim sCrtPurchOrderQty As String, sCrtPurchCost As String, sCrtPurchVal As String, sCrtReOrderQty As String, sCrtSaleOrderQty As String, sCrtSaleQty As String, sCrtSaleVal As String, sCrtSupplier As String
     Dim sLastGroup As String, sLastGroupHdg As String, sLastLocnName As String, sLastSupplier As String

@@ -192,6 +192,19 @@ Public Class InventoryTests
         Assert.Equal({2D, 30D, 158D, 2D, 188D, 0D}, usage.NumbersIn(usage.RowOf("WIDGET-A")))
     End Sub
 
+    <Fact>
+    Public Sub StockAlertKeepsTheReOrderChoice()
+        ' Re-order items only: no sample item is below its minimum level (WIDGET-B has 28 on hand
+        ' against 20), so none is listed; the report's own copy of the choice hid the dialog's and
+        ' listed every item.
+        Dim messages = Harness.RunDialogJob(Sub() Harness.Forms.Main_Form.MnuRptInvStkAlert.PerformClick(),
+                                            Answers("FilterINVALT", Sub(f)
+                                                                        CType(f, FilterINVALT).OptSortItem.Checked = True
+                                                                        CType(f, FilterINVALT).OptReOrder.Checked = True
+                                                                    End Sub))
+        Assert.Contains("No Items found matching your selection", messages)
+    End Sub
+
     ' Ticks the broker bill, and of the import bills all but 00000001.
     Private Shared ReadOnly LandedCostBills As Action(Of Form) =
         Sub(f)
