@@ -164,7 +164,7 @@ Partial Module ODBCRoutines
             End Try
 
             AcExchID = 0
-            XBalance = CollItems.CurrentBalance
+            XBalance = CollItems.OpeningBalance
             Okay = True
             sX = Ac.Code.Substring(0, 1)
             ' These are string comparisons on the first character. An empty bound means no limit

@@ -268,6 +268,11 @@ Module ReportBSWLY
         sThisYearMTH = sThisYearYTD
 
         Call GetAccountActivities()
+        ' The register holds only activity: each balance sheet account's opening balance is in
+        ' every closing balance.
+        For AcSub = 1 To TotAcSub
+            If RptNo = "BSWLY" And Left$(AcCode(AcSub), 1) < "4" Then AryLastEnd(AcSub) += AcOpBal(AcSub) : AryThisYtd(AcSub) += AcOpBal(AcSub) : AryLastYtd(AcSub) += AcOpBal(AcSub)
+        Next AcSub
         ' These are the bases for the percent columns. Only one of them is non-zero for a given
         ' report, because the main arrays hold digits 1 to 3 only for BSWLY and digits 4 up only
         ' for PRFWLY.

@@ -128,6 +128,16 @@ Public Class BudgetLedgerGstTests
     End Sub
 
     <Fact>
+    Public Sub BalanceSheetWithLastYearIncludesTheOpeningBalances()
+        ' The trial prints headings only; the balances the report computed behind that stop are
+        ' read from its arrays. Cheque Account: opening balance 20,000 (last year end), and on
+        ' 31 March 2026 20,000 less the year's activity of 6,575 = 13,425, its ledger balance.
+        Run(Menu.MnuRptBSWLY)
+        Dim cheque = Array.IndexOf(DataTransfer.AcCode, "1-1100")
+        Assert.Equal({20000D, 13425D}, {ReportBSWLY.AryLastEnd(cheque), ReportBSWLY.AryThisYtd(cheque)})
+    End Sub
+
+    <Fact>
     Public Sub BalanceSheetWithLastYearAfterAProfitAndLossOnlyReport()
         ' Budget Comparison (Portrait) loads only the P&L accounts and marks the accounts loaded; the
         ' balance sheet then found no account to print ("No output to print", an empty workbook).
