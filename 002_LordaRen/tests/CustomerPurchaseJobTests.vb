@@ -51,6 +51,14 @@ Public Class CustomerPurchaseJobTests
     End Sub
 
     <Fact>
+    Public Sub CustomerPaymentsShowsTheJobOfEachInvoice()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptCustPmts, "FilterCPTHL", Sub(f) Tick(f, "OptSortCust", "ChkJobs"))
+        ' Invoices 00000001 and 00000004 (Harbour Cafe) carry job J100 on their lines; 00000010 none.
+        Assert.Equal("J100", wb.RowOf("00000001").Last().TrimStart("'"c))
+        Assert.Equal("J100", wb.RowOf("00000004").Last().TrimStart("'"c))
+    End Sub
+
+    <Fact>
     Public Sub PurchasesDetailListsEachItemLineOfEachBill()
         Dim wb = Run(Harness.Forms.Main_Form.MnuRptPurchPaid, "FilterINVP", Sub(f) Tick(f, "SrtItem"))
         Assert.Equal({20D, 1000D}, Figures(wb, "20/10/2025").Skip(1).ToList())
@@ -235,6 +243,20 @@ Public Class CustomerPurchaseJobTests
         Assert.Contains("SI-4471", wb.RowOf("Sydney Imports Pty Ltd"))
         Assert.Equal({40D}, Figures(wb, "Sydney Imports Pty Ltd"))
         Assert.Equal({10D}, Figures(wb, "HC-100").Take(1).ToList())
+    End Sub
+
+    <Fact>
+    Public Sub ProductionScheduleKeepsOnlyThePickedCustomer()
+        Dim a = Answers("FilterPRDSCH", Sub(f) Tick(f, "SrtName"))
+        a("FilterCSP") = Sub(f)
+                             Dim c = CType(f, FilterCSP).CmbCust
+                             c.SelectedIndex = c.FindStringExact("Harbour Cafe Ltd")
+                             Harness.Click(f, "Exit_Renamed")
+                         End Sub
+        Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptProdSch.PerformClick(), a)
+        ' Harbour Cafe picked: its order HC-100 is listed, Sydney Imports' SI-4471 is not.
+        Assert.Contains("HC-100", wb.Text)
+        Assert.DoesNotContain("Sydney Imports", wb.Text)
     End Sub
 
     <Fact>
