@@ -194,8 +194,9 @@ Partial Module ODBCRoutines
                     XCOS = .CostOfGoodsSold
                     Try
                         sCrtLocnUID = .Location.UID.ToString
+                        sXLocnIdent = .Location.Identifier : sXLocnName = .Location.Name
                     Catch ex As Exception
-                        sCrtLocnUID = ""
+                        sCrtLocnUID = "" : sXLocnIdent = "" : sXLocnName = ""
                     End Try
                     ForeignCOS = 0
                     Try

@@ -134,6 +134,13 @@ Public Class SalesReportTests
     End Sub
 
     <Fact>
+    Public Sub SalesByLocationPutsEachLineUnderItsLocation()
+        Dim wb = Run(Function(m) m.MnuRptSalesLocn, "OptDetail,OptSortLocation")
+        ' The first location, MAIN: every item line of invoices 1-3 (4,750) but invoice 2's KIT-1 (160) sold at SHOP.
+        Assert.Equal({57D, 67.5D, 4590D}, Figures(wb, "Location Totals").Take(3))
+    End Sub
+
+    <Fact>
     Public Sub SalesBySupplierListsItemsBoughtFromSuppliers()
         Dim wb = Run(Function(m) m.MnuRptSaleSuppl)
         Assert.Equal({40D, 3800D}, Figures(wb, "CUS003"))
