@@ -107,7 +107,7 @@ Partial Module ODBCRoutines
                 sSplitAddr(0) = ""
             End Try
             sShipCust = sSplitAddr(0)
-            sShipVia = ""
+            sShipVia = ThisSale.ShippingMethod
 
             sXInvNo = ThisSale.Number
             sXDate = Left(ThisSale.Date, 10)

@@ -121,6 +121,13 @@ Public Class SalesReportTests
     End Sub
 
     <Fact>
+    Public Sub SalesByItemShippingGivesEachInvoicesShipVia()
+        Dim wb = Run(Function(m) m.MnuRptItemShip2, "OptSortShipVia")
+        ' Item invoice 00000003 is shipped by Courier (its ShippingMethod).
+        Assert.Equal("Courier", wb.RowOf("00000003").Last())
+    End Sub
+
+    <Fact>
     Public Sub SalesByJobListsTheJobsInvoices()
         Dim wb = Run(Function(m) m.MnuRptSalesJob, "OptSummary,Open")
         ' Job J100: professional invoice 00000006, 2,875 incl GST, unpaid.

@@ -78,6 +78,7 @@ Namespace MYOB.AccountRight.SDK.Contracts.Version2.Sale
         Public Property CustomerPurchaseOrderNumber As String
         Public Property Salesperson As EmployeeLink
         Public Property ShipToAddress As String
+        Public Property ShippingMethod As String
         Public Property IsTaxInclusive As Boolean
         Public Property Comment As String
         Public Property JournalMemo As String
