@@ -1363,6 +1363,7 @@ XSkipXHeading:
         End If
       End If
       If RptNo = "INVOS" Then
+        SalesV = InvceTotalLines(CrtSub)
         FmtStr = InvceTotalLines(CrtSub)
         PrepareFigs(FmtStr, 2, FmtLen, NbrWdth, FmtDlsn, "", FmtBrktFound)
         sCrtInvAmt = FmtStr

@@ -229,6 +229,13 @@ Public Class SalesReportTests
     End Sub
 
     <Fact>
+    Public Sub SalesSummaryTotalsAddTheInvoiceRows()
+        Dim wb = Run(Function(m) m.MnuRptSalesSummary, "OptItem,OptInv,SrtDate,ChkClosed")
+        ' Item invoices 1-3 as their rows show them: 610 (590 of lines and 20 freight), 360 (two locations), 3,800.
+        Assert.Equal({4770D, 145.5D, 4915.5D}, Figures(wb, "3 items sorted by Date").Take(3))
+    End Sub
+
+    <Fact>
     Public Sub SalesOrdersListsTheOrders()
         Dim wb = Run(Function(m) m.MnuRptSalesOrders, "OptCust,Opt1")
         ' Order 00000022: 2 WIDGET-B for Jane Smith.
