@@ -195,7 +195,7 @@ Partial Module ReportSALEItemDtl
       MaxInvceSub = 0
     End If
 
-    ' Item sales are read only on the first run, or after the user chose to read again.
+    ' Sales are read only on the first run, or after the user chose to read again.
     ' TotInvceSub and MaxInvceSub are cleared for those runs only.
     If TimesRound = 1 And (sFilterInvType = "A" Or sFilterInvType = "I") Then
       ' Status "B" reads both invoices and orders, and "Q" reads quotes only. Each combination of
@@ -230,7 +230,7 @@ Partial Module ReportSALEItemDtl
         Call ReadAPI_Item_Sales_Entries()
       End If
     End If
-    If sFilterInvType = "A" Or sFilterInvType = "S" Then
+    If TimesRound = 1 And (sFilterInvType = "A" Or sFilterInvType = "S") Then
       If sInvoiceStatus = "I" Or sInvoiceStatus = "B" Then
         sInvoiceType = "S"
         TargetTable = "INV"
@@ -260,7 +260,7 @@ Partial Module ReportSALEItemDtl
       End If
     End If
 
-    If sFilterInvType = "A" Or sFilterInvType = "P" Then
+    If TimesRound = 1 And (sFilterInvType = "A" Or sFilterInvType = "P") Then
       If sInvoiceStatus = "I" Or sInvoiceStatus = "B" Then
         sInvoiceType = "P"
         TargetTable = "INV"
@@ -290,7 +290,7 @@ Partial Module ReportSALEItemDtl
       End If
     End If
 
-    If sFilterInvType = "A" Or sFilterInvType = "T" Then
+    If TimesRound = 1 And (sFilterInvType = "A" Or sFilterInvType = "T") Then
       If sInvoiceStatus = "I" Or sInvoiceStatus = "B" Then
         sInvoiceType = "T"
         TargetTable = "INV"
@@ -320,7 +320,7 @@ Partial Module ReportSALEItemDtl
       End If
     End If
 
-    If sFilterInvType = "A" Or sFilterInvType = "M" Then
+    If TimesRound = 1 And (sFilterInvType = "A" Or sFilterInvType = "M") Then
       If sInvoiceStatus = "I" Or sInvoiceStatus = "B" Then
         sInvoiceType = "M"
         TargetTable = "INV"

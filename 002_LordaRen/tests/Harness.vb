@@ -192,7 +192,7 @@ Public Module Harness
             If Not f.Visible OrElse Handled.Contains(f) OrElse f Is Forms.Main_Form Then Continue For
             Dim name = f.GetType().Name
             Dim answer As Action(Of Form) = Nothing
-            If name = "MessageBoxForm" Then
+            If name = "MessageBoxForm" AndAlso Not Answers.ContainsKey(name) Then
                 Messages.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
                 answer = Sub(m) CType(m.Controls(0), Button).PerformClick()
             ElseIf name = "DialogForm" AndAlso Not Answers.ContainsKey(name) Then

@@ -236,6 +236,17 @@ Public Class SalesReportTests
     End Sub
 
     <Fact>
+    Public Sub SalesDetailsNotReadAgainKeepsItsTotals()
+        Const ticks = "OptAll,OptInv,SrtDate,ChkClosed"
+        Dim first = Run(Function(m) m.MnuRptSalesDetails, ticks)
+        ' Answering No to "read all transactions again?" reports the lines just read, as they are.
+        Dim no = Answers(ticks)
+        no("MessageBoxForm") = Sub(m) CType(If(m.Controls.Cast(Of Control).FirstOrDefault(Function(c) c.Text = "No"), m.Controls(0)), Button).PerformClick()
+        Dim again = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptSalesDetails.PerformClick(), no)
+        Assert.Equal(Figures(first, "12 items sorted by Date"), Figures(again, "12 items sorted by Date"))
+    End Sub
+
+    <Fact>
     Public Sub SalesOrdersListsTheOrders()
         Dim wb = Run(Function(m) m.MnuRptSalesOrders, "OptCust,Opt1")
         ' Order 00000022: 2 WIDGET-B for Jane Smith.
