@@ -107,7 +107,7 @@ Partial Module ODBCRoutines
                 sSplitAddr(0) = ""
             End Try
             sShipCust = sSplitAddr(0)
-            sShipVia = ""
+            sShipVia = ThisSale.ShippingMethod
 
             sXInvNo = ThisSale.Number
             sXDate = Left(ThisSale.Date, 10)
@@ -194,8 +194,9 @@ Partial Module ODBCRoutines
                     XCOS = .CostOfGoodsSold
                     Try
                         sCrtLocnUID = .Location.UID.ToString
+                        sXLocnIdent = .Location.Identifier : sXLocnName = .Location.Name
                     Catch ex As Exception
-                        sCrtLocnUID = ""
+                        sCrtLocnUID = "" : sXLocnIdent = "" : sXLocnName = ""
                     End Try
                     ForeignCOS = 0
                     Try

@@ -121,6 +121,13 @@ Public Class SalesReportTests
     End Sub
 
     <Fact>
+    Public Sub SalesByItemShippingGivesEachInvoicesShipVia()
+        Dim wb = Run(Function(m) m.MnuRptItemShip2, "OptSortShipVia")
+        ' Item invoice 00000003 is shipped by Courier (its ShippingMethod).
+        Assert.Equal("Courier", wb.RowOf("00000003").Last())
+    End Sub
+
+    <Fact>
     Public Sub SalesByJobListsTheJobsInvoices()
         Dim wb = Run(Function(m) m.MnuRptSalesJob, "OptSummary,Open")
         ' Job J100: professional invoice 00000006, 2,875 incl GST, unpaid.
@@ -131,6 +138,13 @@ Public Class SalesReportTests
     Public Sub SalesByLocationListsEachInvoiceLine()
         Dim wb = Run(Function(m) m.MnuRptSalesLocn, "OptDetail,OptSortLocation")
         Assert.Equal({3D, 40D, 95D, 3800D, 2000D, 1800D}, Figures(wb, "00000003"))
+    End Sub
+
+    <Fact>
+    Public Sub SalesByLocationPutsEachLineUnderItsLocation()
+        Dim wb = Run(Function(m) m.MnuRptSalesLocn, "OptDetail,OptSortLocation")
+        ' The first location, MAIN: every item line of invoices 1-3 (4,750) but invoice 2's KIT-1 (160) sold at SHOP.
+        Assert.Equal({57D, 67.5D, 4590D}, Figures(wb, "Location Totals").Take(3))
     End Sub
 
     <Fact>
@@ -212,6 +226,24 @@ Public Class SalesReportTests
     Public Sub SalesSummaryGivesEachInvoicesTotals()
         Dim wb = Run(Function(m) m.MnuRptSalesSummary)
         Assert.Equal({1D, 610D, 91.5D, 701.5D}, Figures(wb, "00000001"))
+    End Sub
+
+    <Fact>
+    Public Sub SalesSummaryTotalsAddTheInvoiceRows()
+        Dim wb = Run(Function(m) m.MnuRptSalesSummary, "OptItem,OptInv,SrtDate,ChkClosed")
+        ' Item invoices 1-3 as their rows show them: 610 (590 of lines and 20 freight), 360 (two locations), 3,800.
+        Assert.Equal({4770D, 145.5D, 4915.5D}, Figures(wb, "3 items sorted by Date").Take(3))
+    End Sub
+
+    <Fact>
+    Public Sub SalesDetailsNotReadAgainKeepsItsTotals()
+        Const ticks = "OptAll,OptInv,SrtDate,ChkClosed"
+        Dim first = Run(Function(m) m.MnuRptSalesDetails, ticks)
+        ' Answering No to "read all transactions again?" reports the lines just read, as they are.
+        Dim no = Answers(ticks)
+        no("MessageBoxForm") = Sub(m) CType(If(m.Controls.Cast(Of Control).FirstOrDefault(Function(c) c.Text = "No"), m.Controls(0)), Button).PerformClick()
+        Dim again = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptSalesDetails.PerformClick(), no)
+        Assert.Equal(Figures(first, "12 items sorted by Date"), Figures(again, "12 items sorted by Date"))
     End Sub
 
     <Fact>
