@@ -34,7 +34,7 @@ Friend Class UserReports
 				UserList.Items.Add(New DataTransfer.CLstItem(UserIDName(I), I))
 			Next I
 			Try
-				UserList.Text = CType(UserList.Items(0), String)
+				UserList.Text = UserList.Items(0).ToString
 			Catch ex As Exception
 				UserList.Text = ""
 			End Try
@@ -95,7 +95,7 @@ Friend Class UserReports
 			For I = 1 To TotUserSub
 				UserList.Items.Add(New DataTransfer.CLstItem(UserIDName(I), I))
 			Next I
-			UserList.Text = CType(UserList.Items(0), String)
+			UserList.Text = UserList.Items(0).ToString
 			UserSub = 1
 		End If
 		
@@ -189,10 +189,6 @@ Friend Class UserReports
 			UserIDName(1) = "Administrator"
 			TotUserSub = 1
 			UserSub = 1
-			For I = 0 To LstReports.Items.Count - 1
-				LstReports.SetItemChecked(I, True)
-			Next I
-			LstReports.Refresh()
 		End If
 		
 		If TotUserSub > 0 Then
@@ -200,11 +196,19 @@ Friend Class UserReports
 				UserList.Items.Add(New DataTransfer.CLstItem(UserIDName(I), I))
 			Next I
 			Try
-				UserList.Text = CType(UserList.Items(0), String)
+				UserList.Text = UserList.Items(0).ToString
 			Catch ex As Exception
 				UserList.Text = ""
 			End Try
 			UserSub = 1
+		End If
+		' Selecting the user above shows its stored reports: the Administrator created on first use has
+		' none yet, so every report is checked after it.
+		If UserIDReport(1) = "" Then
+			For I = 0 To LstReports.Items.Count - 1
+				LstReports.SetItemChecked(I, True)
+			Next I
+			LstReports.Refresh()
 		End If
 		
 		If UserSub > 1 Then DisplayReports(UserSub)

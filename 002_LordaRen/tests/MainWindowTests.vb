@@ -155,6 +155,24 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub UserAccessControlOkSavesTheShownUsersReports()
+        ' OK on the form as it opens (issue 29): the access file beside the program gets the user
+        ' the form shows, Administrator, with the reports ticked for that user.
+        Dim access = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SKUserAccess.txt")
+        Dim shown As String = Nothing
+        Harness.RunDialogJob(Sub()
+                                 Main.MnuUser.PerformClick()
+                                 shown = Harness.Forms.UserReports.UserList.Text
+                                 Harness.Forms.UserReports.Exit_Renamed.PerformClick()
+                             End Sub)
+        Assert.True(IO.File.Exists(access), String.Join(" | ", Harness.Messages))
+        Dim saved = MYOBODBC.Decrypt(IO.File.ReadAllLines(access)(0))
+        IO.File.Delete(access)
+        Assert.Equal("Administrator", shown)
+        Assert.Matches("^Administrator,(\d{3})+$", saved)
+    End Sub
+
+    <Fact>
     Public Sub RegistrationRefusesAWrongKeyAndStaysATrial()
         Dim verdict As String = ""
         Dim messages = Harness.RunDialogJob(Sub() Main.MnuReg.PerformClick(),
