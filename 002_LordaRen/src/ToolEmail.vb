@@ -9,6 +9,7 @@ Module ToolEmail
 
     Dim LstName() As String
     Dim LstAddress() As String
+    Dim TotEmailSub As Short, MaxEmailSub As Short ' the e-mail list's own counters
     Dim EmailsSent As Short
     Dim sAction As String
 
@@ -32,7 +33,7 @@ TryAgain:
         ' EmailTest is zero.
         If EmailTest <> 0 Then SendEmail()
         If Not EmailTest Then
-            For ListSub = 1 To TotListSub
+            For ListSub = 1 To TotEmailSub
                 SendEmail()
                 ' Cancel in the confirmation dialog stops the rest of the batch; No only skips the
                 ' current recipient.
@@ -124,8 +125,8 @@ TryAgain:
         TotColumns = 2
         ReDim ExcelField(TotColumns)
 
-        TotListSub = 0
-        MaxListSub = 0
+        TotEmailSub = 0
+        MaxEmailSub = 0
         ReDim LstName(0)
         ReDim LstAddress(0)
 
@@ -177,17 +178,17 @@ TryAgain:
                     iMsgR = MsgBox(sTxt, MsgBoxStyle.OkOnly, sX)
                     FileOkay = 0
                 End If
-                TotListSub += 1
+                TotEmailSub += 1
 
                 ' The lists grow 300 slots at a time, so the 301st entry resizes them to 600.
-                If TotListSub > MaxListSub Then
-                    MaxListSub = MaxListSub + 300
-                    ReDim Preserve LstName(MaxListSub)
-                    ReDim Preserve LstAddress(MaxListSub)
+                If TotEmailSub > MaxEmailSub Then
+                    MaxEmailSub = MaxEmailSub + 300
+                    ReDim Preserve LstName(MaxEmailSub)
+                    ReDim Preserve LstAddress(MaxEmailSub)
                 End If
 
-                LstName(TotListSub) = ExcelField(1)
-                LstAddress(TotListSub) = ExcelField(2)
+                LstName(TotEmailSub) = ExcelField(1)
+                LstAddress(TotEmailSub) = ExcelField(2)
 
             Else
                 ' Heading matches are counted across rows, and rows before the count reaches two

@@ -148,6 +148,39 @@ Public Class ToolsTests
         Assert.Contains("Number of Emails sent in this batch = 2", Harness.Messages)
     End Sub
 
+    ' Email Customers sent to everyone without asking; choose picks the source. Returns the mails.
+    Private Shared Function EmailCustomers(outbox As String, choose As Action(Of FilterEmail)) As List(Of String)
+        Environment.SetEnvironmentVariable("STANDIN_OUTBOX", Path.Combine(Harness.OutputFolder, outbox))
+        Harness.RunDialogJob(Sub()
+                                 Refused("EMAIL")
+                                 SendEmails("EMAIL")
+                             End Sub, New Dictionary(Of String, Action(Of Form)) From {
+                                 {"FilterEmail", Sub(f)
+                                                     Dim m = CType(f, FilterEmail)
+                                                     m.OptAll.Checked = True : m.TxtSubject.Text = "Price list" : m.TxtBody.Text = "New prices"
+                                                     choose(m)
+                                                     Harness.Click(f, "Exit_Renamed")
+                                                 End Sub}})
+        Environment.SetEnvironmentVariable("STANDIN_OUTBOX", Nothing)
+        Return Directory.GetFiles(Path.Combine(Harness.OutputFolder, outbox)).Select(Function(x) File.ReadAllText(x)).ToList()
+    End Function
+
+    <Fact>
+    Public Sub EmailCustomersLeavesTheCustomListsForValidateImportFile()
+        ' After mails to a two-address list file, Validate Import File still reads the customers
+        ' (their custom lists) and reports the unknown customer.
+        Directory.CreateDirectory(Harness.OutputFolder)
+        File.WriteAllText(Path.Combine(Harness.OutputFolder, "emails2.csv"), "[Sheet1]" & vbLf & "Email Name,Email Address" & vbLf &
+                          "Harbour Cafe Ltd,accounts@harbourcafe.co.nz" & vbLf & "Sydney Imports Pty Ltd,orders@sydneyimports.com.au" & vbLf)
+        Dim mails = EmailCustomers("outbox-list", Sub(m)
+                                                      m.OptExcel.Checked = True : m.OptCustNone.Checked = True
+                                                      EmailListPath = Harness.OutputFolder & "/" : EmailListFile = "emails2.csv"
+                                                  End Sub)
+        Assert.Equal(2, mails.Count)
+        Dim wb = Harness.RunJob(Sub() VerifyFile("VAL"), Verify("Nobody,13/05/2025,4-1000" & vbCrLf))
+        Assert.Equal({"Record 2", "", "Customer not in MYOB", "NOBODY", ""}, wb.RowOf("NOBODY"))
+    End Sub
+
     Private Shared Function Verify(lines As String) As Dictionary(Of String, Action(Of Form))
         Directory.CreateDirectory(Harness.OutputFolder)
         File.WriteAllText(Path.Combine(Harness.OutputFolder, "import.txt"), "Last Name,Date,Account No." & vbCrLf & lines)
