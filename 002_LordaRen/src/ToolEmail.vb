@@ -28,6 +28,14 @@ TryAgain:
         If EmailSource = "E" Then
             ReadEmailList()
             If Not FileOkay Then Exit Sub
+        ElseIf EmailSource = "C" Then
+            ' The customers' cards, of the customer list chosen, make the e-mail list.
+            ReadMainCards(TotMainCrdSub)
+            TotEmailSub = 0 : ReDim LstName(TotMainCrdSub) : ReDim LstAddress(TotMainCrdSub)
+            For CustSub = 1 To TotMainCrdSub
+                If SelectedCustListID > 0 AndAlso Choose(SelectedCustList, MainCrdList1Text(CustSub), MainCrdList2Text(CustSub), MainCrdList3Text(CustSub)) <> SelectedCustListText Then Continue For
+                TotEmailSub += 1 : LstName(TotEmailSub) = MainCrdName(CustSub) : LstAddress(TotEmailSub) = MainCrdEmail(CustSub)
+            Next
         End If
         ' A nonzero EmailTest sends one copy to the user's own address; the batch loop runs when
         ' EmailTest is zero.

@@ -166,6 +166,19 @@ Public Class ToolsTests
     End Function
 
     <Fact>
+    Public Sub EmailCustomersFromCustomerCardsSendsToTheChosenList()
+        ' Customer cards of customer list 1 (Region) "South": only Jane Smith's card, whose address
+        ' in the sample file is jane.smith@example.co.nz. The lists are loaded as a customer report's
+        ' dialog before would have.
+        Harness.OnUi(Sub() GetCustomLists(AllEntries, sListType, TotListSub, MaxListSub))
+        Dim mails = EmailCustomers("outbox-cards", Sub(m)
+                                                       m.OptCust.Checked = True : m.OptCust1.Checked = True
+                                                       Pick(m.CmbCustList1, "South")
+                                                   End Sub)
+        Assert.StartsWith("To: jane.smith@example.co.nz", mails.Single())
+    End Sub
+
+    <Fact>
     Public Sub EmailCustomersLeavesTheCustomListsForValidateImportFile()
         ' After mails to a two-address list file, Validate Import File still reads the customers
         ' (their custom lists) and reports the unknown customer.
