@@ -325,7 +325,7 @@ NextPass:
                 If UseFormPrice <> 0 Then
                     XPrice = XLPrice(OrderSub)
                 Else
-                    XPrice = DataTransfer.InvItemSellPriceExcl(ItemSub)
+                    XPrice = DataTransfer.InvItemBuyPrice(ItemSub)
                     If GSTInclusiveSetting = True Then
                         XPrice = DataTransfer.InvItemSellPriceIncl(ItemSub)
                     End If

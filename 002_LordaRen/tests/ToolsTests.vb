@@ -370,6 +370,28 @@ Public Class ToolsTests
     End Sub
 
     <Fact>
+    Public Sub CreatePurchaseOrdersUsesTheLastPurchasePrice()
+        ' "Use Last Price": WIDGET-A's last purchase price in the sample file is 20 (it sells at 40),
+        ' so the 10 on the order form cost 200.
+        Dim wb = Harness.RunJob(Sub()
+                                    Refused("PORDEXL")
+                                    CreatePurchaseOrders("PORDEXL")
+                                End Sub, New Dictionary(Of String, Action(Of Form)) From {
+                                    {"FilterPurchOrders", Sub(f)
+                                                              Dim m = CType(f, FilterPurchOrders)
+                                                              If StepFlag = 1 Then
+                                                                  SupplOrderPath = DataFolder : SupplOrderFile = "purchase-order.csv"
+                                                              Else
+                                                                  Pick(m.CmbSuppl, "Acme Wholesale Ltd")
+                                                                  m.TxtDate.Text = "30/06/2027" : m.TxtOrderNo.Text = "00000092" : m.TxtSupplNo.Text = "ACME-78"
+                                                                  m.OptLastPrice.Checked = True : m.OptPreview.Checked = True
+                                                              End If
+                                                              m.Exit_Renamed.PerformClick()
+                                                          End Sub}})
+        Assert.Equal({"WIDGET-A", "Widget Standard", "10", "20", "200"}, wb.RowOf("WIDGET-A").Skip(1).Take(5))
+    End Sub
+
+    <Fact>
     Public Sub CreateSaleOrdersPostsTheOrder()
         Dim wb = Harness.RunJob(Sub()
                                     Refused("SORDEXL")
