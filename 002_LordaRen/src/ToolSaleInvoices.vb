@@ -552,8 +552,7 @@ Module ToolSaleInvoices
 
             GTAmount += AmtV
             GTTotal += TotV
-            ' GTGSTAmt is the running GST on the grand total. PrintTotals prints it under every
-            ' total, subtotals included.
+            ' GTGSTAmt is the running GST on the grand total.
             GTGSTAmt = GTTotal - GTAmount
 
             sLastCustName = sCrtCustName
@@ -660,7 +659,7 @@ Module ToolSaleInvoices
         XLWS.Cells(XLRow, AmountCol).Value = CStr((AmtV))
         XLRow = XLRow + 1
         XLWS.Cells(XLRow, "A").Value = "Plus GST"
-        XLWS.Cells(XLRow, AmountCol).Value = CStr((GTGSTAmt))
+        XLWS.Cells(XLRow, AmountCol).Value = CStr((TotV - AmtV))
         XLWS.Range(XLWS.Cells(XLRow, AmountCol), XLWS.Cells(XLRow, sRightCol)).Borders(XlBordersIndex.xlEdgeBottom).LineStyle = XlLineStyle.xlContinuous
         XLRow = XLRow + 1
         If sTotalType = "GT" Then

@@ -444,4 +444,29 @@ Public Class ToolsTests
         Assert.Equal({"3", "95", "285"}, {line.ShipQuantity.ToString("0.##"), line.UnitPrice.ToString("0.##"), line.Total.ToString("0.##")})
         Assert.Equal("d8fc10a6-48ca-5eef-8d48-6af1dfc1513e", line.Item.UID.ToString()) ' WIDGET-B
     End Sub
+
+    <Fact>
+    Public Sub CreateSaleInvoicesGivesEachCustomerItsOwnGst()
+        ' Two customers in one file, previewed: Harbour Cafe's line has 12.00 GST, Jane Smith's
+        ' 42.75; each customer's "Plus GST" is its own, the grand total's 54.75.
+        File.WriteAllText(Path.Combine(Harness.OutputFolder, "two-invoices.txt"), "Invoice No.,Date,Customer PO,Card ID,Item Number,Job,Rep,Category,Quantity,Price,GST Amount,Total" & vbCrLf &
+                          "00000093,30/06/2027,PO-78,CUS001,WIDGET-A,J100,EMP001,Widgets,2,40.00,12.00,92.00" & vbCrLf &
+                          "00000094,30/06/2027,PO-79,CUS002,WIDGET-B,J200,EMP001,Deluxe widgets,3,95.00,42.75,327.75" & vbCrLf)
+        Dim wb = Harness.RunJob(Sub()
+                                    Refused("SALETXT")
+                                    CreateSaleInvoices("SALETXT")
+                                End Sub, New Dictionary(Of String, Action(Of Form)) From {
+                                    {"FilterSALECreate", Sub(f)
+                                                             Dim m = CType(f, FilterSALECreate)
+                                                             If StepFlag = 1 Then
+                                                                 m.OptCSV.Checked = True
+                                                                 CustSalesPath = Harness.OutputFolder & "/" : CustSalesFile = "two-invoices.txt"
+                                                             Else
+                                                                 m.OptPreview.Checked = True
+                                                             End If
+                                                             m.Exit_Renamed.PerformClick()
+                                                         End Sub}})
+        Dim gst = wb.Sheets.First().Value.Where(Function(r) r(0) = "Plus GST").Select(Function(r) wb.NumbersIn(r).Single())
+        Assert.Equal({12D, 42.75D, 54.75D}, gst)
+    End Sub
 End Class
