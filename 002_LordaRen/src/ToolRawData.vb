@@ -885,6 +885,7 @@ Stop11:
             If ReportFormat = "MTR" Then Okay = True
 
             If ReportFormat = "GLT" Then
+                sCardName = "" ' rows of the other sources have no card name
                 ' Customer-side sources take the card name from the main card list.
                 If ArySrc(ArySub) = "MR" Or Left(ArySrc(ArySub), 2) = "SJ" Then
 

@@ -123,6 +123,14 @@ Public Class ToolsTests
     End Sub
 
     <Fact>
+    Public Sub RawDataDoesNotCarryACardNameToTheNextRow()
+        ' On Trade Debtors, customer payment CR000004 (Sydney Imports) comes right after Jane
+        ' Smith's invoice 00000011: the payment's row names no card, not hers.
+        Dim wb = RawDataWorkbook()
+        Assert.Equal("", wb.Sheets.First().Value.First(Function(r) r.Contains("CR000004") AndAlso r(5) = "1-1300")(18))
+    End Sub
+
+    <Fact>
     Public Sub EmailCustomersSendsAMailToEach()
         Dim outbox = Path.Combine(Harness.OutputFolder, "outbox-email")
         Directory.CreateDirectory(Harness.OutputFolder)
