@@ -522,6 +522,7 @@ Bypass:
             sX = "No problems were found in the Import file" & vbNewLine
             sX += " " & vbNewLine
             N = MsgBox(sX, vbOKOnly, "No Problems")
+            PrintToFile = 0 ' no workbook was opened, so MainWrapup has none to save
         Else
             ' This is reached when only the comma-format error set ProblemFound, and the report is
             ' skipped.

@@ -225,6 +225,20 @@ Public Class ToolsTests
         Assert.Equal({"Record 3", "", "Customer not in MYOB", "NOBODY", ""}, wb.RowOf("NOBODY"))
         Assert.Equal({"Record 3", "", "Account Code not in MYOB", "4-9999", ""}, wb.RowOf("4-9999"))
     End Sub
+
+    <Fact>
+    Public Sub ValidateImportFileSavesNoWorkbookForAGoodFile()
+        ' A good file after a bad one: the last message says no problems were found, and no
+        ' workbook is saved (the bad file's report, left open, was saved again; on a first run the
+        ' save failed with "Object variable ... not set").
+        Harness.RunJob(Sub() VerifyFile("VAL"), Verify("Nobody,13/05/2025,4-1000" & vbCrLf))
+        File.Delete(Path.Combine(Harness.OutputFolder, OutputFileName))
+        Dim files = Directory.GetFiles(Harness.OutputFolder)
+        Dim messages = Harness.RunDialogJob(Sub() VerifyFile("VAL"), Verify("Smith,12/05/2025,4-1000" & vbCrLf))
+        Assert.Equal("No problems were found in the Import file", messages.Last().Trim())
+        Assert.Equal(files, Directory.GetFiles(Harness.OutputFolder))
+    End Sub
+
     <Fact>
     Public Sub ConvertForeignValuesUsesTodaysRate()
         Dim shown As New List(Of Decimal) ' each converted 100 and its rate
