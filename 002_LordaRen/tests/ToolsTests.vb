@@ -123,6 +123,14 @@ Public Class ToolsTests
     End Sub
 
     <Fact>
+    Public Sub RawDataDoesNotCarryACardNameToTheNextRow()
+        ' On Trade Debtors, customer payment CR000004 (Sydney Imports) comes right after Jane
+        ' Smith's invoice 00000011: the payment's row names no card, not hers.
+        Dim wb = RawDataWorkbook()
+        Assert.Equal("", wb.Sheets.First().Value.First(Function(r) r.Contains("CR000004") AndAlso r(5) = "1-1300")(18))
+    End Sub
+
+    <Fact>
     Public Sub EmailCustomersSendsAMailToEach()
         Dim outbox = Path.Combine(Harness.OutputFolder, "outbox-email")
         Directory.CreateDirectory(Harness.OutputFolder)
@@ -148,6 +156,52 @@ Public Class ToolsTests
         Assert.Contains("Number of Emails sent in this batch = 2", Harness.Messages)
     End Sub
 
+    ' Email Customers sent to everyone without asking; choose picks the source. Returns the mails.
+    Private Shared Function EmailCustomers(outbox As String, choose As Action(Of FilterEmail)) As List(Of String)
+        Environment.SetEnvironmentVariable("STANDIN_OUTBOX", Path.Combine(Harness.OutputFolder, outbox))
+        Harness.RunDialogJob(Sub()
+                                 Refused("EMAIL")
+                                 SendEmails("EMAIL")
+                             End Sub, New Dictionary(Of String, Action(Of Form)) From {
+                                 {"FilterEmail", Sub(f)
+                                                     Dim m = CType(f, FilterEmail)
+                                                     m.OptAll.Checked = True : m.TxtSubject.Text = "Price list" : m.TxtBody.Text = "New prices"
+                                                     choose(m)
+                                                     Harness.Click(f, "Exit_Renamed")
+                                                 End Sub}})
+        Environment.SetEnvironmentVariable("STANDIN_OUTBOX", Nothing)
+        Return Directory.GetFiles(Path.Combine(Harness.OutputFolder, outbox)).Select(Function(x) File.ReadAllText(x)).ToList()
+    End Function
+
+    <Fact>
+    Public Sub EmailCustomersFromCustomerCardsSendsToTheChosenList()
+        ' Customer cards of customer list 1 (Region) "South": only Jane Smith's card, whose address
+        ' in the sample file is jane.smith@example.co.nz. The lists are loaded as a customer report's
+        ' dialog before would have.
+        Harness.OnUi(Sub() GetCustomLists(AllEntries, sListType, TotListSub, MaxListSub))
+        Dim mails = EmailCustomers("outbox-cards", Sub(m)
+                                                       m.OptCust.Checked = True : m.OptCust1.Checked = True
+                                                       Pick(m.CmbCustList1, "South")
+                                                   End Sub)
+        Assert.StartsWith("To: jane.smith@example.co.nz", mails.Single())
+    End Sub
+
+    <Fact>
+    Public Sub EmailCustomersLeavesTheCustomListsForValidateImportFile()
+        ' After mails to a two-address list file, Validate Import File still reads the customers
+        ' (their custom lists) and reports the unknown customer.
+        Directory.CreateDirectory(Harness.OutputFolder)
+        File.WriteAllText(Path.Combine(Harness.OutputFolder, "emails2.csv"), "[Sheet1]" & vbLf & "Email Name,Email Address" & vbLf &
+                          "Harbour Cafe Ltd,accounts@harbourcafe.co.nz" & vbLf & "Sydney Imports Pty Ltd,orders@sydneyimports.com.au" & vbLf)
+        Dim mails = EmailCustomers("outbox-list", Sub(m)
+                                                      m.OptExcel.Checked = True : m.OptCustNone.Checked = True
+                                                      EmailListPath = Harness.OutputFolder & "/" : EmailListFile = "emails2.csv"
+                                                  End Sub)
+        Assert.Equal(2, mails.Count)
+        Dim wb = Harness.RunJob(Sub() VerifyFile("VAL"), Verify("Nobody,13/05/2025,4-1000" & vbCrLf))
+        Assert.Equal({"Record 2", "", "Customer not in MYOB", "NOBODY", ""}, wb.RowOf("NOBODY"))
+    End Sub
+
     Private Shared Function Verify(lines As String) As Dictionary(Of String, Action(Of Form))
         Directory.CreateDirectory(Harness.OutputFolder)
         File.WriteAllText(Path.Combine(Harness.OutputFolder, "import.txt"), "Last Name,Date,Account No." & vbCrLf & lines)
@@ -171,6 +225,20 @@ Public Class ToolsTests
         Assert.Equal({"Record 3", "", "Customer not in MYOB", "NOBODY", ""}, wb.RowOf("NOBODY"))
         Assert.Equal({"Record 3", "", "Account Code not in MYOB", "4-9999", ""}, wb.RowOf("4-9999"))
     End Sub
+
+    <Fact>
+    Public Sub ValidateImportFileSavesNoWorkbookForAGoodFile()
+        ' A good file after a bad one: the last message says no problems were found, and no
+        ' workbook is saved (the bad file's report, left open, was saved again; on a first run the
+        ' save failed with "Object variable ... not set").
+        Harness.RunJob(Sub() VerifyFile("VAL"), Verify("Nobody,13/05/2025,4-1000" & vbCrLf))
+        File.Delete(Path.Combine(Harness.OutputFolder, OutputFileName))
+        Dim files = Directory.GetFiles(Harness.OutputFolder)
+        Dim messages = Harness.RunDialogJob(Sub() VerifyFile("VAL"), Verify("Smith,12/05/2025,4-1000" & vbCrLf))
+        Assert.Equal("No problems were found in the Import file", messages.Last().Trim())
+        Assert.Equal(files, Directory.GetFiles(Harness.OutputFolder))
+    End Sub
+
     <Fact>
     Public Sub ConvertForeignValuesUsesTodaysRate()
         Dim shown As New List(Of Decimal) ' each converted 100 and its rate
@@ -324,6 +392,28 @@ Public Class ToolsTests
     End Sub
 
     <Fact>
+    Public Sub CreatePurchaseOrdersUsesTheLastPurchasePrice()
+        ' "Use Last Price": WIDGET-A's last purchase price in the sample file is 20 (it sells at 40),
+        ' so the 10 on the order form cost 200.
+        Dim wb = Harness.RunJob(Sub()
+                                    Refused("PORDEXL")
+                                    CreatePurchaseOrders("PORDEXL")
+                                End Sub, New Dictionary(Of String, Action(Of Form)) From {
+                                    {"FilterPurchOrders", Sub(f)
+                                                              Dim m = CType(f, FilterPurchOrders)
+                                                              If StepFlag = 1 Then
+                                                                  SupplOrderPath = DataFolder : SupplOrderFile = "purchase-order.csv"
+                                                              Else
+                                                                  Pick(m.CmbSuppl, "Acme Wholesale Ltd")
+                                                                  m.TxtDate.Text = "30/06/2027" : m.TxtOrderNo.Text = "00000092" : m.TxtSupplNo.Text = "ACME-78"
+                                                                  m.OptLastPrice.Checked = True : m.OptPreview.Checked = True
+                                                              End If
+                                                              m.Exit_Renamed.PerformClick()
+                                                          End Sub}})
+        Assert.Equal({"WIDGET-A", "Widget Standard", "10", "20", "200"}, wb.RowOf("WIDGET-A").Skip(1).Take(5))
+    End Sub
+
+    <Fact>
     Public Sub CreateSaleOrdersPostsTheOrder()
         Dim wb = Harness.RunJob(Sub()
                                     Refused("SORDEXL")
@@ -375,5 +465,30 @@ Public Class ToolsTests
         Dim line = inv.Lines.Single()
         Assert.Equal({"3", "95", "285"}, {line.ShipQuantity.ToString("0.##"), line.UnitPrice.ToString("0.##"), line.Total.ToString("0.##")})
         Assert.Equal("d8fc10a6-48ca-5eef-8d48-6af1dfc1513e", line.Item.UID.ToString()) ' WIDGET-B
+    End Sub
+
+    <Fact>
+    Public Sub CreateSaleInvoicesGivesEachCustomerItsOwnGst()
+        ' Two customers in one file, previewed: Harbour Cafe's line has 12.00 GST, Jane Smith's
+        ' 42.75; each customer's "Plus GST" is its own, the grand total's 54.75.
+        File.WriteAllText(Path.Combine(Harness.OutputFolder, "two-invoices.txt"), "Invoice No.,Date,Customer PO,Card ID,Item Number,Job,Rep,Category,Quantity,Price,GST Amount,Total" & vbCrLf &
+                          "00000093,30/06/2027,PO-78,CUS001,WIDGET-A,J100,EMP001,Widgets,2,40.00,12.00,92.00" & vbCrLf &
+                          "00000094,30/06/2027,PO-79,CUS002,WIDGET-B,J200,EMP001,Deluxe widgets,3,95.00,42.75,327.75" & vbCrLf)
+        Dim wb = Harness.RunJob(Sub()
+                                    Refused("SALETXT")
+                                    CreateSaleInvoices("SALETXT")
+                                End Sub, New Dictionary(Of String, Action(Of Form)) From {
+                                    {"FilterSALECreate", Sub(f)
+                                                             Dim m = CType(f, FilterSALECreate)
+                                                             If StepFlag = 1 Then
+                                                                 m.OptCSV.Checked = True
+                                                                 CustSalesPath = Harness.OutputFolder & "/" : CustSalesFile = "two-invoices.txt"
+                                                             Else
+                                                                 m.OptPreview.Checked = True
+                                                             End If
+                                                             m.Exit_Renamed.PerformClick()
+                                                         End Sub}})
+        Dim gst = wb.Sheets.First().Value.Where(Function(r) r(0) = "Plus GST").Select(Function(r) wb.NumbersIn(r).Single())
+        Assert.Equal({12D, 42.75D, 54.75D}, gst)
     End Sub
 End Class
