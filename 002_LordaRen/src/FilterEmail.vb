@@ -50,6 +50,8 @@ Public Class FilterEmail
             LblAttach.Text = AttachmentFile
         End If
 
+        sListType = "C" : AllEntries = 0
+        GetCustomLists(AllEntries, sListType, TotListSub, MaxListSub)
         FillCustLists()
 
 

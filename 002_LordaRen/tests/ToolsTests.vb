@@ -176,9 +176,7 @@ Public Class ToolsTests
     <Fact>
     Public Sub EmailCustomersFromCustomerCardsSendsToTheChosenList()
         ' Customer cards of customer list 1 (Region) "South": only Jane Smith's card, whose address
-        ' in the sample file is jane.smith@example.co.nz. The lists are loaded as a customer report's
-        ' dialog before would have.
-        Harness.OnUi(Sub() GetCustomLists(AllEntries, sListType, TotListSub, MaxListSub))
+        ' in the sample file is jane.smith@example.co.nz.
         Dim mails = EmailCustomers("outbox-cards", Sub(m)
                                                        m.OptCust.Checked = True : m.OptCust1.Checked = True
                                                        Pick(m.CmbCustList1, "South")
