@@ -263,8 +263,17 @@ TryAgain:
             End If
 
             ' Preserve keeps the rows already loaded while the arrays are sized to MaxLocnItemSub.
+            ' One entry for each location and item with stock or orders there, as Inventory
+            ' Locations works them out from the lines that name a location.
             If SortByLocation Then
+                If Not ReadLocnQuantities(Date.Today.ToString("yyyyMMdd")) Then Call MainWrapup() : Exit Sub
+                For LocnSub = 1 To TotLocnSub
+                    For ItemSub& = 1 To TotItemSub&
+                        If LcnQty(LocnSub, ItemSub&) <> 0 Or LcnSold(LocnSub, ItemSub&) <> 0 Or LcnBought(LocnSub, ItemSub&) <> 0 Then MaxLocnItemSub += 1S
+                    Next ItemSub&
+                Next LocnSub
                 'Need to redim the arrays that handle this data
+                ReDim Preserve LocnLocnIDent$(0 To MaxLocnItemSub)
                 ReDim Preserve LocnItemCode$(0 To MaxLocnItemSub)
                 ReDim Preserve LocnLocnSub(0 To MaxLocnItemSub)
                 ReDim Preserve LocnItemSub(0 To MaxLocnItemSub)
@@ -273,6 +282,16 @@ TryAgain:
                 ReDim Preserve LocnSalesAmt@(0 To MaxLocnItemSub)
                 ReDim Preserve LocnSellOrders!(0 To MaxLocnItemSub)
                 ReDim Preserve LocnBuyOrders!(0 To MaxLocnItemSub)
+                TotLocnItemSub = 0
+                For LocnSub = 1 To TotLocnSub
+                    For ItemSub& = 1 To TotItemSub&
+                        If LcnQty(LocnSub, ItemSub&) = 0 And LcnSold(LocnSub, ItemSub&) = 0 And LcnBought(LocnSub, ItemSub&) = 0 Then Continue For
+                        TotLocnItemSub += 1S : LocnLocnSub(TotLocnItemSub) = LocnSub : LocnItemSub(TotLocnItemSub) = ItemSub&
+                        LocnLocnIDent$(TotLocnItemSub) = Locn_Code$(LocnSub) : LocnItemCode$(TotLocnItemSub) = InvItemCode$(ItemSub&)
+                        LocnQtyOnHand!(TotLocnItemSub) = LcnQty(LocnSub, ItemSub&)
+                        LocnSellOrders!(TotLocnItemSub) = LcnSold(LocnSub, ItemSub&) : LocnBuyOrders!(TotLocnItemSub) = LcnBought(LocnSub, ItemSub&)
+                    Next ItemSub&
+                Next LocnSub
             End If
 
             ' Sales cover 364 days back from the end date. The two arrays share subscripts with
@@ -720,7 +739,7 @@ GotThisSupplier:
             End If
 
             If SortByLocation Then
-                ReDim SortArray$(0 To TotLocnSub)
+                ReDim SortArray$(0 To TotLocnItemSub)
                 SortSub% = 0
                 For CrtSub% = 1 To TotLocnItemSub
                     ItemSub& = LocnItemSub(CrtSub%)
@@ -819,12 +838,12 @@ GotThisSupplier:
                     If SupplSub > 0 Then sCrtSupplier$ = RTrim$(ArySupplName(SupplSub)) Else sCrtSupplier$ = "No Supplier Allocated"
                 End If
                 If SortByLocation Then
-                    ItemSub& = Val(Mid$(SortArray$(SortSub%), SortLen - 4))
-                    CrtSub% = LocnItemSub(ItemSub&)
+                    CrtSub% = Val(Mid$(SortArray$(SortSub%), SortLen - 4))
+                    ItemSub& = LocnItemSub(CrtSub%)
                     CrtOnHandV@ = LocnQtyOnHand!(CrtSub%)
                     CrtSaleOrderQtyV@ = LocnSellOrders!(CrtSub%)
                     CrtPurchOrderQtyV = LocnBuyOrders!(CrtSub%)
-                    sCrtLocnUID$ = Locn_UID$(CrtSub%)
+                    sCrtLocnUID$ = Locn_UID$(LocnLocnSub(CrtSub%))
                     LocnSub = 0
                     For I% = 1 To TotLocnSub
                         If Locn_UID$(I%) = sCrtLocnUID$ Then sCrtGroup$ = Locn_Code$(I%) : sCrtLocation$ = Locn_Name$(I%)

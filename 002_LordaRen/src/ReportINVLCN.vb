@@ -17,8 +17,8 @@ Imports MYOB.AccountRight.SDK.Services.Sale
 ''' </summary>
 Module ReportINVLCN
 
-    ''' <summary>By location (0 is Not Allocated) and item: on hand, on sales orders, on purchase orders.</summary>
-    Private LcnQty(,), LcnSold(,), LcnBought(,) As Decimal
+    ''' <summary>By location (0 is Not Allocated) and item: on hand, on sales orders, on purchase orders; Stock Alert reads them too.</summary>
+    Friend LcnQty(,), LcnSold(,), LcnBought(,) As Decimal
     ''' <summary>By item: the quantity moved after the report date.</summary>
     Private Later() As Decimal
     Private AsAtYMD As String
@@ -61,17 +61,7 @@ Module ReportINVLCN
         AsAtYMD = Mid(sToDate, 7, 4) & If(WinDateFormat = "DMY", Mid(sToDate, 4, 2) & Left(sToDate, 2), Left(sToDate, 2) & Mid(sToDate, 4, 2))
         If ShowMargins And Not ItemsPriceMatrixHasBeenRead Then ReadItemPriceMatrix()
 
-        ReDim LcnQty(TotLocnSub, TotItemSub), LcnSold(TotLocnSub, TotItemSub), LcnBought(TotLocnSub, TotItemSub), Later(TotItemSub)
-        Try
-            ReadLocnLines(New ItemBillService(APIConfig, Nothing, APITokens), "BillQuantity", 1, LcnQty)
-            ReadLocnLines(New ItemInvoiceService(APIConfig, Nothing, APITokens), "ShipQuantity", -1, LcnQty)
-            ReadLocnLines(New InventoryAdjustmentService(APIConfig, Nothing, APITokens), "Quantity", 1, LcnQty)
-            ReadLocnLines(New ItemOrderService(APIConfig, Nothing, APITokens), "ShipQuantity", 1, LcnSold)
-            ReadLocnLines(New ItemPurchaseOrderService(APIConfig, Nothing, APITokens), "BillQuantity", 1, LcnBought)
-        Catch ex As Exception
-            MessageBox.Show("Error while reading Inventory: " & vbNewLine & InterpretMYOBException(ex), "An Error has occured ")
-            MainWrapup() : Exit Sub
-        End Try
+        If Not ReadLocnQuantities(AsAtYMD) Then MainWrapup() : Exit Sub
 
         ' Rows of the chosen items and location, sorted by location then item, or item then location.
         ReDim RowLocn((TotLocnSub + 1) * TotItemSub), RowItem((TotLocnSub + 1) * TotItemSub), SortArray((TotLocnSub + 1) * TotItemSub)
@@ -171,6 +161,23 @@ Module ReportINVLCN
         End If
         MainWrapup()
     End Sub
+
+    ''' <summary>Fills LcnQty, LcnSold and LcnBought as at AsAt (yyyyMMdd); False after a read error.</summary>
+    Friend Function ReadLocnQuantities(AsAt As String) As Boolean
+        AsAtYMD = AsAt
+        ReDim LcnQty(TotLocnSub, TotItemSub), LcnSold(TotLocnSub, TotItemSub), LcnBought(TotLocnSub, TotItemSub), Later(TotItemSub)
+        Try
+            ReadLocnLines(New ItemBillService(APIConfig, Nothing, APITokens), "BillQuantity", 1, LcnQty)
+            ReadLocnLines(New ItemInvoiceService(APIConfig, Nothing, APITokens), "ShipQuantity", -1, LcnQty)
+            ReadLocnLines(New InventoryAdjustmentService(APIConfig, Nothing, APITokens), "Quantity", 1, LcnQty)
+            ReadLocnLines(New ItemOrderService(APIConfig, Nothing, APITokens), "ShipQuantity", 1, LcnSold)
+            ReadLocnLines(New ItemPurchaseOrderService(APIConfig, Nothing, APITokens), "BillQuantity", 1, LcnBought)
+        Catch ex As Exception
+            MessageBox.Show("Error while reading Inventory: " & vbNewLine & InterpretMYOBException(ex), "An Error has occured ")
+            Return False
+        End Try
+        Return True
+    End Function
 
     ''' <summary>
     ''' Reads every record of one kind and adds each line's quantity, times Sign, to its location

@@ -205,6 +205,21 @@ Public Class InventoryTests
         Assert.Contains("No Items found matching your selection", messages)
     End Sub
 
+    <Fact>
+    Public Sub StockAlertByLocationListsEachLocationsStock()
+        ' Sorted by location: each location's figures as Inventory Locations shows them; WIDGET-A
+        ' at Main Warehouse 58 on hand, 4 committed, 30 on order, 84 available; Shop Floor holds
+        ' the 5 WIDGET-B moved there. Nothing filled the location rows: "No entries found".
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptInvStkAlert, "FilterINVALT", Sub(f)
+                                                                                 CType(f, FilterINVALT).OptSortLocn.Checked = True
+                                                                                 CType(f, FilterINVALT).OptAll.Checked = True
+                                                                             End Sub)
+        Assert.Equal({58D, 4D, 30D, 84D}, wb.NumbersIn(wb.RowOf("WIDGET-A")).Take(4))
+        Dim rows = wb.Sheets.Values.First()
+        Dim shop = rows.FindIndex(Function(r) r(0) = "Location:  Shop Floor  (SHOP)")
+        Assert.Equal(5D, wb.NumbersIn(rows.Skip(shop).First(Function(r) r(0) = "WIDGET-B"))(0))
+    End Sub
+
     ' Ticks the broker bill, and of the import bills all but 00000001.
     Private Shared ReadOnly LandedCostBills As Action(Of Form) =
         Sub(f)
