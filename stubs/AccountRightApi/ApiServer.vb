@@ -140,6 +140,8 @@ Public Class ApiServer
                 list = Records(cf, parent)
                 route = parent
             End If
+            ' A route the company files serve answers an empty list in a file that has no records for it.
+            If list Is Nothing AndAlso files.Any(Function(c) Records(c, route) IsNot Nothing) Then list = New List(Of JToken)
             If list Is Nothing Then Reply(ctx, 404, Errors("NotFound", "Resource not found", route, 404)) : Return
         End If
 
