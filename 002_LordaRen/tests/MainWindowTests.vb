@@ -134,6 +134,35 @@ Public Class MainWindowTests
         Assert.Equal("Version " & GetType(Main_Form).Assembly.GetName().Version.ToString(), title)
     End Sub
 
+    ' File > Open of the second company file (Subsidiary Services Ltd): its routes with no records
+    ' (locations, custom lists) read as empty lists, and Company Information shows its own company
+    ' record (stand-in data/sample2/Company.json). The sample file is opened again afterwards.
+    <Fact>
+    Public Sub OpeningTheSecondFileShowsNoErrorAndItsCompanyDetails()
+        Dim details As String = ""
+        Try
+            Dim messages = Harness.RunDialogJob(Sub()
+                                                    Main.MnuFileOpen.PerformClick()
+                                                    Main.MnuCompInfo.PerformClick()
+                                                End Sub,
+                                                New Dictionary(Of String, Action(Of Form)) From {
+                                                    {"DataSource", Sub(f)
+                                                                       Dim ds = CType(f, DataSource)
+                                                                       ds.LstFiles.SelectedIndex = 1
+                                                                       ds.APIUserPW.Text = ""
+                                                                       ds.Exit_Renamed.PerformClick()
+                                                                   End Sub},
+                                                    {"CompanyInfo", Sub(f)
+                                                                        details = CType(f, CompanyInfo).TxtDetails.Text
+                                                                        f.Close()
+                                                                    End Sub}})
+            Assert.Empty(messages)
+            Assert.Contains("Subsidiary Services Ltd" & vbCrLf & "25 Victoria Street" & vbCrLf & "Wellington 6011", details)
+        Finally
+            Harness.OpenCompanyFile()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub HelpAndDiagnosticsEndWithoutError()
         Dim messages = Harness.RunDialogJob(Sub()
