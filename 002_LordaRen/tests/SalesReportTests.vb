@@ -227,6 +227,22 @@ Public Class SalesReportTests
         Assert.Contains("WIDGET-B", wb.Text)
     End Sub
 
+    ' Sales Orders by item for item list 1 (Colour) = Red: order 00000021's WIDGET-A (4) and KIT-1
+    ' (1) are Red; order 00000022's WIDGET-B is Blue (stand-in Inventory/Item.json, Sale/Order/Item.json).
+    <Fact>
+    Public Sub SalesOrdersByItemRunsForOneColour()
+        Dim a = Answers("OptItem")
+        a("FilterSALEOITM") = Sub(f)
+                                  Dim o = CType(f, FilterSALEOITM)
+                                  o.OptItem.Checked = True : o.Opt1.Checked = True
+                                  o.CmbList1.SelectedIndex = o.CmbList1.FindStringExact("Red")
+                                  f.BeginInvoke(New Action(Sub() Harness.Click(f, "Exit_Renamed")))
+                              End Sub
+        Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptSalesOrders.PerformClick(), a)
+        Assert.Equal({4D}, Figures(wb, "Widget Standard"))
+        Assert.DoesNotContain("Widget Deluxe", wb.Text)
+    End Sub
+
     <Fact>
     Public Sub SalespersonMonthlyItemsTotalsTheSalesperson()
         Dim wb = Run(Function(m) m.SalespersonSalesMonthlyToolStripMenuItem, "OptValue,SortName,OptSortCustItem", "ChkSummary,ChkSummGrp,ChkExclItem,ChkExclCust")
