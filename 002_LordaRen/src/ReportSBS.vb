@@ -633,7 +633,7 @@ NextInvoiceLine:
                     ' force a group heading
                     ' even if no group allocated
 
-                    sItemGroup = sListText
+                    sItemGroup = Choose(SortListNbr + 1, "", InvItemList1Text(ItemSub), InvItemList2Text(ItemSub), InvItemList3Text(ItemSub))
 
                     ' A blank group still gets a label, so its lines get a heading and totals.
                     If sItemGroup = "" Then sItemGroup = "No Group allocated"

@@ -243,6 +243,15 @@ Public Class SalesReportTests
         Assert.DoesNotContain("Widget Deluxe", wb.Text)
     End Sub
 
+    ' Salesperson Sales (Item Groups) with the form's own choice, no selection and sorted by item
+    ' list 1 (Colour): Red holds KIT-1 (160) and WIDGET-A (600) of Mary Jones's invoices; items
+    ' were all under "No Group allocated".
+    <Fact>
+    Public Sub SalespersonItemGroupsGroupsByListOne()
+        Dim wb = Run(Function(m) m.MnuRptSPSalesItemGroups, "OptSelectNone,OptSortCat1")
+        Assert.Equal({760D, 390D, 370D}, Figures(wb, "Totals for Red").Take(3))
+    End Sub
+
     <Fact>
     Public Sub SalespersonMonthlyItemsTotalsTheSalesperson()
         Dim wb = Run(Function(m) m.SalespersonSalesMonthlyToolStripMenuItem, "OptValue,SortName,OptSortCustItem", "ChkSummary,ChkSummGrp,ChkExclItem,ChkExclCust")
