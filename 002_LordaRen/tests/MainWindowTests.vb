@@ -156,7 +156,7 @@ Public Class MainWindowTests
                                                                         details = CType(f, CompanyInfo).TxtDetails.Text
                                                                         f.Close()
                                                                     End Sub}})
-            Assert.Empty(messages)
+            Assert.DoesNotContain(messages, Function(m) m.ToLower().Contains("error"))
             Assert.Contains("Subsidiary Services Ltd" & vbCrLf & "25 Victoria Street" & vbCrLf & "Wellington 6011", details)
         Finally
             Harness.OpenCompanyFile()

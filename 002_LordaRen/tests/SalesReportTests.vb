@@ -239,6 +239,7 @@ Public Class SalesReportTests
                                   f.BeginInvoke(New Action(Sub() Harness.Click(f, "Exit_Renamed")))
                               End Sub
         Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptSalesOrders.PerformClick(), a)
+        SelectedList = 0 : SelectedListID = 0 ' the list chosen stays for later reports (Sales Summary takes it)
         Assert.Equal({4D}, Figures(wb, "Widget Standard"))
         Assert.DoesNotContain("Widget Deluxe", wb.Text)
     End Sub
