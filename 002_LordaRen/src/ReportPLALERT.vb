@@ -467,6 +467,9 @@ Module ReportPLALERT
                 sArrayType = "A"
                 sEntryType = ""
                 sJobCatFlag = ""
+                ' The actuals are year to date, as the budgets: read from the start of the year.
+                sODBCFromDate = Left(sStartYMD, 4) & "-" & Mid(sStartYMD, 5, 2) & "-" & Mid(sStartYMD, 7, 2)
+                sFromYMD = sStartYMD
                 ReadAPIJournalTrans(RptLastMth, RptLastYtd, RptLastAnn, RptActPd, RptActYtd, RptAct12Mths)
                 If EscapeKeyPressed Then
                     Exit Sub

@@ -290,4 +290,19 @@ Public Class BudgetLedgerGstTests
         Assert.Equal({18425D}, wb.NumbersIn(wb.RowOf("Cheque Account")))
     End Sub
 
+    ' Issue 31.
+    <Fact>
+    Public Sub BudgetAlertForOneMonthReadsTheActualsFromTheYearStart()
+        ' October 2025 alone: Sales - Services April to October 450 + 2,500 + 400 = 3,350 against
+        ' the budget's 7 x 300 = 2,100 (the actuals were read for October only: 400).
+        Dim wb = Run(Menu.MnuBgtAlert, Tuple.Create(Of String, Action(Of Form))("DateRangeMth", Sub(f)
+                                                                                                 Dim d = CType(f, DateRangeMth)
+                                                                                                 d.CmbFinYear.SelectedIndex = d.CmbFinYear.Items.Cast(Of Object).ToList().FindIndex(Function(i) CStr(i.ToString()).EndsWith("2026"))
+                                                                                                 d.FromMth.SelectedIndex = 6
+                                                                                                 d.ToMth.SelectedIndex = 6
+                                                                                                 d.CmdOkay.PerformClick()
+                                                                                             End Sub))
+        Assert.Equal({3350D, 2100D, -1250D}, wb.NumbersIn(wb.RowOf("Sales - Services")).Take(3))
+    End Sub
+
 End Class
