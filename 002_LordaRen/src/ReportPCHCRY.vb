@@ -133,6 +133,7 @@ Module ReportPCHCRY
         GrandTotForeign = 0.0
         GrandTotForeignLocal = 0.0
         GrandTotLocal = 0.0
+        GrandTotNow = 0.0
         GrandTotDiff = 0.0
         GrandTotRate = 0
         GrandTotalSales = 0.0
@@ -686,6 +687,7 @@ Module ReportPCHCRY
             CurrTotDiff += TotDiff
             CurrTotRate += TotQtySold '  This is used to add average
             GrandTotForeign += TotForeign
+            GrandTotNow += TotNow
             GrandTotDiff += TotDiff
             GrandTotRate += TotRate
             sLastName = sCrtSupplName
@@ -714,6 +716,7 @@ Module ReportPCHCRY
                 If Not NewPageFlag Then
                     TotForeign = GrandTotForeign
                     TotLocal = GrandTotForeignLocal
+                    TotNow = GrandTotNow
                     TotDiff = GrandTotDiff
                     TotRate = GrandTotRate
                     sCrtCurr = ""

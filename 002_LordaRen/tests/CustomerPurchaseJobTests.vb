@@ -262,4 +262,29 @@ Public Class CustomerPurchaseJobTests
         Assert.Equal({"2875", "2875", "NZD"}, owed("00000006"))
     End Sub
 
+    ' Issue 31.
+    <Fact>
+    Public Sub PurchasesByCurrencyDetailTotalsEveryCurrencyAtTodaysRate()
+        ' Dates typed in (Preferences), March to December 2025: bill 00000017 of AUD 460 at today's
+        ' 0.90 is 511.11 and bill 00000009 of USD 290 is 460.32, 971.43 in all (not the last
+        ' currency's 460.32). Run twice: the second run starts its total afresh.
+        Dim a = Answers("FilterCRYFormat", Sub(f) Tick(f, "OptDetail"))
+        a("DateRange") = Sub(f)
+                             CType(f, DateRange).TxtFromDate.Text = "01/03/2025"
+                             CType(f, DateRange).TxtToDate.Text = "31/12/2025"
+                             CType(f, DateRange).CmdOkay.PerformClick()
+                         End Sub
+        For pass As Integer = 1 To 2
+            Dim wb = Harness.RunJob(Sub()
+                                        DatefromKeys = -1
+                                        Try
+                                            Harness.Forms.Main_Form.MnuRptPurchCurrency.PerformClick()
+                                        Finally
+                                            DatefromKeys = 0
+                                        End Try
+                                    End Sub, a)
+            Assert.Equal({750D, 1000D, 971.43D, 28.57D, 0.75D}, Figures(wb, "Total Foreign Sales").Take(5).ToList())
+        Next
+    End Sub
+
 End Class
