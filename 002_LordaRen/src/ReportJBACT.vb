@@ -1406,17 +1406,10 @@ Module ReportJBACT
                     If IncludeGSTCode Then
                     End If
 
-                    ' For sales, a positive amount is stored as a credit. For purchases, a
-                    ' positive amount is stored as a debit and a negative one as a credit.
-                    ' Other journals keep the line's own flag.
+                    ' For purchases, a positive amount is stored as a debit and a negative one
+                    ' as a credit. Other journals keep the line's own flag: a sale's cost of
+                    ' goods sold is a debit.
                     IsCreditValue = TrnItem.Lines(LineNbr).IsCredit
-                    If sJournalType = "Sale" Or sJournalType = "CashReceipt" Then
-                        If XAmount > 0 Then
-                            IsCreditValue = True
-                        Else
-                            IsCreditValue = False
-                        End If
-                    End If
                     If sJournalType = "Purchase" Or sJournalType = "CashPayment" Then
                         If XAmount > 0 Then
                             IsCreditValue = False

@@ -287,4 +287,12 @@ Public Class CustomerPurchaseJobTests
         Next
     End Sub
 
+    <Fact>
+    Public Sub JobActivityShowsTheCostOfASaleAsADebit()
+        ' J100, every account: invoice 00000001's cost of goods sold (200 + 100) are debits, so the
+        ' job ends at 2,395 as in the Job List (they were credits: 2,995).
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptJobActivity, "FilterJBACT", Sub(f) Tick(f, "OptJob", "OptAll"))
+        Assert.Equal({1545D, 3940D, 2395D}, Figures(wb, "Job totals"))
+    End Sub
+
 End Class
