@@ -132,6 +132,7 @@ Module ReportCFLow
     Sub CFlowReportModule(ByRef RptNo As String)
 
         'Reset arrays
+        TotAcSub = 0
         MaxAcSub = 0
         ReDim AcUID(MaxAcSub)
         ReDim AcCode(MaxAcSub)
@@ -649,6 +650,7 @@ Module ReportCFLow
                 End If
             Next
         End If
+        APIDataFile = Original_APIDataFile
 
         'Check Budget test figures - allows for null option
         TotV = RptBgt12Mths(7, 5)
@@ -2046,8 +2048,6 @@ LoopEng:
     ''' accounts and sections excluded by BPFlag are skipped.
     ''' </summary>
     Private Sub CFlow_ReadAccounts()
-        TotAcSub = 0
-        MaxAcSub = 0
 
         Dim service As AccountService = New AccountService(APIConfig, Nothing, APITokens)
         Dim pagedCollectionAccount As PagedCollection(Of Contracts.Version2.GeneralLedger.Account)

@@ -305,4 +305,14 @@ Public Class BudgetLedgerGstTests
         Assert.Equal({3350D, 2100D, -1250D}, wb.NumbersIn(wb.RowOf("Sales - Services")).Take(3))
     End Sub
 
+    <Fact>
+    Public Sub ConsolidatedBudgetForecastOfBothFilesThenTheNextReport()
+        ' Cost of Goods Sold is in Sample Trading Ltd only: it was lost when the subsidiary's
+        ' accounts were read. The next report then read the subsidiary (services 3,000), not the
+        ' file open.
+        Dim wb = Run(Menu.RptMnuGLConBgtFCast)
+        Assert.Equal({300D, 190D, 40D, 2000D}, wb.NumbersIn(wb.RowOf("Cost of Goods Sold")))
+        AssertServices(Run(Menu.MnuRptGLTradAc), 4520D, 300D, 4220D, 4520D, 3600D, 920D)
+    End Sub
+
 End Class
