@@ -213,8 +213,8 @@ Module ReportINVAB
             AgeBandVal = FilterITSAB.AgeBand
         End If
 
-        ' Left unset when reading fails or Escape is pressed, so the next run reads the items
-        ' again.
+        ' The item arrays also hold each run's months and end totals, so every run reads the items
+        ' afresh.
         If INVAB_ItemsRead <> True Then
             '   Read the item details
             RecCount = 0
@@ -350,7 +350,6 @@ Module ReportINVAB
                 ProgressShowing = False
             End If
             If EscapeKeyPressed Then Exit Sub
-            INVAB_ItemsRead = True
         End If
 
         '   If results = None then end of process, empty report
@@ -542,14 +541,12 @@ Module ReportINVAB
                             AryQtyOH(BandNbr - 1, ItemSub) = AryQtyOH(BandNbr - 1, ItemSub) - QtyV
                             AryQtyOH(BandNbr, ItemSub) = 0
                         End If
-                        AryEndQtyOH(ItemSub) = AryEndQtyOH(ItemSub) + AryQtyOH(BandNbr, ItemSub)
                         '
                         If AryValOH(BandNbr, ItemSub) < 0 Then
                             ValueV = 0 - AryValOH(BandNbr, ItemSub)
                             AryValOH(BandNbr - 1, ItemSub) = AryValOH(BandNbr - 1, ItemSub) - ValueV
                             AryValOH(BandNbr, ItemSub) = 0
                         End If
-                        AryEndValOH(ItemSub) = AryEndValOH(ItemSub) + AryValOH(BandNbr, ItemSub)
                     Next
                 End If
 
@@ -1235,8 +1232,8 @@ NextItem:
     End Sub
 
     ''' <summary>
-    ''' Adds each sale's shipped quantity and cost of goods sold back to the band of its month. This
-    ''' moves current balances back to the report date.
+    ''' Takes each sale's shipped quantity and cost of goods sold off the band of its month, as the
+    ''' purchases add theirs.
     ''' </summary>
     Private Sub INVAB_ReadItemInvoices()
         '   Use the item sales invoices to update the Aging balances
@@ -1335,8 +1332,8 @@ NextItem:
                             If sX > AgeToDate(BandNbr) Then
                                 '   Do nothing - age later than this
                             Else
-                                AryQtyOH(BandNbr, ItemSub) = AryQtyOH(BandNbr, ItemSub) + QtyV
-                                AryValOH(BandNbr, ItemSub) = AryValOH(BandNbr, ItemSub) + ValueV
+                                AryQtyOH(BandNbr, ItemSub) = AryQtyOH(BandNbr, ItemSub) - QtyV
+                                AryValOH(BandNbr, ItemSub) = AryValOH(BandNbr, ItemSub) - ValueV
                                 Exit For
                             End If
                         Next

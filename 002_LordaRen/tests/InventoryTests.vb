@@ -260,4 +260,32 @@ Public Class InventoryTests
         End Using
     End Sub
 
+    ' Issue 31: Aged Balances in six-monthly bands to March 2026 (October-March, April-September,
+    ' October 2024-March 2025).
+    Private Shared Function AgedBalances(basis As String) As Workbook
+        Return Run(Harness.Forms.Main_Form.MnuRptInvAB, "FilterITSAB", Sub(f)
+                                                                          CType(f.Controls.Find(basis, True)(0), RadioButton).Checked = True
+                                                                          CType(f, FilterITSAB).CmbAges.SelectedIndex = 2
+                                                                      End Sub)
+    End Function
+
+    <Fact>
+    Public Sub AgedBalancesOnHandAgesWhatWasBoughtLessWhatWasSold()
+        ' WIDGET-A: April-September 50 bought (1,000) less 15 sold (cost 300), December 25 bought
+        ' (500), the 2 written off (40) in the oldest band; each band holds the older ones: 58, 33,
+        ' (2). The sales were added (88, 63), and a second run added onto the first's bands.
+        For pass As Integer = 1 To 2
+            Dim wb = AgedBalances("OptOnHand")
+            Assert.Equal({158D, 3160D, 58D, 1160D, 33D, 660D, -2D, -40D}, wb.NumbersIn(wb.RowOf("WIDGET-A")))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub AgedBalancesFifoKeepsTheStockOnHand()
+        ' WIDGET-A: the 15 sold and 2 written off come out of April's 50, leaving 33 (660), and
+        ' December's 25 (500); on hand stays 158 (3,160), not 158 + 58.
+        Dim wb = AgedBalances("OptFifo")
+        Assert.Equal({158D, 3160D, 25D, 500D, 33D, 660D}, wb.NumbersIn(wb.RowOf("WIDGET-A")))
+    End Sub
+
 End Class
