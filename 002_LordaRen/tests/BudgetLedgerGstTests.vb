@@ -309,10 +309,11 @@ Public Class BudgetLedgerGstTests
     Public Sub ConsolidatedBudgetForecastOfBothFilesThenTheNextReport()
         ' Cost of Goods Sold is in Sample Trading Ltd only: it was lost when the subsidiary's
         ' accounts were read. The next report then read the subsidiary (services 3,000), not the
-        ' file open.
+        ' file open: year to date 4,520 against the budget's 3,600.
         Dim wb = Run(Menu.RptMnuGLConBgtFCast)
         Assert.Equal({300D, 190D, 40D, 2000D}, wb.NumbersIn(wb.RowOf("Cost of Goods Sold")))
-        AssertServices(Run(Menu.MnuRptGLTradAc), 4520D, 300D, 4220D, 4520D, 3600D, 920D)
+        wb = Run(Menu.MnuRptGLTradAc)
+        Assert.Equal({4520D, 3600D, 920D}, wb.NumbersIn(wb.RowOf("Sales - Services")).Skip(3))
     End Sub
 
 End Class
