@@ -302,4 +302,30 @@ Public Class BudgetLedgerGstTests
         Assert.Equal({18425D}, wb.NumbersIn(wb.RowOf("Cheque Account")))
     End Sub
 
+    ' Issue 31.
+    <Fact>
+    Public Sub BudgetAlertForOneMonthReadsTheActualsFromTheYearStart()
+        ' October 2025 alone: Sales - Services April to October 450 + 2,500 + 400 = 3,350 against
+        ' the budget's 7 x 300 = 2,100 (the actuals were read for October only: 400).
+        Dim wb = Run(Menu.MnuBgtAlert, Tuple.Create(Of String, Action(Of Form))("DateRangeMth", Sub(f)
+                                                                                                 Dim d = CType(f, DateRangeMth)
+                                                                                                 d.CmbFinYear.SelectedIndex = d.CmbFinYear.Items.Cast(Of Object).ToList().FindIndex(Function(i) CStr(i.ToString()).EndsWith("2026"))
+                                                                                                 d.FromMth.SelectedIndex = 6
+                                                                                                 d.ToMth.SelectedIndex = 6
+                                                                                                 d.CmdOkay.PerformClick()
+                                                                                             End Sub))
+        Assert.Equal({3350D, 2100D, -1250D}, wb.NumbersIn(wb.RowOf("Sales - Services")).Take(3))
+    End Sub
+
+    <Fact>
+    Public Sub ConsolidatedBudgetForecastOfBothFilesThenTheNextReport()
+        ' Cost of Goods Sold is in Sample Trading Ltd only: it was lost when the subsidiary's
+        ' accounts were read. The next report then read the subsidiary (services 3,000), not the
+        ' file open: year to date 4,520 against the budget's 3,600.
+        Dim wb = Run(Menu.RptMnuGLConBgtFCast)
+        Assert.Equal({300D, 190D, 40D, 2000D}, wb.NumbersIn(wb.RowOf("Cost of Goods Sold")))
+        wb = Run(Menu.MnuRptGLTradAc)
+        Assert.Equal({4520D, 3600D, 920D}, wb.NumbersIn(wb.RowOf("Sales - Services")).Skip(3))
+    End Sub
+
 End Class
