@@ -151,7 +151,7 @@ Public Class CustomerPurchaseJobTests
     <Fact>
     Public Sub PurchasesByItemTotalsEachItemBought()
         ' Run twice: the second run reads the bills afresh, not on top of the first run's lines.
-        For n = 1 To 2
+        For pass As Integer = 1 To 2
             Dim wb = Run(Harness.Forms.Main_Form.MnuRptPurchItem, "FilterITMPUR", Sub(f) Tick(f, "OptSummary", "OptInvoices", "OptSortItem"))
             ' WIDGET-A: 50 on bill 00000001 and 25 on 00000009, at 20.
             Assert.Equal({75D, 20D, 1500D}, Figures(wb, "WIDGET-A"))
