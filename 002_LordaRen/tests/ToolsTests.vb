@@ -359,24 +359,31 @@ Public Class ToolsTests
         c.SelectedIndex = c.Items.Cast(Of Object).ToList().FindIndex(Function(i) i.ToString() = text)
     End Sub
 
+    ' Create Purchase Orders from the sample order form for Acme, previewed; the price from the
+    ' form or the last purchase price; with upload, "Upload - With Report", which a trial refuses.
+    Private Shared Function CreatePurchaseOrder(orderNo As String, supplNo As String, lastPrice As Boolean, Optional upload As Boolean = False) As Workbook
+        Return Harness.RunJob(Sub()
+                                  Refused("PORDEXL")
+                                  CreatePurchaseOrders("PORDEXL")
+                              End Sub, New Dictionary(Of String, Action(Of Form)) From {
+                                  {"FilterPurchOrders", Sub(f)
+                                                            Dim m = CType(f, FilterPurchOrders)
+                                                            If StepFlag = 1 Then
+                                                                SupplOrderPath = DataFolder : SupplOrderFile = "purchase-order.csv"
+                                                            Else
+                                                                Pick(m.CmbSuppl, "Acme Wholesale Ltd")
+                                                                m.TxtDate.Text = "30/06/2027" : m.TxtOrderNo.Text = orderNo : m.TxtSupplNo.Text = supplNo
+                                                                If lastPrice Then m.OptLastPrice.Checked = True Else m.OptFormPrice.Checked = True
+                                                                m.OptPreview.Checked = True
+                                                            End If
+                                                            m.Exit_Renamed.PerformClick()
+                                                            If StepFlag = 2 And upload Then UpdateMYOB = True
+                                                        End Sub}})
+    End Function
+
     <Fact>
     Public Sub CreatePurchaseOrdersPostsTheOrder()
-        Dim wb = Harness.RunJob(Sub()
-                                    Refused("PORDEXL")
-                                    CreatePurchaseOrders("PORDEXL")
-                                End Sub, New Dictionary(Of String, Action(Of Form)) From {
-                                    {"FilterPurchOrders", Sub(f)
-                                                              Dim m = CType(f, FilterPurchOrders)
-                                                              If StepFlag = 1 Then
-                                                                  SupplOrderPath = DataFolder : SupplOrderFile = "purchase-order.csv"
-                                                              Else
-                                                                  Pick(m.CmbSuppl, "Acme Wholesale Ltd")
-                                                                  m.TxtDate.Text = "30/06/2027" : m.TxtOrderNo.Text = "00000091" : m.TxtSupplNo.Text = "ACME-77"
-                                                                  m.OptFormPrice.Checked = True : m.OptPreview.Checked = True
-                                                              End If
-                                                              m.Exit_Renamed.PerformClick()
-                                                              If StepFlag = 2 Then UpdateMYOB = True ' "Upload - With Report", which a trial refuses
-                                                          End Sub}})
+        Dim wb = CreatePurchaseOrder("00000091", "ACME-77", False, True)
         Assert.Equal({"WIDGET-A", "Widget Standard", "10", "19.5", "195"}, wb.RowOf("WIDGET-A").Skip(1).Take(5))
         Assert.Contains("The Report Result is: Your MYOB file has been UPDATED", wb.Text)
         ' The records posted are dated after the sample year, so no other job's figures change.
@@ -393,21 +400,7 @@ Public Class ToolsTests
     Public Sub CreatePurchaseOrdersUsesTheLastPurchasePrice()
         ' "Use Last Price": WIDGET-A's last purchase price in the sample file is 20 (it sells at 40),
         ' so the 10 on the order form cost 200.
-        Dim wb = Harness.RunJob(Sub()
-                                    Refused("PORDEXL")
-                                    CreatePurchaseOrders("PORDEXL")
-                                End Sub, New Dictionary(Of String, Action(Of Form)) From {
-                                    {"FilterPurchOrders", Sub(f)
-                                                              Dim m = CType(f, FilterPurchOrders)
-                                                              If StepFlag = 1 Then
-                                                                  SupplOrderPath = DataFolder : SupplOrderFile = "purchase-order.csv"
-                                                              Else
-                                                                  Pick(m.CmbSuppl, "Acme Wholesale Ltd")
-                                                                  m.TxtDate.Text = "30/06/2027" : m.TxtOrderNo.Text = "00000092" : m.TxtSupplNo.Text = "ACME-78"
-                                                                  m.OptLastPrice.Checked = True : m.OptPreview.Checked = True
-                                                              End If
-                                                              m.Exit_Renamed.PerformClick()
-                                                          End Sub}})
+        Dim wb = CreatePurchaseOrder("00000092", "ACME-78", True)
         Assert.Equal({"WIDGET-A", "Widget Standard", "10", "20", "200"}, wb.RowOf("WIDGET-A").Skip(1).Take(5))
     End Sub
 
