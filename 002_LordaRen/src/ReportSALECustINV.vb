@@ -53,6 +53,7 @@ Module ReportSALECustINV
         GTSaleTot = 0
         GTPurchTot = 0
         GTFreighttot = 0
+        GTBalancetot = 0
         NbrCustomers = 0
         '
         '27.1.07

@@ -233,4 +233,15 @@ Public Class SalesReportTests
         Assert.Equal({590D, 360D, 3800D, 4750D, 396D}, Figures(wb, "Total Jones, Mary"))
     End Sub
 
+    ' Issue 30: figures left behind for the next run or report, and rows out of place.
+
+    <Fact>
+    Public Sub SalesByCustomerInvoiceGrandTotalIsTheSameOnTheNextRun()
+        ' Balances owing: Harbour Cafe 3,335 + Jane Smith 1,529.50 + Sydney Imports 1,900, each run.
+        For pass As Integer = 1 To 2
+            Dim wb = Run(Function(m) m.MnuRptSalesItemInvoice2, "OptSummary,OptAll,OptSortCust", "ChkLink,ChkDisplayPurch,ChkNoTotals")
+            Assert.Equal({9420D, 6764.5D}, Figures(wb, "Grand Total"))
+        Next
+    End Sub
+
 End Class
