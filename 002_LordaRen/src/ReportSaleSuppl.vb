@@ -23,7 +23,7 @@ Module ReportSaleSuppl
         PageNbr = 0 : PrtCancelled = 0 : ShowPrtDialog = -1
         SomethingPrinted = 0 : TotInvceSub = 0 : MaxInvceSub = 0
         sLastCustName = "" : sLastItemCode = "" : sLastSupplName = ""
-        SupplSaleTot = 0
+        SupplSaleTot = 0 : SubTotDescr = ""
         'OK to continue
         If Not DatefromKeys Then
             DateRangeMth.ShowDialog() : If Not ExitOkay Then Exit Sub
@@ -282,6 +282,31 @@ WarnReadig:
                 PrtCancelled = True : Exit For
             End If
 
+            If IncludeSubTotals Then
+                If SortbyCustomer Then
+                    If sCrtCustName <> sLastCustName Then
+                        If sLastCustName <> "" Then
+                            ' A subtotal is printed only when the group had more than one line; a
+                            ' single-line group's total would just repeat that line.
+                            If LinesPrinted > 1 Then
+                                SaleTot = CustSaleTot : Call PrintTotals()
+                            End If
+                            ' Leaves a blank row between groups and restarts the group's line
+                            ' count.
+                            XLRow += 1 : CustSaleTot = 0 : LinesPrinted = 0
+                        End If
+                    End If
+                Else 'Item level
+                    If sCrtItemCode <> sLastItemCode Then
+                        If sLastItemCode <> "" Then
+                            If LinesPrinted > 1 Then
+                                SaleTot = ItemSaleTot : Call PrintTotals()
+                            End If
+                            XLRow += 1 : ItemSaleTot = 0 : LinesPrinted = 0
+                        End If
+                    End If
+                End If
+            End If
             ' The previous supplier's total must be printed before any page break or heading for
             ' the new supplier.
             If sCrtSupplName <> sLastSupplName Then
@@ -310,31 +335,6 @@ WarnReadig:
             'Font 10 for ALL entries
             XLWS.Range(XLWS.Cells(XLRow, "A"), XLWS.Cells(XLRow, TotalCol)).Font.Size = 10
 
-            If IncludeSubTotals Then
-                If SortbyCustomer Then
-                    If sCrtCustName <> sLastCustName Then
-                        If sLastCustName <> "" Then
-                            ' A subtotal is printed only when the group had more than one line; a
-                            ' single-line group's total would just repeat that line.
-                            If LinesPrinted > 1 Then
-                                SaleTot = CustSaleTot : Call PrintTotals()
-                            End If
-                            ' Leaves a blank row between groups and restarts the group's line
-                            ' count.
-                            XLRow += 1 : CustSaleTot = 0 : LinesPrinted = 0
-                        End If
-                    End If
-                Else 'Item level
-                    If sCrtItemCode <> sLastItemCode Then
-                        If sLastItemCode <> "" Then
-                            If LinesPrinted > 1 Then
-                                SaleTot = ItemSaleTot : Call PrintTotals()
-                            End If
-                            XLRow += 1 : ItemSaleTot = 0 : LinesPrinted = 0
-                        End If
-                    End If
-                End If
-            End If
             ' With subtotals, the customer or item identity goes on its own row once per group,
             ' and the detail rows below it leave those cells empty. Without subtotals, every row
             ' carries it.
@@ -481,8 +481,8 @@ WarnReadig:
         If Not IncludeSubTotals Then
             ' AutoFilter is added only when there are no subtotal rows mixed into the data.
             XLWS.Range(XLWS.Cells(XLRow, "A"), XLWS.Cells(XLRow, sRightCol)).AutoFilter(Field:=1)
-            XLRow += 1
         End If
+        XLRow += 1
         XLWS.Range(XLWS.Cells(XLRow, "A"), XLWS.Cells(XLRow, sRightCol)).Font.Bold = False : TotLines += 1
         XLWS.Range(XLWS.Cells(XLRow - 1, "A"), XLWS.Cells(XLRow - 1, sRightCol)).Borders(Excel.XlBordersIndex.xlEdgeBottom).LineStyle = Excel.XlLineStyle.xlContinuous
     End Sub

@@ -244,4 +244,17 @@ Public Class SalesReportTests
         Next
     End Sub
 
+    <Fact>
+    Public Sub SalesBySupplierSubtotalsKeepTheirPlaces()
+        ' By item, with subtotals, run twice: the headings stay, WIDGET-B's subtotal (190 + 3,800)
+        ' comes before Acme's total (4,590), and only the last total is the grand total.
+        For pass As Integer = 1 To 2
+            Dim wb = Run(Function(m) m.MnuRptSaleSuppl, "OptSortItemCode,ChkSubTots", "ChkAddress")
+            Dim rows = wb.Sheets.Values.First()
+            Assert.Contains("Item No.", wb.RowOf("Item Name"))
+            Assert.True(rows.FindIndex(Function(r) r.Last() = "3990") < rows.FindIndex(Function(r) r.Last() = "4590"), wb.Text)
+            Assert.Single(rows, Function(r) r.Contains("Grand Total"))
+        Next
+    End Sub
+
 End Class
