@@ -236,11 +236,11 @@ Module ReportSALEJOB
 
                 JobSub = SaleJobSaleJobSub(Salesub)
                 ' Each job appears once in the tick box list, and only when it matches any chosen
-                ' job type.
+                ' job type. Lines with no job (JobSub 0) are not listed, so they are left out.
                 If SelectedJobType <> "" Then
                     If JobType(JobSub) <> SelectedJobType Then Continue For
                 End If
-                If JobShownInTickBox(JobSub) Then Continue For
+                If JobSub = 0 Or JobShownInTickBox(JobSub) Then Continue For
                 sX = JobCode(JobSub) & "  " & JobName(JobSub)
                 FilterTickBoxes.LstGroup.Items.Add(New CLstItem(sX, JobSub))
                 JobShownInTickBox(JobSub) = True

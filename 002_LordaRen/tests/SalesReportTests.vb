@@ -257,4 +257,11 @@ Public Class SalesReportTests
         Next
     End Sub
 
+    <Fact>
+    Public Sub SalesByJobLeavesOutLinesWithNoJob()
+        Dim wb = Run(Function(m) m.MnuRptSalesJob, "OptSummary,Open")
+        ' Open invoices incl GST: J100 2,875 and J200 414 + 690; Sydney Imports' 00000003 has no job.
+        Assert.Equal({3979D, 3979D}, Figures(wb, "Grand totals (Incl)"))
+    End Sub
+
 End Class
