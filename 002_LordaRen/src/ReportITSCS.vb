@@ -905,6 +905,7 @@ NextCrtSub2:
         End If
         If SortbySales = True Then sSortOrder = "D" Else sSortOrder = "A"
         QSort(SortArray, 1, TotSortSub, sSortOrder)
+        sSortOrder = "A" ' the other reports' sorts read it too, with keys built for ascending order
         OutputFileType = "EXCEL"
         'Part 5   : Ask for Output Name
         GetOutputFileName(ExitOkay, OutputFileType)

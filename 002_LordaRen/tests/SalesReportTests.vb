@@ -264,4 +264,12 @@ Public Class SalesReportTests
         Assert.Equal({3979D, 3979D}, Figures(wb, "Grand totals (Incl)"))
     End Sub
 
+    <Fact>
+    Public Sub SalesByCustomerValueBySalesListsLargestFirstAfterSalesByCustomerBySales()
+        Run(Function(m) m.MnuRptSalesSBC2, ItscsTicks.Replace("SrtName", "SrtSales"), ItscsClears)
+        Dim wb = Run(Function(m) m.MnuRptSalesValue2, "OptSales")
+        ' Harbour Cafe 4,040, Sydney Imports 3,800, Jane Smith 1,580, then the grand total.
+        Assert.Equal({4040D, 3800D, 1580D, 9420D}, wb.NumbersIn(wb.Sheets.Values.First().Select(Function(r) r(1)).ToArray()))
+    End Sub
+
 End Class
