@@ -390,7 +390,7 @@ Partial Module ReportSPSales
                     XLWS.Cells(XLRow, YtdBgtCol) = sCrtYtdBudget
                 End If
             End If
-            If (RptNo = "ITSSPC" And ReportFormat = "D" And Not TotalsOnly) Or RptNo = "ITSSPS" Then ' print sales as subtotal when salespersons summary
+            If (ReportFormat = "D" And Not TotalsOnly) Or RptNo = "ITSSPS" Then ' print sales as subtotal in the detail format, as the other columns, and when salespersons summary
                 FmtStr = "=SUBTOTAL(9," & SalesCol & sCrtFirstRow & ":" & SalesCol & sLastRow & ")"
                 XLWS.Cells(XLRow, SalesCol) = FmtStr
             Else

@@ -94,4 +94,22 @@ Public Class SalesItemAndSalespersonTests
         Assert.Equal({1450D, 1000D, 450D, 1110D, 1150D}, Figures(chart, "Taylor, John", "Data Sheet"))
     End Sub
 
+    ' Issue 30: Harbour Cafe's subtotal (the row above Jane Smith's name) as Excel sums it, its item
+    ' subtotals left out: WIDGET-A 400 + WIDGET-B 190.
+    <Fact>
+    Public Sub SalespersonSalesByItemCustomerSubtotalCountsItsItemsOnce()
+        Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptSPSalesItem.PerformClick(), Answers("FilterSPD", ByCustomer))
+        Dim rows = wb.Sheets.Values.First()
+        Assert.Equal(590D, SubTotal(rows, rows(rows.FindIndex(Function(r) r(0) = "Smith, Jane") - 1)(3)))
+    End Sub
+
+    ' What Excel shows for a cell "=SUBTOTAL(9,D13:D16)": the figures of the range, other SUBTOTAL
+    ' cells left out (the Excel stand-in saves formulas as their text).
+    Private Shared Function SubTotal(rows As List(Of String()), formula As String) As Decimal
+        Dim m = System.Text.RegularExpressions.Regex.Match(formula, "^=SUBTOTAL\(9,([A-Z])(\d+):[A-Z](\d+)\)$")
+        Dim first = CInt(m.Groups(2).Value), col = AscW(m.Groups(1).Value(0)) - AscW("A"c)
+        Dim cells = rows.Skip(first - 1).Take(CInt(m.Groups(3).Value) - first + 1).Select(Function(r) r(col).Replace("$", "").Trim())
+        Return cells.Where(Function(c) c <> "" AndAlso Not c.StartsWith("=")).Sum(Function(c) Decimal.Parse(c, Globalization.NumberStyles.Any, Globalization.CultureInfo.InvariantCulture))
+    End Function
+
 End Class
