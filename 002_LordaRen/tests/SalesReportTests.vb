@@ -291,4 +291,43 @@ Public Class SalesReportTests
         Assert.Equal({590D, 360D, 3800D, 4750D, 396D}, Figures(wb, "Total Jones, Mary"))
     End Sub
 
+    ' Issue 30: figures left behind for the next run or report, and rows out of place.
+
+    <Fact>
+    Public Sub SalesByCustomerInvoiceGrandTotalIsTheSameOnTheNextRun()
+        ' Balances owing: Harbour Cafe 3,335 + Jane Smith 1,529.50 + Sydney Imports 1,900, each run.
+        For pass As Integer = 1 To 2
+            Dim wb = Run(Function(m) m.MnuRptSalesItemInvoice2, "OptSummary,OptAll,OptSortCust", "ChkLink,ChkDisplayPurch,ChkNoTotals")
+            Assert.Equal({9420D, 6764.5D}, Figures(wb, "Grand Total"))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub SalesBySupplierSubtotalsKeepTheirPlaces()
+        ' By item, with subtotals, run twice: the headings stay, WIDGET-B's subtotal (190 + 3,800)
+        ' comes before Acme's total (4,590), and only the last total is the grand total.
+        For pass As Integer = 1 To 2
+            Dim wb = Run(Function(m) m.MnuRptSaleSuppl, "OptSortItemCode,ChkSubTots", "ChkAddress")
+            Dim rows = wb.Sheets.Values.First()
+            Assert.Contains("Item No.", wb.RowOf("Item Name"))
+            Assert.True(rows.FindIndex(Function(r) r.Last() = "3990") < rows.FindIndex(Function(r) r.Last() = "4590"), wb.Text)
+            Assert.Single(rows, Function(r) r.Contains("Grand Total"))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub SalesByJobLeavesOutLinesWithNoJob()
+        Dim wb = Run(Function(m) m.MnuRptSalesJob, "OptSummary,Open")
+        ' Open invoices incl GST: J100 2,875 and J200 414 + 690; Sydney Imports' 00000003 has no job.
+        Assert.Equal({3979D, 3979D}, Figures(wb, "Grand totals (Incl)"))
+    End Sub
+
+    <Fact>
+    Public Sub SalesByCustomerValueBySalesListsLargestFirstAfterSalesByCustomerBySales()
+        Run(Function(m) m.MnuRptSalesSBC2, ItscsTicks.Replace("SrtName", "SrtSales"), ItscsClears)
+        Dim wb = Run(Function(m) m.MnuRptSalesValue2, "OptSales")
+        ' Harbour Cafe 4,040, Sydney Imports 3,800, Jane Smith 1,580, then the grand total.
+        Assert.Equal({4040D, 3800D, 1580D, 9420D}, wb.NumbersIn(wb.Sheets.Values.First().Select(Function(r) r(1)).ToArray()))
+    End Sub
+
 End Class
