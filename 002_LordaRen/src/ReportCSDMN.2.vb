@@ -1625,7 +1625,7 @@ SkipItem:
                             FmtStr = ""
                         End If
                         ColumnUnits(XMth) = FmtStr
-                        If AryItemUnits(iMth, CrtSub) <> 0 Then
+                        If AryItemUnits(iMth, CrtSub) <> 0 And (PrintBoth = 0 Or AryItemSales(iMth, CrtSub) = 0) Then
                             ActiveMonths += 1
                             MonthActive(iMth) = True
                         End If

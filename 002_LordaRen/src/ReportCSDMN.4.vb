@@ -50,8 +50,7 @@ Partial Module ReportCSDMN
             End If
             TotUnitsV = TotUnitsV + ColTotUnits(iMth)
             TotValueV = TotValueV + ColTotValue(iMth)
-            If ((UnitsOnly Or PrintBoth) And (ColTotUnits(iMth) <> 0)) Then ActiveMonths += 1
-            If ((ValueOnly Or PrintBoth) And (ColTotValue(iMth) <> 0)) Then ActiveMonths += 1
+            If ((UnitsOnly Or PrintBoth) And (ColTotUnits(iMth) <> 0)) Or ((ValueOnly Or PrintBoth) And (ColTotValue(iMth) <> 0)) Then ActiveMonths += 1
             XMth += 1
         Loop Until XMth > 12
         ' Summarised group rows count months from the MonthActive flags instead of the per-row

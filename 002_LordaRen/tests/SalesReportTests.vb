@@ -89,6 +89,16 @@ Public Class SalesReportTests
     End Sub
 
     <Fact>
+    Public Sub SalesByItemMonthlySummaryWithUnitsAndValueCountsAMonthOnce()
+        ' Summary ticked, then "both" as the Load's restore of a saved choice does. KIT-1 sells
+        ' only to Smith, Jane, in one month: 1 active month on her row and on the item's total row.
+        Dim wb = Run(Function(m) m.MnuRptSalesSBItemMonthly2, "ChkSummary,OptBoth,SortName,OptSortItemCust", "ChkSummGrp,ChkExclCust,ChkInclOrders")
+        Dim rows = wb.Sheets.Values.First()
+        Dim k = rows.FindIndex(Function(r) r(0) = "KIT-1")
+        Assert.Equal({"Smith, Jane", "1", "1"}, {rows(k + 1)(1), rows(k + 1)(2), rows(k + 3)(2)})
+    End Sub
+
+    <Fact>
     Public Sub SalesByCustomerOrdersListsOpenOrders()
         Dim wb = Run(Function(m) m.MnuRptSaleBackOrders)
         ' Order 00000021: 4 WIDGET-A, of 158 on hand.
