@@ -62,6 +62,7 @@ Partial Module AllCommonStuff
 		DateRangeMth.OnlyFromNeeded = 0
         DateRange.AnyDateRange = 0
 		AnyDateRange = 0
+		AnyTwelveMonths = 0
 		EscapeKeyPressed = False
 		GSTReport = False
 		HdgText2 = ""

@@ -306,7 +306,9 @@ Public Class BudgetLedgerGstTests
     <Fact>
     Public Sub BudgetAlertForOneMonthReadsTheActualsFromTheYearStart()
         ' October 2025 alone: Sales - Services April to October 450 + 2,500 + 400 = 3,350 against
-        ' the budget's 7 x 300 = 2,100 (the actuals were read for October only: 400).
+        ' the budget's 7 x 300 = 2,100 (the actuals were read for October only: 400). Run after a
+        ' twelve-month report (Sales by Item (With Last Year)), whose months must not carry over.
+        Harness.RunJob(Sub() Menu.MnuRptItemWLY2.PerformClick(), New Dictionary(Of String, Action(Of Form)) From {{"FilterITMWLY", Sub(f) Harness.Click(f, "Exit_Renamed")}})
         Dim wb = Run(Menu.MnuBgtAlert, Tuple.Create(Of String, Action(Of Form))("DateRangeMth", Sub(f)
                                                                                                  Dim d = CType(f, DateRangeMth)
                                                                                                  d.CmbFinYear.SelectedIndex = d.CmbFinYear.Items.Cast(Of Object).ToList().FindIndex(Function(i) CStr(i.ToString()).EndsWith("2026"))
