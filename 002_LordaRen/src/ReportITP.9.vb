@@ -199,7 +199,7 @@ CG2:
 
                         Else
 
-                            If ReportByItemGroup Or SortByGroup Then
+                            If ReportByItemGroup Or (SortByGroup And RptNo = "ITSVOL") Then
                                 If RptNo = "ITSVOL" Then
                                     If ItmCustomListItemID(ArySub) = ItemGroupID And ItmItemSub(ArySub) = ItemSub Then
                                         ITSub = ArySub : Exit For

@@ -50,6 +50,18 @@ Public Class SalesItemAndSalespersonTests
     End Sub
 
     <Fact>
+    Public Sub SalesByCustomerItemAfterAGroupSortedReportKeepsEachItem()
+        ' Sales by Item (With Last Year) sorted by item group leaves the group sort set; Sales by
+        ' Customer (Item) then put all of a customer's items on one line (WIDGET-B 590, 12 units).
+        Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptItemWLY2.PerformClick(), New Dictionary(Of String, Action(Of Form)) From {
+                           {"FilterITMWLY", Sub(f)
+                                                CType(f, FilterITMWLY).OptSortGroup.Checked = True
+                                                Harness.Click(f, "Exit_Renamed")
+                                            End Sub}})
+        SalesByCustomerItemListsEachCustomersItemsAndOtherSales()
+    End Sub
+
+    <Fact>
     Public Sub SalesByItemCustomerListsEachItemsCustomers()
         Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptSalesSBItem2.PerformClick(),
                                 Answers("FilterITSM", Choose("ChkInvoices,OptSortItem", "ChkOrders,ChkNoCost,ChkTotalsOnly,ChkClosed,ChkShipAddr,ChkDeduction,ChkPeriod,ChkFilterGrp,ChkCustGroup,ChkItemGroup")))
