@@ -81,10 +81,8 @@ Public Module Harness
         If Not done.Wait(TimeSpan.FromSeconds(60)) Then
             ' A job that never ends takes its UI thread with it; the next job starts a new one.
             Dim open = String.Join(", ", Application.OpenForms.Cast(Of Form).Select(Function(f) f.GetType().Name & "(" & f.Text & ")"))
-            ' Mono may hold an abort until the thread leaves native code, so it is not waited for.
-            Dim stuck = UiThread
+            UiThread.Abort()
             UiThread = Nothing
-            Call New Thread(Sub() stuck.Abort()) With {.IsBackground = True}.Start()
             Throw New TimeoutException("Job did not end; open forms: " & open & " / messages: " & String.Join(" | ", Messages) & " / " & String.Join(" | ", Unanswered))
         End If
         If failure IsNot Nothing Then Throw New Exception("Job failed: " & failure.ToString())
