@@ -164,7 +164,7 @@
         Me.CmbBands.Name = "CmbBands"
         Me.CmbBands.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.CmbBands.Size = New System.Drawing.Size(187, 24)
-        Me.CmbBands.Sorted = True
+        Me.CmbBands.Sorted = False
         Me.CmbBands.TabIndex = 32
         Me.CmbBands.Text = "CmbBands"
         '

@@ -35,9 +35,9 @@ Friend Class FilterITSAB
 		Else
 			NewPageFlag = 0
 		End If
-		' Both combos are sorted, so the index is the item's place in alphabetical order, not the
-		' order the items were added. Load reads the value back through the same sorted list, so
-		' the round trip holds; for example "Four Columns" sorts second and gives AgeBandCols 2.
+		' The index is the item's place in the order Load adds the items (CmbAges is sorted, but its
+		' items are added in alphabetical order). Load reads the value back through the same list,
+		' so the round trip holds; for example "Four Columns" is second and gives AgeBandCols 2.
 		If CmbAges.SelectedIndex >= 0 Then AgeBand = CmbAges.SelectedIndex + 1
 		' With nothing selected the previous value is kept, but never below 1.
 		If AgeBand < 1 Then AgeBand = 1

@@ -510,18 +510,23 @@ Module ReportINVAB
                 If AgeBasis = "S" Then
                     ' Under S, fold each band into the next newer one, working from the oldest.
                     ' Band k then holds itself plus every older band. Example with 3 bands of 4,
-                    ' 2, 1 gives 7, 3, 1, so band 1 is the item's full balance.
+                    ' 2, 1 gives 7, 3, 1. The stock held before the oldest band (the on-hand less
+                    ' band 1) is then added to every band, so band 1 is the item's full balance.
                     For BandNbr = MaxBand To 1 Step -1
                         If BandNbr < MaxBand Then
                             AryQtyOH(BandNbr, ItemSub) = AryQtyOH(BandNbr, ItemSub) + AryQtyOH(BandNbr + 1, ItemSub)
                             AryValOH(BandNbr, ItemSub) = AryValOH(BandNbr, ItemSub) + AryValOH(BandNbr + 1, ItemSub)
                         End If
                     Next
+                    For BandNbr = MaxBand To 1 Step -1 : AryQtyOH(BandNbr, ItemSub) = AryQtyOH(BandNbr, ItemSub) + AryEndQtyOH(ItemSub) - AryQtyOH(1, ItemSub) : Next
+                    For BandNbr = MaxBand To 1 Step -1 : AryValOH(BandNbr, ItemSub) = AryValOH(BandNbr, ItemSub) + AryEndValOH(ItemSub) - AryValOH(1, ItemSub) : Next
                 End If
 
                 If AgeBasis = "M" Then
                     ' The loop runs MaxBand down to 0 but adds band BandNbr+1, so exactly bands
-                    ' 1..MaxBand are added to the end totals.
+                    ' 1..MaxBand are added to the end totals. Under M these are the item's total
+                    ' movement, as the group totals sum them, so they start at 0, not at the on-hand.
+                    AryEndQtyOH(ItemSub) = 0 : AryEndValOH(ItemSub) = 0
                     For BandNbr = MaxBand To 0 Step -1
                         If BandNbr < MaxBand Then
                             AryEndQtyOH(ItemSub) = AryEndQtyOH(ItemSub) + AryQtyOH(BandNbr + 1, ItemSub)
@@ -534,7 +539,10 @@ Module ReportINVAB
                     ' FIFO carry. A negative band is cleared and its shortfall is taken from the
                     ' next newer band. Example with 3 bands of 10, 5, -8: band 2 becomes -3, then
                     ' band 1 becomes 7, giving 7, 0, 0. A negative band 1 is carried into index 0,
-                    ' which the arrays have but no band loop prints.
+                    ' which the arrays have but no band loop prints. First the oldest band takes the
+                    ' on-hand less the newer bands, so it also holds the stock bought before it.
+                    AryQtyOH(MaxBand, ItemSub) = AryEndQtyOH(ItemSub) : AryValOH(MaxBand, ItemSub) = AryEndValOH(ItemSub)
+                    For BandNbr = 1 To MaxBand - 1 : AryQtyOH(MaxBand, ItemSub) -= AryQtyOH(BandNbr, ItemSub) : AryValOH(MaxBand, ItemSub) -= AryValOH(BandNbr, ItemSub) : Next
                     For BandNbr = MaxBand To 1 Step -1
                         If AryQtyOH(BandNbr, ItemSub) < 0 Then
                             QtyV = -AryQtyOH(BandNbr, ItemSub)
@@ -1226,7 +1234,7 @@ NextItem:
         AryList3Text(ItemSub) = sList3Text
 
         ' End totals start at the item's current on-hand quantity and value from the API. The
-        ' basis passes then add band figures to them.
+        ' M pass replaces them with the sum of its bands.
         AryEndQtyOH(ItemSub) = XQtyOH
         AryEndValOH(ItemSub) = XValOH
     End Sub
@@ -1497,8 +1505,9 @@ NextItem:
                 ProgressShowing = True
             End If
 
-            ' Adjustments are read with no date filter. Any positive one older than the oldest
-            ' band's start lands in MaxBand, because every band end month is later than it.
+            ' Adjustments are read with no date filter. Any one older than the oldest band's start
+            ' lands in MaxBand, because every band end month is later than it. Under FIFO every
+            ' negative one is taken off MaxBand, as the sales are.
             sXDate = InvAdj.Date
             '   Go thru Adj Details & get each item code.
             LineNbr = 0
@@ -1519,7 +1528,7 @@ NextItem:
                     sThisMth = Mid(sXDate, 4, 2)
                     sX = sThisYear & sThisMth
                     '   Find the date it is
-                    If QtyV < 0 Then
+                    If QtyV < 0 And AgeBasis = "F" Then
                         AryQtyOH(MaxBand, ItemSub) = AryQtyOH(MaxBand, ItemSub) + CSng(QtyV)
                     Else
                         For BandNbr = MaxBand To 1 Step -1
@@ -1531,7 +1540,7 @@ NextItem:
                             End If
                         Next
                     End If
-                    If ValueV < 0 Then  'A decrease in the balance
+                    If ValueV < 0 And AgeBasis = "F" Then  'A decrease in the balance
                         AryValOH(MaxBand, ItemSub) = AryValOH(MaxBand, ItemSub) + ValueV
                     Else
                         For BandNbr = MaxBand To 1 Step -1

@@ -289,31 +289,46 @@ Public Class InventoryTests
     End Sub
 
     ' Issue 31: Aged Balances in six-monthly bands to March 2026 (October-March, April-September,
-    ' October 2024-March 2025).
-    Private Shared Function AgedBalances(basis As String) As Workbook
+    ' October 2024-March 2025), unless other bands are given.
+    Private Shared Function AgedBalances(basis As String, Optional ages As Integer = 2, Optional columns As String = "Three Columns") As Workbook
         Return Run(Harness.Forms.Main_Form.MnuRptInvAB, "FilterITSAB", Sub(f)
+                                                                          Dim filter = CType(f, FilterITSAB)
                                                                           CType(f.Controls.Find(basis, True)(0), RadioButton).Checked = True
-                                                                          CType(f, FilterITSAB).CmbAges.SelectedIndex = 2
+                                                                          filter.CmbAges.SelectedIndex = ages
+                                                                          filter.CmbBands.SelectedIndex = filter.CmbBands.Items.IndexOf(columns)
                                                                       End Sub)
     End Function
 
     <Fact>
     Public Sub AgedBalancesOnHandAgesWhatWasBoughtLessWhatWasSold()
-        ' WIDGET-A: April-September 50 bought (1,000) less 15 sold (cost 300), December 25 bought
-        ' (500), the 2 written off (40) in the oldest band; each band holds the older ones: 58, 33,
-        ' (2). The sales were added (88, 63), and a second run added onto the first's bands.
+        ' WIDGET-A holds 158 (3,160) at the end of March 2026; October-March 25 bought (500) less
+        ' the 2 written off (40) on 31/10/2025 in their own band, April-September 50 bought
+        ' (1,000) less 15 sold (cost 300): 135 (2,700) at the end of September 2025 and 100
+        ' (2,000), bought before the bands, at the end of March 2025 (issue 35). The sales were
+        ' added (88, 63), and a second run added onto the first's bands.
         For pass As Integer = 1 To 2
             Dim wb = AgedBalances("OptOnHand")
-            Assert.Equal({158D, 3160D, 58D, 1160D, 33D, 660D, -2D, -40D}, wb.NumbersIn(wb.RowOf("WIDGET-A")))
+            Assert.Equal({158D, 3160D, 158D, 3160D, 135D, 2700D, 100D, 2000D}, wb.NumbersIn(wb.RowOf("WIDGET-A")))
         Next
     End Sub
 
     <Fact>
     Public Sub AgedBalancesFifoKeepsTheStockOnHand()
-        ' WIDGET-A: the 15 sold and 2 written off come out of April's 50, leaving 33 (660), and
-        ' December's 25 (500); on hand stays 158 (3,160), not 158 + 58.
+        ' WIDGET-A: the 15 sold and 2 written off come out of the 100 held before the bands,
+        ' leaving 83 (1,660) in the oldest band (issue 35), April's 50 (1,000) and December's 25
+        ' (500); on hand stays 158 (3,160), not 158 + 58.
         Dim wb = AgedBalances("OptFifo")
-        Assert.Equal({158D, 3160D, 25D, 500D, 33D, 660D}, wb.NumbersIn(wb.RowOf("WIDGET-A")))
+        Assert.Equal({158D, 3160D, 25D, 500D, 50D, 1000D, 83D, 1660D}, wb.NumbersIn(wb.RowOf("WIDGET-A")))
+    End Sub
+
+    <Fact>
+    Public Sub AgedBalancesMovementsInFiveMonthsTotalTheMonths()
+        ' Issue 35, five monthly columns, November 2025 to March 2026. WIDGET-B: 40 sold (cost
+        ' 2,000) in November; January's transfer out and back (5, 250) nets nil in January. The
+        ' total is the months' movements, not the 28 on hand plus them.
+        Dim wb = AgedBalances("OptMovements", 0, "Five Columns")
+        Assert.Equal({-40D, -2000D, -40D, -2000D}, wb.NumbersIn(wb.RowOf("WIDGET-B")))
+        Assert.Contains("Nov 2025", wb.RowOf("Mar 2026"))
     End Sub
 
 End Class
