@@ -1474,7 +1474,7 @@ XSkipXHeading:
         GTAmount = GTAmount + SalesV
         GTGST = GTGST + InvceTotalTax(CrtSub)
         GTTotal = GTTotal + SalesV + InvceTotalTax(CrtSub)
-        GTBalance = GTBalance + InvceBalance(CrtSub)
+        If Not SkipBalance Then GTBalance = GTBalance + InvceBalance(CrtSub)
         sLastDate = sCrtInvDate
         sLastInvNo = sCrtInvNo
         LastStat = FmtStat

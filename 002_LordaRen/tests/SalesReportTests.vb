@@ -257,6 +257,14 @@ Public Class SalesReportTests
     End Sub
 
     <Fact>
+    Public Sub SalesDetailsGrandTotalCountsAnInvoicesBalanceOnce()
+        Dim wb = Run(Function(m) m.MnuRptSalesDetails, "OptAll,OptInv,SrtName,ChkClosed")
+        ' Invoice 00000002 has lines at MAIN and SHOP: two rows, its 414 balance on the first only.
+        ' The customers' balances: 3,335 + 1,529.50 + 1,900 (was 7,178.50, the 414 twice).
+        Assert.Equal({9420D, 6764.5D}, Figures(wb, "12 items sorted by Customer"))
+    End Sub
+
+    <Fact>
     Public Sub SalesOrdersListsTheOrders()
         Dim wb = Run(Function(m) m.MnuRptSalesOrders, "OptCust,Opt1")
         ' Order 00000022: 2 WIDGET-B for Jane Smith.
