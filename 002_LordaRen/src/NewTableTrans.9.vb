@@ -11,13 +11,13 @@ Partial Module NewTableTrans
     ' on a cash basis.
     Private Sub ReadSpendMoney()
         Dim Svc As New Services.Banking.SpendMoneyTxnService(APIConfig, Nothing, APITokens)
-        NT_ReadBankEntries(Svc, "SM", "MS", False)
+        NT_ReadBankEntries(Svc, "MS", "MS", False)
     End Sub
 
     ' Receive Money: each line is a credit to its account and the bank account is debited.
     Private Sub ReadReceiveMoney()
         Dim Svc As New Services.Banking.ReceiveMoneyTxnService(APIConfig, Nothing, APITokens)
-        NT_ReadBankEntries(Svc, "RM", "MR", True)
+        NT_ReadBankEntries(Svc, "MR", "MR", True)
     End Sub
 
     Private Sub NT_ReadBankEntries(ByVal Svc As Object, ByVal sSrce As String, ByVal sTypeID As String, ByVal IsReceipt As Boolean)

@@ -131,6 +131,15 @@ Public Class ToolsTests
     End Sub
 
     <Fact>
+    Public Sub RawDataNamesTheCardOfSpendAndReceiveMoney()
+        ' Spend money SM000003 paid supplier Office Direct Ltd; receive money RM000001 is from
+        ' customer Smith, Jane (the bank-entry reader gave sources SM and RM, which the lookups skip).
+        Dim rows = RawDataWorkbook().Sheets.First().Value
+        Assert.Equal("Office Direct Ltd", rows.First(Function(r) r.Contains("SM000003") AndAlso r(5) = "1-1100")(18))
+        Assert.Equal("Smith, Jane", rows.First(Function(r) r.Contains("RM000001") AndAlso r(5) = "1-1100")(18))
+    End Sub
+
+    <Fact>
     Public Sub EmailCustomersSendsAMailToEach()
         Dim outbox = Path.Combine(Harness.OutputFolder, "outbox-email")
         Directory.CreateDirectory(Harness.OutputFolder)
