@@ -96,6 +96,7 @@ Partial Module NewTableTrans
                 Else
                     sXMemo = InventoryAdjustment.Memo
                 End If
+                sXDescr = sXMemo
                 QtyV = InventoryAdjustment.Lines(LineNbr).Quantity
                 sX = sXRef
                 TrnTotal = InventoryAdjustment.Lines(LineNbr).Amount.Value

@@ -99,8 +99,8 @@ Public Class ToolsTests
         Assert.Equal(5, wb.Sheets("Sheet1").Count) ' a heading and the four customers
     End Sub
 
-    ' Create Raw Data in the general ledger format.
-    Friend Shared Function RawDataWorkbook() As Workbook
+    ' Create Raw Data in the general ledger format, for months of 2025-26 (the whole year by default).
+    Friend Shared Function RawDataWorkbook(Optional first As Integer = 0, Optional last As Integer = 11) As Workbook
         Return Harness.RunJob(Sub()
                                   Refused("RAWDATA")
                                   RawData("RAWDATA")
@@ -108,7 +108,13 @@ Public Class ToolsTests
                                   {"FilterRAW", Sub(f)
                                                     CType(f, FilterRAW).CmbFormat.SelectedIndex = 0
                                                     Harness.Click(f, "Exit_Renamed")
-                                                End Sub}})
+                                                End Sub},
+                                  {"DateRangeMth", Sub(f)
+                                                       Dim d = CType(f, DateRangeMth)
+                                                       d.CmbFinYear.SelectedIndex = d.CmbFinYear.Items.Cast(Of Object).ToList().FindIndex(Function(i) CStr(i).EndsWith("2026"))
+                                                       d.FromMth.SelectedIndex = first : d.ToMth.SelectedIndex = last
+                                                       d.CmdOkay.PerformClick()
+                                                   End Sub}})
     End Function
 
     <Fact>
@@ -137,6 +143,15 @@ Public Class ToolsTests
         Dim rows = RawDataWorkbook().Sheets.First().Value
         Assert.Equal("Office Direct Ltd", rows.First(Function(r) r.Contains("SM000003") AndAlso r(5) = "1-1100")(18))
         Assert.Equal("Smith, Jane", rows.First(Function(r) r.Contains("RM000001") AndAlso r(5) = "1-1100")(18))
+    End Sub
+
+    <Fact>
+    Public Sub RawDataGivesAnInventoryAdjustmentItsOwnMemo()
+        ' January: adjustment IJ000002 is read after customer payment CR000004 ("Part payment;
+        ' Sydney Imports Pty Ltd"); its rows give its own memo as Description and Memo.
+        Dim rows = RawDataWorkbook(9, 9).Sheets.First().Value.Where(Function(r) r.Contains("IJ000002"))
+        Assert.Equal({"Move stock to shop", "Move stock to shop"}, rows.Select(Function(r) r(6)))
+        Assert.Equal({"Move stock to shop", "Move stock to shop"}, rows.Select(Function(r) r(12)))
     End Sub
 
     <Fact>
