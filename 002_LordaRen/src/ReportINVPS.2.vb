@@ -575,6 +575,7 @@ Partial Module ReportINVPS
         '==========================================================
         ReDim SortArray(MaxArySub)
         SortSub = 0
+        TotSortSub = 0
         sSortOrder = "A"
         For ArySub = 1 To TotArySub
             SupplSub = ArySupplSub(ArySub)

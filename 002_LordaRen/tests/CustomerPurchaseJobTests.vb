@@ -108,6 +108,27 @@ Public Class CustomerPurchaseJobTests
         Assert.Contains(Harness.Messages, Function(m) m.StartsWith(mails.Count & " files have now been emailed"))
     End Sub
 
+    ' Issue 36.
+    <Fact>
+    Public Sub PurchasesSummaryAfterPurchasesPayableSaysNoEntriesMatch()
+        ' Supplier Shenzhen Parts and job J100 ticked: none of Shenzhen's bills carries J100. The
+        ' summary took the count of Purchases Payable's sorted lines as its own and printed an
+        ' empty line ("" to Date).
+        Run(Harness.Forms.Main_Form.MnuRptPurchPayable, "FilterPCHPAY", Sub(f) Tick(f, "OptDetail", "SrtName"))
+        Dim a = Answers("FilterINVP", Sub(f)
+                                          Tick(f, "SrtSupplier", "ChkSelectJob")
+                                          CType(f, FilterINVP).ChkSeparate.Checked = False
+                                      End Sub)
+        a("FilterTickBoxes") = Sub(f)
+                                   Dim l = CType(f, FilterTickBoxes).LstGroup
+                                   For i = 0 To l.Items.Count - 1
+                                       l.SetItemChecked(i, l.Items(i).ToString().StartsWith("Shenzhen") Or l.Items(i).ToString().StartsWith("J100"))
+                                   Next
+                                   Harness.Click(f, "Exit_Renamed")
+                               End Sub
+        Assert.Contains("No entries found matching the selection details", Harness.RunDialogJob(Sub() Harness.Forms.Main_Form.MnuRptPurchSumm.PerformClick(), a))
+    End Sub
+
     <Fact>
     Public Sub CustomerCardListGroupsTheCustomersByIdentifier()
         Dim answers = CustomerPurchaseJobTests.Answers("FilterTALVILIX1", Sub(f) Tick(f, "OptIdent"))
