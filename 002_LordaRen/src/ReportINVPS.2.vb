@@ -182,6 +182,7 @@ Partial Module ReportINVPS
             sTxt = "Separate output files are available only for registered copies of Sidekick "
             iMsgR = MsgBox(sTxt, vbOKOnly, "Unregistered Sidekick")
             SeparateOutputFiles = 0
+            PrintOptions.ShowDialog()
         End If
 
         IncludeAllTypes = False

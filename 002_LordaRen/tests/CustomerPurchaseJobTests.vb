@@ -129,6 +129,20 @@ Public Class CustomerPurchaseJobTests
         Assert.Contains("No entries found matching the selection details", Harness.RunDialogJob(Sub() Harness.Forms.Main_Form.MnuRptPurchSumm.PerformClick(), a))
     End Sub
 
+    ' Issue 36.
+    <Fact>
+    Public Sub PurchasesSummaryWithSeparateFilesInTheTrialSavesOneWorkbook()
+        ' The trial refuses separate files and makes one workbook, with the output options the tick
+        ' skipped (none chosen yet in the session: nothing was saved).
+        Dim wb = Harness.RunJob(Sub()
+                                    OutputFileType = ""
+                                    Harness.Forms.Main_Form.MnuRptPurchSumm.PerformClick()
+                                End Sub, Answers("FilterINVP", Sub(f) Tick(f, "SrtSupplier", "ChkSeparate")))
+        Assert.Contains(Harness.Messages, Function(m) m.StartsWith("Separate output files are available only for registered copies"))
+        ' Every bill of the year, by supplier: Acme 2,540, Brown 1,500, Lambton 1,800, Office 400, Shenzhen 500.
+        Assert.Equal({6740D}, Figures(wb, "Grand Total"))
+    End Sub
+
     <Fact>
     Public Sub CustomerCardListGroupsTheCustomersByIdentifier()
         Dim answers = CustomerPurchaseJobTests.Answers("FilterTALVILIX1", Sub(f) Tick(f, "OptIdent"))
