@@ -214,6 +214,7 @@ NotPaid:
                 End If
             Next JobSub
             'Not found
+            FullJobsHaveBeenRead = False
             TotINDPJobSub += 1
             ' The job list grows by 100 entries, and its three arrays are resized together.
             If TotINDPJobSub > MaxINDPJobSub Then

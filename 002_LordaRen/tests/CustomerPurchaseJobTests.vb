@@ -143,6 +143,17 @@ Public Class CustomerPurchaseJobTests
         Assert.Equal({6740D}, Figures(wb, "Grand Total"))
     End Sub
 
+    ' Issue 36.
+    <Fact>
+    Public Sub PurchasesDetailLeavesEveryJobToTheNextJobReport()
+        ' Customer Payments reads the jobs J000, J100, J200; Purchases Detail put its bills' J200 in
+        ' the first place, so Job Budget Comparison sorted by name found "Smith Residence" twice.
+        Run(Harness.Forms.Main_Form.MnuRptCustPmts, "FilterCPTHL", Sub(f) Tick(f, "OptSortCust", "ChkJobs"))
+        Run(Harness.Forms.Main_Form.MnuRptPurchPaid, "FilterINVP", Sub(f) Tick(f, "SrtItem"))
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptJobBgtCompPL, "FilterJBGT", Sub(f) Tick(f, "OptAccrual", "ChkName"))
+        Assert.Equal({208D, -208D, 3350D, 2500D, 850D, 2500D}, Figures(wb, "Sales - Services"))
+    End Sub
+
     <Fact>
     Public Sub CustomerCardListGroupsTheCustomersByIdentifier()
         Dim answers = CustomerPurchaseJobTests.Answers("FilterTALVILIX1", Sub(f) Tick(f, "OptIdent"))
