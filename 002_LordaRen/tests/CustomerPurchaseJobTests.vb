@@ -108,6 +108,52 @@ Public Class CustomerPurchaseJobTests
         Assert.Contains(Harness.Messages, Function(m) m.StartsWith(mails.Count & " files have now been emailed"))
     End Sub
 
+    ' Issue 36.
+    <Fact>
+    Public Sub PurchasesSummaryAfterPurchasesPayableSaysNoEntriesMatch()
+        ' Supplier Shenzhen Parts and job J100 ticked: none of Shenzhen's bills carries J100. The
+        ' summary took the count of Purchases Payable's sorted lines as its own and printed an
+        ' empty line ("" to Date).
+        Run(Harness.Forms.Main_Form.MnuRptPurchPayable, "FilterPCHPAY", Sub(f) Tick(f, "OptDetail", "SrtName"))
+        Dim a = Answers("FilterINVP", Sub(f)
+                                          Tick(f, "SrtSupplier", "ChkSelectJob")
+                                          CType(f, FilterINVP).ChkSeparate.Checked = False
+                                      End Sub)
+        a("FilterTickBoxes") = Sub(f)
+                                   Dim l = CType(f, FilterTickBoxes).LstGroup
+                                   For i = 0 To l.Items.Count - 1
+                                       l.SetItemChecked(i, l.Items(i).ToString().StartsWith("Shenzhen") Or l.Items(i).ToString().StartsWith("J100"))
+                                   Next
+                                   Harness.Click(f, "Exit_Renamed")
+                               End Sub
+        Assert.Contains("No entries found matching the selection details", Harness.RunDialogJob(Sub() Harness.Forms.Main_Form.MnuRptPurchSumm.PerformClick(), a))
+    End Sub
+
+    ' Issue 36.
+    <Fact>
+    Public Sub PurchasesSummaryWithSeparateFilesInTheTrialSavesOneWorkbook()
+        ' The trial refuses separate files and makes one workbook, with the output options the tick
+        ' skipped (none chosen yet in the session: nothing was saved).
+        Dim wb = Harness.RunJob(Sub()
+                                    OutputFileType = ""
+                                    Harness.Forms.Main_Form.MnuRptPurchSumm.PerformClick()
+                                End Sub, Answers("FilterINVP", Sub(f) Tick(f, "SrtSupplier", "ChkSeparate")))
+        Assert.Contains(Harness.Messages, Function(m) m.StartsWith("Separate output files are available only for registered copies"))
+        ' Every bill of the year, by supplier: Acme 2,540, Brown 1,500, Lambton 1,800, Office 400, Shenzhen 500.
+        Assert.Equal({6740D}, Figures(wb, "Grand Total"))
+    End Sub
+
+    ' Issue 36.
+    <Fact>
+    Public Sub PurchasesDetailLeavesEveryJobToTheNextJobReport()
+        ' Customer Payments reads the jobs J000, J100, J200; Purchases Detail put its bills' J200 in
+        ' the first place, so Job Budget Comparison sorted by name found "Smith Residence" twice.
+        Run(Harness.Forms.Main_Form.MnuRptCustPmts, "FilterCPTHL", Sub(f) Tick(f, "OptSortCust", "ChkJobs"))
+        Run(Harness.Forms.Main_Form.MnuRptPurchPaid, "FilterINVP", Sub(f) Tick(f, "SrtItem"))
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptJobBgtCompPL, "FilterJBGT", Sub(f) Tick(f, "OptAccrual", "ChkName"))
+        Assert.Equal({208D, -208D, 3350D, 2500D, 850D, 2500D}, Figures(wb, "Sales - Services"))
+    End Sub
+
     <Fact>
     Public Sub CustomerCardListGroupsTheCustomersByIdentifier()
         Dim answers = CustomerPurchaseJobTests.Answers("FilterTALVILIX1", Sub(f) Tick(f, "OptIdent"))
