@@ -18,6 +18,8 @@ Partial Module ODBCRoutines
 		Dim XCrtAvCost As Decimal
 		Dim XCrtLastCost As Decimal
 		Dim XCrtStdCost As Decimal
+		' Local: a sale reader that reads the items through GLD_GetItemAccount keeps its line's quantity in the global XQty.
+		Dim XQty As Double
 
 		Dim XCrtBuyItem As String = ""
 		Dim XCrtSellItem As String = ""

@@ -260,6 +260,15 @@ Public Class CustomerPurchaseJobTests
     End Sub
 
     <Fact>
+    Public Sub ProductionScheduleOfOrdersFirstAfterOpeningShowsTheOrderedQuantity()
+        ' The company file just opened, the items are read with the first order line (through
+        ' GLD_GetItemAccount): order 00000021's 4 WIDGET-A showed 28, WIDGET-B's on hand, the last item read.
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptProdSch, "FilterPRDSCH", Sub(f) Tick(f, "SrtItem", "OptOrd"))
+        sInvoiceStatus = "I" ' orders, as chosen, stay for the next report's form (Purchases Detail would read orders)
+        Assert.Equal({4D}, Figures(wb, "WIDGET-A"))
+    End Sub
+
+    <Fact>
     Public Sub SalesByCurrencyValuesForeignSalesAtTodaysRate()
         Dim wb = Run(Harness.Forms.Main_Form.MnuRptSalesbyCurrency, "FilterCRYFormat", Sub(f) Tick(f, "OptSummary"))
         ' Invoice 00000003: AUD 3,496 booked as 3,800 at 0.92; today 1 NZD = 0.90 AUD makes it 3,884.44.
