@@ -175,6 +175,8 @@ Module ReportSALEBKO
                 AllCommonStuff.sCrtRef = DataTransfer.InvceInvNo(AllCommonStuff.InvceSub)
                 AllCommonStuff.ItemSub = DataTransfer.InvceItemSub(AllCommonStuff.InvceSub)
                 AllCommonStuff.sCrtItemCode = DataTransfer.InvItemCode(AllCommonStuff.ItemSub)
+                ' The supplier is found from the item's supplier UID: items read before the suppliers keep SupplierSub 0.
+                DataTransfer.InvItemSupplierSub(AllCommonStuff.ItemSub) = AllCommonStuff.BinarySearch(DataTransfer.ArySupplUID, DataTransfer.InvItemSupplierUID(AllCommonStuff.ItemSub), AllCommonStuff.TotSupplSub)
                 AllCommonStuff.SupplSub = DataTransfer.InvItemSupplierSub(AllCommonStuff.ItemSub)
                 AllCommonStuff.sCrtSupplName = DataTransfer.ArySupplName(AllCommonStuff.SupplSub)
                 ' Str puts a leading space before positive numbers; LTrim removes it so the digits

@@ -106,6 +106,17 @@ Public Class SalesReportTests
     End Sub
 
     <Fact>
+    Public Sub SalesByCustomerOrdersAfterAnotherSalesReportNamesTheSuppliers()
+        ' Just opened, the suppliers are unread; Sales by Item (Shipping) reads the items without them.
+        Assert.False(SuppliersHaveBeenReadByID)
+        Run(Function(m) m.MnuRptItemShip2)
+        Dim wb = Run(Function(m) m.MnuRptSaleBackOrders)
+        ' Order 00000021: WIDGET-A from Acme Wholesale Ltd, KIT-1 from Shenzhen Parts Co (both were blank).
+        Assert.Contains("Acme Wholesale Ltd", wb.RowOf("WIDGET-A"))
+        Assert.Contains("Shenzhen Parts Co", wb.RowOf("KIT-1"))
+    End Sub
+
+    <Fact>
     Public Sub SalesByCustomerValueListsEachCustomer()
         Dim wb = Run(Function(m) m.MnuRptSalesValue2)
         Assert.Equal({4040D}, Figures(wb, "Harbour Cafe Ltd"))
