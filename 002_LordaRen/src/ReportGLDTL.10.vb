@@ -201,7 +201,7 @@ NextSalesMiscLine:
             sCrtAcCode = CompanyInfo.LinkedReceivablesAcCode
             AcSub = BinarySearch(AcCode, sCrtAcCode, TotAcSub)
             ' Receivables are posted only when the linked receivables code is found in AcCode.
-            If AcSub > 0 Then
+            If AcSub > 0 And (RptNo <> "GLDSC" Or FoundInMemo) Then
                 TrnTaxCode = AcGSTCode(AcSub)
                 ' Inclusive and exclusive are both the invoice total, so the receivables row
                 ' carries no tax split.

@@ -183,13 +183,13 @@ Partial Module ReportGLDTL   'API Version
                 sCrtItemUID = ""
                 DebitEntry = True : CreditEntry = False
                 GotTrn = True
-                CommonLineUpdate()
+                If RptNo <> "GLDSC" Or FoundInMemo Then CommonLineUpdate()
             End If
 
             ' The full bill total is credited to payables only when the linked payables account is
             ' found in the account table.
             sCrtAcCode = CompanyInfo.LinkedPayablesAcCode : AcSub = BinarySearch(AcCode, sCrtAcCode, TotAcSub)
-            If AcSub > 0 Then
+            If AcSub > 0 And (RptNo <> "GLDSC" Or FoundInMemo) Then
                 TrnTaxCode = AcGSTCode(AcSub) : TrnInclAmt = item.TotalAmount : TrnExclAmt = item.TotalAmount : sCrtJobCode = ""
                 CreditEntry = True : DebitEntry = False : GotTrn = True
                 CommonLineUpdate()

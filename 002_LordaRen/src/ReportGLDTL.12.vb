@@ -233,7 +233,7 @@ Partial Module ReportGLDTL
                 DebitEntry = -1
                 CreditEntry = 0
                 GotTrn = -1
-                CommonLineUpdate()
+                If RptNo <> "GLDSC" Or FoundInMemo Then CommonLineUpdate()
                 'End PostFreight_Account purchase
             End If
 
@@ -246,7 +246,7 @@ Partial Module ReportGLDTL
             AcSub = BinarySearch(AcCode, sCrtAcCode, TotAcSub) 'Binary searching subroutine
 
             ' If the payables account is not in AcCode, no credit is posted for this bill.
-            If AcSub > 0 Then
+            If AcSub > 0 And (RptNo <> "GLDSC" Or FoundInMemo) Then
                 TrnTaxCode = AcGSTCode(AcSub)
                 ' Payables carry the full bill total including tax, so both amounts are the same.
                 TrnInclAmt = IT.TotalAmount     'TrnInclAmt = Bill amount including tax

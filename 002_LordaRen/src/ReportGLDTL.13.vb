@@ -182,7 +182,7 @@ Partial Module ReportGLDTL
             AllCommonStuff.AcSub = AllCommonStuff.BinarySearch(DataTransfer.AcCode, AllCommonStuff.sCrtAcCode, AllCommonStuff.TotAcSub)
             ' The payables credit is posted only when the linked payables account is in the
             ' account table.
-            If AllCommonStuff.AcSub > 0 Then
+            If AllCommonStuff.AcSub > 0 And (AllCommonStuff.RptNo <> "GLDSC" Or FoundInMemo) Then
                 AllCommonStuff.TrnTaxCode = DataTransfer.AcGSTCode(AllCommonStuff.AcSub)
                 ' Inclusive and exclusive are both the bill total, so this entry carries no tax
                 ' split.

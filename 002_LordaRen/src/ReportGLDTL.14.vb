@@ -162,7 +162,7 @@ Partial Module ReportGLDTL
             ' is posted.
             sCrtAcCode = CompanyInfo.LinkedPayablesAcCode
             AcSub = BinarySearch(AcCode, sCrtAcCode, TotAcSub)
-            If AcSub > 0 Then
+            If AcSub > 0 And (RptNo <> "GLDSC" Or FoundInMemo) Then
                 TrnTaxCode = AcGSTCode(AcSub)
                 TrnInclAmt = API_OneMiscPurchaseRec.TotalAmount
                 TrnExclAmt = API_OneMiscPurchaseRec.TotalAmount

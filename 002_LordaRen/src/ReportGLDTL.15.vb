@@ -219,7 +219,7 @@ Partial Module ReportGLDTL
             End If
 
             AcSub = BinarySearch(AcCode, sCrtAcCode, TotAcSub)
-            If AcSub > 0 Then  '== does GSt Account exists
+            If AcSub > 0 And (RptNo <> "GLDSC" Or FoundInMemo) Then  '== does GSt Account exists
                 TrnTaxCode = AcGSTCode(AcSub)
                 GotTrn = -1
                 CommonLineUpdate()

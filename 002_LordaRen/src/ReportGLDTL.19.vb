@@ -195,8 +195,8 @@ Partial Module ReportGLDTL
             Next
 
             TrnTotal = ThisInvoice.Freight
-            ' Freight is posted only when it is non-zero, and it bypasses the category, job and
-            ' description filters.
+            ' Freight is posted only when it is non-zero, and it bypasses the category and job
+            ' filters; a description search posts it only on a memo match.
             If TrnTotal <> 0 Then GoTo 10
             GoTo 20
 10:
@@ -230,7 +230,7 @@ Partial Module ReportGLDTL
             DebitEntry = False
             CreditEntry = True
             GotTrn = True
-            CommonLineUpdate()
+            If RptNo <> "GLDSC" Or FoundInMemo Then CommonLineUpdate()
 
 20:
             If Not LinkedAccountsRead Then ReadLinkedAccounts()
@@ -238,7 +238,7 @@ Partial Module ReportGLDTL
             AcSub = BinarySearch(AcCode, sCrtAcCode, TotAcSub)
             ' Receivables are debited with the invoice total only when the linked receivables
             ' account exists in the account list.
-            If AcSub > 0 Then
+            If AcSub > 0 And (RptNo <> "GLDSC" Or FoundInMemo) Then
                 TrnTaxCode = AcGSTCode(AcSub)
                 TrnInclAmt = ThisInvoice.TotalAmount
                 TrnExclAmt = ThisInvoice.TotalAmount

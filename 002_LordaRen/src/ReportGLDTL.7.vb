@@ -306,7 +306,7 @@ Partial Module ReportGLDTL
 				
 				GotTrn = CShort(-1)
 				
-				CommonLineUpdate()
+				If RptNo <> "GLDSC" Or FoundInMemo Then CommonLineUpdate()
 				
 			End If
 			
@@ -317,7 +317,7 @@ Partial Module ReportGLDTL
 			AcSub = BinarySearch(AcCode, sCrtAcCode, TotAcSub)
 			
 			' Receivables are posted only when the linked code is found in AcCode.
-			If AcSub > 0 Then
+			If AcSub > 0 And (RptNo <> "GLDSC" Or FoundInMemo) Then
 				
 				TrnTaxCode = AcGSTCode(AcSub)
 				

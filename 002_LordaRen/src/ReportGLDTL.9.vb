@@ -186,7 +186,7 @@ Partial Module ReportGLDTL
             AcSub = BinarySearch(AcCode, sCrtAcCode, TotAcSub)
             ' If the receivables account is not found, no debit is posted, but the GST is still
             ' posted below.
-            If AcSub > 0 Then
+            If AcSub > 0 And (RptNo <> "GLDSC" Or FoundInMemo) Then
                 TrnTaxCode = AcGSTCode(AcSub)
                 ' Inclusive and exclusive are equal, so the receivables line carries no tax.
                 TrnInclAmt = ProfInv.TotalAmount

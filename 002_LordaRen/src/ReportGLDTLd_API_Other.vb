@@ -226,7 +226,7 @@ Partial Module ReportGLDTL
                 ' The line amount is negated before posting, so a line of 120 is passed on as
                 ' -120.
                 TrnExclAmt = -TrnExclAmt
-                CommonLineUpdate()
+                If Okay Then CommonLineUpdate()
 
             Next
 

@@ -73,6 +73,18 @@ Public Class GeneralLedgerTests
     End Sub
 
     <Fact>
+    Public Sub FindADescriptionOverEveryAccountListsOnlyTheMatchingTransactions()
+        Dim wb = Search("GLDSC", Sub(b)
+                                     b.BothAcs.Checked = True
+                                     b.OptPortrait.Checked = True
+                                 End Sub)
+        ' Only the pay lines hold "salary" (1,200 + 1,000). The sales' receivables and freight, the
+        ' bills' payables and freight, the GST of every sale, bill and receipt and inventory
+        ' adjustment IJ000002 hold none, and filled the trial's 30 lines before the pays.
+        Assert.Equal({"Grand Total", "Net Activity", "$2,200.00 Dr", "$2,200.00"}, wb.RowOf("Grand Total").Select(Function(c) c.Trim()).Where(Function(c) c <> ""))
+    End Sub
+
+    <Fact>
     Public Sub GeneralLedgerDetailShowsATransferWithoutGST()
         Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptGLDetail.PerformClick(), Answers(Sub(b)
                                                                                                         b.BsAcs.Checked = True
