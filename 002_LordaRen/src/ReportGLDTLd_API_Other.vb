@@ -46,6 +46,7 @@ Partial Module ReportGLDTL
             sTrnDate = Left(TransferMoneyTxn.Date, 10)
             sTrnRef = TransferMoneyTxn.TransferNumber
             sTrnMemo = TransferMoneyTxn.Memo
+            sTrnLineMemo = ""
             sX = XSourceUID
             sCrtUID = TransferMoneyTxn.UID.ToString()
             XExchRate = 1.0

@@ -85,6 +85,24 @@ Public Class GeneralLedgerTests
     End Sub
 
     <Fact>
+    Public Sub FindADescriptionShowsATransfersOwnLineMemo()
+        Dim a = Answers(Sub(b)
+                            b.BsAcs.Checked = True
+                            b.ChkMemo.Checked = True
+                            b.ChkDescr.Checked = True
+                        End Sub)
+        a("Form") = Sub(f)
+                        f.Controls.OfType(Of TextBox)().First().Text = "savings"
+                        CType(f.AcceptButton, Button).PerformClick()
+                    End Sub
+        Dim wb = Search("GLDSC", given:=a)
+        ' Transfer TR000001 has no lines, so no line memo; it showed receive money RM000002's
+        ' "Interest Jul-Dec", read before it.
+        Assert.Contains("Transfer to savings", wb.RowOf("TR000001"))
+        Assert.DoesNotContain("Interest Jul-Dec", wb.Text)
+    End Sub
+
+    <Fact>
     Public Sub GeneralLedgerDetailShowsATransferWithoutGST()
         Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptGLDetail.PerformClick(), Answers(Sub(b)
                                                                                                         b.BsAcs.Checked = True
