@@ -52,8 +52,6 @@ Partial Module ReportGLDTL
             sUserSrchDscr = UCase(sRptSrchDscr)
             If sUserSrchDscr = "" Then MainWrapup() : Exit Sub
         End If
-        ' The readers take a transaction's category only when sJobCatFlag is "C".
-        If RptNo = "GLCAT" Then sJobCatFlag = "C"
 
         If Not DatefromKeys Then
             DateRangeMth.ShowDialog()
@@ -151,11 +149,15 @@ Partial Module ReportGLDTL
         ' The item list is read before any posting, as reading it sets the amounts a posting uses.
         GLD_GetItemAccount("", sIncomeAcCode, sExpenseAcCode, sInventoryAcCode)
         ' Each reader keeps the lines RptNo asks for and loads them through CommonLineUpdate.
+        ' The readers take a transaction's category only when sJobCatFlag is "C". It is set for them
+        ' alone: NewTableTrans, read by later reports, skips documents without a category while set.
+        If RptNo = "GLCAT" Then sJobCatFlag = "C"
         API_GeneralJournal()
         API_SaleService() : API_SaleItem() : API_SaleProfessional() : API_SaleTimeBilling() : API_SaleMiscellaneous()
         API_PurchaseService() : API_PurchaseItem() : API_PurchaseProfessional() : API_PurchaseMiscellaneous()
         API_SpendMoney() : API_ReceiveMoney() : API_CustomerPayment() : API_SupplierPayment()
         API_TransferMoney() : API_InventoryAdjustment()
+        sJobCatFlag = ""
         If EscapeKeyPressed Then Exit Sub
         If TotGldTrnSub = 0 Then
             iMsgR = MsgBox("No entries found in the date range specified ", vbOKOnly, "No data for report")

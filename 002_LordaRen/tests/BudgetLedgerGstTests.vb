@@ -264,6 +264,28 @@ Public Class BudgetLedgerGstTests
     End Sub
 
     <Fact>
+    Public Sub GstExceptionsAfterACategorySearch()
+        ' Find Category Exceptions left its flag set, and GST Exceptions then skipped the documents
+        ' without a category: Sales - Goods lost item invoice 00000003 (3,800).
+        Harness.RunJob(Sub()
+                           RptNo = "GLCAT"
+                           InitialiseReport(RptNo, ReportIsValid)
+                           ReportGLDTL.GLReportModule(RptNo)
+                       End Sub, New Dictionary(Of String, Action(Of Form)) From {{"FilterBSPL", Sub(f)
+                                                                                                    CType(f, FilterBSPL).PlAcs.Checked = True
+                                                                                                    CType(f, FilterBSPL).ChkExcelFile.Checked = True
+                                                                                                    Harness.Click(f, "Exit_Renamed")
+                                                                                                End Sub}})
+        Dim wb = Run(Menu.MnuRptGSTExceptions, Tuple.Create(Of String, Action(Of Form))("FilterGSTEXC", Sub(f)
+                                                                                                          CType(f, FilterGSTEXC).OptFS.Checked = True
+                                                                                                          CType(f, FilterGSTEXC).OptAll.Checked = True
+                                                                                                          CType(f, FilterGSTEXC).OptPL.Checked = True
+                                                                                                          Harness.Click(f, "Exit_Renamed")
+                                                                                                      End Sub))
+        Assert.Equal({4750D, 712.5D, 142.5D, 570D}, wb.NumbersIn(wb.RowOf("Sales - Goods")))
+    End Sub
+
+    <Fact>
     Public Sub GstExceptionsAfterAProfitAndLossOnlyReport()
         ' Budget Comparison (Portrait) loads only the P&L accounts and marks the accounts loaded; GST
         ' Exceptions then took that list for the balance sheet too and stopped on a missing account.
