@@ -46,6 +46,7 @@ Partial Module ReportGLDTL
             sTrnDate = Left(TransferMoneyTxn.Date, 10)
             sTrnRef = TransferMoneyTxn.TransferNumber
             sTrnMemo = TransferMoneyTxn.Memo
+            sTrnLineMemo = ""
             sX = XSourceUID
             sCrtUID = TransferMoneyTxn.UID.ToString()
             XExchRate = 1.0
@@ -226,7 +227,7 @@ Partial Module ReportGLDTL
                 ' The line amount is negated before posting, so a line of 120 is passed on as
                 ' -120.
                 TrnExclAmt = -TrnExclAmt
-                CommonLineUpdate()
+                If Okay Then CommonLineUpdate()
 
             Next
 
