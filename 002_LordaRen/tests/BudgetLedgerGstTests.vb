@@ -225,6 +225,13 @@ Public Class BudgetLedgerGstTests
         ' Find Category Exceptions (a search: its routine as the handler calls it) sets the flag that
         ' skips documents without a category; the GST report then lost the closed bills 00000003,
         ' 00000005 and 00000007 (2,420 + 363 GST).
+        FindCategoryExceptions()
+        Dim wb = Run(Menu.MnuRptOtherGST, GstOptions(True))
+        Assert.Equal({"$6,716.00", "$7,279.50", "$876.00", "$949.50"}, wb.RowOf("GST   Goods & Services Tax").Skip(1).Select(Function(c) c.Trim()))
+    End Sub
+
+    ' Find Category Exceptions, a search: its routine as the handler calls it.
+    Private Shared Sub FindCategoryExceptions()
         Harness.RunJob(Sub()
                            RptNo = "GLCAT"
                            InitialiseReport(RptNo, ReportIsValid)
@@ -234,9 +241,17 @@ Public Class BudgetLedgerGstTests
                                                                                                     CType(f, FilterBSPL).ChkExcelFile.Checked = True
                                                                                                     Harness.Click(f, "Exit_Renamed")
                                                                                                 End Sub}})
-        Dim wb = Run(Menu.MnuRptOtherGST, GstOptions(True))
-        Assert.Equal({"$6,716.00", "$7,279.50", "$876.00", "$949.50"}, wb.RowOf("GST   Goods & Services Tax").Skip(1).Select(Function(c) c.Trim()))
     End Sub
+
+    ' GST Exceptions for the financial statements, all transactions, the accounts the named option picks.
+    Private Shared Function GstExceptionsOptions(accounts As String) As Tuple(Of String, Action(Of Form))
+        Return Tuple.Create(Of String, Action(Of Form))("FilterGSTEXC", Sub(f)
+                                                                            CType(f, FilterGSTEXC).OptFS.Checked = True
+                                                                            CType(f, FilterGSTEXC).OptAll.Checked = True
+                                                                            CType(f.Controls.Find(accounts, True)(0), RadioButton).Checked = True
+                                                                            Harness.Click(f, "Exit_Renamed")
+                                                                        End Sub)
+    End Function
 
     Private Shared Function GstOptions(invoiceBasis As Boolean) As Tuple(Of String, Action(Of Form))
         Return Tuple.Create(Of String, Action(Of Form))("FilterGST", Sub(f)
@@ -252,12 +267,7 @@ Public Class BudgetLedgerGstTests
     Public Sub GstExceptionsShowsTheZeroRatedExportAgainstTheAccountsGst()
         ' Sales - Goods 4,750 includes the zero-rated AUD invoice of 3,800, so its GST is 142.50
         ' against the 712.50 of the account's GST code.
-        Dim wb = Run(Menu.MnuRptGSTExceptions, Tuple.Create(Of String, Action(Of Form))("FilterGSTEXC", Sub(f)
-                                                                                                          CType(f, FilterGSTEXC).OptFS.Checked = True
-                                                                                                          CType(f, FilterGSTEXC).OptAll.Checked = True
-                                                                                                          CType(f, FilterGSTEXC).OptPL.Checked = True
-                                                                                                          Harness.Click(f, "Exit_Renamed")
-                                                                                                      End Sub))
+        Dim wb = Run(Menu.MnuRptGSTExceptions, GstExceptionsOptions("OptPL"))
         Assert.Equal({4750D, 712.5D, 142.5D, 570D}, wb.NumbersIn(wb.RowOf("Sales - Goods")))
         Assert.Equal({4520D, 678D, 678D, 0D}, wb.NumbersIn(wb.RowOf("Sales - Services")))
         Assert.Equal({9640D, 1446D, 876D, 570D}, wb.NumbersIn(wb.RowOf("Total Income")))
@@ -267,21 +277,8 @@ Public Class BudgetLedgerGstTests
     Public Sub GstExceptionsAfterACategorySearch()
         ' Find Category Exceptions left its flag set, and GST Exceptions then skipped the documents
         ' without a category: Sales - Goods lost item invoice 00000003 (3,800).
-        Harness.RunJob(Sub()
-                           RptNo = "GLCAT"
-                           InitialiseReport(RptNo, ReportIsValid)
-                           ReportGLDTL.GLReportModule(RptNo)
-                       End Sub, New Dictionary(Of String, Action(Of Form)) From {{"FilterBSPL", Sub(f)
-                                                                                                    CType(f, FilterBSPL).PlAcs.Checked = True
-                                                                                                    CType(f, FilterBSPL).ChkExcelFile.Checked = True
-                                                                                                    Harness.Click(f, "Exit_Renamed")
-                                                                                                End Sub}})
-        Dim wb = Run(Menu.MnuRptGSTExceptions, Tuple.Create(Of String, Action(Of Form))("FilterGSTEXC", Sub(f)
-                                                                                                          CType(f, FilterGSTEXC).OptFS.Checked = True
-                                                                                                          CType(f, FilterGSTEXC).OptAll.Checked = True
-                                                                                                          CType(f, FilterGSTEXC).OptPL.Checked = True
-                                                                                                          Harness.Click(f, "Exit_Renamed")
-                                                                                                      End Sub))
+        FindCategoryExceptions()
+        Dim wb = Run(Menu.MnuRptGSTExceptions, GstExceptionsOptions("OptPL"))
         Assert.Equal({4750D, 712.5D, 142.5D, 570D}, wb.NumbersIn(wb.RowOf("Sales - Goods")))
     End Sub
 
@@ -290,12 +287,7 @@ Public Class BudgetLedgerGstTests
         ' Budget Comparison (Portrait) loads only the P&L accounts and marks the accounts loaded; GST
         ' Exceptions then took that list for the balance sheet too and stopped on a missing account.
         Run(Menu.MnuRptBgtCompPT)
-        Dim wb = Run(Menu.MnuRptGSTExceptions, Tuple.Create(Of String, Action(Of Form))("FilterGSTEXC", Sub(f)
-                                                                                                          CType(f, FilterGSTEXC).OptFS.Checked = True
-                                                                                                          CType(f, FilterGSTEXC).OptAll.Checked = True
-                                                                                                          CType(f, FilterGSTEXC).OptBoth.Checked = True
-                                                                                                          Harness.Click(f, "Exit_Renamed")
-                                                                                                      End Sub))
+        Dim wb = Run(Menu.MnuRptGSTExceptions, GstExceptionsOptions("OptBoth"))
         Assert.Equal({876D, 0D, 0D, 0D}, wb.NumbersIn(wb.RowOf("GST Collected")))
     End Sub
 

@@ -7,9 +7,9 @@ Imports LordaRen
 Public Class GeneralLedgerTests
     Inherits JobTest
 
-    ' The GL options (Excel output) and, for GLDSC, the description to find; the financial year is
+    ' The GL options (Excel output) and, for GLDSC, the description to find ("salary" unless given); the financial year is
     ' the harness's default answer.
-    Private Shared Function Answers(fill As Action(Of FilterBSPL)) As Dictionary(Of String, Action(Of Form))
+    Private Shared Function Answers(fill As Action(Of FilterBSPL), Optional text As String = "salary") As Dictionary(Of String, Action(Of Form))
         Return New Dictionary(Of String, Action(Of Form)) From {
             {"FilterBSPL", Sub(f)
                                Dim b = CType(f, FilterBSPL)
@@ -19,7 +19,7 @@ Public Class GeneralLedgerTests
                                Harness.Click(f, "Exit_Renamed")
                            End Sub},
             {"Form", Sub(f)
-                         f.Controls.OfType(Of TextBox)().First().Text = "salary"
+                         f.Controls.OfType(Of TextBox)().First().Text = text
                          CType(f.AcceptButton, Button).PerformClick()
                      End Sub}}
     End Function
@@ -90,11 +90,7 @@ Public Class GeneralLedgerTests
                             b.BsAcs.Checked = True
                             b.ChkMemo.Checked = True
                             b.ChkDescr.Checked = True
-                        End Sub)
-        a("Form") = Sub(f)
-                        f.Controls.OfType(Of TextBox)().First().Text = "savings"
-                        CType(f.AcceptButton, Button).PerformClick()
-                    End Sub
+                        End Sub, "savings")
         Dim wb = Search("GLDSC", given:=a)
         ' Transfer TR000001 has no lines, so no line memo; it showed receive money RM000002's
         ' "Interest Jul-Dec", read before it.
