@@ -518,8 +518,8 @@ Module ReportINVAB
                             AryValOH(BandNbr, ItemSub) = AryValOH(BandNbr, ItemSub) + AryValOH(BandNbr + 1, ItemSub)
                         End If
                     Next
-                    For BandNbr = MaxBand To 1 Step -1 : AryQtyOH(BandNbr, ItemSub) = AryQtyOH(BandNbr, ItemSub) + AryEndQtyOH(ItemSub) - AryQtyOH(1, ItemSub) : Next
-                    For BandNbr = MaxBand To 1 Step -1 : AryValOH(BandNbr, ItemSub) = AryValOH(BandNbr, ItemSub) + AryEndValOH(ItemSub) - AryValOH(1, ItemSub) : Next
+                    QtyV = AryEndQtyOH(ItemSub) - AryQtyOH(1, ItemSub) : ValueV = AryEndValOH(ItemSub) - AryValOH(1, ItemSub)
+                    For BandNbr = 1 To MaxBand : AryQtyOH(BandNbr, ItemSub) += QtyV : AryValOH(BandNbr, ItemSub) += ValueV : Next
                 End If
 
                 If AgeBasis = "M" Then
