@@ -440,9 +440,9 @@ Partial Module ReportINVPS
             FilterTickBoxes.LblHeading.Text = "Select your " & JobDefinition
             FilterTickBoxes.LstGroup.Items.Clear()
             For JobSub = 1 To TotINDPJobSub
-                sX = JobCode(JobSub) & "  " & JobName(JobSub)
+                sX = Indp_JobCode(JobSub) & "  " & Indp_JobName(JobSub)
                 FilterTickBoxes.LstGroup.Items.Add(New CLstItem(sX, JobSub))
-                TickBoxUID(JobSub) = JobUID(JobSub)
+                TickBoxUID(JobSub) = Indp_JobUID(JobSub)
             Next
             For I = 0 To FilterTickBoxes.LstGroup.Items.Count - 1
                 FilterTickBoxes.LstGroup.SetItemChecked(I, True)
@@ -595,7 +595,7 @@ Partial Module ReportINVPS
                 sX = AryJob(ArySub)
                 JobSub = 0
                 For I = 1 To TotINDPJobSub
-                    If JobCode(I) = sX Then
+                    If Indp_JobCode(I) = sX Then
                         JobSub = I
                         Exit For
                     End If
@@ -823,8 +823,8 @@ Partial Module ReportINVPS
 
                 If SortbyJob And LTrim(sCrtInvJob) <> "" Then
                     For JobSub = 1 To TotINDPJobSub
-                        If JobCode(JobSub) = sCrtInvJob Then
-                            sCrtJobName = JobName(JobSub)
+                        If Indp_JobCode(JobSub) = sCrtInvJob Then
+                            sCrtJobName = Indp_JobName(JobSub)
                             Exit For
                         End If
                     Next

@@ -207,25 +207,24 @@ NotPaid:
 
         If sCrtJobCode <> "" Then
             For JobSub = 1 To TotINDPJobSub
-                If JobCode(JobSub) = sCrtJobCode Then
-                    sXJob = JobCode(JobSub)
-                    sCrtJobName = JobName(JobSub)
+                If Indp_JobCode(JobSub) = sCrtJobCode Then
+                    sXJob = Indp_JobCode(JobSub)
+                    sCrtJobName = Indp_JobName(JobSub)
                     Exit Sub
                 End If
             Next JobSub
             'Not found
-            FullJobsHaveBeenRead = False
             TotINDPJobSub += 1
             ' The job list grows by 100 entries, and its three arrays are resized together.
             If TotINDPJobSub > MaxINDPJobSub Then
                 MaxINDPJobSub += 100
-                ReDim Preserve JobUID(MaxINDPJobSub)
-                ReDim Preserve JobCode(MaxINDPJobSub)
-                ReDim Preserve JobName(MaxINDPJobSub)
+                ReDim Preserve Indp_JobUID(MaxINDPJobSub)
+                ReDim Preserve Indp_JobCode(MaxINDPJobSub)
+                ReDim Preserve Indp_JobName(MaxINDPJobSub)
             End If
-            JobUID(TotINDPJobSub) = sCrtJobUID
-            JobCode(TotINDPJobSub) = sCrtJobCode
-            JobName(TotINDPJobSub) = sCrtJobName
+            Indp_JobUID(TotINDPJobSub) = sCrtJobUID
+            Indp_JobCode(TotINDPJobSub) = sCrtJobCode
+            Indp_JobName(TotINDPJobSub) = sCrtJobName
         End If
 
 

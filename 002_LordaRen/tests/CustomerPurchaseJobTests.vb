@@ -1,5 +1,6 @@
 Imports System.Windows.Forms
 Imports LordaRen
+Imports Newtonsoft.Json.Linq
 
 ' Jobs of issue 18 (Customer, Currency, Purchases, Job, Time Billing and Other reports), each run
 ' from its menu item against the sample company file.
@@ -152,6 +153,32 @@ Public Class CustomerPurchaseJobTests
         Run(Harness.Forms.Main_Form.MnuRptPurchPaid, "FilterINVP", Sub(f) Tick(f, "SrtItem"))
         Dim wb = Run(Harness.Forms.Main_Form.MnuRptJobBgtCompPL, "FilterJBGT", Sub(f) Tick(f, "OptAccrual", "ChkName"))
         Assert.Equal({208D, -208D, 3350D, 2500D, 850D, 2500D}, Figures(wb, "Sales - Services"))
+    End Sub
+
+    ' Issue 40.
+    <Fact>
+    Public Sub JobActivityAfterPurchasesDetailFindsEveryJob()
+        ' A third job, J300, on Shenzhen's bill 00000009: Purchases Detail met J200, J300, J100 and
+        ' wrote them over the sorted job list that Customer Payments had read, and Job Activity's
+        ' search for J100 in it failed, leaving J100 out.
+        OnACopy(Sub()
+                    Run(Harness.Forms.Main_Form.MnuRptCustPmts, "FilterCPTHL", Sub(f) Tick(f, "OptSortCust", "ChkJobs"))
+                    Run(Harness.Forms.Main_Form.MnuRptPurchPaid, "FilterINVP", Sub(f) Tick(f, "SrtItem"))
+                    Dim wb = Run(Harness.Forms.Main_Form.MnuRptJobActivity, "FilterJBACT", Sub(f) Tick(f, "OptJob", "OptAll"))
+                    Assert.Equal({1545D, 3940D, 2395D}, Figures(wb, "Job totals"))
+                End Sub, Sub(folder)
+                             Dim job = JObject.Parse("{""UID"":""0b1c2d3e-4f50-4a61-8b72-93a4b5c6d7e8"",""Number"":""J300"",""Name"":""Kelburn Deli Refit""}")
+                             Dim file = IO.Path.Combine(folder, "GeneralLedger", "Job.json")
+                             Dim jobs = JArray.Parse(IO.File.ReadAllText(file))
+                             Dim j300 = CType(jobs(2).DeepClone(), JObject)
+                             j300.Merge(job)
+                             jobs.Add(j300)
+                             IO.File.WriteAllText(file, jobs.ToString())
+                             file = IO.Path.Combine(folder, "Purchase", "Bill", "Item.json")
+                             Dim bills = JArray.Parse(IO.File.ReadAllText(file))
+                             bills.Single(Function(b) CStr(b("Number")) = "00000009")("Lines")(0)("Job") = job
+                             IO.File.WriteAllText(file, bills.ToString())
+                         End Sub)
     End Sub
 
     <Fact>

@@ -253,6 +253,26 @@ Public Module Harness
         Next
     End Sub
 
+    ' Runs the jobs against a copy of the sample company file on its own port, so that what they
+    ' write reaches no other test; change, if given, edits the copy's folder first.
+    Public Sub OnACopy(jobs As Action, Optional change As Action(Of String) = Nothing)
+        Dim source = Path.Combine(RepoRoot(), "stubs", "AccountRightApi", "data")
+        Dim copy = Path.Combine(OutputFolder, "copy")
+        CopyFolder(source, copy)
+        If change IsNot Nothing Then change(Path.Combine(copy, "sample"))
+        Dim port = PortNumber
+        Using server = AccountRightApi.ApiServer.Start(copy, 0)
+            Try
+                PortNumber = ":" & server.Port
+                OpenCompanyFile()
+                Assert.Equal(server.Port, APIDataFile.Uri.Port)
+                jobs()
+            Finally
+                PortNumber = port
+            End Try
+        End Using
+    End Sub
+
 End Module
 
 ''' <summary>A job test: each test starts with the sample company file just opened.</summary>

@@ -269,25 +269,6 @@ Public Class InventoryTests
         Assert.False(enabled)
     End Sub
 
-    ' Runs the jobs against a copy of the sample company file on its own port, so that what they
-    ' write reaches no other test.
-    Private Shared Sub OnACopy(jobs As Action)
-        Dim source = IO.Path.Combine(Harness.RepoRoot(), "stubs", "AccountRightApi", "data")
-        Dim copy = IO.Path.Combine(Harness.OutputFolder, "copy")
-        Harness.CopyFolder(source, copy)
-        Dim port = PortNumber
-        Using server = AccountRightApi.ApiServer.Start(copy, 0)
-            Try
-                PortNumber = ":" & server.Port
-                Harness.OpenCompanyFile()
-                Assert.Equal(server.Port, APIDataFile.Uri.Port)
-                jobs()
-            Finally
-                PortNumber = port
-            End Try
-        End Using
-    End Sub
-
     ' Issue 31: Aged Balances in six-monthly bands to March 2026 (October-March, April-September,
     ' October 2024-March 2025), unless other bands are given.
     Private Shared Function AgedBalances(basis As String, Optional ages As Integer = 2, Optional columns As String = "Three Columns") As Workbook
