@@ -235,11 +235,12 @@ Partial Module AllCommonStuff
         Dim fFx4 As Double
         fFx4 = Val(FmtStr)
         Roundup(fFx4, iNbrDecimals)
-        ' Str puts a leading space on positives and writes 0.5 as ".5". The next line restores the
+        ' Str puts a leading space on positives and writes 0.5 as ".5". The next lines restore the
         ' leading zero.
         FmtStr = LTrim(Str(fFx4))
 
         If Left(FmtStr, 1) = "." Then FmtStr = "0" + FmtStr
+        If Left(FmtStr, 2) = "-." Then FmtStr = "-0" + Mid(FmtStr, 2)
         If iNbrDecimals > 0 Then AddZeros(FmtStr, iNbrDecimals)
 
         ' Commas go in before the dollar sign and brackets, because AddCommas works from the
@@ -347,7 +348,7 @@ Partial Module AllCommonStuff
 
         Dim N2 As Short
         N2 = InStr(FmtStr, ".")
-        If N2 = 0 Then iXdp = 3
+        If N2 = 0 Then iXdp = 3 Else iXdp = 2 - (Len(FmtStr) - N2)
 
         If Left(FmtStr, 1) = "-" Then
             sX = Mid(FmtStr, 2)
@@ -358,8 +359,8 @@ Partial Module AllCommonStuff
         End If
 
         iNbrCommas = 0
-        ' Each threshold assumes a point and two decimals. Without a point, iXdp = 3 shifts the
-        ' thresholds so they apply to whole numbers. For example, "1234567.89" becomes
+        ' Each threshold assumes a point and two decimals. iXdp shifts the thresholds so they
+        ' apply to whole numbers and other decimal counts. For example, "1234567.89" becomes
         ' "1,234,567.89" with iNbrCommas = 2. Integer parts over nine digits get no commas.
         If Len(sX) = 12 - iXdp Then : FmtStr = FmtStr + Left(sX, 3) + "," : sX = Mid(sX, 4) : iNbrCommas = iNbrCommas + 1
         End If
