@@ -270,19 +270,20 @@ EndIt: Next
     Sub Roundup(ByRef Z As Decimal, ByRef N As Short)
 
         ' Rounds half away from zero, e.g. 2.345 with N=2 gives 2.35 and -2.345 gives -2.35; the
-        ' value passes through Double on the way.
-        Z = Math.Sign(Z) * Int(Math.Abs(CDbl(Z) * (10 ^ N)) + 0.5) / (10 ^ N)
+        ' value is kept as Decimal on the way.
+        Z = Math.Sign(Z) * Int(Math.Abs(Z * CDec(10 ^ N)) + 0.5D) / CDec(10 ^ N)
     End Sub
 
     Function Roundit(ByRef X As Decimal, ByRef N As Integer) As Decimal
 
         '       Whole function is obsolete - use Roundup or RoundDown
-        X = Math.Sign(X) * Int(Math.Abs(CDbl(X) * (10 ^ N)) + 0.5) / (10 ^ N)
+        X = Math.Sign(X) * Int(Math.Abs(X * CDec(10 ^ N)) + 0.5D) / CDec(10 ^ N)
+        Roundit = X
     End Function
 
     Sub RoundDown(ByRef Z As Double, ByRef N As Short)
 
-        Z = Math.Sign(Z) * Int(Math.Abs(Z * (10 ^ N)) - 0.5) / (10 ^ N)
+        Z = Math.Sign(Z) * Int(Math.Abs(CDec(Z) * CDec(10 ^ N))) / CDec(10 ^ N)
     End Sub
 
     Function MakeNumeric(ByRef FmtStr As String) As String
@@ -434,6 +435,7 @@ EndIt:
 
             sYY = sX
             If Len(sYY) = 1 Then sYY = "0" & sYY
+            If Len(sYY) = 2 Then sYY = "20" & sYY
 
             sOutDate = sMM & "/" & sDD & "/" & sYY
 
