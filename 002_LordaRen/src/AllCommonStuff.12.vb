@@ -28,8 +28,14 @@ Partial Module AllCommonStuff
       Else
          sX = sFromDate
          sODBCFromDate = Right(sX, 4) & "-" & Mid(sX, 1, 2) & "-" & Mid(sX, 4, 2)
+         YY = Val(Right(sX, 4))
+         YY = YY - 1
+         sODBCPrevYearFromDate = CStr(YY) & "-" & Mid(sX, 1, 2) & "-" & Mid(sX, 4, 2)
          sX = sToDate
          sODBCToDate = Right(sX, 4) & "-" & Mid(sX, 1, 2) & "-" & Mid(sX, 4, 2)
+         YY = Val(Right(sX, 4))
+         YY = YY - 1
+         sODBCPrevYearToDate = CStr(YY) & "-" & Mid(sX, 1, 2) & "-" & Mid(sX, 4, 2)
          sDayMth = Mid(DateString, 1, 2) & "-" & Mid(DateString, 4, 2) & "-" & Right(DateString, 4)
          sTodaysDate = Mid(DateString, 1, 2) & "/" & Mid(DateString, 4, 2) & "/" & Right(DateString, 4)
       End If
@@ -145,13 +151,14 @@ Partial Module AllCommonStuff
 
       sX = CStr(CurrentYear)
       M = FirstMonthForReporting - 1
-      If M = 0 Then N = 1
+      If M = 0 Then M = 12
       sMM = CStr(M)
       If Len(sMM) = 1 Then sMM = "0" & sMM
       sEndFinYearYMD = sX & sMM & CStr(MthDays(M))
 
       MM = FirstMonthForReporting - 1
       YY = Val(Left(sFromYMD, 4))
+      If Val(Mid(sFromYMD, 5, 2)) < FirstMonthForReporting Then YY = YY - 1
       ' Fills MonthYear(1..12) with "MMYYYY" values from the first reporting month. A first month
       ' of 7 in 2023 gives MonthYear(1) = "072023" and MonthYear(7) = "012024".
       For I = 1 To 12
