@@ -65,6 +65,7 @@ Partial Module AllCommonStuff
                         ' they contain "F". It is counted in TotLines whether or not ExcelFile
                         ' lets it be written.
                         If sX <> "" Then
+                            sChr = ""
                             If InStr(sX, "P") Then
                                 sChr = "Phone: " & DBasePhone
                             End If
