@@ -537,7 +537,7 @@ Partial Module AllCommonStuff
             PrintLine(1, "UseDaily=" & UseDaily)
             PrintLine(1, "UseExcelBgtFile=" & UseExcelBgtFile)
             PrintLine(1, "UseFormPrice=" & UseFormPrice)
-            PrintLine(1, "UseHighlightPercent=0" & UseHighLightPercent)
+            PrintLine(1, "UseHighlightPercent=" & UseHighLightPercent)
             PrintLine(1, "UseItemPrice=" & UseItemPrice)
             PrintLine(1, "UseJobBalance=" & UseJobBalance)
             PrintLine(1, "UseJobDetail=" & UseJobDetail)
@@ -611,12 +611,14 @@ Partial Module AllCommonStuff
         Catch ex As Exception
             ' If FileOpen or any PrintLine fails, the lines printed before the failure stay in the
             ' file, so it can hold only part of the keys. Answering OK carries on to close file 1
-            ' and write the company-name file. Any other answer returns at once and skips both.
+            ' and write the company-name file. Any other answer closes file 1 and returns, skipping
+            ' the company-name file.
             sX = "Unable to write a file SK2Settings.INI in folder C:\ProgramData" & vbCrLf
             sX += "   Please check that the folder is write enabled - Permissions = Full Control "
             ' MsgBox offers OK and Cancel, and only OK lets the sub carry on.
             iMsgR = MsgBox(sX, vbOKCancel, "Program Data folder")
             If iMsgR <> vbOK Then
+                FileClose(1)
                 Exit Sub
             End If
         End Try
