@@ -213,10 +213,10 @@ Partial Module AllCommonStuff
                 Kill(FixPath(My.Application.Info.DirectoryPath) & "SK2Settings.Ini")
             End If
             'Move UserAccess.txt to ProgramDataFolder\UserAccess.txt
-            If My.Computer.FileSystem.FileExists(My.Application.Info.DirectoryPath & "\" & "SK2UserAccess.txt") Then
-                FileCopy(My.Application.Info.DirectoryPath & "\" & "SK2UserAccess.txt", _
-                         ProgramDataFolder & "\" & "SK2UserAccess.txt")
-                Kill(FixPath(My.Application.Info.DirectoryPath) & "SK2UserAccess.txt")
+            If My.Computer.FileSystem.FileExists(My.Application.Info.DirectoryPath & "\" & "SKUserAccess.txt") Then
+                FileCopy(My.Application.Info.DirectoryPath & "\" & "SKUserAccess.txt", _
+                         ProgramDataFolder & "\" & "SKUserAccess.txt")
+                Kill(FixPath(My.Application.Info.DirectoryPath) & "SKUserAccess.txt")
             End If
         End If
         ' By now a settings file left in the application folder has already been moved to
@@ -309,8 +309,8 @@ Partial Module AllCommonStuff
         'Read (Decrypt) UserID and Report Name from the user access file
         'structured UserId,Report Name(45 char max)
         UserAccessActive = False
-        ' Entries fill from index 1 and index 0 stays unused, so at most 20 users fit. TotUserSub
-        ' counts the filled entries.
+        ' Entries fill from index 1 and index 0 stays unused; the arrays start with room for 20
+        ' users and grow as needed. TotUserSub counts the filled entries.
         ReDim UserIDName(20)
         ReDim UserIDReport(20)
         TotUserSub = 0
@@ -319,6 +319,7 @@ Partial Module AllCommonStuff
             ' This uses file number 1, so no other file may be open on number 1 while this loop
             ' runs.
             FileOpen(1, ProgramDataFolder & "\" & "SKUserAccess.txt", OpenMode.Input, OpenAccess.Default, OpenShare.Default)
+            Try
             'Strip out the commas and have UserIDName(TotUserSub), UserIDReport(TotUserSub) entries
             Do While Not EOF(1)
                 sX = LineInput(1)
@@ -326,16 +327,24 @@ Partial Module AllCommonStuff
                 ' Only the first comma splits the line, so the report name may contain commas. For
                 ' example "jsmith,Sales, East" gives the ID "jsmith" and the report "Sales, East".
                 N = InStr(sTxt, ",") 'N is now the loc of the first comma
+                If N = 0 Then N = Len(sTxt) + 1
                 sX1 = Left(sTxt, N - 1) 'sX1 is everything before the first comma
                 sX2 = Mid(sTxt, N + 1) 'sX2 is everything after the first comma
                 ' A line with an empty ID or an empty report name is skipped and not counted.
                 If sX1 <> "" And sX2 <> "" Then
                     TotUserSub = TotUserSub + 1
+                    If TotUserSub > UBound(UserIDName) Then
+                        ReDim Preserve UserIDName(TotUserSub)
+                        ReDim Preserve UserIDReport(TotUserSub)
+                        MaxUserSub = TotUserSub
+                    End If
                     UserIDName(TotUserSub) = sX1
                     UserIDReport(TotUserSub) = sX2
                 End If
             Loop
+            Finally
             FileClose(1)
+            End Try
             '   UseAccessControl = 1 if UserAccessActive is ON in Preferences screen for all Sidekick accounting modules
             If UseAccessControl And (TotUserSub > 0) Then
                 UserAccessActive = True
