@@ -10,7 +10,7 @@ Imports System.Xml.XPath
 Partial Module AllCommonStuff
     ''' <summary>
     ''' This loads all settings from SK2Settings.Ini in the program-data folder. When the file is
-    ''' missing, it first writes a file of defaults. It then reads up to 475 lines, passing each one
+    ''' missing, it first writes a file of defaults. It then reads up to 510 lines, passing each one
     ''' to AssignValue, and stops at end of file. It fills in a default PortNumber and splits
     ''' ITPLItemLine into ITPLItem. It uses VB file number 1 for both the write and the read.
     ''' </summary>
@@ -27,10 +27,11 @@ Partial Module AllCommonStuff
         ' IniFileLinesAssigned is reset before any line is read, so it starts from 0 on each call
         ' to this sub.
         IniFileLinesAssigned = 0
-        ' This existence test builds the path as ProgramDataFolder plus "\SK2Settings.Ini". Both
-        ' FileOpen calls below build it as FixPath(ProgramDataFolder) plus "SK2Settings.Ini". All
-        ' three have to name the same file. If one path is changed, change the other two to match.
-        ' Otherwise the test could find no file while the open reads or writes one somewhere else.
+        ' This existence test and the one before the read build the path as ProgramDataFolder plus
+        ' "\SK2Settings.Ini". Both FileOpen calls below build it as FixPath(ProgramDataFolder) plus
+        ' "SK2Settings.Ini". All four have to name the same file. If one path is changed, change the
+        ' others to match. Otherwise a test could find no file while the open reads or writes one
+        ' somewhere else.
         If My.Computer.FileSystem.FileExists(ProgramDataFolder & "\SK2Settings.Ini") = False Then
             Try
                 ' NoIniFile is set before the write is tried, so it stays set even if creating the
@@ -579,22 +580,26 @@ Partial Module AllCommonStuff
                     ' here. On that path the file is not opened for reading, so no line is passed
                     ' to AssignValue. Every setting then keeps whatever value it held before this
                     ' call. The PortNumber default and the item split at the end are also skipped.
+                    FileClose(1)
                     Exit Sub
                 End If
             End Try
         End If
         ' The read side has no Try block. An error while opening or reading here goes up to the
         ' caller; it does not show the dialog above. Any answer other than OK to that dialog has
-        ' already left the sub. After OK, this open runs whether or not the default file was
-        ' written. File number 1 must not be in use at this point, or FileOpen raises an error.
+        ' already left the sub. After OK, the file is read only if the default file was written;
+        ' otherwise every setting keeps its value. File number 1 must not be in use at this
+        ' point, or FileOpen raises an error.
+        If My.Computer.FileSystem.FileExists(ProgramDataFolder & "\SK2Settings.Ini") Then
         FileOpen(1, FixPath(ProgramDataFolder) & "SK2Settings.Ini", OpenMode.Input)
-        ' From here the file is read one line at a time, with no loop: 475 identical guarded
-        ' blocks follow, each reading one line and passing it to AssignValue. At most 475 lines
-        ' are ever read. Anything after the 475th line is never passed to AssignValue and has no
-        ' effect, however it is spelled. A blank line, or any line with no key, still uses up one
-        ' of the 475 reads, so it pushes later settings toward that limit. This sub does not look
-        ' at the key in a line. It only counts lines and hands each one over whole, so the key
-        ' names and their order matter only to AssignValue. To read more lines, add more blocks.
+        ' From here the file is read one line at a time: 475 identical guarded blocks follow,
+        ' each reading one line and passing it to AssignValue, and a final loop reads up to 35
+        ' more the same way. At most 510 lines are ever read. Anything after the 510th line is
+        ' never passed to AssignValue and has no effect, however it is spelled. A blank line, or
+        ' any line with no key, still uses up one of the 510 reads, so it pushes later settings
+        ' toward that limit. This sub does not look at the key in a line. It only counts lines and
+        ' hands each one over whole, so the key names and their order matter only to AssignValue.
+        ' To read more lines, raise the count of the final loop.
         ' Keep the EOF test in front of each LineInput: reading past the end of the file raises an
         ' error, and the test makes a short file simply stop being read.
         If Not EOF(1) Then
@@ -2530,10 +2535,17 @@ Partial Module AllCommonStuff
             sX = LineInput(1)
             AssignValue(sX)
         End If
+        For iExtraLine As Integer = 1 To 35
+            If Not EOF(1) Then
+                sX = LineInput(1)
+                AssignValue(sX)
+            End If
+        Next
         ' This closes the file only on the normal path. Any error raised while reading skips this
         ' line. It runs before the debug message and the item split, so neither of those touches
         ' the file.
         FileClose(1)
+        End If
         ' This message appears only when DebugMode holds exactly "SN". It runs after the whole
         ' file has been read, so it shows APIServerName as it stands once every line has gone
         ' through AssignValue.
