@@ -21,17 +21,19 @@ Partial Module AllCommonStuff
                 sX = "Unable to create a file SK2LabelSettings in folder C:\ProgramData" + vbCrLf
                 sX = sX + "   Please check that the folder is write enabled - Permissions = Full Control "
                 iMsgR = MsgBox(sX, vbOKCancel, "Program Data folder")
-                ' Cancel leaves the previous settings and LabelFileOpen untouched. OK goes on to
-                ' the read below even though the file was not created.
-                If iMsgR <> vbOK Then Exit Sub
+                ' Cancel leaves the previous settings and LabelFileOpen untouched. OK goes on with
+                ' the defaults below even though the file was not created.
+                If iMsgR <> vbOK Then FileClose(1) : Exit Sub
             End Try
         End If
         ' This reset runs before the read so that any key missing from the file keeps its default
         ' instead of a value from the previously loaded file. It also sets LabelFormat to 0.
         InitialiseLabelSettings()
-        FileOpen(1, FixPath(ProgramDataFolder) + "SK2LabelSettings1.Txt", OpenMode.Input)
-        ReadLabelSettingLines()
-        FileClose(1)   ' Close file.
+        If My.Computer.FileSystem.FileExists(ProgramDataFolder + "\SK2LabelSettings1.Txt") Then
+            FileOpen(1, FixPath(ProgramDataFolder) + "SK2LabelSettings1.Txt", OpenMode.Input)
+            ReadLabelSettingLines()
+            FileClose(1)   ' Close file.
+        End If
         ' LabelFileOpen records which of the three files is loaded. LabelFormat is set again after
         ' the read, so the file number wins over any LabelFormat line in the file.
         LabelFileOpen = 1
@@ -49,13 +51,15 @@ Partial Module AllCommonStuff
                 sX = "Unable to create a file SK2LabelSettings in folder C:\ProgramData" + vbCrLf
                 sX = sX + "   Please check that the folder is write enabled - Permissions = Full Control "
                 iMsgR = MsgBox(sX, vbOKCancel, "Program Data folder")
-                If iMsgR <> vbOK Then Exit Sub
+                If iMsgR <> vbOK Then FileClose(1) : Exit Sub
             End Try
         End If
         InitialiseLabelSettings()
-        FileOpen(1, FixPath(ProgramDataFolder) + "SK2LabelSettings2.Txt", OpenMode.Input)
-        ReadLabelSettingLines()
-        FileClose(1)   ' Close file.
+        If My.Computer.FileSystem.FileExists(ProgramDataFolder + "\SK2LabelSettings2.Txt") Then
+            FileOpen(1, FixPath(ProgramDataFolder) + "SK2LabelSettings2.Txt", OpenMode.Input)
+            ReadLabelSettingLines()
+            FileClose(1)   ' Close file.
+        End If
         ' LabelFileOpen records which of the three files is loaded. LabelFormat is set again after
         ' the read, so the file number wins over any LabelFormat line in the file.
         LabelFileOpen = 2
@@ -73,13 +77,15 @@ Partial Module AllCommonStuff
                 sX = "Unable to create a file SK2LabelSettings in folder C:\ProgramData" + vbCrLf
                 sX = sX + "   Please check that the folder is write enabled - Permissions = Full Control "
                 iMsgR = MsgBox(sX, vbOKCancel, "Program Data folder")
-                If iMsgR <> vbOK Then Exit Sub
+                If iMsgR <> vbOK Then FileClose(1) : Exit Sub
             End Try
         End If
         InitialiseLabelSettings()
-        FileOpen(1, FixPath(ProgramDataFolder) + "SK2LabelSettings3.Txt", OpenMode.Input)
-        ReadLabelSettingLines()
-        FileClose(1)   ' Close file.
+        If My.Computer.FileSystem.FileExists(ProgramDataFolder + "\SK2LabelSettings3.Txt") Then
+            FileOpen(1, FixPath(ProgramDataFolder) + "SK2LabelSettings3.Txt", OpenMode.Input)
+            ReadLabelSettingLines()
+            FileClose(1)   ' Close file.
+        End If
         ' LabelFileOpen records which of the three files is loaded. LabelFormat is set again after
         ' the read, so the file number wins over any LabelFormat line in the file.
         LabelFileOpen = 3
