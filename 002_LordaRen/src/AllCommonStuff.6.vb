@@ -79,7 +79,7 @@ Module AllCommonStuff
         If UCase(sParameter) = "LBLALIGNMENT" Then LblAlignment = sValue
         If UCase(sParameter) = "LBLHEADINGWIDTH" Then LblHeadingWidth = Val(sValue)
         If UCase(sParameter) = "LBLCONVERTPRICE" Then LblConvertPrice = Val(sValue)
-        If UCase(sParameter) = "LLBLINEHEIGHT" Then LblLineHeight = Val(sValue)
+        If UCase(sParameter) = "LBLLINEHEIGHT" Then LblLineHeight = Val(sValue)
         If UCase(sParameter) = "LABELLINEDETAIL1" Then LabelLineDetail1 = sValue
         If UCase(sParameter) = "LABELLINEDETAIL2" Then LabelLineDetail2 = sValue
         If UCase(sParameter) = "LABELLINEDETAIL3" Then LabelLineDetail3 = sValue
