@@ -56,7 +56,6 @@ Partial Module AllCommonStuff
         If UCase(sParameter) = "APIPASSWORD" Then APIPassword = MYOBODBC.Decrypt(sValue)
         If UCase(sParameter) = "APIREMOTE" Then APIRemote = sValue
         If UCase(sParameter) = "APISERVERNAME" Then APIServerName = sValue
-        If UCase(sParameter) = "MYOBPATH" Then MYOBPath = sValue
         If UCase(sParameter) = "MYOBFILE" Then MYOBFile = sValue
         If UCase(sParameter) = "ACCCLAIMFIELD" Then ACCClaimField = sValue 'not used any longer
         If UCase(sParameter) = "AUTORUNKEY" Then AutoRunKey = sValue
