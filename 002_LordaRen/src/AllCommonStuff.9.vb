@@ -219,7 +219,7 @@ Partial Module AllCommonStuff
         Else
             M = CShort(Mid(sFileDate, 1, 2))
         End If
-        sMth = Mths(M) & Mid(sFileDate, 1, 2)
+        sMth = Mths(M) & If(WinDateFormat = "DMY", Mid(sFileDate, 1, 2), Mid(sFileDate, 4, 2))
         ' Hours may be one or two digits. The colon sits 3 past the space only for two-digit
         ' hours, so "9:07:00" gives "907" and "10:07:00" gives "1007".
         sSpPos = InStr(sFileDate, " ")
@@ -365,7 +365,7 @@ Partial Module AllCommonStuff
                 End If
             Else
                 N = InStr(NewOutName, ".")
-                If N = 0 Then
+                If N = 0 Or OutputFileType = "TXT" Or OutputFileType = "CSV" Then
                     If OutputFileType = "TXT" And UCase(Right(NewOutName, 4)) <> ".TXT" Then
                         NewOutName &= ".TXT"
                     End If
