@@ -253,6 +253,8 @@ Public Class BrotherQL550
             Finally
                 objBitmap.Dispose()
                 objGraphics.Dispose()
+                objStringFormat.Dispose()
+                If objFont IsNot Nothing Then objFont.Dispose()
 
             End Try
 
@@ -448,6 +450,8 @@ Public Class BrotherQL550
         End If
         ' Prevent double printing of Form A4 labels
         e.HasMorePages = False
+        objFormat.Dispose()
+        objFont.Dispose()
 
     End Sub
     ''' <summary>
@@ -476,7 +480,9 @@ Public Class BrotherQL550
             Dim recBarcodeArea As New RectangleF(X, Y, LabelBCWidth, LabelBCHeight)
             ' The Code 128 image is stretched to LabelBCWidth by LabelBCHeight, whatever its
             ' natural size.
-            e.Graphics.DrawImage(objBarcodeWriter.Write(sX), recBarcodeArea)
+            Using objBarcodeImage = objBarcodeWriter.Write(sX)
+                e.Graphics.DrawImage(objBarcodeImage, recBarcodeArea)
+            End Using
         Else
             If LblAlignment = "C" Then CentreText()
             e.Graphics.DrawString(sTxt, objFont, Brushes.Black, X, Y)
