@@ -44,6 +44,9 @@ Public Class ChartTypes
         If OptPie.Checked = True And ChartNoPie = 0 Then
             ChartType = "PIE"
         End If
+        If ChartType = "PIE" And ChartNoPie <> 0 Then
+            Exit Sub
+        End If
         ' ChartNoPie is cleared only on OK, so after Cancel or Escape the pie block stays until
         ' the caller resets it.
         ChartNoPie = 0
