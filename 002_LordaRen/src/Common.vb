@@ -179,7 +179,7 @@ Public Class Common
 
         Using client = New HttpClient
             Using request As HttpRequestMessage = BuildHTTPRequest(HttpMethod.Post, url, token, config)
-                request.Content = New StringContent(JsonConvert.SerializeObject(objectToPost))
+                request.Content = New StringContent(JsonConvert.SerializeObject(objectToPost), System.Text.Encoding.UTF8, "application/json")
 
                 Using response As HttpResponseMessage = Await client.SendAsync(request)
                     If response.IsSuccessStatusCode Then
@@ -210,7 +210,7 @@ Public Class Common
 
         Using client = New HttpClient
             Using request As HttpRequestMessage = BuildHTTPRequest(HttpMethod.Put, url, token, config)
-                request.Content = New StringContent(JsonConvert.SerializeObject(objectToPost))
+                request.Content = New StringContent(JsonConvert.SerializeObject(objectToPost), System.Text.Encoding.UTF8, "application/json")
 
                 Using response As HttpResponseMessage = Await client.SendAsync(request)
                     If response.IsSuccessStatusCode Then
