@@ -239,7 +239,7 @@ Partial Friend Class Conversions
 
         N1 = N1 + 1 : UnitList(N1, 1) = "1" & "Sq Inches"
         N3 = N3 + 1 : UnitList(N3, 3) = "1-001-001-6.4516"
-        N3 = N3 + 1 : UnitList(N3, 3) = "1-001-002-0.0006416"
+        N3 = N3 + 1 : UnitList(N3, 3) = "1-001-002-0.00064516"
         N3 = N3 + 1 : UnitList(N3, 3) = "1-001-003-0.000000064516"
         N3 = N3 + 1 : UnitList(N3, 3) = "1-001-004-0"
 
@@ -327,7 +327,7 @@ Partial Friend Class Conversions
         N1 = N1 + 1 : UnitList(N1, 1) = "4" & "Ounces per Sq Yard"
         N3 = N3 + 1 : UnitList(N3, 3) = "4-001-001-33.90575"
         N3 = N3 + 1 : UnitList(N3, 3) = "4-001-002-339.0572"
-        N3 = N3 + 1 : UnitList(N3, 3) = "4-001-003-0.338465"
+        N3 = N3 + 1 : UnitList(N3, 3) = "4-001-003-0.3390572"
 
         N1 = N1 + 1 : UnitList(N1, 1) = "4" & "Pounds per Acre"
         N3 = N3 + 1 : UnitList(N3, 3) = "4-002-001-0.112083"
