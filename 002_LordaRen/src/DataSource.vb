@@ -62,6 +62,7 @@ Friend Class DataSource
     Private Declare Function SQLDataSources Lib "ODBC32.DLL" (ByVal henv As Integer, ByVal fDirection As Short, ByVal szDSN As String, ByVal cbDSNMax As Short, ByRef pcbDSN As Short, ByVal szDescription As String, ByVal cbDescriptionMax As Short, ByRef pcbDescription As Short) As Short
     Private Declare Function SQLDrivers Lib "ODBC32.DLL" (ByVal henv As Integer, ByVal fDirection As Short, ByVal szDRV As String, ByVal cbDRVMax As Short, ByRef pcbDRV As Short, ByVal szDescription As String, ByVal cbDescriptionMax As Short, ByRef pcbDescription As Short) As Short
     Private Declare Function SQLAllocEnv Lib "ODBC32.DLL" (ByRef env As Integer) As Short
+    Private Declare Function SQLFreeEnv Lib "ODBC32.DLL" (ByVal env As Integer) As Short
     Private Const SQL_SUCCESS As Integer = 0
     Private Const SQL_FETCH_NEXT As Integer = 1
 
@@ -69,7 +70,7 @@ Friend Class DataSource
 
     Private Declare Function RegCreateKey Lib "advapi32.dll" Alias "RegCreateKeyA" (ByVal Hkey As Integer, ByVal lpSubKey As String, ByRef phkResult As Integer) As Integer
     Private Declare Function RegCloseKey Lib "advapi32.dll" (ByVal Hkey As Integer) As Integer
-    Private Declare Function RegSetValueEx Lib "advapi32.dll" Alias "RegSetValueExA" (ByVal Hkey As Integer, ByVal lpValueName As String, ByVal Reserved As Integer, ByVal dwType As Integer, ByRef lpData As Object, ByVal cbData As Integer) As Integer
+    Private Declare Function RegSetValueEx Lib "advapi32.dll" Alias "RegSetValueExA" (ByVal Hkey As Integer, ByVal lpValueName As String, ByVal Reserved As Integer, ByVal dwType As Integer, ByVal lpData As String, ByVal cbData As Integer) As Integer
 
 
     Private Sub DataSource_Load(eventSender As Object, eventArgs As EventArgs) Handles MyBase.Load
@@ -308,7 +309,7 @@ L150:
                 If (APILocation = "N") Then sX1 = "Network"
                 If (APILocation = "C") Then sX1 = "Online"
 
-                MsgBox(sX & "Unable to read any " & sX1 & " data files.", MsgBoxStyle.Critical, "Error")
+                MsgBox("Unable to read any " & sX1 & " data files.", MsgBoxStyle.Critical, "Error")
 
 
             End If
@@ -562,7 +563,7 @@ L150:
         CdlOpen.FilterIndex = 1
         ' "*.MYO*" matches both MYO and MYOX files.
         CdlOpen.Filter = "MYOB Data files(*.MYO)|*.MYO*|All Files (*.*)|*.*"
-        CdlOpen.ShowDialog()
+        If CdlOpen.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         CompanyFileName = CdlOpen.FileName
         ODBCDataFile = CdlOpen.FileName
         ExtractPathAndFile(CompanyFileName, sPath, sFile)
@@ -586,10 +587,10 @@ L0:   'Mod 4.3.44
         ' Applies only to files ending in MYOX; other files re-enable the product and driver
         ' controls.
         If Microsoft.VisualBasic.Right(UCase(sFile), 4) = "MYOX" Then 'Temp 1.9.8
-            N2011 = 0 : N2012 = 0 : N2013 = 0
+            N2011 = -1 : N2012 = -1 : N2013 = -1
             J = 0
 
-            For I = 1 To cboDrivers.Items.Count - 1
+            For I = 1 To cboDrivers.Items.Count
                 If cboDrivers.Items.Item(I - 1) = "MYOB_AccountRight_2011" Then
                     N2011 = I - 1
                     J = J + 1
@@ -605,9 +606,9 @@ L0:   'Mod 4.3.44
                 ' A year-specific driver is chosen only while exactly one of the three names has
                 ' been matched so far.
                 If J = 1 Then
-                    If N2011 > 0 Then cboDrivers.Text = CStr(cboDrivers.Items.Item(N2011))
-                    If N2012 > 0 Then cboDrivers.Text = CStr(cboDrivers.Items.Item(N2012))
-                    If N2013 > 0 Then cboDrivers.Text = CStr(cboDrivers.Items.Item(N2013))
+                    If N2011 >= 0 Then cboDrivers.Text = CStr(cboDrivers.Items.Item(N2011))
+                    If N2012 >= 0 Then cboDrivers.Text = CStr(cboDrivers.Items.Item(N2012))
+                    If N2013 >= 0 Then cboDrivers.Text = CStr(cboDrivers.Items.Item(N2013))
                 End If
             Next I
             If MYOBInterface = "API" Then txtProduct.Enabled = False : CmdBrsProduct.Enabled = False : cboDrivers.Enabled = False
@@ -632,7 +633,7 @@ L0:   'Mod 4.3.44
         End If
         CdlOpen.FilterIndex = 1
         CdlOpen.Filter = "MYOB programs(*.EXE)|*.EXE"
-        CdlOpen.ShowDialog()
+        If CdlOpen.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         ' iRslt stays -1 unless the error handler ran, so the text box changes only when the
         ' dialog raised no error.
         If iRslt <> 0 Then txtProduct.Text = CdlOpen.FileName
@@ -745,6 +746,7 @@ L0:   'Mod 4.3.44
                     NbrDrivers = NbrDrivers + 1
                 End If
             End While
+            SQLFreeEnv(henv)
         End If
 
         I = SQL_SUCCESS
@@ -764,6 +766,7 @@ L0:   'Mod 4.3.44
                     End If
                 End If
             End While
+            SQLFreeEnv(henv)
         End If
     End Sub
 	''' <summary>
