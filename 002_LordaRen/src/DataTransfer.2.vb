@@ -1462,6 +1462,7 @@ Module DataTransfer
         'Now start filling the array
         'Check see if we already have it in the InvceArray. If not, create a new record
         InvceSub = 0
+        If (((RptNo = "ITSSPD") Or (RptNo = "ITSSPU")) And ExcludeCustomers) Then CustSub = 0
         ' The loop never exits early, so when several rows match, the last one wins.
         For I = 1 To TotInvceSub
             ' In accumulate mode every row matches. Each line therefore folds into the newest row,
