@@ -222,6 +222,7 @@ Friend Class DateRange
             Next
             If NN = 1 Then LValue &= ThisYearAddon
             sX = LValue
+            BadDate = False
             If WinDateFormat = "DMY" Then FixdateNZ(sX, BadDate)
             If Not BadDate Then
                 If Not CheckDate(sX) Then BadDate = True
@@ -278,6 +279,7 @@ Friend Class DateRange
         ' "07/03/24".
         If Len(sX) = 1 Then sX = "0" & sX & VB.Mid(FromDateX, 3) 'same month
         If Len(sX) = 2 Then sX &= VB.Mid(FromDateX, 3) 'same month
+        BadDate = False
         If WinDateFormat = "DMY" Then FixdateNZ(sX, BadDate)
         If Not BadDate Then
             If Not CheckDate(sX) Then BadDate = True
