@@ -62,7 +62,7 @@ Friend Class DateRangeMth
 
         If OnlyToNeeded Then
             mm = AllCommonStuff.FirstMonthForReporting
-            FirstYrToProcess = YY - 1
+            If AllCommonStuff.FirstMonthForReporting > 1 Then FirstYrToProcess = YY - 1 Else FirstYrToProcess = YY
 		End If
 
         '      Checking only the "From Date"
