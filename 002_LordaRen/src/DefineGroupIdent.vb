@@ -87,7 +87,12 @@ Friend Class DefineGroupIdent
                     k2 = I
                 End If
             End If
-			If GroupType = "S" Then k2 = I
+			If GroupType = "S" And GroupDefinitionSupplier <> "" Then
+				lstItem = CmbList.Items.Item(I)
+				If lstItem.Text = GroupDefinitionSupplier Then
+					k2 = I
+				End If
+			End If
 			If GroupType = "I" And GroupDefinitionItem <> "" Then
                 lstItem = CmbList.Items.Item(I)
                 If lstItem.Text = GroupDefinitionItem Then
@@ -99,7 +104,7 @@ Friend Class DefineGroupIdent
 		Try
 			' An empty combo throws here; the Catch leaves no selection.
 			If k2 > 0 Then
-				CmbList.Text = CmbList.Items.Item(k2 - 1).ToString
+				CmbList.Text = CmbList.Items.Item(k2).ToString
 			Else
 				CmbList.Text = CmbList.Items.Item(0).ToString
 			End If
