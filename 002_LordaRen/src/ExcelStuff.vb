@@ -16,6 +16,7 @@ Module ExcelStuff
         Dim BG1() As String
         Dim BG2(,) As Decimal
         Dim BGTXX(20) As String
+        Dim XLStarted As Boolean = False
         ODBCRoutines.ReadAccountsByID(AcCode, AcName, AcType, AcSubType, AcLevel, TotAcSub, MaxAcSub)
         If EscapeKeyPressed = True Then Exit Sub
         BudgetsFound = 0 : JBGTFileOkay = 0
@@ -28,7 +29,7 @@ Module ExcelStuff
             sTxt = sTxt & " " & vbCrLf
             iMsgR = MsgBox(sTxt, 0, "File not found")
         Else
-            XLAPP = New Excel.Application
+            XLAPP = New Excel.Application : XLStarted = True
             XLWB = XLAPP.Workbooks.Open(JOBBGTPath & JOBBGTFile)
             SheetCount = XLWB.Worksheets.Count
             SheetNbr = 0
@@ -190,6 +191,36 @@ L0:
         sHdg = "Error Message"
         sTxt = "An error has occurred - " & Err.Description & vbCrLf
         iMsgR = MsgBox(sTxt, 0, sHdg)
+        If XLStarted Then CloseBudgetExcel()
+    End Sub
+    Private Sub CloseBudgetExcel()
+        Try
+            If ProgressShowing Then Progress.Hide() : Progress.Close() : ProgressShowing = False
+        Catch
+        End Try
+        Try
+            If XLWS IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(XLWS)
+        Catch
+        End Try
+        Try
+            If XLWB IsNot Nothing Then XLWB.Close(False)
+        Catch
+        End Try
+        Try
+            If XLWB IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(XLWB)
+        Catch
+        End Try
+        XLWS = Nothing : XLWB = Nothing
+        Try
+            If XLAPP IsNot Nothing Then XLAPP.Quit()
+        Catch
+        End Try
+        Try
+            If XLAPP IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(XLAPP)
+        Catch
+        End Try
+        XLAPP = Nothing
+        ExcelFileOpen = False
     End Sub
     Public Sub OpenExcelFile(ByRef XLAPP As Excel.Application, ByRef XLWB As Excel.Workbook,
             ByRef XLWS As Excel.Worksheet, ByRef sX As String)
