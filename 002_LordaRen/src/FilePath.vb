@@ -18,7 +18,7 @@ Friend Class FilePath
 		iRslt = -1
 		If NewPath <> "" Then
 			MyPath = NewPath
-			MyFile = TargetFile
+			MyFile = NewPath & TargetFile
 		Else
 			MyPath = TargetPath
 			MyFile = TargetPath & TargetFile
