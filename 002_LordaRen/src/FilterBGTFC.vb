@@ -67,8 +67,9 @@ Friend Class FilterBGTFC
         Else
             PrintBalance = False
         End If
-        ' Val reads only the leading number: "12abc" gives 12 and an empty box gives 0.
-        OpeningBal = Val(TxtOpBal.Text)
+        ' The text is read as a number in the current culture, so "1,000" gives 1000; otherwise Val
+        ' reads only the leading number: "12abc" gives 12 and an empty box gives 0.
+        If Not Decimal.TryParse(TxtOpBal.Text, OpeningBal) Then OpeningBal = Val(TxtOpBal.Text)
 
         If ChkConsolidate.Checked = True Then
             ConsolidateFiles = True
@@ -89,9 +90,9 @@ Friend Class FilterBGTFC
                 ' Needs at least five characters, the shortest being a one-letter name plus
                 ' ".xls".
                 If Len(GLBGTFile) > 4 Then
-                    ' InStr finds the first dot, so the extension test covers everything after it;
-                    ' "a.xls" passes, while "a.b.xls" yields ".B.XLS" and fails.
-                    N = InStr(GLBGTFile, ".", CompareMethod.Binary)
+                    ' InStrRev finds the last dot, so the extension test covers everything after it;
+                    ' "a.xls" and "a.b.xls" both pass.
+                    N = InStrRev(GLBGTFile, ".", , CompareMethod.Binary)
                     If N > 0 Then
                         If UCase(Mid(GLBGTFile, N)) = ".XLS" Then
                             LblFile2.Text = GLBGTFile
@@ -151,9 +152,9 @@ Friend Class FilterBGTFC
             OptAccrual.Checked = True
         End If
 
-        ' Runs after the basis is set, so the saved journal setting replaces the check that
-        ' OptAccrual forces.
-        If IncludeJournals Then
+        ' Runs after the basis is set; the invoice basis keeps the check that OptAccrual
+        ' forces.
+        If IncludeJournals Or Not CashBasis Then
             ChkGJ.CheckState = System.Windows.Forms.CheckState.Checked
         Else
             ChkGJ.CheckState = System.Windows.Forms.CheckState.Unchecked
