@@ -162,7 +162,7 @@ Friend Class FilterBSPL
             ShowBudget = True
         ElseIf GLReportFormat = "C" Then
             OptCustomer.Checked = True
-            ChkJobs.Enabled = True
+            ChkJobs.Enabled = (RptNo <> "GLJOB" And RptNo <> "GLCAT")
         End If
 
         'initialise Account selection
@@ -202,7 +202,7 @@ Friend Class FilterBSPL
     End Sub
 
     ''' <summary>
-    ''' The jobs box is enabled for every layout except portrait.
+    ''' The jobs box is enabled for every layout except portrait, and stays locked on job and category reports.
     ''' </summary>
     Private Sub OptBudget_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles OptBudget.CheckedChanged
         If eventSender.Checked Then
@@ -212,13 +212,13 @@ Friend Class FilterBSPL
 
     Private Sub OptCustomer_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles OptCustomer.CheckedChanged
         If eventSender.Checked Then
-            ChkJobs.Enabled = True
+            ChkJobs.Enabled = (RptNo <> "GLJOB" And RptNo <> "GLCAT")
         End If
     End Sub
 
     Private Sub OptGST_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles OptGST.CheckedChanged
         If eventSender.Checked Then
-            ChkJobs.Enabled = True
+            ChkJobs.Enabled = (RptNo <> "GLJOB" And RptNo <> "GLCAT")
         End If
     End Sub
 
@@ -229,7 +229,7 @@ Friend Class FilterBSPL
     End Sub
     
     Private Sub FilterBSPL_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-        If e.KeyCode = System.Windows.Forms.Keys.Escape Then Me.Close()
+        If e.KeyCode = System.Windows.Forms.Keys.Escape Then ExitOkay = False : Me.Close()
         If (e.KeyCode = System.Windows.Forms.Keys.F1) Then
             HelpIDAllocate.AssignHelpID(HelpContextID)
             HtmlHelp(0, HelpFileName, 15, HelpContextID)
