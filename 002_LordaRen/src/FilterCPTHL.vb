@@ -29,9 +29,15 @@ Friend Class FilterCPTHL
         Else
             ClosedSalesOnlyCP = False
         End If
-        ' Val reads only the leading number and gives 0 for text with none, so "12abc" saves 12,
-        ' "1,000" saves 1 and "abc" saves 0.
-        PmtThreshold = CDec(Val(TxtTHold.Text))
+        ' The text is read as a number in the current culture, so "1,000" saves 1000; otherwise
+        ' Val reads only the leading number and gives 0 for text with none, so "12abc" saves 12
+        ' and "abc" saves 0.
+        Dim ParsedThreshold As Decimal
+        If Decimal.TryParse(TxtTHold.Text, System.Globalization.NumberStyles.Number, System.Globalization.CultureInfo.CurrentCulture, ParsedThreshold) Then
+            PmtThreshold = ParsedThreshold
+        Else
+            PmtThreshold = CDec(Val(TxtTHold.Text))
+        End If
         ' CheckState <> 0 also counts Indeterminate as on, saved as -1.
         If ChkAddress.CheckState <> 0 Then
             IncludeAddress = -1
@@ -104,8 +110,7 @@ Friend Class FilterCPTHL
     End Sub
 
     Private Sub Exit_Renamed_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
-        ' Escape closes here without setting ExitOkay, unlike Command1.
-        If e.KeyCode = Keys.Escape Then Me.Close() 'trap ESCape key to close form
+        If e.KeyCode = Keys.Escape Then ExitOkay = False : Me.Close() 'trap ESCape key to close form
         If e.KeyCode = Keys.F1 Then 'trap for Help key
             HelpIDAllocate.AssignHelpID(HelpContextID)
             HtmlHelp(0, HelpFileName, CType(&HF, Integer), HelpContextID)
