@@ -32,7 +32,7 @@ Friend Class FilterCSDMC
         If ChkShipping.CheckState = System.Windows.Forms.CheckState.Checked Then 
             OptSortCustGroupItem.Enabled = False
         Else
-            OptSortCustGroupItem.Enabled = True
+            OptSortCustGroupItem.Enabled = (CustomListsCustomer <> 0)
         End If
 
     End Sub
@@ -223,6 +223,7 @@ Friend Class FilterCSDMC
 					Call CmdGroup_Click(CmdGroup, New System.EventArgs())
 					If GroupDefinitionCustomer = "" Then
 						SortByGroup = False
+						SortOption = 1
 						ExitOkay = False
 					End If
 				End If
@@ -233,6 +234,7 @@ Friend Class FilterCSDMC
 					Call CmdGroup_Click(CmdGroup, New System.EventArgs())
 					If GroupDefinitionItem = "" Then
 						SortByGroup = False
+						SortOption = 1
 						ExitOkay = False
 					End If
 				End If
@@ -249,6 +251,7 @@ Friend Class FilterCSDMC
 
 		' The form closes only if ExitOkay is still True after the print options dialog. Otherwise
 		' it stays open so the user can change the options.
+		If ExitOkay = False Then Exit Sub
 		PrintOptions.ShowDialog()
 		If ExitOkay = False Then Exit Sub
 		Me.Close()
@@ -409,7 +412,7 @@ Friend Class FilterCSDMC
 			OptValue.Checked = True
 			OptBoth.Enabled = False
 		Else
-			OptBoth.Enabled = True
+			OptBoth.Enabled = Not ChkSummary.Checked
 		End If
 	End Sub
 
@@ -420,7 +423,7 @@ Friend Class FilterCSDMC
 			OptValue.Checked = True
 			OptBoth.Enabled = False
 		Else
-			OptBoth.Enabled = True
+			OptBoth.Enabled = Not ChkExclItem.Checked
 		End If
 
 	End Sub
