@@ -197,6 +197,7 @@ Public Class FilterCSDMI
                     CmdGroup_Click(Me.CmdGroup, New System.EventArgs())
                     If AllCommonStuff.GroupDefinitionCustomer = "" Then
                         AllCommonStuff.SortByGroup = False
+                        AllCommonStuff.SortOption = 4 : AllCommonStuff.SortSMOption = 1
                         AllCommonStuff.ExitOkay = False
                     End If
                 End If
@@ -206,6 +207,7 @@ Public Class FilterCSDMI
                     CmdGroup_Click(Me.CmdGroup, New System.EventArgs())
                     If AllCommonStuff.GroupDefinitionItem = "" Then
                         AllCommonStuff.SortByGroup = False
+                        AllCommonStuff.SortOption = 4 : AllCommonStuff.SortSMOption = 1
                         AllCommonStuff.ExitOkay = False
                     End If
                 End If
@@ -224,10 +226,10 @@ Public Class FilterCSDMI
         AllCommonStuff.PrintToPrinter = 0
         AllCommonStuff.OutputFileType = "EXCEL"
 
+        ' The form stays open when ExitOkay is False, after a failed group definition or a
+        ' cancelled print options dialog, so the user can correct the choice.
+        If AllCommonStuff.ExitOkay = False Then Exit Sub
         PrintOptions.ShowDialog()
-
-        ' The form stays open when ExitOkay is False at this point, for example after a failed
-        ' group definition, so the user can correct the choice.
         If AllCommonStuff.ExitOkay = False Then Exit Sub
 
 
@@ -243,6 +245,10 @@ Public Class FilterCSDMI
     End Sub
 
     Private Sub OptQty_CheckedChanged(ByVal eventSender As System.Object, ByVal e As System.EventArgs) Handles OptQty.CheckedChanged
+        If eventSender.Checked Then
+            Me.ChkRankPerItem.Text = "Sort by units within Item"
+            Me.ChkRankOverAll.Text = "Sort by units all Items"
+        End If
     End Sub
 
     Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal e As System.EventArgs) Handles Command1.Click
@@ -340,7 +346,7 @@ Public Class FilterCSDMI
             OptValue.Checked = True
             Me.OptBoth.Enabled = False
         Else
-            Me.OptBoth.Enabled = True
+            Me.OptBoth.Enabled = Not Me.ChkSummary.Checked
         End If
     End Sub
 
