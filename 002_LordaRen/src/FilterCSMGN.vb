@@ -38,11 +38,11 @@ Partial Public Class FilterCSMGN
         End If
         ' Any global set above this point keeps its new value if a later check exits the sub.
         If OptBgtExcel.Checked Then
-            If CustSalesFile = "" Or CustSalesPath = "" Then
+            If IncludeBudgets And (CustSalesFile = "" Or CustSalesPath = "") Then
                 sX = "If you want Budget related information, please select an Excel file for Customer Sales Budgets"
                 N = MsgBox(sX, MsgBoxStyle.OkCancel)
                 Exit Sub
-            Else
+            ElseIf IncludeBudgets Then
                 ' CustSalesPath is joined to the file name with no separator added, so it must
                 ' already end with one.
                 If My.Computer.FileSystem.FileExists(CustSalesPath & CustSalesFile) = False Then
