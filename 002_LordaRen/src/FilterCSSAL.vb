@@ -15,7 +15,14 @@ Public Class FilterCSSAL
     Private Sub Exit_Renamed_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Exit_Renamed.Click
 
         ' CDec raises an exception for text that is not a number, including an empty box.
-        MinimumSalesValue = CDec(TxtValue.Text)
+        Try
+            MinimumSalesValue = CDec(TxtValue.Text)
+        Catch
+            sX = "Please enter a valid Minimum Sales Value." & vbCrLf
+            N = MsgBox(sX, MsgBoxStyle.OkOnly, "Minimum Sales Value required")
+            TxtValue.Focus()
+            Exit Sub
+        End Try
         PrintToFile = True
 
         ' N counts the chosen detail groups. The Include flags are already stored before the zero
