@@ -96,7 +96,10 @@ Public Class FilterCURPMT
     End Sub
 	
 	Private Sub FilterCURPMT_KeyDown(ByVal eventSender As Object, ByVal eventArgs As KeyEventArgs) Handles MyBase.KeyDown
-		If eventArgs.KeyCode = System.Windows.Forms.Keys.Escape Then Me.Close()
+		If eventArgs.KeyCode = System.Windows.Forms.Keys.Escape Then
+			ExitOkay = False
+			Me.Close()
+		End If
 		If eventArgs.KeyCode = System.Windows.Forms.Keys.F1 Then
 			HelpIDAllocate.AssignHelpID(HelpContextID)
 			HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
