@@ -65,7 +65,7 @@ Public Class FilterExclAcs
             ExcludeAcString = ""
 
 
-            ' Blank boxes are skipped, but a blank box 1 makes the list start with a comma.
+            ' Blank boxes are skipped, and a leading comma left by a blank box 1 is removed.
             If TxtAc1.Text <> "" Then
 
                 ExcludeAcString = RTrim(TxtAc1.Text)
@@ -100,6 +100,10 @@ Public Class FilterExclAcs
                 ExcludeAcString = ExcludeAcString & "," & RTrim(TxtAc8.Text)
             End If
 
+            If Microsoft.VisualBasic.Left(ExcludeAcString, 1) = "," Then
+                ExcludeAcString = Mid(ExcludeAcString, 2)
+            End If
+
             ExitOkay = True
             Me.Close()
 
@@ -109,11 +113,13 @@ Public Class FilterExclAcs
 
     Private Sub FilterExclAcs_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
+        Dim sSavedList As String = ExcludeAcString
+
         If ExcludeAcString <> "" Then
 
             ' Entries are read back at a fixed width: six characters, then Mid from position 8
             ' skips the comma. "5-1200,6-3400" puts "5-1200" in box 1 and leaves "6-3400". Each
-            ' step shortens the shared ExcludeAcString itself.
+            ' step shortens the shared ExcludeAcString, which is restored once loading ends.
             sTxt = Mid(ExcludeAcString, 1, 6)
             TxtAc1.Text = sTxt
             ExcludeAcString = Mid(ExcludeAcString, 8)
@@ -174,6 +180,8 @@ Public Class FilterExclAcs
             TxtAc8.Text = sTxt
 
         End If
+
+        ExcludeAcString = sSavedList
 
     End Sub
 
