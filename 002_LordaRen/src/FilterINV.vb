@@ -227,8 +227,8 @@ Partial Friend Class FilterINV
         ChkPrice.Checked = False
         GroupBox2.Enabled = True
 
-        ' Date is the default sort, and a saved flag overrides it. Checking SrtJob runs
-        ' QtyFormatTrue whatever RptNo is, so the QtyFormatFalse call below resets the quantity
+        ' Date is the default sort, and a saved flag overrides it. Checking a grouping sort runs
+        ' QtyFormatTrue for INVOD, so the QtyFormatFalse call below resets the quantity
         ' frame before it is enabled again only for INVOD.
         SrtDate.Checked = True
         If SortbyName = True Then SrtName.Checked = True
@@ -469,7 +469,7 @@ Partial Friend Class FilterINV
 		End If
 	End Sub
 	Private Sub SrtJob_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles SrtJob.CheckedChanged
-		If eventSender.Checked Then QtyFormatTrue()
+		If eventSender.Checked AndAlso RptNo = "INVOD" Then QtyFormatTrue()
 	End Sub
 	Private Sub SrtName_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles SrtName.CheckedChanged
 		If eventSender.Checked Then
