@@ -32,6 +32,9 @@ Public Class FilterINVAVL
         Else
             OptSortItem.Checked = False
         End If
+        If SortbyAvailable = True Then
+            OptSortAvailable.Checked = True
+        End If
         If OptSortGroup.Checked = True Or OptSortSuppl.Checked = True Then
             OptSortUnits.Enabled = False
         End If
