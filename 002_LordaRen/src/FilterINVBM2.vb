@@ -44,7 +44,7 @@ Public Class FilterINVBM2
             If SortBySupplier Then OptSortSuppl.Checked = True
         End If
         If RptNo = "INVCBT" Then
-            If ChkShowSuppl.Enabled Then OptSortSuppl.Checked = False
+            If Not ChkShowSuppl.Enabled Then OptSortSuppl.Checked = False
         End If
 
         If ShowSupplier <> 0 Then
