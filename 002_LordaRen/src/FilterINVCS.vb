@@ -77,13 +77,11 @@ Friend Class FilterINVCS
 			SortbyItem = False
 			SortByGroup = True
             SortBySupplier = False
-            NewPageFlag = 0
         End If
         If OptSortSuppl.Checked Then
             SortbyItem = False
             SortByGroup = False
             SortBySupplier = True
-            NewPageFlag = 0
         End If
         SortList = 0
 		
