@@ -187,8 +187,8 @@ Friend Class FilterINVLCN
 
         'CODE ADDED IN V4.2
         CmbLocn.Items.Clear()
-        ' " All Locations" is only added inside this loop, so it appears only when TotLocnSub is
-        ' at least 1.
+        ' " All Locations" is added inside this loop, or after it when TotLocnSub is 0, so it is
+        ' always present.
         For I = 1 To TotLocnSub
             'code to populate combo box with location names
             If I = 1 Then
@@ -199,6 +199,7 @@ Friend Class FilterINVLCN
             ' The ItemID is the location subscript that OK passes to Locn_Code.
             CmbLocn.Items.Add(New DataTransfer.CLstItem(Locn_Name(I), I))
         Next I
+        If CmbLocn.Items.Count = 0 Then CmbLocn.Items.Add(New DataTransfer.CLstItem(" All Locations", 0))
         CmbLocn.Text = CmbLocn.Items(0).ToString 'display first entry in combo box in text box
         'end code added
 
