@@ -421,6 +421,8 @@ SkipPrintOptions:
     Private Sub SrtItem_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles SrtItem.CheckedChanged
         If eventSender.Checked Then
             OptInclInvDate.Enabled = True
+            OptInclPrmDate.Enabled = True
+            OptInclDueDate.Enabled = True
         End If
     End Sub
 	
@@ -454,7 +456,7 @@ SkipPrintOptions:
             OptSortName.Enabled = False
             OptSortValue.Enabled = False
             GroupBox1.Enabled = False
-            ChkRetain.Checked = True
+            ChkRetain.Checked = False
             ChkRetain.Enabled = False
 
         End If
