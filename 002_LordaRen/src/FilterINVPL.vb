@@ -31,6 +31,7 @@ Public Class FilterINVPL
     End Sub
     Private Sub Exit_Renamed_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Exit_Renamed.Click
         SortbyItemCode = True
+        SortbyItemName = False
 
         If OptSortName.Checked = True Then
             SortbyItemName = True
