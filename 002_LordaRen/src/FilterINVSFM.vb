@@ -27,6 +27,7 @@ Public Class FilterINVSFM
         Dim ListID As Integer
 
         SortbyItemCode = True
+        SortbyItemName = False
         If OptSortName.Checked Then
             SortbyItemName = True
             SortbyItemCode = False
