@@ -138,6 +138,7 @@ Friend Class FilterINVSUM
     ''' </summary>
     Private Sub EnableOptions(ByRef N As Object)
         If N = 0 Then
+            OptInv.Checked = True
             OptOrd.Enabled = False
             OptBoth.Enabled = False
             OptQuote.Enabled = False
