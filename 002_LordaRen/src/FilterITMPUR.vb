@@ -213,7 +213,11 @@ Partial Public Class FilterITMPUR
         Else
             SortByCurrency = True
             SortbyItem = False
-            ConvertToLocal = 0
+            If ChkRetain.Checked Then
+                ConvertToLocal = 0
+            Else
+                ConvertToLocal = -1
+            End If
         End If
         SortbyDate = False
         SortbyReference = False
