@@ -57,7 +57,7 @@ Friend Class FilterITSAB
 		If OptSortGroup.Checked Then
 			SortbyItem = False
 			SortByGroup = True
-			If SelectedList = 0 Then NewPageFlag = 0
+			If ChkNewPageGroup.CheckState <> System.Windows.Forms.CheckState.Checked Then NewPageFlag = 0
 		End If
 		
 		SortList = 0
