@@ -220,7 +220,7 @@
         '
         Me.CmdDeduction.BackColor = System.Drawing.SystemColors.Control
         Me.CmdDeduction.Cursor = System.Windows.Forms.Cursors.Default
-        Me.CmdDeduction.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.CmdDeduction.DialogResult = System.Windows.Forms.DialogResult.None
         Me.CmdDeduction.ForeColor = System.Drawing.SystemColors.ControlText
         Me.CmdDeduction.Location = New System.Drawing.Point(274, 146)
         Me.CmdDeduction.Name = "CmdDeduction"
