@@ -65,8 +65,8 @@ Friend Class FilterITSC
     ''' </summary>
     Private Sub ChkNewPageGroup_CheckStateChanged(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles ChkNewPageGroup.CheckStateChanged
         If ChkNewPageGroup.CheckState = CheckState.Checked Then
-            ChkItemGroup.Enabled = False
             ChkItemGroup.CheckState = CheckState.Unchecked
+            ChkItemGroup.Enabled = False
         Else
             ChkItemGroup.Enabled = True
         End If
@@ -97,8 +97,10 @@ Friend Class FilterITSC
             ChkCustGroup.Enabled = False
             ChkDebtor.Enabled = True
         Else
-            ChkFilterGrp.Enabled = True
-            ChkCustGroup.Enabled = True
+            If AllCommonStuff.CustomListsCustomer <> 0 Or ReportITP.IDentsExist <> 0 Then
+                ChkFilterGrp.Enabled = True
+                ChkCustGroup.Enabled = True
+            End If
             ChkDebtor.Enabled = False
         End If
     End Sub
@@ -526,7 +528,7 @@ Friend Class FilterITSC
             ChkFilterGrp.Enabled = False
             ChkCustGroup.Checked = False
             ChkCustGroup.Enabled = False
-        Else
+        ElseIf AllCommonStuff.CustomListsCustomer <> 0 Or ReportITP.IDentsExist <> 0 Then
             ChkFilterGrp.Enabled = True
             ChkCustGroup.Enabled = True
         End If
@@ -605,9 +607,9 @@ Friend Class FilterITSC
             ChkItemGroup.Checked = False
 
         Else
-            ChkFilterGrp.Checked = True
-            ChkCustGroup.Checked = True
-            ChkItemGroup.Checked = True
+            ChkFilterGrp.Checked = False
+            ChkCustGroup.Checked = False
+            ChkItemGroup.Checked = False
         End If
 
     End Sub
