@@ -33,6 +33,7 @@ Friend Class FilterITSCS
       SalesByCustomer = ""
       SortByGroup = True
       SortbyCustomer = False
+      If ChkTotalsOnly.Checked = True Then GroupTotalsOnly = -1
     End If
 
     If OptFreight.CheckState = System.Windows.Forms.CheckState.Checked Then
@@ -138,10 +139,10 @@ Friend Class FilterITSCS
       If Opt1.Checked = True Then
         SelectedList = 1
         N = CmbList1.SelectedIndex
-        ' With no entry picked, SelectedIndex is -1 and the text falls back to "All Customers";
-        ' SelectedListID is not set in that case.
+        ' With no entry picked, SelectedIndex is -1, the text falls back to "All Customers" and
+        ' SelectedListID is cleared.
         If N < 0 Then
-          N = 0
+          N = 0 : SelectedListID = 0
           SelectedListText = "All Customers"
         Else
           sItem = CmbList1.Items(CmbList1.SelectedIndex)
@@ -155,7 +156,7 @@ Friend Class FilterITSCS
         N = CmbList2.SelectedIndex
         SelectedList = 2
         If N < 0 Then
-          N = 0
+          N = 0 : SelectedListID = 0
           SelectedListText = "All Customers"
         Else
           sItem = CmbList2.Items(CmbList2.SelectedIndex)
@@ -168,7 +169,7 @@ Friend Class FilterITSCS
         N = CmbList3.SelectedIndex
         SelectedList = 3
         If N < 0 Then
-          N = 0
+          N = 0 : SelectedListID = 0
           SelectedListText = "All Customers"
         Else
           sItem = CmbList3.Items(CmbList3.SelectedIndex)
