@@ -49,7 +49,7 @@ Public Class FilterITSCT
                 SelectedList = 1
                 N = CmbList1.SelectedIndex
                 If N < 0 Then
-                    N = 0
+                    N = 0 : SelectedListID = 0
                     SelectedListText = "All Customers"
                 Else
                     sItem = CType(CmbList1.Items(CmbList1.SelectedIndex), CLstItem)
@@ -64,7 +64,7 @@ Public Class FilterITSCT
                 N = CmbList2.SelectedIndex
                 SelectedList = 2
                 If N < 0 Then
-                    N = 0
+                    N = 0 : SelectedListID = 0
                     SelectedListText = "All Customers"
                 Else
                     sItem = CType(CmbList2.Items(CmbList2.SelectedIndex), CLstItem)
@@ -77,7 +77,7 @@ Public Class FilterITSCT
                 N = CmbList3.SelectedIndex
                 SelectedList = 3
                 If N < 0 Then
-                    N = 0
+                    N = 0 : SelectedListID = 0
                     SelectedListText = "All Customers"
                 Else
                     sItem = CType(CmbList3.Items(CmbList3.SelectedIndex), CLstItem)
