@@ -457,6 +457,7 @@ Friend Class FilterITSM
 			If NewPageFlag Then
 				ChkItemGroup.Enabled = False
 				ChkItemGroup.CheckState = System.Windows.Forms.CheckState.Unchecked
+				If FilterByItemGroup Then ChkFilterGrp.CheckState = System.Windows.Forms.CheckState.Checked
 			Else
 				If FilterByItemGroup Then
 					ChkFilterGrp.CheckState = System.Windows.Forms.CheckState.Checked
@@ -473,7 +474,7 @@ Friend Class FilterITSM
 			CmdCustGroup.Text = GroupDefinitionCustomer
 		End If
 		If CustomListsCustomer = 0 Then
-			ChkItemGroup.Enabled = False
+			ChkCustGroup.Enabled = False
 			CmdCustGroup.Enabled = False
 		Else
 			If NewPageFlag Then
