@@ -29,8 +29,12 @@ Friend Class FilterITSSPC
     End Sub
 
     Private Sub Exit_Renamed_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Exit_Renamed.Click
+        ' A salesperson must be selected before the lookup below.
+        If CmbSP.SelectedIndex < 0 Then
+            MessageBox.Show("Please select a salesperson.")
+            Exit Sub
+        End If
         SalesPerson = LTrim(CmbSP.Text)
-        ' A salesperson must be selected. When SelectedIndex is -1, this lookup throws.
         sItem = CmbSP.Items(CmbSP.SelectedIndex)
         SalesPersonNbr = sItem.ItemID
         If OptAll.Checked = True Then
