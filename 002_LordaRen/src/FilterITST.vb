@@ -205,6 +205,7 @@ Friend Class FilterITST
 		' Item sort is the default, and the supplier setting below may replace it.
 		OptSortItem.Checked = True
 		SortbyItem = True
+		If RankByTurnover <> 0 Then ChkRankBySales.CheckState = System.Windows.Forms.CheckState.Checked Else ChkRankBySales.CheckState = System.Windows.Forms.CheckState.Unchecked
 		RankByTurnover = 0
 
 		If SortbyAvailable = False And SortBySupplier = False And SortByGroup = False Then SortbyItem = True
@@ -213,7 +214,7 @@ Friend Class FilterITST
 		If IncludeNoSales <> 0 Then ChkNoSales.Checked = True Else ChkNoSales.Checked = False
 		If ShowLastPurchDate <> 0 Then ChkLastPurch.Checked = True Else ChkLastPurch.Checked = False
 		If DoubleSpacing = -1 Then ChkDouble.CheckState = System.Windows.Forms.CheckState.Checked Else ChkDouble.CheckState = System.Windows.Forms.CheckState.Unchecked
-		If SortByTurnover = True Then ChkRankBySales.CheckState = System.Windows.Forms.CheckState.Checked Else ChkRankBySales.CheckState = System.Windows.Forms.CheckState.Unchecked
+		If SortByTurnover = True Then OptSortByTurn.Checked = True Else OptSortByTurn.Checked = False
 
 
 		' Cost of sales is the default unless UseSales is nonzero.
