@@ -89,6 +89,7 @@ Public Class FilterITSVOL
         VolumeFieldNbr = CmbField.SelectedIndex + 1
         If (VolumeFieldNbr < 1 Or VolumeFieldNbr > 6) Then
             N = MsgBox("Please select a valid Conversion field")
+            Exit Sub
         End If
 
         sUnitofMeasure = Me.TxtUOM.Text
