@@ -111,7 +111,7 @@ Public Class FilterJBALT
                         FileOkay = True
                     End If
                 End If
-                If FileOkay Then ExcelInputFile = True Else ExitOkay = False
+                If FileOkay Then ExcelInputFile = True Else N = MsgBox("Please provide an Excel Budget file") : ExitOkay = False : Exit Sub
             Else
                 N = MsgBox("Please provide a Budget file name")
                 ExitOkay = False
@@ -198,6 +198,7 @@ Public Class FilterJBALT
     End Sub
     Private Sub CheckFinishDate(ByRef sX As String, ByRef BdDate As Short)
         'Checks the validity of the date passed on parameter
+        BadDate = False
         If WinDateFormat = "DMY" Then FixdateNZ(sX, BadDate)
         If Not BadDate Then
             If Not CheckDate(sX) Then BadDate = True
@@ -211,11 +212,11 @@ Public Class FilterJBALT
         ' see it.
         If e.KeyCode = System.Windows.Forms.Keys.Tab Then
             sX = TxtFinDate.Text
-            Call CheckFinishDate(sX, BadDate)
+            If RTrim(sX) <> "" Then Call CheckFinishDate(sX, BadDate)
         End If
         If e.KeyCode = System.Windows.Forms.Keys.Enter Then
             sX = TxtFinDate.Text
-            Call CheckFinishDate(sX, BadDate)
+            If RTrim(sX) <> "" Then Call CheckFinishDate(sX, BadDate)
         End If
     End Sub
 
