@@ -26,7 +26,7 @@ Friend Class FilterJBGT
             End If
             CmdFile2.Enabled = True
             LblFile2.ForeColor = System.Drawing.ColorTranslator.FromOle(&HFF0000)
-            If Not JOBBGTFile = "" Then
+            If Not JOBBGTFile = "" And Not LblFile2.Text = "" Then
                 LblFile2.Text = JOBBGTFile
             Else
                 LblFile2.Text = ""
@@ -178,12 +178,13 @@ Friend Class FilterJBGT
                     End If
                 End If
 
-                ' With a wrong extension ExitOkay is set False, but the print options still open
-                ' below.
+                ' With a wrong extension the dialog stays open and the print options are skipped.
                 If Not FileOkay = 0 Then
                     ExcelInputFile = True
                 Else
                     ExitOkay = False
+                    N = MsgBox("Please provide an Excel Budget file")
+                    Exit Sub
                 End If
             Else
                 ' Returns before the rest of the flags and the print options are handled. Settings
@@ -325,11 +326,11 @@ Friend Class FilterJBGT
         If SortbyName Then
             ChkName.Checked = True
         Else
-            ChkName.Checked = True
+            ChkName.Checked = False
         End If
 
         If ReportOrientation = "" Then ReportOrientation = "P"
-        ChkOrient.Checked = True
+        ChkOrient.Checked = False
         If ReportOrientation = "L" Then ChkOrient.Checked = True
 
         ' The Excel budget is preselected only when a file is required and a name is stored.
