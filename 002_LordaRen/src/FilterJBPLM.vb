@@ -34,7 +34,7 @@ Friend Class FilterJBPLM
 		Else
 			ChkCents.CheckState = System.Windows.Forms.CheckState.Unchecked
 		End If
-		If IncludeLastYear Then
+		If PrintOneLastYear Then
             ChkLastYear.Checked = True
         Else
             ChkLastYear.Checked = False
