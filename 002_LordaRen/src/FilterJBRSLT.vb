@@ -42,6 +42,7 @@ Public Class FilterJBRSLT
     End Sub
 
     Private Sub Command1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command1.Click
+        ExitOkay = False
         Close()
     End Sub
 
