@@ -50,14 +50,14 @@ Friend Class FilterJBWMGN
             IncludePurchases = False
         End If
 		
-		' The box is read whenever it holds text, even with Look Back unchecked. Val takes the
+		' The box is read only when Look Back is checked. Val takes the
 		' leading number, so "3x" gives 3 and non-numeric text gives 0.
-		If ChkLookBack.Checked = True Or TxtBack.Text <> "" Then
+		If ChkLookBack.Checked = True Then
 			LookBackMonths = Val(TxtBack.Text)
 		Else
 			LookBackMonths = 0
 		End If 
-		If ChkLookForward.Checked = True Or TxtForward.Text <> "" Then
+		If ChkLookForward.Checked = True Then
 			LookForwardMonths = Val(TxtForward.Text)
 		Else
 			LookForwardMonths = 0
