@@ -98,6 +98,7 @@ Public Class FilterPLALERT
 		
 		' The form gets these keys before its controls because KeyPreview is on.
 		If eventArgs.KeyCode = System.Windows.Forms.Keys.Escape Then
+			ExitOkay = False
 			Me.Close()
 		End If
 		If eventArgs.KeyCode = System.Windows.Forms.Keys.F1 Then
