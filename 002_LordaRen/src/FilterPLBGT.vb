@@ -19,6 +19,8 @@ Partial Friend Class FilterPLBGT
         Else
             OptLeft.Enabled = False
             OptRight.Enabled = False
+            OptLeft.Checked = False
+            OptRight.Checked = False
         End If
 
     End Sub
@@ -172,11 +174,11 @@ Partial Friend Class FilterPLBGT
         If OptBgtExcel.Checked Then
             FileOkay = 0
             If GLBGTPath <> "" And GLBGTFile <> "" Then
-                ' The extension is taken from the first dot onward. So "a.xls" (length 5) passes,
-                ' ".xls" (length 4) is rejected, and "a.b.xls" gives ".B.XLS", which matches
-                ' neither test.
+                ' The extension is taken from the last dot onward. So "a.xls" (length 5) passes,
+                ' ".xls" (length 4) is rejected, and "a.b.xls" gives ".XLS", which matches the
+                ' first test.
                 If Len(GLBGTFile) > 4 Then
-                    N = InStr(GLBGTFile, ".")
+                    N = InStrRev(GLBGTFile, ".")
                     If N > 0 Then
                         If UCase(Mid(GLBGTFile, N)) = ".XLS" Then
                             LblFile2.Text = GLBGTFile
@@ -197,6 +199,8 @@ Partial Friend Class FilterPLBGT
                 Else
                     ExitOkay = False
                     GLBudgetFileRqd = 0
+                    N = MsgBox("The Budget file must be an .xls or .xlsx spreadsheet")
+                    Exit Sub
                 End If
             Else
                 ' Exit Sub keeps the dialog open and skips print options until a file name is
@@ -211,7 +215,7 @@ Partial Friend Class FilterPLBGT
         PrintOptions.ShowDialog()
 
         ' The form closes only if ExitOkay is True once print options returns. A rejected budget
-        ' file sets it False above.
+        ' file keeps the dialog open before print options is shown.
         If Not ExitOkay Then Exit Sub
 
         ExitOkay = True
@@ -234,7 +238,7 @@ Partial Friend Class FilterPLBGT
             OptAccrual.Checked = True
         End If
 
-        If IncludeJournals Then
+        If IncludeJournals Or OptAccrual.Checked Then
             ChkGJ.CheckState = System.Windows.Forms.CheckState.Checked
         Else
             ChkGJ.CheckState = System.Windows.Forms.CheckState.Unchecked
