@@ -35,9 +35,9 @@ Friend Class FilterPLWLY
             FileOkay = 0
             If GLBGTPath <> "" And GLBGTFile <> "" Then
                 If Len(GLBGTFile) > 4 Then
-                    ' The extension is taken from the first dot, so a name such as a.b.xls is not
+                    ' The extension is taken from the last dot, so a name such as a.b.xls is
                     ' accepted.
-                    N = InStr(GLBGTFile, ".")
+                    N = InStrRev(GLBGTFile, ".")
                     If N > 0 Then
                         If UCase(Mid(GLBGTFile, N)) = ".XLS" Then
                             LblFile2.Text = GLBGTFile
@@ -55,6 +55,8 @@ Friend Class FilterPLWLY
                 Else
                     ExitOkay = False
                     GLBudgetFileRqd = 0
+                    N = MsgBox("Please provide a valid Budget file name (.xls or .xlsx)")
+                    Exit Sub
                 End If
             Else
                 ' The options set above are already stored when this returns, and the form stays
