@@ -125,15 +125,23 @@ Friend Class FilterPRDSCH
         Else
             OptDouble.Checked = True
         End If
-        ' Only customer, item and invoice sorts are restored; job and promised-date sorts reopen
-        ' as date sort.
+        ' Customer, item, invoice, job and promised-date sorts are restored; otherwise the form
+        ' reopens as date sort.
         If SortbyName = True Then
             SrtName.Checked = True
         Else
             If SortbyItem = True Then
                 SrtItem.Checked = True
             Else
-                If SortByInvoice = True Then SrtOrder.Checked = True Else SrtDate.Checked = True
+                If SortByInvoice = True Then
+                    SrtOrder.Checked = True
+                ElseIf SortbyJob = True Then
+                    SrtJob.Checked = True
+                ElseIf SortbyPrmDate = True Then
+                    SrtPrmDate.Checked = True
+                Else
+                    SrtDate.Checked = True
+                End If
             End If
         End If
         If IncludeInvNo Then
