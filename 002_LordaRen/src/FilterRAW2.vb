@@ -113,6 +113,7 @@ Friend Class FilterRAW2
     End Sub
 
     Private Sub Exit_Renamed_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Exit_Renamed.Click
+        N = 0
         If Opt1.Checked = True Then
             N = CmbList1.SelectedIndex
             ' SelectedIndex is -1 when nothing is picked or the text was typed; that counts the
