@@ -21,6 +21,9 @@ Public Class FilterSALEINV
 		End If
 
 		OptSortCust.Checked = True
+		If SortbyDate And Not DetailReport Then
+			OptSortDate.Checked = True
+		End If
 		If SortByPercent Then
 			OptSortGP.Checked = True
 		End If
@@ -135,6 +138,7 @@ Public Class FilterSALEINV
 	Private Sub FilterSALEINV_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 
 		If (e.KeyCode = Windows.Forms.Keys.Escape) Then
+			ExitOkay = False
 			Me.Close()
 		End If
 
