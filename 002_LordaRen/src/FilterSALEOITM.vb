@@ -342,15 +342,12 @@ Public Class FilterSALEOITM
         ' Preselects the row for the saved SelectedCustList. Any error here is ignored and the box
         ' is left unselected.
         Try
-            If SelectedCustList = 1 And SubCust1 <> 0 Then
-                Me.CmbCustType.Text = Me.CmbCustType.Items.Item(0).ToString
-            End If
-            If SelectedCustList = 2 And SubCust2 <> 0 Then
-                Me.CmbCustType.Text = Me.CmbCustType.Items.Item(1).ToString
-            End If
-            If SelectedCustList = 3 And SubCust3 <> 0 Then
-                Me.CmbCustType.Text = Me.CmbCustType.Items.Item(2).ToString
-            End If
+            For J As Integer = 0 To Me.CmbCustType.Items.Count - 1
+                If CType(Me.CmbCustType.Items.Item(J), CLstItem).ItemID = SelectedCustList Then
+                    Me.CmbCustType.Text = Me.CmbCustType.Items.Item(J).ToString
+                    Exit For
+                End If
+            Next J
         Catch
         End Try
     End Sub
@@ -362,7 +359,10 @@ Public Class FilterSALEOITM
         Close()
     End Sub
     Private Sub FilterSALEOITM_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles MyBase.KeyDown
-        If e.KeyCode = Keys.Escape Then Close()
+        If e.KeyCode = Keys.Escape Then
+            ExitOkay = False
+            Close()
+        End If
         If e.KeyCode = Keys.F1 Then
             HelpIDAllocate.AssignHelpID(HelpContextID)
             HtmlHelp(0, HelpFileName, 15, HelpContextID)
