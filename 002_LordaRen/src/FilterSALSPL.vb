@@ -44,11 +44,11 @@ Partial Public Class FilterSALSPL
         End If
 
         ' Category range to sort to on supplier sheet
-        sItem = CmbCatList.Items(CmbCatList.SelectedIndex)
+        sItem = CmbCatList.Items(Math.Max(CmbCatList.SelectedIndex, 0))
         ' ItemID is the 0-3 number given to each list entry in Load, stored as a Short.
         AllCommonStuff.CategoryListNbr = CShort(sItem.ItemID)
         ' Bar Code Field to use
-        sItem = CmbField.Items(CmbField.SelectedIndex)
+        sItem = CmbField.Items(Math.Max(CmbField.SelectedIndex, 0))
         AllCommonStuff.BarCodeFieldNbr = CShort(sItem.ItemID)
 
 
