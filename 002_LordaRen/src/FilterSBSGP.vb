@@ -266,9 +266,9 @@ Friend Class FilterSBSGP
             OptSortCat3.Enabled = False
         End If
         ' OptSelectNone must be checked before OptSortCat1: its CheckedChanged handler checks
-        ' OptSortNone, and the next line puts the sort back on list 1.
+        ' OptSortNone, and the next line puts the sort back on list 1 when list 1 has entries.
         OptSelectNone.Checked = True
-        OptSortCat1.Checked = True
+        If GList1 Then OptSortCat1.Checked = True
         HelpIDAllocate.AssignHelpID(1870)
         HelpContextID = HelpContextID
     End Sub
