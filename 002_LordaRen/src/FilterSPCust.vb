@@ -143,6 +143,24 @@ Friend Class FilterSPCust
 		End If
 	End Sub
 	
+    Private Sub LstGroup_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles LstGroup.ItemCheck
+		Dim K As Short
+		Dim Cnt As Short
+		' ItemCheck fires before the item changes, so the changing item is counted from its new value.
+		For K = 0 To LstGroup.Items.Count - 1
+			If K = e.Index Then
+				If e.NewValue <> System.Windows.Forms.CheckState.Unchecked Then Cnt = Cnt + 1
+			ElseIf LstGroup.GetItemChecked(K) Then
+				Cnt = Cnt + 1
+			End If
+		Next K
+		If Cnt = 0 Then
+			LblSel.Text = "No entries selected"
+		Else
+			LblSel.Text = Cnt & " entries selected"
+		End If
+	End Sub
+	
     Private Sub ChkSales_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChkSales.CheckedChanged
 		If ChkSales.Checked Then
 			SrtSales.Enabled = True
@@ -152,8 +170,8 @@ Friend Class FilterSPCust
 	End Sub
 	
     Private Sub FilterSPCust_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
-        ' KeyPreview lets the form see these keys first; Escape closes without changing ExitOkay.
-        If e.KeyCode = System.Windows.Forms.Keys.Escape Then Me.Close()
+        ' KeyPreview lets the form see these keys first; Escape closes as Cancel does.
+        If e.KeyCode = System.Windows.Forms.Keys.Escape Then ExitOkay = False : Me.Close()
         If e.KeyCode = System.Windows.Forms.Keys.F1 Then
             HelpIDAllocate.AssignHelpID(HelpContextID)
             HtmlHelp(0, HelpFileName, 15, HelpContextID)
