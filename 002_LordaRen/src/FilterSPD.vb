@@ -231,8 +231,8 @@ Friend Class FilterSPD
 	End Sub
 
 	Private Sub SrtMargin_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles SrtMargin.CheckedChanged
-        If eventSender.Checked Then
-            If SrtMargin.Checked = 1 Then
+        If eventSender Is SrtMargin Then
+            If SrtMargin.Checked = True Then
                 ChkMthCols.Enabled = False
             Else
                 ChkMthCols.Enabled = True
