@@ -58,7 +58,7 @@ Friend Class FilterSPS
 			IncludeMthCols = 0
 		End If
 		
-		NewPageFlag = 0
+		If SPSummaryFormat <> "I" Then NewPageFlag = 0
 		If SrtName.Checked = True Then
 			SortBySalesPerson = True
 			SortbySales = False
@@ -189,7 +189,7 @@ Friend Class FilterSPS
     End Sub
 
     Private Sub FilterSPS_KeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
-        If e.KeyCode = Keys.Escape Then Me.Close()
+        If e.KeyCode = Keys.Escape Then ExitOkay = False : Me.Close()
         If e.KeyCode = Keys.F1 Then
             HelpIDAllocate.AssignHelpID(HelpContextID)
             HtmlHelp(0, HelpFileName, 15, HelpContextID)
