@@ -28,7 +28,7 @@ Friend Class FilterSTACS
 			Exit Sub
 		End If
 		LblOpenStock.Text = MainAcName(AcSub)
-		OpeningStockAc = MainAcCode(AcSub)
+		Dim OpenCode As String = MainAcCode(AcSub)
 		sX = TxtCloseStock.Text
 		If sX = "" Then Exit Sub
 		AcSub = 0
@@ -44,6 +44,7 @@ Friend Class FilterSTACS
 		End If
 		LblCloseStock.Text = MainAcName(AcSub)
 		ClosingStockAc = MainAcCode(AcSub)
+		OpeningStockAc = OpenCode
 		ExitOkay = True
 		Me.Close()
 	End Sub
