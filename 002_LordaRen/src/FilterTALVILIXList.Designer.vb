@@ -149,7 +149,7 @@ Partial Class FilterTALVILIXList
         '
         Me.CmdOpt.BackColor = System.Drawing.SystemColors.Control
         Me.CmdOpt.Cursor = System.Windows.Forms.Cursors.Default
-        Me.CmdOpt.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.CmdOpt.DialogResult = System.Windows.Forms.DialogResult.None
         Me.CmdOpt.ForeColor = System.Drawing.SystemColors.ControlText
         Me.CmdOpt.Location = New System.Drawing.Point(168, 27)
         Me.CmdOpt.Name = "CmdOpt"
