@@ -43,6 +43,7 @@ Friend Class FilterTBINV
 		' the message box.
 		If SrtAct.Checked = False And SrtCust.Checked = False And SrtJob.Checked = False And SrtDate.Checked = False Then
 			N = MsgBox("Please select some Sort options", MsgBoxStyle.OkCancel)
+			ExitOkay = False
 		Else
 			' Each code is the primary letter followed by the secondary letter. For example, Job
 			' then Customer gives "JC", and Load reads the two letters back by position.
@@ -187,7 +188,7 @@ Friend Class FilterTBINV
         End If
     End Sub
     Private Sub FilterTBTS_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
-        If e.KeyCode = Keys.Escape Then Me.Close()
+        If e.KeyCode = Keys.Escape Then ExitOkay = False : Me.Close()
         If e.KeyCode = Keys.F1 Then
             HelpIDAllocate.AssignHelpID(HelpContextID)
             HtmlHelp(0, HelpFileName, 15, HelpContextID)
