@@ -208,8 +208,8 @@ Friend Class FilterTickBoxes
                     ' name while the old lines are still read. A leftover Temp file is deleted
                     ' first, because Rename fails when the target exists.
                     Rename(FixedPath & TBFileName, FixedPath & "Temp" & TBFileName)
-					FileOpen(1, FixedPath & "Temp" & TBFileName, OpenMode.Input)
 					HadOldFile = True
+					FileOpen(1, FixedPath & "Temp" & TBFileName, OpenMode.Input)
 				End If
 				FileOpen(2, FixedPath & TBFileName, OpenMode.Output)
 				
@@ -248,6 +248,18 @@ Friend Class FilterTickBoxes
 				End If
 				
 			Catch ex As Exception
+				FileClose()
+				If HadOldFile Then
+					Try
+						If FileExists(FixedPath & "Temp" & TBFileName, GotError) Then
+							If FileExists(FixedPath & TBFileName, GotError) Then
+								Kill(FixedPath & TBFileName)
+							End If
+							Rename(FixedPath & "Temp" & TBFileName, FixedPath & TBFileName)
+						End If
+					Catch
+					End Try
+				End If
 				If DebugMode = "ON" Then
 					iMsgR = MsgBox("Unable to write selection file", MsgBoxStyle.Information)
 				End If
@@ -323,7 +335,7 @@ Friend Class FilterTickBoxes
                             If APIDriver Then
                                 ItemNbr = Mid(sX, N + 1)
                             Else
-                                Junk = Val(Mid(sX, N + 1))
+                                ItemNbr = Mid(sX, N + 1)
                             End If
                         End If
 
