@@ -1,6 +1,7 @@
 Public Class FilterUPLFST
 
     Private Sub FilterUPLFST_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Me.KeyPreview = True
         If FoodstuffsID <> "" Then TxtID.Text = FoodstuffsID
         ' Path and file are joined with no separator, so FSTUploadPath needs its own trailing one.
         LblFile1.Text = FSTUploadPath & FSTUploadFile
