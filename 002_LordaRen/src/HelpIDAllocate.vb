@@ -54,8 +54,8 @@ Friend Class HelpIDAllocate
         Else
             sX1 = CmdFile1.Text
         End If
-        If Microsoft.VisualBasic.Right(sX, 1) = " " Then
-            sX1 = sX & "Report"
+        If Microsoft.VisualBasic.Right(sX1, 1) = " " Then
+            sX1 = sX1 & "Report"
         End If
         ' The picker reads its starting location from TargetPath and TargetFile and leaves the
         ' choice in them. Both must be set before this call and read back after it.
