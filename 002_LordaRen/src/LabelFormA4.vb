@@ -169,7 +169,7 @@ Public Class LabelFormA4
                 ' configured increment.
                 If NextExcelColumn >= LblsPerRow Then
                     NextExcelColumn = 0
-                    NextExcelRow = NextExcelRow + LabelXLRowIncrement
+                    NextExcelRow = NextExcelRow + NextRowIncrement
                 End If
             Next
         End If
@@ -280,14 +280,14 @@ StartL:
 
             Try
                 ' The counter rises before the paste is tried. On failure it is forced to
-                ' NbrSelected, which ends the item loop at NxItemSub.
+                ' NbrSelected * LabelsPerItem, which ends the item loop at NxItemSub.
                 PrtTotItems = PrtTotItems + 1
                 XLWS.Range(sX1 & sX2).Select()
 
                 XLWS.PasteSpecial(XLWS.Range(sX1 & sX2))
             Catch ex As Exception
                 N = MsgBox("There is a problem - please try again", vbOKOnly, "Printing problem")
-                PrtTotItems = NbrSelected
+                PrtTotItems = NbrSelected * LabelsPerItem
                 GoTo NxLbl
             End Try
 
@@ -313,8 +313,8 @@ NxLbl:
 
 NxItemSub:
             ' Unselected items jump straight here. The loop ends once the pasted-label count
-            ' reaches NbrSelected.
-            If PrtTotItems >= NbrSelected Then
+            ' reaches NbrSelected times LabelsPerItem.
+            If PrtTotItems >= NbrSelected * LabelsPerItem Then
                 Exit For
             End If
         Next
@@ -459,7 +459,12 @@ NxItemSub:
                 PictureBox1.BackColor = Color.White
                 ' Write throws on an empty value or characters Code 128 cannot encode. The catch
                 ' then clears the image, so the label prints without a barcode.
-                PictureBox1.Image = New Bitmap(IBCBW.Write(sX))
+                Dim oldImage As Drawing.Image = PictureBox1.Image
+                PictureBox1.Image = Nothing
+                If oldImage IsNot Nothing Then oldImage.Dispose()
+                Using barcodeBmp As Bitmap = IBCBW.Write(sX)
+                    PictureBox1.Image = New Bitmap(barcodeBmp)
+                End Using
             Catch ex As Exception
                 PictureBox1.Image = Nothing
             End Try
@@ -483,7 +488,10 @@ NxItemSub:
                 If LabelBarCodeSource = "FLD3" Then sX = InvItemField3(ItemSub)
 
                 PictureBox2.BackColor = Color.White
-                PictureBox2.Image = New Bitmap(IBCBW.Write(sX))
+                If PictureBox2.Image IsNot Nothing Then PictureBox2.Image.Dispose()
+                Using barcodeBmp As Bitmap = IBCBW.Write(sX)
+                    PictureBox2.Image = New Bitmap(barcodeBmp)
+                End Using
             Catch ex As Exception
                 PictureBox2.Image = Nothing
             End Try
