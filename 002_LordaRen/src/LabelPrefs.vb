@@ -91,6 +91,15 @@ Friend Class LabelPrefs
     End If
 
 
+    For Each DetailBox As System.Windows.Forms.TextBox In New System.Windows.Forms.TextBox() {TxtItemNbr, TxtItemName, TxtItemPrice, TxtCL1, TxtCL2, TxtCL3, TxtFld1, TxtFld2, TxtFld3, TxtTxt1, TxtTxt2}
+      If CInt(Val(DetailBox.Text)) > 6 Then
+        sTxt = "A detail line number is more than 6." & vbNewLine & "  Please adjust your settings."
+        N = MsgBox(sTxt, MsgBoxStyle.OkOnly, "Invalid line number")
+        ExitOkay = False
+        Exit Sub
+      End If
+    Next DetailBox
+
     iNbr = 0
     K = 0
 
@@ -226,7 +235,7 @@ Friend Class LabelPrefs
     ' Checks each detail's line against this format's barcode line (format 1: 4, format 2: 2). The
     ' barcode is left out of Cnt, so a clash with it can only be caught here.
     K = 0
-    For I = 1 To 10
+    For I = 1 To 11
       If LabelFormat = 1 And Nbr(I) = 4 Then
         K = -1
         sX = "4"
@@ -360,6 +369,13 @@ Friend Class LabelPrefs
     LabelPaperSizeHeight = CShort(Val(TxtPSHeight.Text))
     LblFontSize = CShort(Val(TxtFontSize.Text))
     If ChkFontBold.Checked Then LblFontBold = True Else LblFontBold = False
+
+    LabelLineDetail1 = ""
+    LabelLineDetail2 = ""
+    LabelLineDetail3 = ""
+    LabelLineDetail4 = ""
+    LabelLineDetail5 = ""
+    LabelLineDetail6 = ""
 
     ' Each detail reuses the shared N and sTxt through SetLineDetails. Duplicate lines were
     ' already rejected, so no detail overwrites another.
