@@ -232,7 +232,10 @@ Public Class LabelSelectItem
 
     Private Sub FilterLBLSkip_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
 
-        If e.KeyCode = Keys.Escape Then Me.Close()
+        If e.KeyCode = Keys.Escape Then
+            ExitOkay = False
+            Me.Close()
+        End If
 
         If e.KeyCode = Keys.F1 Then
             HelpIDAllocate.AssignHelpID(HelpContextID)
