@@ -599,7 +599,7 @@ L8:
                 If InStr(sX, "IncomeAccountFreight") > 0 Then CompanyInfo.LinkedReceivablesFreightAcCode = currentFinancialYear.Account.DisplayID
                 If InStr(sX, "ExpenseSalesAccountFreight") > 0 Then CompanyInfo.LinkedPayablesFreightAcCode = currentFinancialYear.Account.DisplayID
                 If InStr(sX, "PayingBills") > 0 Then CompanyInfo.LinkedPayablesDepositsAcCode = currentFinancialYear.Account.DisplayID
-                If InStr(sX, "Discounts") > 0 Then CompanyInfo.LinkedPayablesDiscountsAcCode = currentFinancialYear.Account.DisplayID
+                If InStr(sX, "Discounts") > 0 AndAlso InStr(sX, "SalesAccountDiscounts") = 0 Then CompanyInfo.LinkedPayablesDiscountsAcCode = currentFinancialYear.Account.DisplayID
                 If InStr(sX, "Current") > 0 Then CompanyInfo.LinkedCurrentEarningsAcCode = currentFinancialYear.Account.DisplayID
                 If InStr(sX, "Retained") > 0 Then CompanyInfo.LinkedRetainedEarningsAcCode = currentFinancialYear.Account.DisplayID
                 If InStr(sX, "Electronic") > 0 Then CompanyInfo.LinkedElectronicPaymentsAcCode = currentFinancialYear.Account.DisplayID
@@ -783,7 +783,7 @@ Err_CheckExists:
             End If
         End If
 
-        If My.Computer.FileSystem.FileExists(ProgramDataFolder & "\" & DataSetFileName) Then bOK = True
+        If Not My.Computer.FileSystem.FileExists(ProgramDataFolder & "\" & DataSetFileName) Then bOK = True
 
         If bOK Then
             FileOpen(1, ProgramDataFolder & "\" & DataSetFileName, OpenMode.Output)
