@@ -105,7 +105,7 @@ Partial Public Class Main_Form
 
         RptNo = "CONS"
         InitialiseReport(RptNo, ReportIsValid)
-        ExcelConsolidate()
+        If ReportIsValid = True Then ExcelConsolidate()
     End Sub
     Public Sub MnuToolConversions_Click(eventSender As System.Object, eventArgs As System.EventArgs) Handles MnuToolConversions.Click
 
