@@ -153,10 +153,12 @@ Friend Class MortDetails
         If Tools.MortType = "LOAN" And OptRepay.Checked Then LoanType = "R"
         '
         If Box1.Text = "" Then Okay = False
+        If Not IsNumeric(Box1.Text) Then Okay = False
         If Box2.Text = "" Then Okay = False
         ' Val gives 0 for non-numeric text, so such a term is rejected as below 1.
         If Val(Box2.Text) < 1 Then Okay = False
         If Box3.Text = "" Then Okay = False
+        If Not IsNumeric(Box3.Text) Then Okay = False
         If Combo1.SelectedIndex < 0 Then Okay = False
         '
         If Not Okay Then Exit Sub
@@ -287,7 +289,7 @@ Friend Class MortDetails
                 Dim PrincPart As Decimal
                 PrincPart = Int(((CrtPayAmt - InterestPart) * 100) + 0.5) / 100
                 If CYear >= CrtTerm And PayCount = NbrPays - 1 Then
-                    PrincPart = CrtLoan - InterestPart
+                    PrincPart = CrtLoan
                 End If
                 sX = Format(CrtLoan, "#,###,##0.00")
                 sX1 = RJustSpace(sX, 12)
@@ -357,7 +359,11 @@ Friend Class MortDetails
         If LoanType = "L" Then
             ' Standard annuity payment: 10,000 at 12% monthly for 1 year gives T1 = 0.01, T2 about
             ' 1.126825 and T3 about 888.49.
-            T3 = CrtLoan * ((T1 * T2) / (T2 - 1))
+            If T1 = 0 Then
+                T3 = CrtLoan / (CrtTerm * BaseCalcs)
+            Else
+                T3 = CrtLoan * ((T1 * T2) / (T2 - 1))
+            End If
             InstlmtAmt = Int((T3 * 100) + 0.5) / 100
             '
             CrtPayAmt = Int((((InstlmtAmt * BaseCalcs) / NbrPays) * 100) + 0.5) / 100
@@ -369,7 +375,11 @@ Friend Class MortDetails
             InstlmtAmt = Int((CrtPayAmt / (BaseCalcs / NbrPays) * 100) + 0.5) / 100
             ' Inverse of the annuity formula: 888.49 a month at 12% for 1 year gives back a loan
             ' of about 10,000.
-            CrtLoan = InstlmtAmt * ((T2 - 1) / (T1 * T2))
+            If T1 = 0 Then
+                CrtLoan = InstlmtAmt * CrtTerm * BaseCalcs
+            Else
+                CrtLoan = InstlmtAmt * ((T2 - 1) / (T1 * T2))
+            End If
             CrtLoan = Int(CrtLoan * 100 + 0.5) / 100
         End If
         '
