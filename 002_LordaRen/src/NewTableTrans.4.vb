@@ -49,7 +49,7 @@ Partial Module NewTableTrans
             sXDate = Left(InventoryAdjustment.Date, 10)
             sXRef = InventoryAdjustment.InventoryJournalNumber
             sTrnMemo = InventoryAdjustment.Memo
-            sX = XSourceUID
+            XSourceUID = InventoryAdjustment.UID.ToString
             XExchRate = 1
             XSpentID = 0
             Okay = True
@@ -68,7 +68,7 @@ Partial Module NewTableTrans
             For LineNbr = 0 To InventoryAdjustment.Lines.Count - 1
                 ' I think we need to check at the start of each line, if
                 ' it has no numeric amount, we skip it.
-                If InventoryAdjustment.Lines(LineNbr).Amount = 0 Then Continue For
+                If InventoryAdjustment.Lines(LineNbr).Amount.GetValueOrDefault() = 0 Then Continue For
                 XLineID = InventoryAdjustment.Lines(LineNbr).RowID
                 sCrtItemUID = InventoryAdjustment.Lines(LineNbr).Item.UID.ToString
                 ' A line with no account is skipped completely, so it adds nothing to the
