@@ -47,7 +47,9 @@ Partial Module NewTableTrans
                 sCrtAcCode = TranInv_Code(TrnSub)
                 sCrtItemUID = TranInv_ItemUID(TrnSub)
                 XTrnAmt = TranInv_Amt(TrnSub)
+                XTrnAmtForeign = 0
                 XGSTAmt = TranInv_GSTAmt(TrnSub)
+                XGSTAmtForeign = 0
                 sCrtTaxCode = TranInv_TaxCode(TrnSub)
 
                 ' Only inventory postings are flagged to leave the job out. Income and
@@ -82,7 +84,9 @@ Partial Module NewTableTrans
                 sCrtAcCode = TranCOS_Code(TrnSub)
                 sCrtItemUID = TranCOS_ItemUID(TrnSub)
                 XTrnAmt = TranCOS_Amt(TrnSub)
+                XTrnAmtForeign = 0
                 XGSTAmt = TranCOS_GSTAmt(TrnSub)
+                XGSTAmtForeign = 0
                 sCrtTaxCode = TranCOS_TaxCode(TrnSub)
 
                 DontAddJob = False
