@@ -124,7 +124,7 @@ Partial Friend Module NewTableTrans
                 ' positions. Lines with the same key can be merged into one row.
                 sSrcRef = Space(50) : Mid(sSrcRef, 1, 5) = Left(sCrtAcCode, 1) & Mid(sCrtAcCode, 3) : Mid(sSrcRef, 6, 38) = Left(XSourceUID, 38) : Mid(sSrcRef, 44, 7) = CStr(XLineID)
             Else
-                sSrcRef = Space(20) : Mid(sSrcRef, 1, 5) = Left(sCrtAcCode, 1) & Mid(sCrtAcCode, 3) : Mid(sSrcRef, 6, 8) = CStr(XSourceID) : Mid(sSrcRef, 12, 7) = CStr(XLineID)
+                sSrcRef = Space(20) : Mid(sSrcRef, 1, 5) = Left(sCrtAcCode, 1) & Mid(sCrtAcCode, 3) : Mid(sSrcRef, 6, 8) = CStr(XSourceID) : Mid(sSrcRef, 14, 7) = CStr(XLineID)
             End If
 
             ' This is a linear search over every row so far. SrcSub stays 0 when the key is new.
