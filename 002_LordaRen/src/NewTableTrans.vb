@@ -472,7 +472,7 @@ Partial Module NewTableTrans
 
             ' ReadGJTransactions not required (no lines)
             XSourceID = 0
-            XSourceUID = oItemPage.SourceTransaction.UID.ToString
+            XSourceUID = If(oItemPage.SourceTransaction Is Nothing, "", oItemPage.SourceTransaction.UID.ToString)
 
             ' Determine BankAccount, TxnType and SourceID acc to MYOB's convention
             ConvertAPIJournalTypeID(sJournalType, sTransType, sXTypeID)
