@@ -50,11 +50,12 @@ Getmore2:
 
             ' No invoices in the period means there is nothing to process, so go straight to
             ' cleanup.
-            If results.Items.Count = 0 Then GoTo Done2
+            If results.Items.Count = 0 AndAlso mycollection.Count = 0 Then ReadingDBase.Close() : GoTo Done2
 
             For Each APIInvoice In results.Items
                 mycollection.Add(APIInvoice)                'add record to myCollection
             Next
+            If results.Items.Count = PageTopV Then GoTo Getmore2
 
         Catch ex As Exception
             sX = "Error while reading Invoices: " & vbNewLine
@@ -132,6 +133,7 @@ Getmore2:
                     XFreightForeign = 0
                 End Try
                 ForeignV = TotForeignV - XTotalTaxForeign - XFreightForeign    'derived
+                XExchRate = APIInvoice.CurrencyExchangeRate
             Catch ex As Exception
                 XExchRate = 1
                 If UserCountry = "AU" Then sCrtForeignCode = "AUD" Else sCrtForeignCode = "NZD"

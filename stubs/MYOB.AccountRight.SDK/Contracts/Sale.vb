@@ -59,6 +59,7 @@ Namespace MYOB.AccountRight.SDK.Contracts.Version2.Sale
         Public Property BalanceDueAmount As Decimal
         Public Property BalanceDueAmountForeign As Decimal?
         Public Property ForeignCurrency As CurrencyLink
+        Public Property CurrencyExchangeRate As Decimal?
         Public Property LastPaymentDate As DateTime?
     End Class
 
