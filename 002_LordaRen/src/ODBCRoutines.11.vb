@@ -28,7 +28,7 @@ Partial Module ODBCRoutines
             Try
                 PageSkipV += 400
 
-                sX = "?$filter=Date ge datetime'" & sODBCFromDate & "' and Date le datetime'" & sODBCToDate & "'&$top=" & PageTopV & "&$skip=" & PageSkipV
+                sX = "?$filter=Date ge datetime'" & sODBCFromDate & "' and Date lt datetime'" & Date.Parse(sODBCToDate, Globalization.CultureInfo.InvariantCulture).Date.AddDays(1).ToString("yyyy-MM-dd'T'HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "'&$top=" & PageTopV & "&$skip=" & PageSkipV
 
                 ServiceInvoicePagedCollection = ServiceInvoiceSvc.GetRange(APIDataFile, sX, APICredentials)
 
