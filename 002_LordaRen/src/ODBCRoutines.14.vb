@@ -146,6 +146,11 @@ Partial Module ODBCRoutines
             Try
                 sCrtForeignCode = MyBill.ForeignCurrency.Code
                 Try
+                    XExchRate = MyBill.CurrencyExchangeRate.Value
+                Catch
+                    XExchRate = 0
+                End Try
+                Try
                     TotForeignV = MyBill.TotalAmountForeign.Value
                 Catch
                     TotForeignV = 0
@@ -207,6 +212,7 @@ Partial Module ODBCRoutines
             Application.DoEvents()
             If EscapeKeyPressed Then Exit For
         Next MyBill
+        If RecCount = 0 Then ReadingDBase.Close()
         If ProgressShowing Then
             Progress.Hide()
             Progress.Close()

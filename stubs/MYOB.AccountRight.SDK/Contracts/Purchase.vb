@@ -31,6 +31,7 @@ Namespace MYOB.AccountRight.SDK.Contracts.Version2.Purchase
         Public Property BalanceDueAmount As Decimal
         Public Property BalanceDueAmountForeign As Decimal?
         Public Property ForeignCurrency As CurrencyLink
+        Public Property CurrencyExchangeRate As Decimal?
     End Class
 
     Public Class ItemBill
