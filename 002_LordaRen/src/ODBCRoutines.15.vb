@@ -54,13 +54,13 @@ Partial Module ODBCRoutines
             Loop
         Catch exp As Exception
             ReadingDBase.Close()
-            sX = "No Service Sale found"
+            sX = "Error reading Service Sales: " & exp.Message
             iMsgR = MsgBox(sX)
             Okay = False
             Return
         End Try
+        ReadingDBase.Close()
         For Each ThisSale In SaleList
-            ReadingDBase.Close()
             ' The progress bar is shown only for date-range reads. It is set up on the first sale,
             ' and its Maximum is the full list count because skipped sales still advance it.
             If RecCount = 0 And SalesByDate Then
@@ -196,12 +196,13 @@ Partial Module ODBCRoutines
                 ForeignTax = 0
             End Try
 
-            ' These arrays are reset for each sale and allow line indexes 0 to 200.
+            ' These arrays are reset for each sale and allow line indexes 0 to 200, or to the last
+            ' line index if the sale has more lines.
             Dim TrnLineValue(TotLinkedTaxSub) As Decimal
-            ReDim TrnInclValue(200)
-            ReDim TrnExclValue(200)
-            ReDim TrnGSTValue(200)
-            ReDim TrnLineVal(10, 200)
+            ReDim TrnInclValue(Math.Max(200, ThisSale.Lines.Count - 1))
+            ReDim TrnExclValue(Math.Max(200, ThisSale.Lines.Count - 1))
+            ReDim TrnGSTValue(Math.Max(200, ThisSale.Lines.Count - 1))
+            ReDim TrnLineVal(10, Math.Max(200, ThisSale.Lines.Count - 1))
             Dim LastLineNbrPlus1 As Integer = ThisSale.Lines.Count() - 1
             LineNbr = 0
             ' The second loop reads TrnInclValue and TrnExclValue by line index, so this pass has
