@@ -39,9 +39,9 @@ Partial Module ODBCRoutines
                 Next
             End While
         Catch ex As Exception
-            ' Any failure while fetching, including on a later page, is reported as no
-            ' transactions and ends the read with Okay False; pages already fetched are discarded.
-            sX = "No transactions found"
+            ' Any failure while fetching, including on a later page, is reported with its
+            ' message and ends the read with Okay False; pages already fetched are discarded.
+            sX = "Error reading service quotes: " & ex.Message
             iMsgR = MsgBox(sX)
             Okay = False
             Exit Sub
@@ -185,11 +185,11 @@ Partial Module ODBCRoutines
 
                 Dim TrnTaxValue(TotLinkedTaxSub) As Decimal
                 ' Per-line value arrays are cleared for each quote and indexed by line number,
-                ' from 0 to 200.
-                ReDim DataTransfer.TrnInclValue(200)
-                ReDim DataTransfer.TrnExclValue(200)
-                ReDim DataTransfer.TrnGSTValue(200)
-                ReDim DataTransfer.TrnLineVal(10, 200)
+                ' from 0 to 200, or to the last line index if the quote has more lines.
+                ReDim DataTransfer.TrnInclValue(Math.Max(200, CrtXJournal.Lines.Count - 1))
+                ReDim DataTransfer.TrnExclValue(Math.Max(200, CrtXJournal.Lines.Count - 1))
+                ReDim DataTransfer.TrnGSTValue(Math.Max(200, CrtXJournal.Lines.Count - 1))
+                ReDim DataTransfer.TrnLineVal(10, Math.Max(200, CrtXJournal.Lines.Count - 1))
 
                 ' The first pass works out values for every line, including lines skipped below,
                 ' so the line indexes match the second pass.
