@@ -40,9 +40,9 @@ Partial Module ODBCRoutines
                 Next
             Loop
         Catch excep As Exception
-            ' Any failure while fetching, including an empty result, shows this message, clears
-            ' Okay and leaves HaveReadItemSaleOrders unset.
-            sX = "No Item Sales Orders found"
+            ' Any failure while fetching shows this message with the error, clears Okay and leaves
+            ' HaveReadItemSaleOrders unset.
+            sX = "Error reading Item Sales Orders: " & excep.Message
             iMsgR = MsgBox(sX)
             ReadingDBase.Close()
             Okay = False
@@ -171,9 +171,9 @@ Partial Module ODBCRoutines
                 ForeignTax = 0
             End Try
             Dim DCount(TotLinkedTaxSub) As Decimal
-            ' The per-line arrays hold line indices 0 to 200.
-            ReDim TrnInclValue(200), TrnExclValue(200), TrnGSTValue(200)
-            ReDim TrnLineVal(10, 200)
+            ' The per-line arrays hold line indices 0 to 200, or one slot per line if there are more.
+            ReDim TrnInclValue(Math.Max(200, xItmSO.Lines.Count - 1)), TrnExclValue(Math.Max(200, xItmSO.Lines.Count - 1)), TrnGSTValue(Math.Max(200, xItmSO.Lines.Count - 1))
+            ReDim TrnLineVal(10, Math.Max(200, xItmSO.Lines.Count - 1))
             ' This first pass fills TrnInclValue and TrnExclValue by line index. The second pass
             ' reads them back, so it must run first.
             For LineNbr = 0 To xItmSO.Lines.Count - 1
