@@ -55,10 +55,10 @@ Partial Module ODBCRoutines
                 Next
             Loop
 
-        Catch
+        Catch ex As Exception
             ' Any failure in the request or paging lands here, not only an empty result. Okay is
             ' left False and nothing is stored.
-            sX = "No Item Sales Quotes found"
+            sX = "Error reading Item Sales Quotes: " & ex.Message
             iMsgR = MsgBox(sX)
             ReadingDBase.Close()
             Okay = False
@@ -213,11 +213,12 @@ Partial Module ODBCRoutines
             Dim LinkedTaxTotals As Decimal()
             ReDim LinkedTaxTotals(TotLinkedTaxSub)
 
-            ' These arrays are indexed by line number, 0 to 200, and are rebuilt for each quote.
-            ReDim TrnInclValue(200)
-            ReDim TrnExclValue(200)
-            ReDim TrnGSTValue(200)
-            ReDim TrnLineVal(10, 200)
+            ' These arrays are indexed by line number, 0 to 200 or to the last line index if the
+            ' quote has more lines, and are rebuilt for each quote.
+            ReDim TrnInclValue(Math.Max(200, ItemClass.Lines.Count - 1))
+            ReDim TrnExclValue(Math.Max(200, ItemClass.Lines.Count - 1))
+            ReDim TrnGSTValue(Math.Max(200, ItemClass.Lines.Count - 1))
+            ReDim TrnLineVal(10, Math.Max(200, ItemClass.Lines.Count - 1))
 
             ' First pass: every line, whatever its type, is sent to GLD_GetValuesForThisLine so
             ' that TrnInclValue and TrnExclValue are filled by line index. The second loop reads
