@@ -236,7 +236,7 @@ Next_I:
             sXCustDisplayID = Customer.DisplayID
             ' A display ID of "*None" is stored as blank.
             If sXCustDisplayID = "*None" Then sXCustDisplayID = ""
-            If Customer.Addresses IsNot Nothing Then
+            If Customer.Addresses IsNot Nothing AndAlso Customer.Addresses.Count > 0 Then
                 ' Only the first address supplies phone, fax, city and state.
                 sCrtPhone1 = Customer.Addresses(0).Phone1
                 sCrtFax1 = Customer.Addresses(0).Fax
