@@ -44,7 +44,7 @@ Module ODBCRoutines
         Catch ex As Exception
             ' Any failure while reading, not only an empty result, ends here with Okay = False,
             ' and the progress window is never shown.
-            sX = "No Professional Sales Invoices found"
+            sX = "Professional Sales Invoices could not be read: " & ex.Message
             iMsgR = MsgBox(sX)
             Okay = False
             Exit Sub
@@ -214,11 +214,11 @@ Module ODBCRoutines
             ReDim B2(TotLinkedTaxSub)
 
             ' These are reset for every invoice. The second loop reads them by line index, so they
-            ' cover indexes 0 to 200.
-            ReDim TrnInclValue(200)
-            ReDim TrnExclValue(200)
-            ReDim TrnGSTValue(200)
-            ReDim TrnLineVal(10, 200)
+            ' cover indexes 0 to 200, or to the last line index if the invoice has more lines.
+            ReDim TrnInclValue(Math.Max(200, ListEntry.Lines.Count - 1))
+            ReDim TrnExclValue(Math.Max(200, ListEntry.Lines.Count - 1))
+            ReDim TrnGSTValue(Math.Max(200, ListEntry.Lines.Count - 1))
+            ReDim TrnLineVal(10, Math.Max(200, ListEntry.Lines.Count - 1))
             ' This first pass must finish before the second loop, because the second loop reads
             ' the incl and excl values it leaves by line index.
             For LineNbr = 0 To ListEntry.Lines.Count - 1  'process each line to a temporary array
