@@ -43,7 +43,7 @@ Partial Module ODBCRoutines
 
         Catch ex As Exception
             ReadingDBase.Close()
-            sX = "No Service Orders found"
+            sX = "Error reading Service Orders: " & ex.Message
             iMsgR = MsgBox(sX)
             Okay = False
             Exit Sub
