@@ -41,7 +41,7 @@ Partial Module ODBCRoutines
             ' Any failure while fetching closes the form, clears Okay and returns without reading
             ' anything.
             ReadingDBase.Close()
-            sX = "No Service Quotes found"
+            sX = "Error requesting Service Quotes: " & ex.Message
             iMsgR = MsgBox(sX)
             Okay = False
             Exit Sub
