@@ -35,9 +35,9 @@ Partial Module ODBCRoutines
             End While
         Catch ex As Exception
             ' A failure on any page, even after earlier pages loaded, throws away everything,
-            ' reports no quotes and sets Okay to False.
+            ' reports the error and sets Okay to False.
             ReadingDBase.Close()
-            sX = "No Item Quotes found"
+            sX = "Item Quotes could not be read: " & ex.Message
             iMsgR = MsgBox(sX)
             Okay = False
             Exit Sub
