@@ -82,6 +82,7 @@ Partial Module ODBCRoutines
             Application.DoEvents()
             If EscapeKeyPressed Then Exit For
         Next
+        If RecCount = 0 Then ReadingDBase.Close()
         If ProgressShowing Then
             Progress.Hide()
             Progress.Close()
@@ -123,7 +124,7 @@ Partial Module ODBCRoutines
             Loop
 
         Catch ex As Exception
-            sX = "No Activities found"
+            sX = "Error reading Activities: " & ex.Message
             iMsgR = MsgBox(sX, vbOKOnly)
             ' The arrays were reset above, so after a failure they hold no activities.
             Okay = False
@@ -204,7 +205,7 @@ Partial Module ODBCRoutines
             Loop
 
         Catch ex As Exception
-            sX = "No Accounts found"
+            sX = "Error reading Accounts: " & ex.Message
             iMsgR = MsgBox(sX, vbOKOnly)
             Okay = False
             Exit Sub
