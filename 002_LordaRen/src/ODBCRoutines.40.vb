@@ -112,14 +112,6 @@ Partial Module ODBCRoutines
     End Sub
 
     Public Sub ReadItemPriceMatrix()
-        ReDim ItemPriceItemCode(TotItemSub)
-        ReDim ItemPriceQtyOver(5, TotItemSub)
-        ReDim ItemPriceLevelA(5, TotItemSub)
-        ReDim ItemPriceLevelB(5, TotItemSub)
-        ReDim ItemPriceLevelC(5, TotItemSub)
-        ReDim ItemPriceLevelD(5, TotItemSub)
-        ReDim ItemPriceLevelE(5, TotItemSub)
-        ReDim ItemPriceLevelF(5, TotItemSub)
         If Not FullItemsHaveBeenRead Then
             NoProgressBar = True
             InventoryOnly = False
@@ -130,6 +122,14 @@ Partial Module ODBCRoutines
                 Loop Until Not TimeOutError
             End If
         End If
+        ReDim ItemPriceItemCode(TotItemSub)
+        ReDim ItemPriceQtyOver(5, TotItemSub)
+        ReDim ItemPriceLevelA(5, TotItemSub)
+        ReDim ItemPriceLevelB(5, TotItemSub)
+        ReDim ItemPriceLevelC(5, TotItemSub)
+        ReDim ItemPriceLevelD(5, TotItemSub)
+        ReDim ItemPriceLevelE(5, TotItemSub)
+        ReDim ItemPriceLevelF(5, TotItemSub)
         RecCount = 0
         ReadingDBase.Msg.Text = "Requesting Item Price Matrix details ..."
         Call ReadingDBase.Show()
@@ -207,6 +207,7 @@ Partial Module ODBCRoutines
                 Exit Sub
             End If
         Next
+        If RecCount = 0 Then ReadingDBase.Close()
         If ProgressShowing Then
             Call Progress.Hide()
             Call Progress.Close()
