@@ -224,6 +224,10 @@ Partial Module ODBCRoutines
             Catch ex As Exception
             End Try
 
+            ' Cleared so list IDs from the previous card do not remain when this card has no match.
+            AllCommonStuff.XList1ID = Nothing
+            AllCommonStuff.XList2ID = Nothing
+            AllCommonStuff.XList3ID = Nothing
             ' The loop does not stop at a match, so the last matching entry in 1 to TotListSub
             ' wins.
             For AllCommonStuff.I = 1 To AllCommonStuff.TotListSub
