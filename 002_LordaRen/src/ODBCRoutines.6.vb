@@ -75,7 +75,8 @@ Partial Module ODBCRoutines
                 Next
             Loop
         Catch ex As Exception
-            sX = "Reading Main Items - No Items found"
+            ReadingDBase.Close()
+            sX = "Reading Main Items - Error: " & ex.Message
             iMsgR = CShort(MsgBox(sX))
             Okay = False
             Exit Sub
@@ -259,7 +260,8 @@ Mnext:
             Loop
 
         Catch ex As Exception
-            sX = "No Jobs found"
+            ReadingDBase.Close()
+            sX = "Error reading Jobs: " & ex.Message
             iMsgR = CShort(MsgBox(sX))
             Okay = False
             Exit Sub
@@ -315,6 +317,7 @@ JobNext:
         GotValue = 0
         Posn = CShort(InStr(sNotes, "SHARE"))
         If Posn = 0 Then Exit Sub
+        Posn = 0
         For I = 1 To TotJobSub
             sX = JobCode(I)
             Posn = CShort(InStr(sNotes, sX))
@@ -378,19 +381,16 @@ JobNext:
                 If CustomListID(iNbr) = SelectedListID Then
                     ' Left returns the whole text when it is shorter than GroupNameLen.
                     XSelectGrp = Left(CustomListText(iNbr), GroupNameLen)
-                    Exit For
                 End If
             End If
             If SortListID > 0 Then
                 If CustomListID(iNbr) = SortListID Then
                     XSortGrp = Left(CustomListText(iNbr), GroupNameLen)
-                    Exit For
                 End If
             End If
             If ShowListID > 0 Then
                 If CustomListID(iNbr) = ShowListID Then
                     XShowGrp = Left(CustomListText(iNbr), GroupNameLen)
-                    Exit For
                 End If
             End If
         Next iNbr
