@@ -268,6 +268,7 @@ Module ReportBSWLY
         sThisYearMTH = sThisYearYTD
 
         Call GetAccountActivities()
+        If Okay = False Then Exit Sub
         ' The register holds only activity: each balance sheet account's opening balance is in
         ' every closing balance.
         For AcSub = 1 To TotAcSub
@@ -858,6 +859,7 @@ Module ReportBSWLY
                     LastAcLevel = LastHdgLevel + 1
                     Do
                         LastAcLevel = LastAcLevel - 1
+                        If LastAcLevel < 1 Then Exit Do
                         sX = Space$((LastAcLevel - 1) * 2)
                         LastEndV = SubTotLastEnd(LastAcLevel)
                         ThisMTHV = SubTotThisMTH(LastAcLevel)
@@ -1251,6 +1253,7 @@ Module ReportBSWLY
         Dim CrtOP As Decimal = 0
 
         RecCount = 0
+        Okay = True
         ReadingDBase.Msg.Text = "Requesting Account Balances ..."
         ReadingDBase.Show()
 
@@ -1277,6 +1280,8 @@ Module ReportBSWLY
             End While
         Catch ex As Exception
             Okay = False
+            ReadingDBase.Close()
+            MsgBox(ex.Message, vbOKOnly, "Account Balances")
             Exit Sub
         End Try
 
@@ -1377,7 +1382,7 @@ SkipAct:
             Progress.Close()
             ProgressShowing = False
         End If
-        If EscapeKeyPressed Then Exit Sub
+        If EscapeKeyPressed Then Okay = False : Exit Sub
 
     End Sub
 End Module
