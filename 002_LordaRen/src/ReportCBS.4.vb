@@ -77,7 +77,6 @@ Partial Module ReportCBS
             ' Without separate columns only the group total exists, so the loop stops after column
             ' 0.
             If ColNbr = 0 And Not SeparateCols Then
-                XLRow += 1
                 Exit For
             End If
         Next ColNbr
