@@ -64,6 +64,7 @@ Partial Module ReportCBS
         If SomethingPrinted Then
             If NeedHdg = 0 Then
                 NewPage = 0
+                ReportCompany = RememberName
                 Exit Sub
             Else
                 If NewPageFlag Then
@@ -129,7 +130,7 @@ Partial Module ReportCBS
             XLCol = AcNbrCol + 1
             If sGroupColPosn = "L" Then XLCol = XLCol + 1
 
-            If RptNo = "CONTB" And ShowTwoColumns Then XLCol = XLCol + 1
+            If sGroupColPosn = "L" And RptNo = "CONTB" And ShowTwoColumns Then XLCol = XLCol + 1
 
             For I = 1 To NbrFiles
                 FileNbr = FileSeqNbr(I)
