@@ -69,7 +69,7 @@ Partial Module ReportCBS
                 sX = "Unable to read MYOB file: " & APIDataFile.Name & vbCrLf & vbCrLf
                 ' An inner message containing "501" is reported as a file version the local MYOB
                 ' cannot open; anything else is reported as a login problem.
-                If ex.InnerException.Message.Contains("501") Then
+                If ex.InnerException IsNot Nothing AndAlso ex.InnerException.Message.Contains("501") Then
                     sX = sX & "   This file is version " & AryAPIFileVersion(FileCount) & vbCrLf
                     sX = sX & "   It is not compatible with your computer's version of MYOB." & vbCrLf
                 Else
@@ -137,9 +137,9 @@ Partial Module ReportCBS
             End While
 
         Catch ex As Exception
-            sX = "Unable to read MYOB file: " & AryAPIFileName(FileNbr) & vbCrLf & vbCrLf
-            If ex.InnerException.Message.Contains("501") Then
-                sX = sX & "   This file is version " & AryAPIFileVersion(FileNbr) & vbCrLf
+            sX = "Unable to read MYOB file: " & AryAPIFileName(FileCount) & vbCrLf & vbCrLf
+            If ex.InnerException IsNot Nothing AndAlso ex.InnerException.Message.Contains("501") Then
+                sX = sX & "   This file is version " & AryAPIFileVersion(FileCount) & vbCrLf
                 sX = sX & "   It is not compatible with your computer's version of MYOB." & vbCrLf
             Else
                 sX = sX & "   Please check the login credentials and try again."
