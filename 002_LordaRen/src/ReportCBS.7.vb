@@ -125,15 +125,15 @@ Partial Module ReportCBS
         If iStart = 0 Then Exit Sub
         iStart = InStr(UCase(sAcDescr), "GROUPNAME", vbBinaryCompare)
         If iStart > 0 Then
-            iStart = iStart + 9
+            iStart = iStart + 8
         Else
             iStart = InStr(UCase(sAcDescr), "GROUP NAME", vbBinaryCompare)
-            If iStart > 0 Then iStart = iStart + 10
+            If iStart > 0 Then iStart = iStart + 9
         End If
         If iStart = 0 Then Exit Sub
         sGroupName = ""
         Do
-            ' The character directly after the keyword is skipped before scanning. For example,
+            ' Scanning starts at the character directly after the keyword. For example,
             ' "Group Name ( North West )" gives "NORTH": spaces before the first letter are
             ' ignored, and the first space after it ends the name.
             iStart += 1
@@ -288,6 +288,9 @@ FindAbbrev:
             ' balances.
             Application.DoEvents() : If EscapeKeyPressed = True Then Exit For
         Next
+        If RecCount = 0 Then
+            ReadingDBase.Close()
+        End If
         If ProgressShowing Then
             Progress.Hide()
             Progress.Close()
