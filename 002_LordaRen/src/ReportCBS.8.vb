@@ -69,6 +69,9 @@ Partial Module ReportCBS
             End If
         Next
 
+        If RecCount = 0 Then
+            ReadingDBase.Close()
+        End If
         If ProgressShowing Then
             Progress.Hide()
             Progress.Close()
