@@ -137,7 +137,12 @@ Partial Module ReportCPTHL
             Loop
         Catch ex As Exception
             sX = "No transactions found"
-            Okay = False : Exit Sub
+            ReadingDBase.Close()
+            sTxt = "Customer Payments could not be read: " & ex.Message
+            iMsgR = MsgBox(sTxt, vbOKOnly, "No data for report")
+            Okay = False
+            MainWrapUp()
+            Exit Sub
         End Try
 
         For Each CrtPayment In PmtCollection
