@@ -79,8 +79,10 @@ Partial Module ReportCPTHL
         XLWS.Columns(AppliedCol & ":" & AppliedCol).NumberFormat = "#,##0.00"
 
         ' Do page break 
-        XLWS.ResetAllPageBreaks
-        XLWS.VPageBreaks.Add(Before:=XLWS.Cells(52, 9))
+        If Not SomethingPrinted Then
+            XLWS.ResetAllPageBreaks
+            XLWS.VPageBreaks.Add(Before:=XLWS.Cells(52, 9))
+        End If
         ' Zoom must be False for the fit settings to apply. Columns fit one page width, and rows
         ' run on.
         XLWS.PageSetup.FitToPagesTall = False
