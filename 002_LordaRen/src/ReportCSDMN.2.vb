@@ -1020,7 +1020,7 @@ SkipCustomer:
                         If Not AryTBItemSelected(ShipSub) Then GoTo SkipItem 'Skip if customer from shipping address not selected 
                     End If
                 End If
-                If SortOption = 2 Then
+                If SortOption = 2 And ChooseCustomers Then
                     If SelectedList = 1 Then sX = InvItemList1Text(ItemSub)
                     If SelectedList = 2 Then sX = InvItemList2Text(ItemSub)
                     If SelectedList = 3 Then sX = InvItemList3Text(ItemSub)
@@ -1085,6 +1085,7 @@ SkipCustomer:
             If UseShippingAddress Then
                 ' Names are left-trimmed and cut to the key field width, so they sort on their
                 ' first visible character.
+                ShipSub = AryItemShipSub(ArySub)
                 sCrtCustName = LTrim(Left(AryShipCardName(ShipSub), CInt(FullCustNameLen)))
             Else
                 sCrtCustName = LTrim(Left(MainCrdName(CustSub), CInt(FullCustNameLen)))
@@ -1157,6 +1158,7 @@ SkipCustomer:
             ' row's own total. Rows of the same customer or item therefore stay together.
             If SortByUnitsOverAll Then
                 If SortOption = 1 Or SortOption = 2 Then TotV = DT_CustTotSales(CustSub)
+                If (SortOption = 1 Or SortOption = 2) And UnitsOnly Then TotV = DT_CustTotUnits(CustSub)
                 If SortOption = 4 Or SortOption = 5 Then TotV = ItemTotV
             End If
 
@@ -1455,7 +1457,7 @@ SkipItem:
             sCrtItemName = Left(AryItemName(CrtSub), CInt(ItemNameLen))
             sCrtItemHandle = sCrtItemCode + "  " + sCrtItemName
 
-            If sCrtItemCode.Contains("FF22-15") Then
+            If sCrtItemCode.Contains("FF22-15") And Debugger.IsAttached Then
                 Debugger.Break()
             End If
 
@@ -1723,7 +1725,7 @@ SkipItem:
 
 
             If RptNo = "CSDMI" And IncludeSaleOrders Then
-                If ValueOnly Then
+                If ValueOnly Or PrintBoth Then
                     FmtStr = AryItemOrderSales(CrtSub)
                     FmtDlsn = True
                 End If
@@ -1795,14 +1797,14 @@ SkipItem:
                             XLCol = StartCol
                             For I = 1 To 12
                                 XLCol += 1
-                                XLWS.Cells(XLRow, XLCol).Value = ColumnValue(I)
+                                XLWS.Cells(XLRow, MthCol(I)).Value = ColumnValue(I)
                             Next I
 
                             If PrintBoth Then
                                 XLCol = StartCol
                                 For I = 1 To 12
                                     XLCol += 1
-                                    XLWS.Cells(XLRow + 1, XLCol).Value = ColumnUnits(I)
+                                    XLWS.Cells(XLRow + 1, MthCol(I)).Value = ColumnUnits(I)
                                 Next I
                             End If
                         End If
@@ -1812,7 +1814,7 @@ SkipItem:
                             XLCol = StartCol
                             For I = 1 To 12
                                 XLCol += 1
-                                XLWS.Cells(XLRow, XLCol).Value = ColumnUnits(I)
+                                XLWS.Cells(XLRow, MthCol(I)).Value = ColumnUnits(I)
                             Next I
                         End If
                         ' The row is reset here because the value and units rows are both written
