@@ -75,7 +75,7 @@ Partial Module ReportCSDMN
             XLWS.Range(XLWS.Cells(XLRow, "A"), XLWS.Cells(XLRow, sRightCol)).Font.Bold = True
             If RptNo = "CSDMI" Then
                 If SummariseGroups <> 0 Then
-                    XLCol = 1
+                    XLCol = 2
                 Else : XLCol = 2
                 End If
             Else : XLCol = 1
