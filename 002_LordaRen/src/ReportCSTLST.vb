@@ -855,6 +855,8 @@ Module ReportCSTLST
                 ' The level-1 text is matched by ID across all loaded lists, while the level-2
                 ' text must also belong to list Level2GroupNbr.
                 List2ID = CrdList1(CardSub)
+                If ListNbr = 2 Then List2ID = CrdList2(CardSub)
+                If ListNbr = 3 Then List2ID = CrdList3(CardSub)
                 sXList1Name = ""
                 If List2ID > 0 Then
                     For I = 1 To TotListSub
@@ -873,6 +875,8 @@ Module ReportCSTLST
 
                 If Level2GroupNbr > 0 Then
                     List2ID = CrdList2(CardSub)
+                    If Level2GroupNbr = 1 Then List2ID = CrdList1(CardSub)
+                    If Level2GroupNbr = 3 Then List2ID = CrdList3(CardSub)
                     sXList2Name = ""
                     If List2ID > 0 Then
                         For I = 1 To TotListSub
@@ -1197,7 +1201,7 @@ Module ReportCSTLST
                 sComma = ""
                 sCrtFirstName = ""
             End If
-            XLWS.Cells(XLRow, LastNameCol).Value = sCrtLastName + ", " + sCrtFirstName
+            XLWS.Cells(XLRow, LastNameCol).Value = sCrtLastName + sComma + sCrtFirstName
             If UseColumns Then
                 XLWS.Cells(XLRow, Addr1Col).Value = sCrtAddr1
                 If FoundAddr2 Then XLWS.Cells(XLRow, Addr2Col).Value = sCrtAddr2
