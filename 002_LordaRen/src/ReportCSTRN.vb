@@ -149,9 +149,15 @@ Module ReportCSTRN
 
         ' Invoices are read first and orders are added into the same totals. Only after both come
         ' the cumulative pass and rounding.
+        Okay = True
         ReadCustSales()
+        If Not Okay Then
+            MainWrapup()
+            Exit Sub
+        End If
 
         If IncludeOrders Then ReadSaleOrders()
+        If Not Okay Then MainWrapup() : Exit Sub
 
         ' Turns each year's periods into running totals. Periods must go in ascending order, as
         ' each adds the already accumulated one before it: 100, 50, 30 becomes 100, 150, 180. A
@@ -262,7 +268,6 @@ Module ReportCSTRN
         If PrintToFile Then
             If UseWeekly Then sX = "P" Else sX = "L"
             OpenExcelFile(XLAPP, XLWB, XLWS, sX)
-            XLWS.PageSetup.Orientation = Excel.XlPageOrientation.xlPortrait
             XLWS.PageSetup.Zoom = False
             XLWS.PageSetup.FitToPagesTall = False
             ' One page wide, as many pages tall as needed.
@@ -701,8 +706,8 @@ Module ReportCSTRN
 
         Catch ex As Exception
             ' Any failure while fetching, even partway through paging, discards everything
-            ' gathered and leaves with Okay False. The caller goes on to print whatever totals it
-            ' has.
+            ' gathered and leaves with Okay False. The caller then ends the report without
+            ' printing.
             sX = "No Sales Invoices found"
             iMsgR = CShort(MsgBox(sX))
             Okay = False
@@ -807,9 +812,9 @@ Module ReportCSTRN
         Dim OrderCollection As New Collection()
         Dim CrtOrder As New Sale.Order
         Try
-            ' The start bound here is exclusive (gt), while the invoice filter's is inclusive. The
+            ' The start bound here is inclusive (ge), like the invoice filter's. The
             ' end bound is the same exclusive day after.
-            sX = "?$filter=Date gt datetime'" & sODBCFromDate & "' and Date lt datetime'" & sAPIToDatePlusOne & "'"
+            sX = "?$filter=Date ge datetime'" & sODBCFromDate & "' and Date lt datetime'" & sAPIToDatePlusOne & "'"
             CrtOrderPage = CrtOrdReader.GetRange(APIDataFile, sX, APICredentials)
             For Each CrtOrder In CrtOrderPage.Items()
                 OrderCollection.Add(CrtOrder)
