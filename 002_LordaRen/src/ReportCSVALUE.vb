@@ -75,6 +75,7 @@ Module ReportCSVALUE
             FilterCSSAL.Dispose()
 
             CSSAL_ReadSales()
+            If Not Okay Then Exit Do
             If FoundSale = 0 Then
                 N = MsgBox("No Sales found in the date range specified", ,
                 "No Sales")
@@ -181,6 +182,7 @@ Module ReportCSVALUE
             ' sRightCol ends as the rightmost one, which bounds the bold and border ranges.
             sX = "ABCDEFGHIJKL"
             NameCol = "A"
+            sRightCol = NameCol
             NextCol = 2
             If IncludeSales <> 0 Then
                 SalesCol = Mid(sX, NextCol, 1)
@@ -456,6 +458,7 @@ Module ReportCSVALUE
 
     Private Sub CSSAL_ReadSales()
         ProgressShowing = False
+        Okay = True
         RecCount = 0
         ReadingDBase.Msg.Text = "Requesting Sale Invoice details ..."
         ReadingDBase.Show()
@@ -483,7 +486,8 @@ Module ReportCSVALUE
                 For Each ExtractData In Rtrv : Extractlist.Add(ExtractData) : Next
             End While
         Catch ex As Exception
-            sX = "No Invoices found"
+            ReadingDBase.Close()
+            sX = "Unable to read Sale Invoices: " & ex.Message
             iMsgR = MsgBox(sX)
             Okay = False
             Exit Sub 'Either there are no records or there are some other problems so bomb out ...
@@ -543,6 +547,8 @@ Module ReportCSVALUE
         ' only in that case.
         If ProgressShowing Then
             Progress.Hide() : Progress.Close()
+        Else
+            ReadingDBase.Close()
         End If
 
     End Sub
