@@ -491,7 +491,7 @@ L4:         Progress.PBar.Value = SortSub : System.Windows.Forms.Application.DoE
             sX = "Selected Items:  " & SelectedListName & " = " & SelectedListText : XLWS.Cells(XLRow, "A").Value = sX : XLRow += 1
         End If
         ' Month names come from positions 4-5 of the dd/mm/yyyy from and to dates.
-        If StartPeriod3 = EndPeriod3 Then
+        If Left(StartPeriod3, 6) = Left(EndPeriod3, 6) Then
             MM = Val(Mid(sToDate, 4, 2)) : sX = Months(MM) : sTxt = "Selected period = " & sX : sX = sTxt
         Else
             MM = Val(Mid(sSavedFrom, 4, 2)) : sX1 = Months(MM) : MM = Val(Mid(sToDate, 4, 2)) : sX2 = Months(MM) : sX = "Selected period = " & sX1 & " to " & sX2
@@ -548,7 +548,7 @@ L4:         Progress.PBar.Value = SortSub : System.Windows.Forms.Application.DoE
                 XLWS.Columns(sX2 & ":" & QtyYtd3Col).Numberformat = "###,##0"
             End If
         End If
-        If StartPeriod3 = EndPeriod3 Then MM = Val(Mid(sToDate, 4, 2)) : sX = Mths(MM) Else sX = "Period"
+        If Left(StartPeriod3, 6) = Left(EndPeriod3, 6) Then MM = Val(Mid(sToDate, 4, 2)) : sX = Mths(MM) Else sX = "Period"
         If ShowQtyCols Then
             If ShowThreeYears Then XLWS.Cells(XLRow, QtyMth1Col).Value = sX & " Qty"
             XLWS.Cells(XLRow, QtyMth2Col).Value = sX & " Qty"
@@ -648,9 +648,13 @@ L4:         Progress.PBar.Value = SortSub : System.Windows.Forms.Application.DoE
         Catch ex As Exception
             ' Any failure, including one on a later page, drops the whole read. RecCount stays 0,
             ' so the caller reports no sales.
-            sX = "No Sales Invoices found" : iMsgR = MsgBox(sX) : Okay = False : Exit Sub
+            sX = "Error while reading Sales Invoices: " & vbNewLine
+            sX = sX & InterpretMYOBException(ex)
+            MessageBox.Show(sX, "An Error has occured ")
+            Okay = False : ReadingDBase.Close() : Exit Sub
         End Try
 
+        If InvoiceList.Count = 0 Then ReadingDBase.Close()
         For Each CardRecord In InvoiceList
 
             If RecCount = 0 Then
@@ -737,6 +741,7 @@ L4:         Progress.PBar.Value = SortSub : System.Windows.Forms.Application.DoE
         End Try
 
 
+        If InvoiceList.Count = 0 Then ReadingDBase.Close()
         For Each CardRecord In InvoiceList
 
             If RecCount = 0 Then
