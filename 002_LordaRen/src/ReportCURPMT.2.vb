@@ -362,7 +362,7 @@ Partial Module ReportCURPMT
             ' Keeps the year, month and day parts, because sYY is reassigned below. They are
             ' restored just before the rate lookup.
             sYY = CStr(YY) : sYY1 = sYY : sMM1 = sMM : sDD1 = sDD
-            sYY = "20" & CStr(YY)
+            sYY = CStr(YY)
             sBalanceDate = sYY & "-" & sMM & "-" & sDD
             ReadBalanceSheet()
             AmtV = BalSheetBalance(FundsAcSub)
@@ -668,9 +668,12 @@ Partial Module ReportCURPMT
                 End If
                 sYY = Mid(sXDate, 7, 4) : sMM = Mid(sXDate, 4, 2)
                 sX = sYY & sMM
+                sCrtDate = Mid(sXDate, 9, 2) & sMM & Left(sXDate, 2)
+                MM = 0
                 For I = 1 To NbrMthsFwd
                     If MthDate(I) = sX Then MM = I
                 Next I
+                If MM = 0 Then Continue For
                 If MM > 0 Then
                     sXMonth = CStr(MM)
                     Do Until Len(sXMonth) = 6
@@ -698,9 +701,12 @@ Partial Module ReportCURPMT
                 End If
                 sYY = Mid(sXDate, 7, 4) : sMM = Mid(sXDate, 4, 2)
                 sX = sYY & sMM
+                sCrtDate = Mid(sXDate, 9, 2) & sMM & Left(sXDate, 2)
+                MM = 0
                 For I = 1 To NbrMthsFwd
                     If MthDate(I) = sX Then MM = I
                 Next I
+                If MM = 0 Then Continue For
                 If MM > 0 Then
                     sXMonth = CStr(MM)
                     Do Until Len(sXMonth) = 6
@@ -723,9 +729,12 @@ Partial Module ReportCURPMT
                 If SMCurrencyCode(CrtSub) <> sSelectedCurrencyCode Then Continue For
                 sYY = Mid(SMDate(CrtSub), 7, 4) : sMM = Mid(SMDate(CrtSub), 4, 2)
                 sX = sYY & sMM
+                sCrtDate = Mid(SMDate(CrtSub), 9, 2) & sMM & Left(SMDate(CrtSub), 2)
+                MM = 0
                 For I = 1 To NbrMthsFwd
                     If MthDate(I) = sX Then MM = I
                 Next I
+                If MM = 0 Then Continue For
                 If MM > 0 Then
                     sXMonth = CStr(MM)
                     Do Until Len(sXMonth) = 6
@@ -749,9 +758,12 @@ Partial Module ReportCURPMT
                 If RMCurrencyCode(CrtSub) <> sSelectedCurrencyCode Then Continue For
                 sYY = Mid(RMDate(CrtSub), 7, 4) : sMM = Mid(RMDate(CrtSub), 4, 2)
                 sX = sYY & sMM
+                sCrtDate = Mid(RMDate(CrtSub), 9, 2) & sMM & Left(RMDate(CrtSub), 2)
+                MM = 0
                 For I = 1 To NbrMthsFwd
                     If MthDate(I) = sX Then MM = I
                 Next I
+                If MM = 0 Then Continue For
                 If MM > 0 Then
                     sXMonth = CStr(MM)
                     Do Until Len(sXMonth) = 6
@@ -775,9 +787,12 @@ Partial Module ReportCURPMT
                 sXDate = CustPmtDate(PmtSub)
                 sYY = Mid(sXDate, 7, 4) : sMM = Mid(sXDate, 4, 2)
                 sX = sYY & sMM
+                sCrtDate = Mid(sXDate, 9, 2) & sMM & Left(sXDate, 2)
+                MM = 0
                 For I = 1 To NbrMthsFwd
                     If MthDate(I) = sX Then MM = I
                 Next I
+                If MM = 0 Then Continue For
                 If MM > 0 Then
                     sXMonth = CStr(MM)
                     Do Until Len(sXMonth) = 6
@@ -801,9 +816,12 @@ Partial Module ReportCURPMT
                 sXDate = SupplPmtDate(PmtSub)
                 sYY = Mid(sXDate, 7, 4) : sMM = Mid(sXDate, 4, 2)
                 sX = sYY & sMM
+                sCrtDate = Mid(sXDate, 9, 2) & sMM & Left(sXDate, 2)
+                MM = 0
                 For I = 1 To NbrMthsFwd
                     If MthDate(I) = sX Then MM = I
                 Next I
+                If MM = 0 Then Continue For
                 If MM > 0 Then
                     sXMonth = CStr(MM)
                     Do Until Len(sXMonth) = 6
@@ -949,7 +967,7 @@ Partial Module ReportCURPMT
                 SupplSub = PchSupplSub(CrtSub)
                 If SupplSub > 0 Then sCrtSupplName = ArySupplName(SupplSub) Else sCrtSupplName = ""
                 CustSub = PchCustSub(CrtSub)
-                If CustSub > 0 Then sCrtCustName = PchSalesInvNo(CustSub) Else sCrtCustName = ""
+                If CustSub > 0 Then sCrtCustName = DT_CustName(CustSub) Else sCrtCustName = ""
 
                 ' The balance is the total less the deposits matched from supplier payments. For
                 ' example, 1000 - 250 = 750.
@@ -1145,7 +1163,7 @@ NextSort:
                     sCrtInvoiceType = "Customer Payment"
                     sXDate = CustPmtDate(CrtSub) : sXRef = CustPmtRef(CrtSub)
                     CustSub = CustPmtCustSub(CrtSub)
-                    If CustSub > 0 Then sCrtCardName = DT_CustName(CustSub)
+                    If CustSub > 0 Then sCrtCardName = DT_CustName(CustSub) Else sCrtCardName = ""
                     TotActIn = CustPmtAmount(CrtSub)
                 End If
 
@@ -1153,7 +1171,7 @@ NextSort:
                     sCrtInvoiceType = "Supplier Payment"
                     sXDate = SupplPmtDate(CrtSub) : sXRef = SupplPmtRef(CrtSub)
                     SupplSub = SupplPmtSupplSub(CrtSub)
-                    If SupplSub > 0 Then sCrtCardName = ArySupplName(SupplSub)
+                    If SupplSub > 0 Then sCrtCardName = ArySupplName(SupplSub) Else sCrtCardName = ""
                     TotActOut = SupplPmtAmount(CrtSub)
                 End If
 
@@ -1184,6 +1202,8 @@ NextSort:
                     If TotDueIn > 0 Then XLWS.Cells(XLRow, DueInCol).Value = CDec(TotDueIn)
                     If TotDueOut > 0 Then XLWS.Cells(XLRow, DueOutCol).Value = CDec(TotDueOut)
                     If TotPredicted > 0 Then XLWS.Cells(XLRow, PredictedCol).Value = CDec(TotPredicted)
+                    TotNet = TotActIn - TotActOut + TotDueIn - TotDueOut - TotPredicted
+                    SubTotNet += TotNet : TotBalance = XPreviousBalance + SubTotNet
                     If TotNet > 0 Then XLWS.Cells(XLRow, NetCol).Value = CDec(TotNet)
                     If TotBalance > 0 Then XLWS.Cells(XLRow, BalanceCol).Value = CDec(TotBalance)
                     XLRow += 1
