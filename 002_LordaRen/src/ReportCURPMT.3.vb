@@ -56,9 +56,9 @@ Partial Module ReportCURPMT
         XLRow = XLRow + 1
 
         If sTotalType = "GT" Then
-            XLWS.range(XLWS.Cells(XLRow, TotalCol - 1), XLWS.Cells(XLRow - 1, ForeignAmtCol)).Interior.Color = RGB(RGBC1, RGBC2, RGBC3)
-            XLRow = XLRow + 1
+            XLWS.range(XLWS.Cells(XLRow - 1, TotalCol), XLWS.Cells(XLRow - 1, ForeignAmtCol)).Interior.Color = RGB(RGBC1, RGBC2, RGBC3)
             XLWS.range(XLWS.Cells(XLRow - 1, TotalCol), XLWS.Cells(XLRow - 1, ForeignAmtCol)).Borders(XlBordersIndex.xlEdgeBottom).LineStyle = XlLineStyle.xlDouble
+            XLRow = XLRow + 1
         End If
 
     End Sub
