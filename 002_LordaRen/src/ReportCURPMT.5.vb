@@ -333,6 +333,6 @@ Partial Module ReportCURPMT
             Progress.Close()
             ProgressShowing = False
         End If
-        ExitOkay = True
+        If Not EscapeKeyPressed Then ExitOkay = True
     End Sub
 End Module
