@@ -177,7 +177,7 @@ Partial Module ReportCURPMT
                 ' non-numeric character, and if no number follows it gives 0, which falls through
                 ' to the rate lookup.
                 N = InStr(sXMemo, "$")
-                If N > 0 Then
+                If N > 0 And sMoneyspent.Lines.Count = 1 Then
                     sX1 = Mid(sXMemo, N + 1)
                     K = InStr(sX1, " ")
                     If K = 0 Then
@@ -206,12 +206,11 @@ Partial Module ReportCURPMT
                         CurrencytoLocal = 0
                         sCrtForeignCode = sCrtCurrencyCode
                         ExchangeRateType = "Historical"
-                        ' Day, month and year are taken by position, which assumes sXDate is in
-                        ' dd/mm/yyyy form.
-                        sYY = Mid(sXDate, 7, 4)
-                        MM = Val(Mid(sXDate, 4, 2))
+                        ' Day, month and year are taken from the transaction date itself.
+                        sYY = CType(sMoneyspent.Date.Year, String)
+                        MM = sMoneyspent.Date.Month
                         sMM = CType(MM, String)
-                        DD = Val(Left(sXDate, 2))
+                        DD = sMoneyspent.Date.Day
                         sDD = CType(DD, String)
 
                         GetCurrencyRate(4)
