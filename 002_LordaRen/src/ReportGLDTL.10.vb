@@ -44,9 +44,11 @@ Partial Module ReportGLDTL
 
             Progress.Text = "Reading Miscellaneous Sales"
         Catch ex As Exception
-            ' Any failure while reading, even after some pages, posts no invoices and leaves Okay
-            ' False.
-            sX = "No transactions found"
+            ' Any failure while reading, even after some pages, posts no invoices, leaves Okay
+            ' False and shows the cause.
+            sX = "Error when reading Miscellaneous Sales: " & vbCrLf
+            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
+            MessageBox.Show(sX, "An Error has occured ")
             Okay = False
             Exit Sub
         End Try
@@ -159,7 +161,7 @@ Partial Module ReportGLDTL
                 End Try
                 If RptNo = "GLJOB" Then
                     GLD_CheckJobCode(XTrnJobUID, sCrtJobCode)
-                    If Not BlankJob Then Okay = False
+                    If Not BlankJob Then Okay = False Else Okay = True
                 End If
 
                 sTrnLineMemo = SviPageItem.Lines(LineNbr).Description
