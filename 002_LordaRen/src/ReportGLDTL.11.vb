@@ -39,9 +39,11 @@ Partial Module ReportGLDTL   'API Version
             End While
             Progress.Text = "Reading Service Purchases"
         Catch ee As Exception
-            ' Any failure while reading pages drops every bill already collected and ends the
-            ' report.
-            sX = "No transactions found"
+            ' Any failure while reading pages drops every bill already collected and shows the
+            ' cause.
+            sX = "Error when reading Service Purchases: " & vbCrLf
+            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ee)
+            MessageBox.Show(sX, "An Error has occured ")
             Okay = False
             Exit Sub
         End Try
@@ -122,7 +124,7 @@ Partial Module ReportGLDTL   'API Version
                 End Try
                 If RptNo = "GLJOB" Then
                     GLD_CheckJobCode(XTrnJobUID, sCrtJobCode)
-                    If Not BlankJob Then Okay = False
+                    If Not BlankJob Then Okay = False Else Okay = True
                 End If
                 sTrnLineMemo = item.Lines.ElementAtOrDefault(LineNbr).Description        'Line Description
                 If RptNo = "GLDSC" Then
