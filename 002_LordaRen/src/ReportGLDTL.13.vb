@@ -46,8 +46,11 @@ Partial Module ReportGLDTL
             End While
             My.Forms.Progress.Text = "Reading Professional Purchases"
         Catch ex As Exception
-            ' Any failure while paging drops the whole read, including bills already collected.
-            AllCommonStuff.sX = "No transactions found"
+            ' Any failure while paging drops the whole read, including bills already collected,
+            ' and shows the cause.
+            AllCommonStuff.sX = "Error when reading Professional Purchases: " & vbCrLf
+            AllCommonStuff.sX = AllCommonStuff.sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
+            MessageBox.Show(AllCommonStuff.sX, "An Error has occured ")
             AllCommonStuff.Okay = False
             Exit Sub
         End Try
@@ -118,6 +121,7 @@ Partial Module ReportGLDTL
                     Continue For
                 End If
                 XLineNbr = CShort(AllCommonStuff.LineNbr)
+                AllCommonStuff.Okay = True
                 XThisAcID = 0
                 XThisAcUID = thisBill.Lines(AllCommonStuff.LineNbr).Account.UID.ToString()
                 Try
