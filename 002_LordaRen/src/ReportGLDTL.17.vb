@@ -282,7 +282,11 @@ Partial Module ReportGLDTL
             End If
 
             DataTransfer.DT_EmplPayUID(TotEmplPaySub) = EmplPaye.Employee.UID.ToString
-            DataTransfer.DT_EmplPayAcCode(TotEmplPaySub) = EmplPaye.Wage.WagesExpenseAccount.DisplayID
+            Try
+                DataTransfer.DT_EmplPayAcCode(TotEmplPaySub) = EmplPaye.Wage.WagesExpenseAccount.DisplayID
+            Catch ex As Exception
+                DataTransfer.DT_EmplPayAcCode(TotEmplPaySub) = ""
+            End Try
 
         Next
     End Sub
