@@ -172,7 +172,9 @@ Partial Module ReportGLDTL
             Loop
             Progress.Text = "Reading General Journal"
         Catch ex As Exception
-            sX = "No transactions found"
+            sX = "Error when reading General Journal: " & vbCrLf
+            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
+            MessageBox.Show(sX, "An Error has occured ")
             Okay = False
             Exit Sub
         End Try
@@ -301,7 +303,7 @@ Partial Module ReportGLDTL
                 End Try
                 If RptNo = "GLJOB" Then
                     GLD_CheckJobCode(XTrnJobUID, sCrtJobCode)
-                    If Not BlankJob Then Okay = False
+                    If Not BlankJob Then Okay = False Else Okay = True
                 End If
 
                 '  Extract the Transaction Line MEMO entry if it exists
