@@ -54,7 +54,9 @@ Partial Module ReportGLDTL
 			
 		Catch Excep As Exception
 			
-			sX = "No transactions found"
+			sX = "Error when reading Service Sales: " & vbCrLf
+			sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(Excep)
+			MessageBox.Show(sX, "An Error has occured ")
 			
 			Okay = False
 			
@@ -207,7 +209,7 @@ Partial Module ReportGLDTL
 					
 					GLD_CheckJobCode(XTrnJobUID, sCrtJobCode)
 					
-					If Not BlankJob Then Okay = False
+					If Not BlankJob Then Okay = False Else Okay = True
 					
 				End If
 				
@@ -301,8 +303,8 @@ Partial Module ReportGLDTL
 				sCrtJobCode = ""
 				sCrtItemUID = ""
 				
-				DebitEntry = CShort(-1)
-				CreditEntry = CShort(0)
+				DebitEntry = CShort(0)
+				CreditEntry = CShort(-1)
 				
 				GotTrn = CShort(-1)
 				
