@@ -97,6 +97,7 @@ Partial Module ReportGLDTL
             End If
 
             ' Tax totals are indexed 1 to TotLinkedTaxSub and restart at zero for each invoice.
+            If Not TaxCodesRead Then ReadTaxCodes(TotLinkedTaxSub)
             Dim TaxSub As Decimal() = New Decimal(TotLinkedTaxSub) {}
 
             TrnInclValue = New Decimal(200) {}
@@ -153,7 +154,7 @@ Partial Module ReportGLDTL
                 End Try
                 If RptNo = "GLJOB" Then
                     GLD_CheckJobCode(XTrnJobUID, sCrtJobCode)
-                    If Not BlankJob Then Okay = False
+                    Okay = BlankJob
                 End If
 
                 sTrnLineMemo = ThisInvoice.Lines(LineNbr).Description
