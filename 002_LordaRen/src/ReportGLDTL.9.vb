@@ -31,8 +31,10 @@ Partial Module ReportGLDTL
                 Next
             Loop
             Progress.Text = "Reading Professional Sales"
-        Catch
-            sX = "No transactions found"
+        Catch ex As Exception
+            sX = "Error when reading Professional Sales: " & vbCrLf
+            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
+            MessageBox.Show(sX, "An Error has occured ")
             Okay = False
             Exit Sub
         End Try
@@ -143,7 +145,7 @@ Partial Module ReportGLDTL
                 End Try
                 If RptNo = "GLJOB" Then
                     GLD_CheckJobCode(XTrnJobUID, sCrtJobCode)
-                    If Not BlankJob Then Okay = False
+                    If Not BlankJob Then Okay = False Else Okay = True
                 End If
 
                 sTrnLineMemo = ProfInv.Lines.ElementAtOrDefault(LineNbr).Description
