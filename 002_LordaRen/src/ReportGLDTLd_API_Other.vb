@@ -34,7 +34,9 @@ Partial Module ReportGLDTL
             Progress.Text = "Reading Transfer Money"
 
         Catch ex As Exception
-            sX = "No transactions found"
+            sX = "Error when reading Transfer Money: " & vbCrLf
+            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
+            MessageBox.Show(sX, "An Error has occured ")
             Okay = False
             Exit Sub
         End Try
@@ -136,7 +138,9 @@ Partial Module ReportGLDTL
             Progress.Text = "Reading Inventory Adjustments"
 
         Catch ex As Exception
-            sX = "No transactions found"
+            sX = "Error when reading Inventory Adjustments: " & vbCrLf
+            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
+            MessageBox.Show(sX, "An Error has occured ")
             Okay = False
             Exit Sub
         End Try
@@ -178,6 +182,7 @@ Partial Module ReportGLDTL
                 End If
             End If
 
+            LineNbr = 0
             Try
                 sCrtJobCode = UCase(InventoryAdjustment.Lines(LineNbr).Job.Number)
             Catch
