@@ -527,6 +527,7 @@ GSTNxtRec:
         AllCommonStuff.J = 0
         For AllCommonStuff.ArySub = 1 To AllCommonStuff.TotSortSub
             AllCommonStuff.sCrtTaxCode = SortTaxCode(AllCommonStuff.ArySub)
+            AllCommonStuff.J = 0
             For AllCommonStuff.I = 1 To AllCommonStuff.TotTaxSub
                 If DataTransfer.Dt_TaxCodeCode(AllCommonStuff.I) = AllCommonStuff.sCrtTaxCode Then
                     AllCommonStuff.J = AllCommonStuff.I
@@ -979,7 +980,7 @@ UsrHndlr:
             AllCommonStuff.XLWS.Range(AllCommonStuff.XLWS.Cells(AllCommonStuff.XLRow - 1, AllCommonStuff.SalesCol), AllCommonStuff.XLWS.Cells(AllCommonStuff.XLRow - 1, PaidCol)).Borders(Excel.XlBordersIndex.xlEdgeBottom).LineStyle = Excel.XlLineStyle.xlDouble
             AllCommonStuff.XLRow = AllCommonStuff.XLRow + 1
             AllCommonStuff.TotV = GSTCollV - GSTPaidV
-            AllCommonStuff.FmtStr = Str(AllCommonStuff.TotV)
+            AllCommonStuff.FmtStr = Str(Math.Abs(AllCommonStuff.TotV))
             If WantDollars Then AllCommonStuff.FmtDlsn = True
             AllCommonStuff.PrepareFigs(AllCommonStuff.FmtStr, 2, AllCommonStuff.FmtLen, AllCommonStuff.NbrWdth, AllCommonStuff.FmtDlsn, "", AllCommonStuff.FmtBrktFound)
             sCrtGSTColl = AllCommonStuff.FmtStr
@@ -1003,6 +1004,7 @@ UsrHndlr:
         TotGSTCollV = 0
         TotPurchV = 0
         TotGSTPaidV = 0
+        WantDollars = False
     End Sub
 
     ''' <summary>

@@ -207,7 +207,7 @@ Public Class BudgetLedgerGstTests
         ' freight bill 00000010 (40).
         Dim wb = Run(Menu.MnuRptOtherGST, GstOptions(True))
         Assert.Equal({"$6,716.00", "$7,279.50", "$876.00", "$949.50"}, wb.RowOf("GST   Goods & Services Tax").Skip(1).Select(Function(c) c.Trim()))
-        Assert.Contains("GST Refund:           ($73.50)", wb.Text)
+        Assert.Contains("GST Refund:             $73.50", wb.Text)
     End Sub
 
     <Fact>
