@@ -139,7 +139,7 @@ GetDatesFlipped:
             ' into the previous year, e.g. March becomes September of last year.
             sFromDate = DateSerial(YY, MM - 6, DD) ' Earliest Month Needed
         Else
-            sFromDate = DateSerial(YY, MM, DD) ' Earliest Month Needed
+            sFromDate = DateSerial(YY, MM - 6, DD) ' Earliest Month Needed
         End If
         ' Only months count here and the year is ignored. Today in October with an end date in
         ' March gives 3 + 12 - 10 + 1 = 6 months. An end date in this month next year gives 1.
@@ -342,7 +342,7 @@ GetDatesFlipped:
                 Mid$(SortArray(SortSub), FullItemCodeLen + GroupNameLen + 1, 5) = sXSub
             End If
             If SortbyName = True Then
-                Mid$(SortArray(SortSub), 1, FullItemCodeLen) = sXItemCode
+                Mid$(SortArray(SortSub), 1, FullItemCodeLen) = sXItemName
                 Mid$(SortArray(SortSub), FullItemCodeLen + 1, GroupNameLen) = sXGroup
                 Mid$(SortArray(SortSub), FullItemCodeLen + GroupNameLen + 1, 5) = sXSub
             End If
@@ -782,12 +782,13 @@ NextSortSub:
                 Roundup(TrnInclAmt, 2)
                 Roundup(TrnExclAmt, 2)
 
-                ' Month buckets are relative to this month, and the year is ignored. With November
-                ' as this month, a February order gives 2 - 11 + 1 = -8, plus 12 = 4, the fourth
-                ' column.
+                ' Month buckets are relative to this month. With November as this month, a
+                ' February order gives 2 - 11 + 1 = -8, plus 12 = 4, the fourth column. Orders
+                ' dated before today go in the first column.
                 MM = Val(Mid$(sDateFlipped, 3, 2))
                 If MM = ThisMM Then N = 1 Else N = (MM - ThisMM) + 1
                 If N < 1 Then N += 12
+                If sDateFlipped < TodayFlipped Then N = 1
                 ArySaleOrderQty(N, ItemSub) += XQty
                 ArySaleOrderVal(N, ItemSub) += TrnExclAmt
 
@@ -930,6 +931,7 @@ GetNext:
                 MM = Val(Mid$(sDateFlipped, 3, 2))
                 If MM = ThisMM Then N = 1 Else N = (MM - ThisMM) + 1
                 If N < 1 Then N += 12
+                If sDateFlipped < TodayFlipped Then N = 1
                 AryPurchOrderQty(N, ItemSub) += XQty
                 AryPurchOrderVal(N, ItemSub) += TrnExclAmt
 
