@@ -3,10 +3,11 @@ Imports Microsoft.Office.Interop
 Module ReportINVCBT
 
     ''' <summary>
-    ''' Module-level, so both keep their value from one row, and from one run, to the next.
-    ''' Fractional per-item quantities cannot be held in a Short. True stored here reads back as -1.
+    ''' Module-level, so both keep their value from one run to the next.
+    ''' NbrPerItem is a Double so fractional per-item quantities are kept. True stored in ItemNamePrinted reads back as -1.
     ''' </summary>
-    Dim ItemNamePrinted, NbrPerItem As Short
+    Dim ItemNamePrinted As Short
+    Dim NbrPerItem As Double
 
     Public Sub INVCBTReportModule(ByRef RptNo As Object)
 
@@ -156,12 +157,13 @@ Module ReportINVCBT
                     RptBuiltItemNbr(TotRptSub) = BuiltItemNbr
                     RptBuiltItemCode(TotRptSub) = BuiltItemCode
                     iSub = CompItemSubInAry(CompSub)                 'Get the sub of the Item Code
+                    NbrPerItem = 0
                     RptLevel(TotRptSub) = Level
                     If AryItemTypeB(iSub) = "B" Then
                         'Yes, it a built item - this means a level 2 or lower build
                         QtyV = CompQtyNeeded(CompSub)
-                        ' NbrPerItem is a Short, so the quotient is rounded on assignment, e.g. 5
-                        ' / 2 = 2.5 is stored as 2. The test avoids dividing by zero.
+                        ' NbrPerItem is a Double, so the quotient keeps its fraction, e.g. 5
+                        ' / 2 = 2.5. The test avoids dividing by zero.
                         If AryQtyNeeded(PrimaryItemSub) > 0 Then NbrPerItem = QtyV / AryQtyNeeded(PrimaryItemSub)
                     Else
                         'No, it is a component but not a built item or a component of a built item
@@ -447,6 +449,7 @@ Module ReportINVCBT
             TotV = QtyV - AryItemQtyOH(ItemSub)
             If TotV < 1 Then TotV = 0
             XLWS.Cells(XLRow, "J").Value = CStr(TotV)
+            If ShowSupplier And Not SortBySupplier Then XLWS.Cells(XLRow, "K").Value = sCrtSupplName
             XLRow += 1
             TotLines += 1
             SomethingPrinted = True                                             'Set something printed flag 
