@@ -192,9 +192,9 @@ PopulatetheItems:
                 Mid(SortArray(TotSortSub), 21, 30) = Left$(sCrtItemNbr, 30)
             End If
 
-            ' The index is trimmed of the leading blank Str adds and placed left-aligned. Five
+            ' The index is trimmed of the leading blank Str adds and placed right-aligned. Five
             ' positions hold indexes up to 99999.
-            Mid(SortArray(TotSortSub), 51, 5) = sXSub
+            Mid(SortArray(TotSortSub), 51, 5) = Right$(Space(5) & sXSub, 5)
 
         Next
 
@@ -232,7 +232,7 @@ PopulatetheItems:
 
 
             ' Each sort key ends with the item's index in positions 51 to 55, and Val reads it
-            ' back after sorting. Trailing blanks are ignored, so "123  " gives 123.
+            ' back after sorting. Leading blanks are ignored, so "  123" gives 123.
             ItemSub = CType(Val(Right(SortArray(SortSub), 5)), Long)
             sCrtItemNbr = InvItemCode(ItemSub)
             sCrtItemName = InvItemName(ItemSub)
