@@ -180,14 +180,14 @@ Module ReportINVFRADJ
 
         FilterTickBoxWide.LstGroup.Items.Clear()
         ' Purchase rows are stored one per bill line, so one bill appears on many rows.
-        ' ShowSupplInvNo lets each supplier invoice number be listed only once, and the list item
-        ' carries I, the first row of that invoice. Only PURCH rows are listed; the INVADJ rows
-        ' added by ReadAdjustmentsBelow are never offered.
+        ' ShowSupplInvNo holds the UID of each bill listed, so each bill is listed only once, and
+        ' the list item carries I, the first row of that bill. Only PURCH rows are listed; the
+        ' INVADJ rows added by ReadAdjustmentsBelow are never offered.
         For I = 1 To TotInvSub
             ShowSub = 0
             If AryInvoiceType(I) = "PURCH" Then
                 For iSub = 1 To TotShowSub
-                    If ShowSupplInvNo(iSub) = ArySupplInvNo(I) Then ShowSub = iSub : Exit For
+                    If ShowSupplInvNo(iSub) = AryBillGUID(I).ToString Then ShowSub = iSub : Exit For
                 Next
                 If ShowSub = 0 Then
                     sX = "Add Freight to Items in Invoice " & AryPurchNo(I) & " Dated " & AryDate(I)
@@ -200,7 +200,7 @@ Module ReportINVFRADJ
                         ReDim Preserve ShowSupplInvNo(MaxShowSub)
                         ReDim Preserve ShowListed(MaxShowSub)
                     End If
-                    ShowSupplInvNo(TotShowSub) = ArySupplInvNo(I)
+                    ShowSupplInvNo(TotShowSub) = AryBillGUID(I).ToString
                     ShowListed(TotShowSub) = True
                 End If
             End If
@@ -229,7 +229,7 @@ SelectInvoice:
         If NbrSelected = 1 Then
             sItem = FilterTickBoxWide.LstGroup.Items(FilterTickBoxWide.LstGroup.SelectedIndex)
             SelectedInvSub = sItem.ItemID
-            ' From here on, rows are matched by supplier invoice number only, not by bill UID.
+            ' From here on, rows are matched by supplier invoice number and by bill UID.
             sSelectedSupplInvNo = ArySupplInvNo(SelectedInvSub)
             SupplSubUsed = ArySupplSub(SelectedInvSub)
         Else
@@ -270,7 +270,7 @@ SelectInvoice:
         ' remainder.
         LastEntrySub = 0
         For ArySub = 1 To TotInvSub
-            If AryInvoiceType(ArySub) = "PURCH" And ArySupplInvNo(ArySub) = sSelectedSupplInvNo Then
+            If AryInvoiceType(ArySub) = "PURCH" And ArySupplInvNo(ArySub) = sSelectedSupplInvNo And AryBillGUID(ArySub).Equals(AryBillGUID(SelectedInvSub)) Then
                 PurchaseTotal = PurchaseTotal + AryAmount(ArySub)
                 LastEntrySub = ArySub
             End If
@@ -290,7 +290,7 @@ SelectInvoice:
             sCrtAcName = AcName(FreightAcSub)
             FreightTotal = AryFreight(ArySub)
 
-            If AryInvoiceType(ArySub) = "PURCH" And ArySupplInvNo(ArySub) = sSelectedSupplInvNo Then
+            If AryInvoiceType(ArySub) = "PURCH" And ArySupplInvNo(ArySub) = sSelectedSupplInvNo And AryBillGUID(ArySub).Equals(AryBillGUID(SelectedInvSub)) Then
                 sCrtItemUID = AryItemUID(ArySub)
                 ItemSub = BinarySearch(InvItemUID, sCrtItemUID, TotItemSub)
                 XCrtGuid = InvItemGUID(ItemSub)
@@ -312,7 +312,7 @@ SelectInvoice:
                 ' exactly the freight. For example, three lines of 100 with 10 freight give 3.33,
                 ' 3.33, and then 3.34 on the last line.
                 If ArySub = LastEntrySub Then
-                    TotV = AllocatedSoFar + AmtV
+                    TotV = If(AdjustmentCredit, 0 - AllocatedSoFar, AllocatedSoFar) + AmtV
                     If TotV <> AryFreight(SelectedInvSub) Then
                         DiffV = AryFreight(SelectedInvSub) - TotV
                         AmtV = AmtV + DiffV
@@ -794,6 +794,7 @@ EndOfPCH:
             Progress.PBar.Value = RecCount
             Application.DoEvents()
         Next
+        If RecCount = 0 Then ReadingDBase.Close()
         If ProgressShowing Then
             Progress.Hide()
             Progress.Close()
