@@ -871,7 +871,7 @@ GoToNextItemPurchase:
                 AllocatedSoFar = AllocatedSoFar + AmtV
 
                 '------------------------------------------------------------------------------------
-                DateOfImportInv = AryDate(ArySub)
+                If ArySub <= TotInvSub Then DateOfImportInv = AryDate(ArySub)
 
                 '------------------------------------------------------------------------------------
                 'Set up the Adjustment details ready to be written
@@ -933,10 +933,11 @@ NoCostsAllocatedForZeroStock:
         '   DO NOT UPDATE THE COMPANY FILE YET, WAIT UNTIL AFTER THE LOOP.
         '-------------------------------------------------------------------------------------------------------
         AnErrorOccurred = False
+        If UpdateMYOB And LinesBuilt = 0 Then AnErrorOccurred = True
         ' All lines go to the company file in one Insert, after the loop has built them. If the
         ' Insert fails, nothing is posted and the bill memos are left alone. WarningsAsErrors
         ' makes the API reject the adjustment rather than accept it with warnings.
-        If UpdateMYOB Then
+        If UpdateMYOB And AnErrorOccurred = False Then
             Try
                 APIRec.Lines = APIAdjustmentLineList
 
@@ -1241,8 +1242,8 @@ GoToPurchaseInvReport:
 
         APIAdjustmentLine.Memo = sCrtAcName
 
-        ' Pairs whose share comes to zero build no line. An adjustment with no lines at all can
-        ' still be sent by the Insert that follows.
+        ' Pairs whose share comes to zero build no line. An adjustment with no lines at all is
+        ' not sent by the Insert that follows.
         If AmtV <> 0 Then
             APIAdjustmentLineList.Add(APIAdjustmentLine)
             LinesBuilt = LinesBuilt + 1
@@ -1757,8 +1758,6 @@ GetNextItemRec:
         End Try
 
         '-------------------------------------------------------------------------------------------
-        RecCount = 0
-
         ReadingDBase.Close()
 
         For Each APISVCRec In APISVCCollection
