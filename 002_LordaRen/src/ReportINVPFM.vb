@@ -189,6 +189,7 @@ Module ReportINVPFM
                 ' or the sheet will list different items from the ones shown.
                 If SelectedListID > 0 And XListID <> SelectedListID Then GoTo Ignore
                 If SpecialItemSupplierSub(ItemSub) <> SelectedSupplSub Then GoTo Ignore
+                If Not AryTBItemSelected(ItemSub) Then GoTo Ignore
                 sXSub = ItemSub
                 SortSub = SortSub + 1
                 SortArray(SortSub) = Space(SortLen)
