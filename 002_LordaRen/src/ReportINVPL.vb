@@ -147,7 +147,7 @@ Module ReportINVPL
                     ' The leading apostrophe makes Excel store the code as text, so
                     ' numeric-looking codes keep leading zeros and are not reformatted.
                     .Range(.Cells(XLRow, ItemCodeCol), .Cells(XLRow, ItemNameCol)).Font.Bold = True : .Cells(XLRow, ItemCodeCol).Value = "'" & sCrtItemCode : .Cells(XLRow, ItemNameCol).Value = sCrtItemDescr
-                    .Cells(XLRow, SellUnitCol).Value = sCrtUOM : If InvItemSellIsIncl(ItemSub) = "Y" Then sX = "Incl" Else sX = "Excl"
+                    .Cells(XLRow, SellUnitCol).Value = sCrtUOM : If InvItemSellIsIncl(ItemSub) = "Y" Then sX = "Incl" : FoundIncl = True Else sX = "Excl" : FoundExcl = True
                     .Cells(XLRow, PriceLevelCol).Value = sX : .Range(.Cells(XLRow, "E"), .Cells(XLRow, sRightCol)).HorizontalAlignment = Microsoft.Office.Interop.Excel.Constants.xlRight
                     For BreakSub = 1 To TopBreak
                         ' The first break shows its quantity as is, later breaks get a ">" prefix.
