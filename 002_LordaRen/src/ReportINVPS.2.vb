@@ -401,7 +401,6 @@ Partial Module ReportINVPS
             For SupplSub = 1 To TotSupplSub
                 If AryTBItemSelected(SupplSub) Then
                     If ArySupplEmail(SupplSub) = "" Then
-                        AryTBItemSelected(SupplSub) = 0
                         N = N + 1
                     End If
                 End If
@@ -412,6 +411,9 @@ Partial Module ReportINVPS
                     sX = "There are " & N & " Suppliers with no Email address" & vbCrLf & vbCrLf
                     sX = sX & "  Please add the required email addresses."
                     MsgBox("There are " & N & " Suppliers with no Email address", MsgBoxStyle.OkOnly, "Missing Email Address")
+                    For SupplSub = 1 To TotSupplSub
+                        If ArySupplEmail(SupplSub) = "" Then AryTBItemSelected(SupplSub) = 0
+                    Next SupplSub
                 Else
                     For SupplSub = 1 To TotSupplSub
                         If AryTBItemSelected(SupplSub) And ArySupplEmail(SupplSub) = "" Then
@@ -539,25 +541,12 @@ Partial Module ReportINVPS
         '********************************************************
         'Code to fill in Suppliers Struct
         If SortBySupplier And SupplierTotalsOnly And SortByTurnover Then
+            ' Turnover is kept by the supplier's own subscript, which the sort keys below read.
+            ReDim SupplierName(TotSupplSub)
+            ReDim SupplierTurnover(TotSupplSub)
             For ArySub = 1 To TotArySub
-                sX = ArySupplName(ArySub)
-                SupplSub = 0
-                For I = 1 To TotSupplSub
-                    If SupplierName(I) = sX Then
-                        SupplSub = I
-                        Exit For
-                    End If
-                Next I
-                If SupplSub = 0 Then
-                    TotSupplSub = TotSupplSub + 1
-                    If TotSupplSub > MaxSupplSub Then
-                        MaxSupplSub = MaxSupplSub + 100
-                        ReDim Preserve SupplierName(MaxSupplSub)
-                        ReDim Preserve SupplierTurnover(MaxSupplSub)
-                    End If
-                    SupplSub = TotSupplSub
-                    SupplierName(SupplSub) = sX
-                End If
+                SupplSub = ArySupplSub(ArySub)
+                SupplierName(SupplSub) = ArySupplName(SupplSub)
                 'Turnover
                 SupplierTurnover(SupplSub) += AryAmt(ArySub)
             Next ArySub
@@ -586,9 +575,7 @@ Partial Module ReportINVPS
             ' at the same position in every key.
             If Len(sXName) < MaxName Then sXName = sXName & Space(MaxName - Len(sXName))
             '********************************************************
-            If SortBySupplier Then
-                If AryTBItemSelected(SupplSub) = False Then Continue For
-            End If
+            If AryTBItemSelected(SupplSub) = False Then Continue For
 
             'Check if we want this job
             If SelectJobs Then
@@ -606,6 +593,7 @@ Partial Module ReportINVPS
             '*******************************************
             sCrtForeignCode = AryForeignCode(ArySub)
             If ForeignPurchFound Then
+                Okay = True
                 If ConvertToLocal = False Then
                     Okay = False
                     If SelectedCurrCode = "ALL" Then
@@ -654,7 +642,7 @@ Partial Module ReportINVPS
             sXJob = Left(AryJob(ArySub), 20)
             If Len(sXJob) < 20 Then sXJob = sXJob & Space(20 - Len(sXJob))
 
-            sXSub = LTrim(Str(ArySub))
+            sXSub = Right("00000" & LTrim(Str(ArySub)), 5)
 
             ' Each sort key is a fixed-width text string whose last five characters hold the row's
             ' index into the Ary arrays, so the row can be found again after sorting. With MaxName
@@ -1079,7 +1067,7 @@ Partial Module ReportINVPS
                         AryGSTAmount(CrtSub) = AryTotalGSTTot(CrtSub)
                     End If
                     If RptNo = "INVPD" Then
-                        If AryGSTCode(CrtSub) <> "" And AryGSTCode(CrtSub) <> "ThenX" Then
+                        If AryGSTCode(CrtSub) <> "" And AryGSTCode(CrtSub) <> "X" Then
                             TrnTaxCode = AryGSTCode(CrtSub)
                             GetTaxRate(sCrtTaxCode, XTaxRate, TrnTaxCode)
                             AryGSTAmount(CrtSub) = AryAmt(CrtSub) * (XTaxRate / 100)
@@ -1110,8 +1098,8 @@ Partial Module ReportINVPS
                         AryForeignGST(CrtSub) = AryTotalForeignGSTTot(CrtSub)
                     End If
                     If RptNo = "INVPD" Then
-                        If AryForeignCode(CrtSub) <> "" And AryForeignCode(CrtSub) <> "X" Then
-                            TrnTaxCode = AryForeignCode(CrtSub)
+                        If AryGSTCode(CrtSub) <> "" And AryGSTCode(CrtSub) <> "X" Then
+                            TrnTaxCode = AryGSTCode(CrtSub)
                             GetTaxRate(sCrtTaxCode, XTaxRate, TrnTaxCode)
                             AryForeignGST(CrtSub) = AryForeignExclAmt(CrtSub) * (XTaxRate / 100)
                             Roundup(AryForeignGST(CrtSub), 2)
@@ -1186,7 +1174,6 @@ Partial Module ReportINVPS
 
                     CrtTotal = CrtTotal + AryAmt(CrtSub)
                     CrtGSTTotal = CrtGSTTotal + AryGSTAmount(CrtSub)
-                    CrtLines = CrtLines + 1
 
                     ' Local lines also build up ForeignTotal, because local currency is treated as
                     ' its own currency group, shown as LOCAL.
