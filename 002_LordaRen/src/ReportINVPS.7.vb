@@ -289,7 +289,7 @@ Skip_Item:
 
                     ForeignCOS = 0
                     ForeignUnitPrice = 0 : ForeignDiscount = 0 : ForeignLineTotal = 0
-                    ForeignInclAmt = 0 : ForeignExclAmt = 0 : ForeignFreight = 0
+                    ForeignInclAmt = 0 : ForeignExclAmt = 0 : ForeignFreight = 0 : ForeignGST = 0
 
                     Try
                         ForeignLineTotal = TmpBill.Lines(LineNbr).TotalForeign.Value
@@ -495,7 +495,11 @@ Skip_SuppliderDetails_V2:
                         Continue For
                     End If
 
-                    XItemUID = TmpOrder.Lines(LineNbr).Item.UID.ToString()
+                    Try
+                        XItemUID = TmpOrder.Lines(LineNbr).Item.UID.ToString()
+                    Catch ex As Exception
+                        Continue For
+                    End Try
                     sCrtItemCode = TmpOrder.Lines(LineNbr).Item.Number
                     sCrtItemName = TmpOrder.Lines(LineNbr).Item.Name
 
@@ -559,7 +563,7 @@ Skip_PurchOrderItem:
 
                     ForeignCOS = 0
                     ForeignUnitPrice = 0 : ForeignDiscount = 0 : ForeignLineTotal = 0
-                    ForeignInclAmt = 0 : ForeignExclAmt = 0 : ForeignFreight = 0
+                    ForeignInclAmt = 0 : ForeignExclAmt = 0 : ForeignFreight = 0 : ForeignGST = 0
 
                     Try
                         ForeignLineTotal = TmpOrder.Lines(LineNbr).TotalForeign.Value
