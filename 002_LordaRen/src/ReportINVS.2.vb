@@ -622,7 +622,7 @@ SkipThru:
             If AllCommonStuff.SortbyAvailable Then AllCommonStuff.SortLen = AllCommonStuff.SortLen + 20
             If AllCommonStuff.SortbyItem Then
                 If AllCommonStuff.SortByTurnover Then
-                    AllCommonStuff.SortLen = AllCommonStuff.SortLen + AllCommonStuff.FullItemCodeLen + AllCommonStuff.FullItemCodeLen + 5
+                    AllCommonStuff.SortLen = AllCommonStuff.SortLen + AllCommonStuff.FullItemCodeLen + 5
                 Else
                     AllCommonStuff.SortLen = AllCommonStuff.SortLen + AllCommonStuff.FullItemCodeLen + 5
                 End If
