@@ -176,6 +176,18 @@ Public Class InventoryTests
     End Sub
 
     <Fact>
+    Public Sub ValuationRoundsAHalfCentAverageCostUp()
+        ' WIDGET-A valued at 3,163.95 for 158 on hand: an average cost of 20.025 rounds up to 20.03.
+        OnACopy(Sub()
+                    Dim wb = Run(Harness.Forms.Main_Form.MnuRptInventoryVal, "FilterINVVAL", Sub(f) CType(f, FilterINVVAL).OptAvCost.Checked = True)
+                    Assert.Equal({158D, 20.03D, 3163.95D}, wb.NumbersIn(wb.RowOf("WIDGET-A")))
+                End Sub, Sub(folder)
+                             Dim file = IO.Path.Combine(folder, "Inventory", "Item.json")
+                             IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("""CurrentValue"":3160,", """CurrentValue"":3163.95,"))
+                         End Sub)
+    End Sub
+
+    <Fact>
     Public Sub StockAlertShowsStockLevelsAndLeavesTheItemFiguresForTheNextReport()
         ' Component usage reads the item file's committed and on-order figures; the alert counts
         ' its own from recent orders and must not leave them in place of the file's.
