@@ -60,6 +60,17 @@ Public Class CustomerPurchaseJobTests
     End Sub
 
     <Fact>
+    Public Sub CustomerPaymentsReadsAThresholdWithAThousandsSeparator()
+        ' "1,000" was read as 1: Smith, Jane (287.50) was listed beside Harbour Cafe (1,334).
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptCustPmts, "FilterCPTHL", Sub(f)
+                                                                              Tick(f, "OptSortCust")
+                                                                              CType(f, FilterCPTHL).TxtTHold.Text = "1,000"
+                                                                          End Sub)
+        Assert.Equal({632.5D, 4D, 517.5D}, Figures(wb, "00000004"))
+        Assert.DoesNotContain("Smith, Jane", wb.Text)
+    End Sub
+
+    <Fact>
     Public Sub PurchasesDetailListsEachItemLineOfEachBill()
         Dim wb = Run(Harness.Forms.Main_Form.MnuRptPurchPaid, "FilterINVP", Sub(f) Tick(f, "SrtItem"))
         Assert.Equal({20D, 1000D}, Figures(wb, "20/10/2025").Skip(1).ToList())
