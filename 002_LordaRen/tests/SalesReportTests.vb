@@ -60,6 +60,14 @@ Public Class SalesReportTests
     End Sub
 
     <Fact>
+    Public Sub SalesByCustomerGroupTotalsOnlyListsNoCustomers()
+        Dim wb = Run(Function(m) m.MnuRptSalesSBC2, "OptGroup,Opt1,ChkTotalsOnly,OptSales", "OptItemOnly,OptFreight,ChkSalesOnly,ChkClosed,ChkRetain,ChkNewPage,ChkShipAddr")
+        ' Grouped by Region (customer list 1), totals only: a line per region, no customer rows.
+        Assert.Equal(4040D, Figures(wb, "North").First())
+        Assert.DoesNotContain("Harbour Cafe Ltd", wb.Text)
+    End Sub
+
+    <Fact>
     Public Sub CustomerSalesChartHasItsDataSheet()
         ' The chart's options form has no sales choices: they are those last given for the report.
         Run(Function(m) m.MnuRptSalesSBC2, ItscsTicks, ItscsClears)
