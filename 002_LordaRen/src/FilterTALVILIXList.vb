@@ -109,7 +109,7 @@ Friend Class FilterTALVILIXList
 
     End Sub
     Private Sub FilterTALVILIXList_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-        If e.KeyCode = Keys.Escape Then Me.Close()
+        If e.KeyCode = Keys.Escape Then ExitOkay = False : Me.Close()
         If e.KeyCode = Keys.F1 Then
             HelpIDAllocate.AssignHelpID(HelpContextID)
             HtmlHelp(0, HelpFileName, &HF, HelpContextID)
