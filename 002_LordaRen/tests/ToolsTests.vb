@@ -49,6 +49,21 @@ Public Class ToolsTests
     End Sub
 
     <Fact>
+    Public Sub LoanScheduleRepaysTheWholeBalanceInTheLastPayment()
+        Dim shown As String = Nothing
+        Harness.RunDialogJob(Sub()
+                                 Harness.Forms.Tools.MortType = "LOAN"
+                                 Harness.Forms.MortDetails.ShowDialog()
+                             End Sub, Mort("LOAN", "10000", Sub(f)
+                                                                shown = CType(f, MortDisplay).Text1.Text
+                                                                CType(f, MortDisplay).Command1.PerformClick()
+                                                            End Sub))
+        ' The twelfth payment starts from 879.67 with 8.80 interest, so its principal is the whole
+        ' 879.67, not 879.67 less the interest.
+        Assert.Matches("879\.67 +8\.80 +879\.67 +0\.00", shown)
+    End Sub
+
+    <Fact>
     Public Sub CompoundInterestComputesTheTotal()
         Dim result As String = Nothing
         Harness.RunDialogJob(Sub()
