@@ -59,8 +59,8 @@ Partial Module ODBCRoutines
 
         Catch ex As Exception
             ' Any failure, even on a later page, discards the orders already collected and reports
-            ' no transactions.
-            sX = "No transactions found"
+            ' the error.
+            sX = "Error reading Service Orders: " & ex.Message
             iMsgR = MsgBox(sX)
             Okay = False
             Exit Sub
@@ -200,11 +200,12 @@ Partial Module ODBCRoutines
 
             Dim TotV2(TotLinkedTaxSub) As Decimal
 
-            ' These arrays are cleared for each order and hold line indexes 0 to 200.
-            ReDim DataTransfer.TrnInclValue(200)
-            ReDim DataTransfer.TrnExclValue(200)
-            ReDim DataTransfer.TrnGSTValue(200)
-            ReDim DataTransfer.TrnLineVal(10, 200)
+            ' These arrays are cleared for each order and hold line indexes 0 to 200, or to the last
+            ' line index if the order has more lines.
+            ReDim DataTransfer.TrnInclValue(Math.Max(200, SInvoice.Lines.Count - 1))
+            ReDim DataTransfer.TrnExclValue(Math.Max(200, SInvoice.Lines.Count - 1))
+            ReDim DataTransfer.TrnGSTValue(Math.Max(200, SInvoice.Lines.Count - 1))
+            ReDim DataTransfer.TrnLineVal(10, Math.Max(200, SInvoice.Lines.Count - 1))
 
             ' The first pass fills TrnInclValue and TrnExclValue for every line. The second pass
             ' reads those values back, so this pass must run first.
