@@ -64,10 +64,10 @@ Partial Module ODBCRoutines
                 Next OneInvoice
             End While
         Catch Ex As Exception
-            ' Any failure lands here, whether a bad filter, a network error or an empty file, and
-            ' it is always reported as no quotes found. Okay is set to False and the routine
-            ' returns before the progress bar is shown.
-            AllCommonStuff.sX = "No Miscellaneous Sales Quotes found"
+            ' Any failure lands here, whether a bad filter or a network error, and it is reported
+            ' with its message. Okay is set to False and the routine returns before the progress
+            ' bar is shown.
+            AllCommonStuff.sX = "Error reading Miscellaneous Sales Quotes: " & Ex.Message
             AllCommonStuff.iMsgR = MsgBox(AllCommonStuff.sX)
             AllCommonStuff.Okay = False
             Return
@@ -230,10 +230,10 @@ Partial Module ODBCRoutines
 
                     'Set up arrays set for every line in the transaction
                     ReDim TrnLinkedTaxAmnt(TotLinkedTaxSub + 0)
-                    ReDim TrnInclValue(200)
-                    ReDim TrnExclValue(200)
-                    ReDim TrnGSTValue(200)
-                    ReDim TrnLineVal(10, 200)
+                    ReDim TrnInclValue(Math.Max(200, OneInvoice.Lines.Count - 1))
+                    ReDim TrnExclValue(Math.Max(200, OneInvoice.Lines.Count - 1))
+                    ReDim TrnGSTValue(Math.Max(200, OneInvoice.Lines.Count - 1))
+                    ReDim TrnLineVal(10, Math.Max(200, OneInvoice.Lines.Count - 1))
                     ' This first pass must finish before the second loop. It fills TrnInclValue
                     ' and TrnExclValue for every line, including zero-value and non-transaction
                     ' lines, so the second loop can read them back by the same LineNbr.
