@@ -45,10 +45,10 @@ Partial Module ODBCRoutines
                 Next
             End While
         Catch ex As Exception
-            ' Any failure while requesting or paging is reported as no orders found and sets Okay
+            ' Any failure while requesting or paging is reported with its message and sets Okay
             ' to False. Pages already read are discarded.
             ReadingDBase.Close()
-            sX = "No Professional Orders found"
+            sX = "Error reading Professional Orders: " & ex.Message
             iMsgR = MsgBox(sX, vbOKOnly)
             Okay = False
             Exit Sub
