@@ -53,9 +53,9 @@ Partial Module ODBCRoutines
 
         Catch ex As Exception
             ' A failure on any page, even after earlier pages were read, drops everything
-            ' collected and reports that no orders were found.
+            ' collected and reports the error.
             ReadingDBase.Close()
-            sX = "No Time Billing Orders found"
+            sX = "Error reading Time Billing Orders: " & ex.Message
             iMsgR = MsgBox(sX)
             Okay = False
             Exit Sub
