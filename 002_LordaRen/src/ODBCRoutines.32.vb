@@ -30,7 +30,7 @@ Partial Module ODBCRoutines
             ' Any failure, even after some pages have loaded, discards the whole read and sets
             ' Okay to False for the caller.
             ReadingDBase.Close()
-            sX = "No Miscellaneous Orders found"
+            sX = "Error reading Miscellaneous Orders: " & ex.Message
             iMsgR = MsgBox(sX)
             Okay = False
             Exit Sub
