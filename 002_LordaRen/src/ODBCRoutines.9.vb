@@ -67,7 +67,7 @@ Partial Module ODBCRoutines
             Loop
         Catch exc As Exception
             ' Any failure while paging discards the pages already read and sets Okay to False.
-            sX = "No Last Year found"
+            sX = "Error reading Last Year values: " & exc.Message
             iMsgR = MsgBox(sX)
             ReadingDBase.Close()
             Okay = False
