@@ -68,6 +68,18 @@ Public Class SalesReportTests
     End Sub
 
     <Fact>
+    Public Sub SalesByCustomerReadsACardWithNoAddresses()
+        ' Harbour Cafe's card has an empty address list: the customers are still read.
+        OnACopy(Sub() Assert.Equal(4040D, Figures(Run(Function(m) m.MnuRptSalesSBC2, ItscsTicks, ItscsClears), "Harbour Cafe Ltd").First()),
+                Sub(folder)
+                    Dim file = IO.Path.Combine(folder, "Contact", "Customer.json")
+                    Dim cards = Newtonsoft.Json.Linq.JArray.Parse(IO.File.ReadAllText(file))
+                    cards.Children(Of Newtonsoft.Json.Linq.JObject)().First(Function(c) CStr(c("DisplayID")) = "CUS001")("Addresses") = New Newtonsoft.Json.Linq.JArray()
+                    IO.File.WriteAllText(file, cards.ToString())
+                End Sub)
+    End Sub
+
+    <Fact>
     Public Sub CustomerSalesChartHasItsDataSheet()
         ' The chart's options form has no sales choices: they are those last given for the report.
         Run(Function(m) m.MnuRptSalesSBC2, ItscsTicks, ItscsClears)
