@@ -200,7 +200,7 @@ Partial Module ReportCSDMN
                 For I = 1 To 12
                     If PrintToFile Then
                         XLCol += 1
-                        XLWS.Cells(XLRow, XLCol).Value = ColumnValue(I)
+                        XLWS.Cells(XLRow, MthCol(I)).Value = ColumnValue(I)
                     End If
                 Next I
                 ' Units go on the row below values. Accum and Month rows have no units row.
@@ -209,7 +209,7 @@ Partial Module ReportCSDMN
                     For I = 1 To 12
                         If PrintToFile Then
                             XLCol += 1
-                            XLWS.Cells(XLRow + 1, XLCol).Value = ColumnUnits(I)
+                            XLWS.Cells(XLRow + 1, MthCol(I)).Value = ColumnUnits(I)
                         End If
                     Next I
                 End If
@@ -220,7 +220,7 @@ Partial Module ReportCSDMN
                 For I = 1 To 12
                     If PrintToFile Then
                         XLCol += 1
-                        XLWS.Cells(XLRow, XLCol).Value = ColumnUnits(I)
+                        XLWS.Cells(XLRow, MthCol(I)).Value = ColumnUnits(I)
                     End If
                 Next I
             End If
