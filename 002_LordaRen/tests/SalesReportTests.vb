@@ -109,6 +109,23 @@ Public Class SalesReportTests
     End Sub
 
     <Fact>
+    Public Sub SalesByCustomerMonthlyUnitsRankedOverallListsEachCustomer()
+        Dim wb = Run(Function(m) m.MnuRptSalesSBCustMonthly2, "OptQty,SortName,OptSortCustItem,ChkRankOverAll", "ChkSummary,ChkSummGrp,ChkExclItem,ChkExclCust,ChkLeft,ChkRankPerCust")
+        SortByUnitsOverAll = False ' the ranking stays for later runs of the form
+        ' Units: Harbour Cafe 12 in May, Jane Smith 6 in July, Sydney Imports 40 in November.
+        Assert.Equal({12D, 6D, 40D, 58D, 5D}, Figures(wb, "Monthly Totals"))
+    End Sub
+
+    <Fact>
+    Public Sub SalesByCustomerMonthlyWithTheTotalLeftPutsEachMonthUnderItsName()
+        Dim wb = Run(Function(m) m.MnuRptSalesSBCustMonthly2, "OptValue,SortName,OptSortCustItem,ChkLeft", "ChkSummary,ChkSummGrp,ChkExclItem,ChkExclCust")
+        PrintTotalLeft = 0 ' the choice stays for later runs of the form
+        ' Harbour Cafe's WIDGET-B (190) and all of that month's sales (590) were in May.
+        Dim may = Array.IndexOf(wb.RowOf("May"), "May")
+        Assert.Equal({"$190", "$590"}, {wb.RowOf("'WIDGET-B  Widget Deluxe")(may).Trim(), wb.RowOf("Monthly Totals")(may).Trim()})
+    End Sub
+
+    <Fact>
     Public Sub SalesByItemMonthlySummaryWithUnitsAndValueCountsAMonthOnce()
         ' Summary ticked, then "both" as the Load's restore of a saved choice does. KIT-1 sells
         ' only to Smith, Jane, in one month: 1 active month on her row and on the item's total row.
