@@ -1,5 +1,6 @@
 Imports System.Windows.Forms
 Imports LordaRen
+Imports Newtonsoft.Json.Linq
 
 ' Jobs GLDTL, GLDSC, GLGST, GLJOB and GLCAT (issue 11) against the sample company file, April 2025
 ' to March 2026, profit and loss accounts. The trial refuses the four searches, so their tests run
@@ -39,6 +40,25 @@ Public Class GeneralLedgerTests
         ' (A reference such as 00000001 is itself the first number of its row.)
         Assert.Equal({1D, 590D, 590D}, wb.NumbersIn(wb.RowOf("00000001")))
         Assert.Equal({3D, 3800D, 4750D}, wb.NumbersIn(wb.RowOf("00000003")))
+    End Sub
+
+    <Fact>
+    Public Sub GeneralLedgerDetailCreditsAServiceInvoicesFreight()
+        ' Service invoice 00000004 given 20 freight: Freight Income is credited 20 after item
+        ' invoice 00000001's 20, 40 in all (it was debited, back to 0).
+        OnACopy(Sub()
+                    Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptGLDetail.PerformClick(), Answers(Sub(b) b.OptPortrait.Checked = True))
+                    Dim row = wb.Sheets.Values.First().SkipWhile(Function(r) Not r.Any(Function(c) c.Contains("Freight Income"))).First(Function(r) r.Any(Function(c) c.Trim() = "00000004"))
+                    Assert.Equal({4D, 20D, 40D}, wb.NumbersIn(row))
+                End Sub, Sub(folder) EditInvoice(folder, Sub(i) i("Freight") = 20))
+    End Sub
+
+    ' Edits service invoice 00000004 of the copy.
+    Private Shared Sub EditInvoice(folder As String, change As Action(Of JObject))
+        Dim file = IO.Path.Combine(folder, "Sale", "Invoice", "Service.json")
+        Dim invoices = JArray.Parse(IO.File.ReadAllText(file))
+        change(CType(invoices.Single(Function(i) CStr(i("Number")) = "00000004"), JObject))
+        IO.File.WriteAllText(file, invoices.ToString())
     End Sub
 
     <Fact>
@@ -140,6 +160,16 @@ Public Class GeneralLedgerTests
         ' Sundry Sales: invoice 00000010's line has no job (100 + GST 15); every service sale has one.
         Assert.Equal({10D, 115D, 100D, 15D}, wb.NumbersIn(wb.RowOf("00000010")))
         Assert.DoesNotContain("Sales - Services", wb.Text)
+    End Sub
+
+    <Fact>
+    Public Sub FindJobExceptionsListsALaterLineWithoutAJob()
+        ' Service invoice 00000004's second line (150 + GST 22.50) left without a job, after a
+        ' first line with J100: it was left out as well.
+        OnACopy(Sub()
+                    Dim wb = Search("GLJOB", Sub(b) b.OptGST.Checked = True)
+                    Assert.Equal({4D, 172.5D, 150D, 22.5D}, wb.NumbersIn(wb.RowOf("00000004")))
+                End Sub, Sub(folder) EditInvoice(folder, Sub(i) CType(i("Lines")(1), JObject).Remove("Job")))
     End Sub
 
     <Fact>
