@@ -181,7 +181,7 @@ Partial Module ReportINVPS
                     ' Reset before the Try, so a line with no foreign total leaves zeros rather
                     ' than the previous line's foreign values.
                     ForeignCOS = 0 : ForeignUnitPrice = 0 : ForeignDiscount = 0 : ForeignLineTotal = 0
-                    ForeignInclAmt = 0 : ForeignExclAmt = 0 : ForeignFreight = 0
+                    ForeignInclAmt = 0 : ForeignExclAmt = 0 : ForeignFreight = 0 : ForeignGST = 0
                     Try
                         ForeignLineTotal = Rec.Lines(LineNbr).TotalForeign.Value
                         If Rec.IsTaxInclusive Then
@@ -347,7 +347,7 @@ NextRec:
                     Roundup(TrnExclAmt, 2)
                     TrnGst = TrnInclAmt - TrnExclAmt
                     ForeignCOS = 0 : ForeignUnitPrice = 0 : ForeignDiscount = 0 : ForeignLineTotal = 0
-                    ForeignInclAmt = 0 : ForeignExclAmt = 0 : ForeignFreight = 0
+                    ForeignInclAmt = 0 : ForeignExclAmt = 0 : ForeignFreight = 0 : ForeignGST = 0
                     Try
                         ForeignLineTotal = Rec.Lines(LineNbr).TotalForeign.Value
                         If Rec.IsTaxInclusive Then
