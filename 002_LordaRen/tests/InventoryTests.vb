@@ -31,11 +31,13 @@ Public Class InventoryTests
     End Function
 
     ' Ticks every entry, or only the named supplier. The form then shows its item list at once,
-    ' often before the timer answering dialogs sees it closed, so that list is answered here too.
-    Private Shared Function TickBoxes(Optional supplier As String = Nothing) As Action(Of Form)
+    ' often before the timer answering dialogs sees it closed, so that list is answered here too:
+    ' every item, or only the named one.
+    Private Shared Function TickBoxes(Optional supplier As String = Nothing, Optional item As String = Nothing) As Action(Of Form)
         Return Sub(f)
                    Dim l = CType(f, FilterTickBoxes).LstGroup
                    If supplier Is Nothing OrElse f.Text <> "Suppliers" Then Harness.Click(f, "CmdAll") Else l.SetItemChecked(l.Items.Cast(Of Object).ToList().FindIndex(Function(x) x.ToString() = supplier), True)
+                   If f.Text = "Items" Then TickOnly(l, item)
                    Dim next_ = f.Text = "Suppliers"
                    Harness.Click(f, "Exit_Renamed")
                    If Not next_ Then Return
@@ -48,12 +50,21 @@ Public Class InventoryTests
                                           t.Stop()
                                           f.BeginInvoke(Sub()
                                                             Harness.Click(f, "CmdAll")
+                                                            TickOnly(l, item)
                                                             Harness.Click(f, "Exit_Renamed")
                                                         End Sub)
                                       End Sub
                    t.Start()
                End Sub
     End Function
+
+    ' Unticks every entry but the named one; with no name, leaves the ticks as they are.
+    Private Shared Sub TickOnly(l As CheckedListBox, item As String)
+        If item Is Nothing Then Return
+        For i = 0 To l.Items.Count - 1
+            If Not l.Items(i).ToString().StartsWith(item) Then l.SetItemChecked(i, False)
+        Next
+    End Sub
 
     <Fact>
     Public Sub AgedBalancesShowsEachItemsStockAndValue()
@@ -154,6 +165,19 @@ Public Class InventoryTests
         Assert.Contains("AC-WIDGET-A", wb.RowOf("WIDGET-A"))
         Assert.Contains("Widget Deluxe", wb.RowOf("WIDGET-B"))
         Assert.DoesNotContain("KIT-1", wb.Text)
+    End Sub
+
+    <Fact>
+    Public Sub PurchasesOrderFormLeavesOutTheUntickedItems()
+        ' Only WIDGET-A ticked in the item list: the form still listed Acme's WIDGET-B too.
+        Dim a = Answers("FilterINVPFM", Sub(f)
+                                            CType(f, FilterINVPFM).OptSortSuppl.Checked = True
+                                            CType(f, FilterINVPFM).ChkSupplItem.Checked = True
+                                        End Sub)
+        a("FilterTickBoxes") = TickBoxes("Acme Wholesale Ltd", "WIDGET-A")
+        Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptInvOrderForm.PerformClick(), a)
+        Assert.Contains("AC-WIDGET-A", wb.RowOf("WIDGET-A"))
+        Assert.DoesNotContain("WIDGET-B", wb.Text)
     End Sub
 
     <Fact>
