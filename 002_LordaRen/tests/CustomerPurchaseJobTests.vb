@@ -94,6 +94,23 @@ Public Class CustomerPurchaseJobTests
     End Sub
 
     <Fact>
+    Public Sub PurchasesSummaryByItemLeavesOutTheUntickedSuppliers()
+        ' Only Acme Wholesale ticked: sorted by item, the summary still listed Shenzhen Parts' bill
+        ' 00000009 with Acme's 00000001 and 00000002.
+        Dim a = Answers("FilterINVP", Sub(f) Tick(f, "SrtItem"))
+        a("FilterTickBoxes") = Sub(f)
+                                   Dim l = CType(f, FilterTickBoxes).LstGroup
+                                   For i = 0 To l.Items.Count - 1
+                                       l.SetItemChecked(i, l.Items(i).ToString().StartsWith("Acme"))
+                                   Next
+                                   Harness.Click(f, "Exit_Renamed")
+                               End Sub
+        Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptPurchSumm.PerformClick(), a)
+        Assert.Contains("00000002", wb.Text)
+        Assert.DoesNotContain("Shenzhen Parts Co", wb.Text)
+    End Sub
+
+    <Fact>
     Public Sub PurchasesSummaryEmailsEachSuppliersFile()
         ' The settings file's EmailTheFile=1 and EmailFileType=EXCEL: one workbook a supplier, each
         ' mailed through the Outlook stand-in. A trial turns separate files off; the supplier list
