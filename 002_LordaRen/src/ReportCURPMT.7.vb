@@ -319,12 +319,11 @@ Module ReportCURPMT
                             sCrtForeignCode = sCrtCurrencyCode
                             ExchangeRateType = "Historical"
 
-                            ' This assumes sXDate is laid out as DD/MM/YYYY: the day in positions
-                            ' 1-2, the month in 4-5 and the year in 7-10.
-                            sYY = Mid(sXDate, 7, 4)
-                            MM = Val(Mid(sXDate, 4, 2))
+                            ' Day, month and year are taken from the transaction date itself.
+                            sYY = .Date.Year
+                            MM = .Date.Month
                             sMM = MM
-                            DD = Val(Left(sXDate, 2))
+                            DD = .Date.Day
                             sDD = DD
                             Call GetCurrencyRate(4)
                         End If
