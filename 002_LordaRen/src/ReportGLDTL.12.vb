@@ -41,8 +41,10 @@ Partial Module ReportGLDTL
 
         Catch ex As Exception
             ' Any failure during the fetch, including on a later page, ends the step with Okay
-            ' False and this message in sX.
-            sX = "No transactions found"
+            ' False and shows the cause.
+            sX = "Error when reading Item Purchases: " & vbCrLf
+            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
+            MessageBox.Show(sX, "An Error has occured ")
             Okay = False
             Exit Sub
         End Try
@@ -149,7 +151,7 @@ Partial Module ReportGLDTL
 
                 If RptNo = "GLJOB" Then         'Job code specified?
                     GLD_CheckJobCode(XTrnJobUID, sCrtJobCode)
-                    If Not BlankJob Then Okay = False
+                    If Not BlankJob Then Okay = False Else Okay = True
                 End If
 
                 sTrnLineMemo = IT.Lines(LineNbr).Description
