@@ -37,7 +37,9 @@ Partial Module ReportGLDTL
             End While
             Progress.Text = "Reading Miscellaneous Purchases"
         Catch ex As Exception
-            sX = "No transactions found"
+            sX = "Error when reading Miscellaneous Purchases: " & vbCrLf
+            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
+            MessageBox.Show(sX, "An Error has occured ")
             Okay = False
             Exit Sub
         End Try
@@ -124,7 +126,7 @@ Partial Module ReportGLDTL
                 End Try
                 If RptNo = "GLJOB" Then
                     GLD_CheckJobCode(XTrnJobUID, sCrtJobCode)
-                    If Not BlankJob Then Okay = False
+                    If Not BlankJob Then Okay = False Else Okay = True
                 End If
                 sTrnLineMemo = API_OneMiscPurchaseRec.Lines(LineNbr).Description
                 If RptNo = "GLDSC" Then
