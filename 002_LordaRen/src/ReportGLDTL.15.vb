@@ -36,7 +36,9 @@ Partial Module ReportGLDTL
         Catch ex As Exception
             ' Any failure while reading, on any page, abandons the whole range with Okay False, so
             ' a partial set is never posted.
-            sX = "No transactions found"
+            sX = "Error when reading Spend Money: " & vbCrLf
+            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
+            MessageBox.Show(sX, "An Error has occured ")
             Okay = False
             Exit Sub
         End Try
@@ -144,7 +146,7 @@ Partial Module ReportGLDTL
                 End Try
                 If RptNo = "GLJOB" Then
                     GLD_CheckJobCode(XTrnJobUID, sCrtJobCode)
-                    If Not BlankJob Then Okay = False
+                    If Not BlankJob Then Okay = False Else Okay = True
                 End If
                 Try
                     sTrnLineMemo = SpendRec.Lines(LineNbr).Memo
