@@ -28,7 +28,9 @@ Partial Module ReportGLDTL
             End While
             Progress.Text = "Reading Receive Money"
         Catch ex As Exception
-            sX = "No transactions found"
+            sX = "Error when reading Receive Money: " & vbCrLf
+            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
+            MessageBox.Show(sX, "An Error has occured ")
             Okay = False
             Exit Sub
         End Try
@@ -232,7 +234,9 @@ NextID:
             End While
             Progress.Text = "Reading Customer Payments"
         Catch ex As Exception
-            sX = "No transactions found"
+            sX = "Error when reading Customer Payments: " & vbCrLf
+            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
+            MessageBox.Show(sX, "An Error has occured ")
             Okay = False
             Exit Sub
         End Try
@@ -327,7 +331,9 @@ NextID:
             End While
             Progress.Text = "Reading Supplier Payments"
         Catch ex As Exception
-            sX = "No transactions found"
+            sX = "Error when reading Supplier Payments: " & vbCrLf
+            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
+            MessageBox.Show(sX, "An Error has occured ")
             Okay = False
             Exit Sub
         End Try
