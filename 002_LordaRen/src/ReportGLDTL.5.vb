@@ -40,7 +40,9 @@ Partial Module ReportGLDTL
         Catch ex As Exception
             ' A failure on any page, including a later one, drops every record already gathered
             ' and returns with Okay set to False.
-            sX = "No tranasctions found"
+            sX = "Error when reading Journal Transactions: " & vbCrLf
+            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
+            MessageBox.Show(sX, "An Error has occured ")
             Okay = False
             Return
         End Try
