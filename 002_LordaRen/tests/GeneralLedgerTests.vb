@@ -173,6 +173,25 @@ Public Class GeneralLedgerTests
     End Sub
 
     <Fact>
+    Public Sub FindJobExceptionsListsASpendMoneyLineWithoutAJob()
+        Dim a = Answers(Sub(b)
+                            b.OptGST.Checked = True
+                            b.Choose_Renamed.Checked = True
+                        End Sub)
+        a("FilterTickBoxes") = Sub(f)
+                                   Dim l = CType(f, FilterTickBoxes).LstGroup
+                                   For i = 0 To l.Items.Count - 1
+                                       l.SetItemChecked(i, Left(l.Items(i).ToString(), 6) = "6-5000")
+                                   Next
+                                   Harness.Click(f, "Exit_Renamed")
+                               End Sub
+        ' Spend money SM000003's Bank Fees line (15, no job) comes after a line with J100: it was
+        ' left out.
+        Dim wb = Search("GLJOB", given:=a)
+        Assert.Equal({15D, 15D}, wb.NumbersIn(wb.RowOf("SM000003")))
+    End Sub
+
+    <Fact>
     Public Sub FindCategoryExceptionsListsTransactionsWithoutACategory()
         Dim wb = Search("GLCAT", Sub(b) b.OptGST.Checked = True)
         ' Item invoice 00000003 has no category; service invoice and bill 00000004 have one.
