@@ -182,10 +182,10 @@ Partial Module ODBCRoutines
             ForeignTax = 0
             Dim LineTaxAmt(TotLinkedTaxSub) As Decimal
             ' These arrays are reset for each order and are indexed by line number from 0 to
-            ' 200.
-            ReDim TrnInclValue(200), TrnExclValue(200), TrnGSTValue(200)
+            ' 200, or to the last line index if the order has more lines.
+            ReDim TrnInclValue(Math.Max(200, ProfessionalSaleRec.Lines.Count - 1)), TrnExclValue(Math.Max(200, ProfessionalSaleRec.Lines.Count - 1)), TrnGSTValue(Math.Max(200, ProfessionalSaleRec.Lines.Count - 1))
 
-            ReDim TrnLineVal(10, 200)
+            ReDim TrnLineVal(10, Math.Max(200, ProfessionalSaleRec.Lines.Count - 1))
             ' This first pass must cover every line before the second pass, which reads
             ' TrnInclValue and TrnExclValue by the same LineNbr.
             For LineNbr = 0 To ProfessionalSaleRec.Lines.Count - 1
