@@ -148,8 +148,8 @@ Partial Module ODBCRoutines
 
             ' The second loop reads these per-line values by index, so every line must pass
             ' through GLD_GetValuesForThisLine first.
-            ReDim TrnInclValue(200), TrnExclValue(200), TrnGSTValue(200)
-            ReDim TrnLineVal(10, 200)
+            ReDim TrnInclValue(Math.Max(200, PQ.Lines.Count - 1)), TrnExclValue(Math.Max(200, PQ.Lines.Count - 1)), TrnGSTValue(Math.Max(200, PQ.Lines.Count - 1))
+            ReDim TrnLineVal(10, Math.Max(200, PQ.Lines.Count - 1))
             For LineNbr = 0 To PQ.Lines.Count - 1
                 TrnTotal4Digs = PQ.Lines(LineNbr).Total
                 If PQ.IsTaxInclusive Then TotalIsInclusive = True Else TotalIsInclusive = False
