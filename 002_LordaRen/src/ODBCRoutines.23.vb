@@ -195,12 +195,12 @@ Partial Module ODBCRoutines
 
             Dim XTaxTotal(TotLinkedTaxSub) As Decimal
 
-            ' These arrays are reset for each sale and indexed by line number, so a sale's lines
-            ' must fit in 0 to 200.
-            ReDim TrnInclValue(200)
-            ReDim TrnExclValue(200)
-            ReDim TrnGSTValue(200)
-            ReDim TrnLineVal(10, 200)
+            ' These arrays are reset for each sale and indexed by line number, from 0 to 200, or
+            ' to the last line index if the sale has more lines.
+            ReDim TrnInclValue(Math.Max(200, SaleItem.Lines.Count - 1))
+            ReDim TrnExclValue(Math.Max(200, SaleItem.Lines.Count - 1))
+            ReDim TrnGSTValue(Math.Max(200, SaleItem.Lines.Count - 1))
+            ReDim TrnLineVal(10, Math.Max(200, SaleItem.Lines.Count - 1))
 
             ' This first pass fills TrnInclValue and TrnExclValue for every line. The second pass
             ' reads them back by the same index, so this pass must run first.
