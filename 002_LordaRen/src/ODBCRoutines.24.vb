@@ -158,9 +158,9 @@ Partial Module ODBCRoutines
                 ForeignCode = "" : ForeignBalanceDue = 0 : ForeignTotal = 0 : ForeignFreight = 0 : ForeignTax = 0
             End Try
 
-            ' These arrays are rebuilt for each order and hold indexes 0 to 200, so an order can
-            ' have at most 201 lines.
-            ReDim TrnLineTaxValue(TotLinkedTaxSub) : ReDim TrnInclValue(200) : ReDim TrnExclValue(200) : ReDim TrnGSTValue(200) : ReDim TrnLineVal(10, 200)
+            ' These arrays are rebuilt for each order and hold indexes 0 to 200, or to the last
+            ' line index if the order has more lines.
+            ReDim TrnLineTaxValue(TotLinkedTaxSub) : ReDim TrnInclValue(Math.Max(200, CrtSale.Lines.Count - 1)) : ReDim TrnExclValue(Math.Max(200, CrtSale.Lines.Count - 1)) : ReDim TrnGSTValue(Math.Max(200, CrtSale.Lines.Count - 1)) : ReDim TrnLineVal(10, Math.Max(200, CrtSale.Lines.Count - 1))
 
             ' The first pass works out inclusive and exclusive amounts for every line and stores
             ' them by line index, so the second pass can read them back by the same index.
