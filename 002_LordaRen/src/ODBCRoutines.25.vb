@@ -177,13 +177,12 @@ Partial Module ODBCRoutines
                 ForeignTax = 0
             End Try
             ' Redimensioning for each quote clears the previous quote's values. The line arrays
-            ' run from index 0 to 200, so a line number above 200 fails when its values are read
-            ' back below.
+            ' run from index 0 to 200, or to the last line index if the quote has more lines.
             ReDim TrnTaxByRate(TotLinkedTaxSub)
-            ReDim TrnInclValue(200)
-            ReDim TrnExclValue(200)
-            ReDim TrnGSTValue(200)
-            ReDim TrnLineVal(10, 200)
+            ReDim TrnInclValue(Math.Max(200, invs.Lines.Count - 1))
+            ReDim TrnExclValue(Math.Max(200, invs.Lines.Count - 1))
+            ReDim TrnGSTValue(Math.Max(200, invs.Lines.Count - 1))
+            ReDim TrnLineVal(10, Math.Max(200, invs.Lines.Count - 1))
 
             ' The first pass works out the values for every line, including zero-total ones, so
             ' each array index matches LineNbr in the second pass.
