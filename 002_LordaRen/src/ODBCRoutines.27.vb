@@ -188,11 +188,12 @@ Partial Module ODBCRoutines
             End Try
             Dim LineTaxCodes(AllCommonStuff.TotLinkedTaxSub) As Decimal
 
-            ' These arrays are reset for each order and indexed by line number, from 0 to 200.
-            ReDim DataTransfer.TrnInclValue(200)
-            ReDim DataTransfer.TrnExclValue(200)
-            ReDim DataTransfer.TrnGSTValue(200)
-            ReDim DataTransfer.TrnLineVal(10, 200)
+            ' These arrays are reset for each order and indexed by line number, from 0 to 200, or
+            ' to the last line index if the order has more lines.
+            ReDim DataTransfer.TrnInclValue(Math.Max(200, X1.Lines.Count - 1))
+            ReDim DataTransfer.TrnExclValue(Math.Max(200, X1.Lines.Count - 1))
+            ReDim DataTransfer.TrnGSTValue(Math.Max(200, X1.Lines.Count - 1))
+            ReDim DataTransfer.TrnLineVal(10, Math.Max(200, X1.Lines.Count - 1))
             ' This first pass fills TrnInclValue and TrnExclValue for every line. The second pass
             ' reads them by the same LineNbr, so it must run first.
             For AllCommonStuff.LineNbr = 0 To X1.Lines.Count - 1
