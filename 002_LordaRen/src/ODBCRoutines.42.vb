@@ -151,8 +151,8 @@ Partial Module ODBCRoutines
             End Try
 
             ' The first pass works out every line's inclusive and exclusive values by line index.
-            ReDim TrnInclValue(200), TrnExclValue(200), TrnGSTValue(200)
-            ReDim TrnLineVal(10, 200)
+            ReDim TrnInclValue(Math.Max(200, ThisSale.Lines.Count - 1)), TrnExclValue(Math.Max(200, ThisSale.Lines.Count - 1)), TrnGSTValue(Math.Max(200, ThisSale.Lines.Count - 1))
+            ReDim TrnLineVal(10, Math.Max(200, ThisSale.Lines.Count - 1))
             For LineNbr = 0 To ThisSale.Lines.Count - 1
                 TrnTotal4Digs = ThisSale.Lines(LineNbr).Total
                 TotalIsInclusive = ThisSale.IsTaxInclusive
