@@ -98,8 +98,8 @@ Partial Module ReportGLDTL
             ' Sized afresh for each invoice so tax totals never carry over to the next invoice;
             ' index 0 is never used because the loops start at 1.
             Dim GSTValue(TotLinkedTaxSub) As Decimal
-            ReDim TrnInclValue(200), TrnExclValue(200), TrnGSTValue(200)
-            ReDim TrnLineVal(10, 200)
+            ReDim TrnInclValue(Math.Max(200, SviPageItem.Lines.Count - 1)), TrnExclValue(Math.Max(200, SviPageItem.Lines.Count - 1)), TrnGSTValue(Math.Max(200, SviPageItem.Lines.Count - 1))
+            ReDim TrnLineVal(10, Math.Max(200, SviPageItem.Lines.Count - 1))
 
             ' Two passes: the first pass fills TrnInclValue and TrnExclValue by line index, and
             ' the second pass reads them back for the same line.
