@@ -82,8 +82,8 @@ Partial Module ReportGLDTL   'API Version
                 End If
             End If
             Dim XLinked(TotLinkedTaxSub) As Decimal
-            ReDim TrnInclValue(200), TrnExclValue(200), TrnGSTValue(200)
-            ReDim TrnLineVal(10, 200)
+            ReDim TrnInclValue(Math.Max(200, item.Lines.Count - 1)), TrnExclValue(Math.Max(200, item.Lines.Count - 1)), TrnGSTValue(Math.Max(200, item.Lines.Count - 1))
+            ReDim TrnLineVal(10, Math.Max(200, item.Lines.Count - 1))
             ' The first pass fills the per-line inclusive and exclusive arrays for every line,
             ' because the second pass reads them by the same line number.
             For LineNbr = 0 To item.Lines.Count - 1
