@@ -101,11 +101,12 @@ Partial Module ReportGLDTL
             Dim GstLinked(TotLinkedTaxSub) As Decimal          'Linked GST account totals
 
             'Read each detail line for this item invoice
-            ReDim TrnInclValue(200)
-            ' These arrays are sized for line indexes 0 to 200.
-            ReDim TrnExclValue(200)
-            ReDim TrnGSTValue(200)
-            ReDim TrnLineVal(10, 200)
+            ReDim TrnInclValue(Math.Max(200, IT.Lines.Count - 1))
+            ' These arrays are sized for line indexes 0 to 200, or to the last line index if
+            ' the bill has more lines.
+            ReDim TrnExclValue(Math.Max(200, IT.Lines.Count - 1))
+            ReDim TrnGSTValue(Math.Max(200, IT.Lines.Count - 1))
+            ReDim TrnLineVal(10, Math.Max(200, IT.Lines.Count - 1))
 
             ' The first pass fills the inclusive and exclusive values for every line. The posting
             ' pass below reads them by the same line index.
