@@ -93,10 +93,10 @@ Partial Module ReportGLDTL
             ' 0 never is.
             Dim GSTByTaxCode(AllCommonStuff.TotLinkedTaxSub) As Decimal
             ' ReDim clears the previous bill's per-line values.
-            ReDim DataTransfer.TrnInclValue(200)
-            ReDim DataTransfer.TrnExclValue(200)
-            ReDim DataTransfer.TrnGSTValue(200)
-            ReDim DataTransfer.TrnLineVal(10, 200)
+            ReDim DataTransfer.TrnInclValue(Math.Max(200, thisBill.Lines.Count - 1))
+            ReDim DataTransfer.TrnExclValue(Math.Max(200, thisBill.Lines.Count - 1))
+            ReDim DataTransfer.TrnGSTValue(Math.Max(200, thisBill.Lines.Count - 1))
+            ReDim DataTransfer.TrnLineVal(10, Math.Max(200, thisBill.Lines.Count - 1))
 
             ' All line values are worked out first because the posting pass below reads them by
             ' line index.
