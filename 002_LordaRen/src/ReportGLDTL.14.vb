@@ -82,10 +82,11 @@ Partial Module ReportGLDTL
                     Okay = False
                 End If
             End If
-            ' These values are rebuilt for each bill and indexed by line number from 0 to 200.
+            ' These values are rebuilt for each bill and indexed by line number from 0 to 200, or
+            ' to the last line index if the bill has more lines.
             Dim AryTotalPurchGST(TotLinkedTaxSub) As Decimal
-            ReDim TrnInclValue(200), TrnExclValue(200), TrnGSTValue(200)
-            ReDim TrnLineVal(10, 200)
+            ReDim TrnInclValue(Math.Max(200, API_OneMiscPurchaseRec.Lines.Count - 1)), TrnExclValue(Math.Max(200, API_OneMiscPurchaseRec.Lines.Count - 1)), TrnGSTValue(Math.Max(200, API_OneMiscPurchaseRec.Lines.Count - 1))
+            ReDim TrnLineVal(10, Math.Max(200, API_OneMiscPurchaseRec.Lines.Count - 1))
             ' The first pass fills the per-line inclusive, exclusive and tax values. The second
             ' pass reads them by the same line index.
             For LineNbr = 0 To API_OneMiscPurchaseRec.Lines.Count - 1
