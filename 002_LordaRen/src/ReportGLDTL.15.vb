@@ -97,8 +97,9 @@ Partial Module ReportGLDTL
             ' The tax totals restart for each transaction. Index 0 is unused because the totals
             ' run from 1 to TotLinkedTaxSub.
             ReDim TranTaxAmt(TotLinkedTaxSub)
-            ' The per-line arrays hold indices 0 to 200 and are cleared for each transaction.
-            ReDim DataTransfer.TrnInclValue(200), DataTransfer.TrnExclValue(200), DataTransfer.TrnGSTValue(200), DataTransfer.TrnLineVal(10, 200)
+            ' The per-line arrays hold indices 0 to 200, or to the last line index if the
+            ' transaction has more lines, and are cleared for each transaction.
+            ReDim DataTransfer.TrnInclValue(Math.Max(200, SpendRec.Lines.Count - 1)), DataTransfer.TrnExclValue(Math.Max(200, SpendRec.Lines.Count - 1)), DataTransfer.TrnGSTValue(Math.Max(200, SpendRec.Lines.Count - 1)), DataTransfer.TrnLineVal(10, Math.Max(200, SpendRec.Lines.Count - 1))
 
             ' This first pass fills TrnInclValue and TrnExclValue for every line, and the second
             ' loop reads them by the same index, so it must run first.
