@@ -93,10 +93,10 @@ Partial Module ReportGLDTL
             ReDim GSTValAC(TotLinkedTaxSub)
 
             ' These per-line arrays are indexed by LineNbr and cleared for each transaction.
-            ReDim TrnInclValue(200)
-            ReDim TrnExclValue(200)
-            ReDim TrnGSTValue(200)
-            ReDim TrnLineVal(10, 200)
+            ReDim TrnInclValue(Math.Max(200, trn.Lines.Count - 1))
+            ReDim TrnExclValue(Math.Max(200, trn.Lines.Count - 1))
+            ReDim TrnGSTValue(Math.Max(200, trn.Lines.Count - 1))
+            ReDim TrnLineVal(10, Math.Max(200, trn.Lines.Count - 1))
 
             LineNbr = 0
             ' The first pass fills TrnInclValue and TrnExclValue for every line. The posting pass
