@@ -229,10 +229,10 @@ Partial Module ReportGLDTL
 
             ' LINE Tops
             Dim LinkedGSTAmt(TotLinkedTaxSub) As Decimal   '   2017-20
-            ReDim TrnInclValue(200)
-            ReDim TrnExclValue(200)
-            ReDim TrnGSTValue(200)
-            ReDim TrnLineVal(10, 200)
+            ReDim TrnInclValue(Math.Max(200, Item.Lines.Count - 1))
+            ReDim TrnExclValue(Math.Max(200, Item.Lines.Count - 1))
+            ReDim TrnGSTValue(Math.Max(200, Item.Lines.Count - 1))
+            ReDim TrnLineVal(10, Math.Max(200, Item.Lines.Count - 1))
 
 
             ' General Journals don't have Category or Job codes on the header. It's done at Line Item level
