@@ -129,12 +129,12 @@ Partial Module ReportGLDTL
 			' A new zeroed array is made for each invoice, so GST totals never carry over.
 			Dim GstValues(TotLinkedTaxSub) As Decimal
 			
-			' Sized for line indexes 0 to 200.
-			ReDim TrnInclValue(200)
-			ReDim TrnExclValue(200)
-			ReDim TrnGSTValue(200)
+			' Sized for line indexes 0 to 200, or to the last line index if the invoice has more lines.
+			ReDim TrnInclValue(Math.Max(200, MySalesServiceInv.Lines.Count - 1))
+			ReDim TrnExclValue(Math.Max(200, MySalesServiceInv.Lines.Count - 1))
+			ReDim TrnGSTValue(Math.Max(200, MySalesServiceInv.Lines.Count - 1))
 			
-			ReDim TrnLineVal(10, 200)
+			ReDim TrnLineVal(10, Math.Max(200, MySalesServiceInv.Lines.Count - 1))
 			
 			' This first pass works out the inclusive and exclusive values of every line before
 			' any line is posted.
