@@ -82,11 +82,12 @@ Partial Module ReportGLDTL
             ' This is fresh for each invoice and is indexed 1 to TotLinkedTaxSub, so slot 0 is
             ' never used.
             Dim LineGSTAmt(TotLinkedTaxSub) As Decimal
-            ' These are sized for line indexes 0 to 200 and are rebuilt for each invoice.
-            ReDim TrnInclValue(200)
-            ReDim TrnExclValue(200)
-            ReDim TrnGSTValue(200)
-            ReDim TrnLineVal(10, 200)
+            ' These are sized for line indexes 0 to 200, or to the last line index if the
+            ' invoice has more lines, and are rebuilt for each invoice.
+            ReDim TrnInclValue(Math.Max(200, ProfInv.Lines.Count - 1))
+            ReDim TrnExclValue(Math.Max(200, ProfInv.Lines.Count - 1))
+            ReDim TrnGSTValue(Math.Max(200, ProfInv.Lines.Count - 1))
+            ReDim TrnLineVal(10, Math.Max(200, ProfInv.Lines.Count - 1))
             Dim LastLineNbr As Integer = ProfInv.Lines.Count - 1
             LineNbr = 0
             ' This first pass must finish before the second loop, which reads TrnInclValue and
