@@ -44,9 +44,11 @@ Partial Module ReportGLDTL
 
             Progress.Text = "Reading Miscellaneous Sales"
         Catch ex As Exception
-            ' Any failure while reading, even after some pages, posts no invoices and leaves Okay
-            ' False.
-            sX = "No transactions found"
+            ' Any failure while reading, even after some pages, posts no invoices, leaves Okay
+            ' False and shows the cause.
+            sX = "Error when reading Miscellaneous Sales: " & vbCrLf
+            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
+            MessageBox.Show(sX, "An Error has occured ")
             Okay = False
             Exit Sub
         End Try
@@ -96,8 +98,8 @@ Partial Module ReportGLDTL
             ' Sized afresh for each invoice so tax totals never carry over to the next invoice;
             ' index 0 is never used because the loops start at 1.
             Dim GSTValue(TotLinkedTaxSub) As Decimal
-            ReDim TrnInclValue(200), TrnExclValue(200), TrnGSTValue(200)
-            ReDim TrnLineVal(10, 200)
+            ReDim TrnInclValue(Math.Max(200, SviPageItem.Lines.Count - 1)), TrnExclValue(Math.Max(200, SviPageItem.Lines.Count - 1)), TrnGSTValue(Math.Max(200, SviPageItem.Lines.Count - 1))
+            ReDim TrnLineVal(10, Math.Max(200, SviPageItem.Lines.Count - 1))
 
             ' Two passes: the first pass fills TrnInclValue and TrnExclValue by line index, and
             ' the second pass reads them back for the same line.
@@ -159,7 +161,7 @@ Partial Module ReportGLDTL
                 End Try
                 If RptNo = "GLJOB" Then
                     GLD_CheckJobCode(XTrnJobUID, sCrtJobCode)
-                    If Not BlankJob Then Okay = False
+                    If Not BlankJob Then Okay = False Else Okay = True
                 End If
 
                 sTrnLineMemo = SviPageItem.Lines(LineNbr).Description

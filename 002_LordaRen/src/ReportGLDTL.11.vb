@@ -39,9 +39,11 @@ Partial Module ReportGLDTL   'API Version
             End While
             Progress.Text = "Reading Service Purchases"
         Catch ee As Exception
-            ' Any failure while reading pages drops every bill already collected and ends the
-            ' report.
-            sX = "No transactions found"
+            ' Any failure while reading pages drops every bill already collected and shows the
+            ' cause.
+            sX = "Error when reading Service Purchases: " & vbCrLf
+            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ee)
+            MessageBox.Show(sX, "An Error has occured ")
             Okay = False
             Exit Sub
         End Try
@@ -80,8 +82,8 @@ Partial Module ReportGLDTL   'API Version
                 End If
             End If
             Dim XLinked(TotLinkedTaxSub) As Decimal
-            ReDim TrnInclValue(200), TrnExclValue(200), TrnGSTValue(200)
-            ReDim TrnLineVal(10, 200)
+            ReDim TrnInclValue(Math.Max(200, item.Lines.Count - 1)), TrnExclValue(Math.Max(200, item.Lines.Count - 1)), TrnGSTValue(Math.Max(200, item.Lines.Count - 1))
+            ReDim TrnLineVal(10, Math.Max(200, item.Lines.Count - 1))
             ' The first pass fills the per-line inclusive and exclusive arrays for every line,
             ' because the second pass reads them by the same line number.
             For LineNbr = 0 To item.Lines.Count - 1
@@ -122,7 +124,7 @@ Partial Module ReportGLDTL   'API Version
                 End Try
                 If RptNo = "GLJOB" Then
                     GLD_CheckJobCode(XTrnJobUID, sCrtJobCode)
-                    If Not BlankJob Then Okay = False
+                    If Not BlankJob Then Okay = False Else Okay = True
                 End If
                 sTrnLineMemo = item.Lines.ElementAtOrDefault(LineNbr).Description        'Line Description
                 If RptNo = "GLDSC" Then

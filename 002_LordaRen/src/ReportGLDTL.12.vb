@@ -41,8 +41,10 @@ Partial Module ReportGLDTL
 
         Catch ex As Exception
             ' Any failure during the fetch, including on a later page, ends the step with Okay
-            ' False and this message in sX.
-            sX = "No transactions found"
+            ' False and shows the cause.
+            sX = "Error when reading Item Purchases: " & vbCrLf
+            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
+            MessageBox.Show(sX, "An Error has occured ")
             Okay = False
             Exit Sub
         End Try
@@ -99,11 +101,12 @@ Partial Module ReportGLDTL
             Dim GstLinked(TotLinkedTaxSub) As Decimal          'Linked GST account totals
 
             'Read each detail line for this item invoice
-            ReDim TrnInclValue(200)
-            ' These arrays are sized for line indexes 0 to 200.
-            ReDim TrnExclValue(200)
-            ReDim TrnGSTValue(200)
-            ReDim TrnLineVal(10, 200)
+            ReDim TrnInclValue(Math.Max(200, IT.Lines.Count - 1))
+            ' These arrays are sized for line indexes 0 to 200, or to the last line index if
+            ' the bill has more lines.
+            ReDim TrnExclValue(Math.Max(200, IT.Lines.Count - 1))
+            ReDim TrnGSTValue(Math.Max(200, IT.Lines.Count - 1))
+            ReDim TrnLineVal(10, Math.Max(200, IT.Lines.Count - 1))
 
             ' The first pass fills the inclusive and exclusive values for every line. The posting
             ' pass below reads them by the same line index.
@@ -149,7 +152,7 @@ Partial Module ReportGLDTL
 
                 If RptNo = "GLJOB" Then         'Job code specified?
                     GLD_CheckJobCode(XTrnJobUID, sCrtJobCode)
-                    If Not BlankJob Then Okay = False
+                    If Not BlankJob Then Okay = False Else Okay = True
                 End If
 
                 sTrnLineMemo = IT.Lines(LineNbr).Description

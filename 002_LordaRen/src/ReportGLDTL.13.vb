@@ -46,8 +46,11 @@ Partial Module ReportGLDTL
             End While
             My.Forms.Progress.Text = "Reading Professional Purchases"
         Catch ex As Exception
-            ' Any failure while paging drops the whole read, including bills already collected.
-            AllCommonStuff.sX = "No transactions found"
+            ' Any failure while paging drops the whole read, including bills already collected,
+            ' and shows the cause.
+            AllCommonStuff.sX = "Error when reading Professional Purchases: " & vbCrLf
+            AllCommonStuff.sX = AllCommonStuff.sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
+            MessageBox.Show(AllCommonStuff.sX, "An Error has occured ")
             AllCommonStuff.Okay = False
             Exit Sub
         End Try
@@ -90,10 +93,10 @@ Partial Module ReportGLDTL
             ' 0 never is.
             Dim GSTByTaxCode(AllCommonStuff.TotLinkedTaxSub) As Decimal
             ' ReDim clears the previous bill's per-line values.
-            ReDim DataTransfer.TrnInclValue(200)
-            ReDim DataTransfer.TrnExclValue(200)
-            ReDim DataTransfer.TrnGSTValue(200)
-            ReDim DataTransfer.TrnLineVal(10, 200)
+            ReDim DataTransfer.TrnInclValue(Math.Max(200, thisBill.Lines.Count - 1))
+            ReDim DataTransfer.TrnExclValue(Math.Max(200, thisBill.Lines.Count - 1))
+            ReDim DataTransfer.TrnGSTValue(Math.Max(200, thisBill.Lines.Count - 1))
+            ReDim DataTransfer.TrnLineVal(10, Math.Max(200, thisBill.Lines.Count - 1))
 
             ' All line values are worked out first because the posting pass below reads them by
             ' line index.
@@ -118,6 +121,7 @@ Partial Module ReportGLDTL
                     Continue For
                 End If
                 XLineNbr = CShort(AllCommonStuff.LineNbr)
+                AllCommonStuff.Okay = True
                 XThisAcID = 0
                 XThisAcUID = thisBill.Lines(AllCommonStuff.LineNbr).Account.UID.ToString()
                 Try

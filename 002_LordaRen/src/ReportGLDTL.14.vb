@@ -37,7 +37,9 @@ Partial Module ReportGLDTL
             End While
             Progress.Text = "Reading Miscellaneous Purchases"
         Catch ex As Exception
-            sX = "No transactions found"
+            sX = "Error when reading Miscellaneous Purchases: " & vbCrLf
+            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
+            MessageBox.Show(sX, "An Error has occured ")
             Okay = False
             Exit Sub
         End Try
@@ -80,10 +82,11 @@ Partial Module ReportGLDTL
                     Okay = False
                 End If
             End If
-            ' These values are rebuilt for each bill and indexed by line number from 0 to 200.
+            ' These values are rebuilt for each bill and indexed by line number from 0 to 200, or
+            ' to the last line index if the bill has more lines.
             Dim AryTotalPurchGST(TotLinkedTaxSub) As Decimal
-            ReDim TrnInclValue(200), TrnExclValue(200), TrnGSTValue(200)
-            ReDim TrnLineVal(10, 200)
+            ReDim TrnInclValue(Math.Max(200, API_OneMiscPurchaseRec.Lines.Count - 1)), TrnExclValue(Math.Max(200, API_OneMiscPurchaseRec.Lines.Count - 1)), TrnGSTValue(Math.Max(200, API_OneMiscPurchaseRec.Lines.Count - 1))
+            ReDim TrnLineVal(10, Math.Max(200, API_OneMiscPurchaseRec.Lines.Count - 1))
             ' The first pass fills the per-line inclusive, exclusive and tax values. The second
             ' pass reads them by the same line index.
             For LineNbr = 0 To API_OneMiscPurchaseRec.Lines.Count - 1
@@ -124,7 +127,7 @@ Partial Module ReportGLDTL
                 End Try
                 If RptNo = "GLJOB" Then
                     GLD_CheckJobCode(XTrnJobUID, sCrtJobCode)
-                    If Not BlankJob Then Okay = False
+                    If Not BlankJob Then Okay = False Else Okay = True
                 End If
                 sTrnLineMemo = API_OneMiscPurchaseRec.Lines(LineNbr).Description
                 If RptNo = "GLDSC" Then

@@ -36,7 +36,9 @@ Partial Module ReportGLDTL
         Catch ex As Exception
             ' Any failure while reading, on any page, abandons the whole range with Okay False, so
             ' a partial set is never posted.
-            sX = "No transactions found"
+            sX = "Error when reading Spend Money: " & vbCrLf
+            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
+            MessageBox.Show(sX, "An Error has occured ")
             Okay = False
             Exit Sub
         End Try
@@ -95,8 +97,9 @@ Partial Module ReportGLDTL
             ' The tax totals restart for each transaction. Index 0 is unused because the totals
             ' run from 1 to TotLinkedTaxSub.
             ReDim TranTaxAmt(TotLinkedTaxSub)
-            ' The per-line arrays hold indices 0 to 200 and are cleared for each transaction.
-            ReDim DataTransfer.TrnInclValue(200), DataTransfer.TrnExclValue(200), DataTransfer.TrnGSTValue(200), DataTransfer.TrnLineVal(10, 200)
+            ' The per-line arrays hold indices 0 to 200, or to the last line index if the
+            ' transaction has more lines, and are cleared for each transaction.
+            ReDim DataTransfer.TrnInclValue(Math.Max(200, SpendRec.Lines.Count - 1)), DataTransfer.TrnExclValue(Math.Max(200, SpendRec.Lines.Count - 1)), DataTransfer.TrnGSTValue(Math.Max(200, SpendRec.Lines.Count - 1)), DataTransfer.TrnLineVal(10, Math.Max(200, SpendRec.Lines.Count - 1))
 
             ' This first pass fills TrnInclValue and TrnExclValue for every line, and the second
             ' loop reads them by the same index, so it must run first.
@@ -144,7 +147,7 @@ Partial Module ReportGLDTL
                 End Try
                 If RptNo = "GLJOB" Then
                     GLD_CheckJobCode(XTrnJobUID, sCrtJobCode)
-                    If Not BlankJob Then Okay = False
+                    If Not BlankJob Then Okay = False Else Okay = True
                 End If
                 Try
                     sTrnLineMemo = SpendRec.Lines(LineNbr).Memo

@@ -28,7 +28,9 @@ Partial Module ReportGLDTL
             End While
             Progress.Text = "Reading Receive Money"
         Catch ex As Exception
-            sX = "No transactions found"
+            sX = "Error when reading Receive Money: " & vbCrLf
+            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
+            MessageBox.Show(sX, "An Error has occured ")
             Okay = False
             Exit Sub
         End Try
@@ -91,10 +93,10 @@ Partial Module ReportGLDTL
             ReDim GSTValAC(TotLinkedTaxSub)
 
             ' These per-line arrays are indexed by LineNbr and cleared for each transaction.
-            ReDim TrnInclValue(200)
-            ReDim TrnExclValue(200)
-            ReDim TrnGSTValue(200)
-            ReDim TrnLineVal(10, 200)
+            ReDim TrnInclValue(Math.Max(200, trn.Lines.Count - 1))
+            ReDim TrnExclValue(Math.Max(200, trn.Lines.Count - 1))
+            ReDim TrnGSTValue(Math.Max(200, trn.Lines.Count - 1))
+            ReDim TrnLineVal(10, Math.Max(200, trn.Lines.Count - 1))
 
             LineNbr = 0
             ' The first pass fills TrnInclValue and TrnExclValue for every line. The posting pass
@@ -232,7 +234,9 @@ NextID:
             End While
             Progress.Text = "Reading Customer Payments"
         Catch ex As Exception
-            sX = "No transactions found"
+            sX = "Error when reading Customer Payments: " & vbCrLf
+            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
+            MessageBox.Show(sX, "An Error has occured ")
             Okay = False
             Exit Sub
         End Try
@@ -327,7 +331,9 @@ NextID:
             End While
             Progress.Text = "Reading Supplier Payments"
         Catch ex As Exception
-            sX = "No transactions found"
+            sX = "Error when reading Supplier Payments: " & vbCrLf
+            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
+            MessageBox.Show(sX, "An Error has occured ")
             Okay = False
             Exit Sub
         End Try

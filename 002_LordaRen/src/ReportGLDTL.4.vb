@@ -172,7 +172,9 @@ Partial Module ReportGLDTL
             Loop
             Progress.Text = "Reading General Journal"
         Catch ex As Exception
-            sX = "No transactions found"
+            sX = "Error when reading General Journal: " & vbCrLf
+            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
+            MessageBox.Show(sX, "An Error has occured ")
             Okay = False
             Exit Sub
         End Try
@@ -227,10 +229,10 @@ Partial Module ReportGLDTL
 
             ' LINE Tops
             Dim LinkedGSTAmt(TotLinkedTaxSub) As Decimal   '   2017-20
-            ReDim TrnInclValue(200)
-            ReDim TrnExclValue(200)
-            ReDim TrnGSTValue(200)
-            ReDim TrnLineVal(10, 200)
+            ReDim TrnInclValue(Math.Max(200, Item.Lines.Count - 1))
+            ReDim TrnExclValue(Math.Max(200, Item.Lines.Count - 1))
+            ReDim TrnGSTValue(Math.Max(200, Item.Lines.Count - 1))
+            ReDim TrnLineVal(10, Math.Max(200, Item.Lines.Count - 1))
 
 
             ' General Journals don't have Category or Job codes on the header. It's done at Line Item level
@@ -301,7 +303,7 @@ Partial Module ReportGLDTL
                 End Try
                 If RptNo = "GLJOB" Then
                     GLD_CheckJobCode(XTrnJobUID, sCrtJobCode)
-                    If Not BlankJob Then Okay = False
+                    If Not BlankJob Then Okay = False Else Okay = True
                 End If
 
                 '  Extract the Transaction Line MEMO entry if it exists

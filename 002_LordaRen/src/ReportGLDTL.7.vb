@@ -54,7 +54,9 @@ Partial Module ReportGLDTL
 			
 		Catch Excep As Exception
 			
-			sX = "No transactions found"
+			sX = "Error when reading Service Sales: " & vbCrLf
+			sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(Excep)
+			MessageBox.Show(sX, "An Error has occured ")
 			
 			Okay = False
 			
@@ -127,12 +129,12 @@ Partial Module ReportGLDTL
 			' A new zeroed array is made for each invoice, so GST totals never carry over.
 			Dim GstValues(TotLinkedTaxSub) As Decimal
 			
-			' Sized for line indexes 0 to 200.
-			ReDim TrnInclValue(200)
-			ReDim TrnExclValue(200)
-			ReDim TrnGSTValue(200)
+			' Sized for line indexes 0 to 200, or to the last line index if the invoice has more lines.
+			ReDim TrnInclValue(Math.Max(200, MySalesServiceInv.Lines.Count - 1))
+			ReDim TrnExclValue(Math.Max(200, MySalesServiceInv.Lines.Count - 1))
+			ReDim TrnGSTValue(Math.Max(200, MySalesServiceInv.Lines.Count - 1))
 			
-			ReDim TrnLineVal(10, 200)
+			ReDim TrnLineVal(10, Math.Max(200, MySalesServiceInv.Lines.Count - 1))
 			
 			' This first pass works out the inclusive and exclusive values of every line before
 			' any line is posted.
@@ -207,7 +209,7 @@ Partial Module ReportGLDTL
 					
 					GLD_CheckJobCode(XTrnJobUID, sCrtJobCode)
 					
-					If Not BlankJob Then Okay = False
+					If Not BlankJob Then Okay = False Else Okay = True
 					
 				End If
 				
@@ -301,8 +303,8 @@ Partial Module ReportGLDTL
 				sCrtJobCode = ""
 				sCrtItemUID = ""
 				
-				DebitEntry = CShort(-1)
-				CreditEntry = CShort(0)
+				DebitEntry = CShort(0)
+				CreditEntry = CShort(-1)
 				
 				GotTrn = CShort(-1)
 				

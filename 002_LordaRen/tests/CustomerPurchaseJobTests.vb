@@ -60,6 +60,17 @@ Public Class CustomerPurchaseJobTests
     End Sub
 
     <Fact>
+    Public Sub CustomerPaymentsReadsAThresholdWithAThousandsSeparator()
+        ' "1,000" was read as 1: Smith, Jane (287.50) was listed beside Harbour Cafe (1,334).
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptCustPmts, "FilterCPTHL", Sub(f)
+                                                                              Tick(f, "OptSortCust")
+                                                                              CType(f, FilterCPTHL).TxtTHold.Text = "1,000"
+                                                                          End Sub)
+        Assert.Equal({632.5D, 4D, 517.5D}, Figures(wb, "00000004"))
+        Assert.DoesNotContain("Smith, Jane", wb.Text)
+    End Sub
+
+    <Fact>
     Public Sub PurchasesDetailListsEachItemLineOfEachBill()
         Dim wb = Run(Harness.Forms.Main_Form.MnuRptPurchPaid, "FilterINVP", Sub(f) Tick(f, "SrtItem"))
         Assert.Equal({20D, 1000D}, Figures(wb, "20/10/2025").Skip(1).ToList())
@@ -80,6 +91,23 @@ Public Class CustomerPurchaseJobTests
         Dim wb = Run(Harness.Forms.Main_Form.MnuRptPurchSumm, "FilterINVP", Sub(f) Tick(f, "SrtItem"))
         Assert.Equal({1000D}, Figures(wb, "20/10/2025").Skip(1).ToList())
         Assert.Equal({3000D}, Figures(wb, "Grand Total"))
+    End Sub
+
+    <Fact>
+    Public Sub PurchasesSummaryByItemLeavesOutTheUntickedSuppliers()
+        ' Only Acme Wholesale ticked: sorted by item, the summary still listed Shenzhen Parts' bill
+        ' 00000009 with Acme's 00000001 and 00000002.
+        Dim a = Answers("FilterINVP", Sub(f) Tick(f, "SrtItem"))
+        a("FilterTickBoxes") = Sub(f)
+                                   Dim l = CType(f, FilterTickBoxes).LstGroup
+                                   For i = 0 To l.Items.Count - 1
+                                       l.SetItemChecked(i, l.Items(i).ToString().StartsWith("Acme"))
+                                   Next
+                                   Harness.Click(f, "Exit_Renamed")
+                               End Sub
+        Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptPurchSumm.PerformClick(), a)
+        Assert.Contains("00000002", wb.Text)
+        Assert.DoesNotContain("Shenzhen Parts Co", wb.Text)
     End Sub
 
     <Fact>

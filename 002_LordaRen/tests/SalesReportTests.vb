@@ -60,6 +60,26 @@ Public Class SalesReportTests
     End Sub
 
     <Fact>
+    Public Sub SalesByCustomerGroupTotalsOnlyListsNoCustomers()
+        Dim wb = Run(Function(m) m.MnuRptSalesSBC2, "OptGroup,Opt1,ChkTotalsOnly,OptSales", "OptItemOnly,OptFreight,ChkSalesOnly,ChkClosed,ChkRetain,ChkNewPage,ChkShipAddr")
+        ' Grouped by Region (customer list 1), totals only: a line per region, no customer rows.
+        Assert.Equal(4040D, Figures(wb, "North").First())
+        Assert.DoesNotContain("Harbour Cafe Ltd", wb.Text)
+    End Sub
+
+    <Fact>
+    Public Sub SalesByCustomerReadsACardWithNoAddresses()
+        ' Harbour Cafe's card has an empty address list: the customers are still read.
+        OnACopy(Sub() Assert.Equal(4040D, Figures(Run(Function(m) m.MnuRptSalesSBC2, ItscsTicks, ItscsClears), "Harbour Cafe Ltd").First()),
+                Sub(folder)
+                    Dim file = IO.Path.Combine(folder, "Contact", "Customer.json")
+                    Dim cards = Newtonsoft.Json.Linq.JArray.Parse(IO.File.ReadAllText(file))
+                    cards.Children(Of Newtonsoft.Json.Linq.JObject)().First(Function(c) CStr(c("DisplayID")) = "CUS001")("Addresses") = New Newtonsoft.Json.Linq.JArray()
+                    IO.File.WriteAllText(file, cards.ToString())
+                End Sub)
+    End Sub
+
+    <Fact>
     Public Sub CustomerSalesChartHasItsDataSheet()
         ' The chart's options form has no sales choices: they are those last given for the report.
         Run(Function(m) m.MnuRptSalesSBC2, ItscsTicks, ItscsClears)
@@ -86,6 +106,23 @@ Public Class SalesReportTests
     Public Sub SalesByCustomerMonthlyItemsTotalsTheMonths()
         Dim wb = Run(Function(m) m.MnuRptSalesSBCustMonthly2, "OptValue,SortName,OptSortCustItem", "ChkSummary,ChkSummGrp,ChkExclItem,ChkExclCust")
         Assert.Equal({590D, 360D, 3800D, 4750D, 396D}, Figures(wb, "Monthly Totals"))
+    End Sub
+
+    <Fact>
+    Public Sub SalesByCustomerMonthlyUnitsRankedOverallListsEachCustomer()
+        Dim wb = Run(Function(m) m.MnuRptSalesSBCustMonthly2, "OptQty,SortName,OptSortCustItem,ChkRankOverAll", "ChkSummary,ChkSummGrp,ChkExclItem,ChkExclCust,ChkLeft,ChkRankPerCust")
+        SortByUnitsOverAll = False ' the ranking stays for later runs of the form
+        ' Units: Harbour Cafe 12 in May, Jane Smith 6 in July, Sydney Imports 40 in November.
+        Assert.Equal({12D, 6D, 40D, 58D, 5D}, Figures(wb, "Monthly Totals"))
+    End Sub
+
+    <Fact>
+    Public Sub SalesByCustomerMonthlyWithTheTotalLeftPutsEachMonthUnderItsName()
+        Dim wb = Run(Function(m) m.MnuRptSalesSBCustMonthly2, "OptValue,SortName,OptSortCustItem,ChkLeft", "ChkSummary,ChkSummGrp,ChkExclItem,ChkExclCust")
+        PrintTotalLeft = 0 ' the choice stays for later runs of the form
+        ' Harbour Cafe's WIDGET-B (190) and all of that month's sales (590) were in May.
+        Dim may = Array.IndexOf(wb.RowOf("May"), "May")
+        Assert.Equal({"$190", "$590"}, {wb.RowOf("'WIDGET-B  Widget Deluxe")(may).Trim(), wb.RowOf("Monthly Totals")(may).Trim()})
     End Sub
 
     <Fact>
