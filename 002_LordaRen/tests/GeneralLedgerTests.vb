@@ -25,6 +25,22 @@ Public Class GeneralLedgerTests
                      End Sub}}
     End Function
 
+    ' The options that fill sets, with Choose ticked and only the given accounts ticked in its list.
+    Private Shared Function ChosenAccounts(fill As Action(Of FilterBSPL), ParamArray accounts As String()) As Dictionary(Of String, Action(Of Form))
+        Dim a = Answers(Sub(b)
+                            fill(b)
+                            b.Choose_Renamed.Checked = True
+                        End Sub)
+        a("FilterTickBoxes") = Sub(f)
+                                   Dim l = CType(f, FilterTickBoxes).LstGroup
+                                   For i = 0 To l.Items.Count - 1
+                                       l.SetItemChecked(i, accounts.Contains(Left(l.Items(i).ToString(), 6)))
+                                   Next
+                                   Harness.Click(f, "Exit_Renamed")
+                               End Sub
+        Return a
+    End Function
+
     Private Shared Function Search(code As String, Optional fill As Action(Of FilterBSPL) = Nothing, Optional given As Dictionary(Of String, Action(Of Form)) = Nothing) As Workbook
         Return Harness.RunJob(Sub()
                                   RptNo = code
@@ -73,18 +89,7 @@ Public Class GeneralLedgerTests
 
     <Fact>
     Public Sub FindADescriptionLeavesOutBankSidesAndTransfersWithoutAMatch()
-        Dim a = Answers(Sub(b)
-                            b.BothAcs.Checked = True
-                            b.Choose_Renamed.Checked = True
-                        End Sub)
-        a("FilterTickBoxes") = Sub(f)
-                                   Dim l = CType(f, FilterTickBoxes).LstGroup
-                                   For i = 0 To l.Items.Count - 1
-                                       l.SetItemChecked(i, {"1-1100", "1-1200", "6-1000"}.Contains(Left(l.Items(i).ToString(), 6)))
-                                   Next
-                                   Harness.Click(f, "Exit_Renamed")
-                               End Sub
-        Dim wb = Search("GLDSC", given:=a)
+        Dim wb = Search("GLDSC", given:=ChosenAccounts(Sub(b) b.BothAcs.Checked = True, "1-1100", "1-1200", "6-1000"))
         ' Only the pay lines' memo "Salary April" matches: the pays' bank side, the transfers, the
         ' receipts and the payments on the two bank accounts hold no "salary".
         Assert.Equal({1200D, 1200D}, wb.NumbersIn(wb.RowOf("SM000001")))
@@ -174,20 +179,9 @@ Public Class GeneralLedgerTests
 
     <Fact>
     Public Sub FindJobExceptionsListsASpendMoneyLineWithoutAJob()
-        Dim a = Answers(Sub(b)
-                            b.OptGST.Checked = True
-                            b.Choose_Renamed.Checked = True
-                        End Sub)
-        a("FilterTickBoxes") = Sub(f)
-                                   Dim l = CType(f, FilterTickBoxes).LstGroup
-                                   For i = 0 To l.Items.Count - 1
-                                       l.SetItemChecked(i, Left(l.Items(i).ToString(), 6) = "6-5000")
-                                   Next
-                                   Harness.Click(f, "Exit_Renamed")
-                               End Sub
         ' Spend money SM000003's Bank Fees line (15, no job) comes after a line with J100: it was
         ' left out.
-        Dim wb = Search("GLJOB", given:=a)
+        Dim wb = Search("GLJOB", given:=ChosenAccounts(Sub(b) b.OptGST.Checked = True, "6-5000"))
         Assert.Equal({15D, 15D}, wb.NumbersIn(wb.RowOf("SM000003")))
     End Sub
 
