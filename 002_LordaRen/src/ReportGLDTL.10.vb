@@ -46,9 +46,7 @@ Partial Module ReportGLDTL
         Catch ex As Exception
             ' Any failure while reading, even after some pages, posts no invoices, leaves Okay
             ' False and shows the cause.
-            sX = "Error when reading Miscellaneous Sales: " & vbCrLf
-            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
-            MessageBox.Show(sX, "An Error has occured ")
+            GLD_ShowReadError("Miscellaneous Sales", ex)
             Okay = False
             Exit Sub
         End Try

@@ -41,9 +41,7 @@ Partial Module ReportGLDTL   'API Version
         Catch ee As Exception
             ' Any failure while reading pages drops every bill already collected and shows the
             ' cause.
-            sX = "Error when reading Service Purchases: " & vbCrLf
-            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ee)
-            MessageBox.Show(sX, "An Error has occured ")
+            GLD_ShowReadError("Service Purchases", ee)
             Okay = False
             Exit Sub
         End Try

@@ -42,9 +42,7 @@ Partial Module ReportGLDTL
         Catch ex As Exception
             ' Any failure during the fetch, including on a later page, ends the step with Okay
             ' False and shows the cause.
-            sX = "Error when reading Item Purchases: " & vbCrLf
-            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
-            MessageBox.Show(sX, "An Error has occured ")
+            GLD_ShowReadError("Item Purchases", ex)
             Okay = False
             Exit Sub
         End Try

@@ -48,9 +48,7 @@ Partial Module ReportGLDTL
         Catch ex As Exception
             ' Any failure while paging drops the whole read, including bills already collected,
             ' and shows the cause.
-            AllCommonStuff.sX = "Error when reading Professional Purchases: " & vbCrLf
-            AllCommonStuff.sX = AllCommonStuff.sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
-            MessageBox.Show(AllCommonStuff.sX, "An Error has occured ")
+            GLD_ShowReadError("Professional Purchases", ex)
             AllCommonStuff.Okay = False
             Exit Sub
         End Try

@@ -37,9 +37,7 @@ Partial Module ReportGLDTL
             End While
             Progress.Text = "Reading Miscellaneous Purchases"
         Catch ex As Exception
-            sX = "Error when reading Miscellaneous Purchases: " & vbCrLf
-            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
-            MessageBox.Show(sX, "An Error has occured ")
+            GLD_ShowReadError("Miscellaneous Purchases", ex)
             Okay = False
             Exit Sub
         End Try

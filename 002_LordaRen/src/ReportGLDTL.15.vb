@@ -36,9 +36,7 @@ Partial Module ReportGLDTL
         Catch ex As Exception
             ' Any failure while reading, on any page, abandons the whole range with Okay False, so
             ' a partial set is never posted.
-            sX = "Error when reading Spend Money: " & vbCrLf
-            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
-            MessageBox.Show(sX, "An Error has occured ")
+            GLD_ShowReadError("Spend Money", ex)
             Okay = False
             Exit Sub
         End Try

@@ -28,9 +28,7 @@ Partial Module ReportGLDTL
             End While
             Progress.Text = "Reading Receive Money"
         Catch ex As Exception
-            sX = "Error when reading Receive Money: " & vbCrLf
-            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
-            MessageBox.Show(sX, "An Error has occured ")
+            GLD_ShowReadError("Receive Money", ex)
             Okay = False
             Exit Sub
         End Try
@@ -234,9 +232,7 @@ NextID:
             End While
             Progress.Text = "Reading Customer Payments"
         Catch ex As Exception
-            sX = "Error when reading Customer Payments: " & vbCrLf
-            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
-            MessageBox.Show(sX, "An Error has occured ")
+            GLD_ShowReadError("Customer Payments", ex)
             Okay = False
             Exit Sub
         End Try
@@ -331,9 +327,7 @@ NextID:
             End While
             Progress.Text = "Reading Supplier Payments"
         Catch ex As Exception
-            sX = "Error when reading Supplier Payments: " & vbCrLf
-            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
-            MessageBox.Show(sX, "An Error has occured ")
+            GLD_ShowReadError("Supplier Payments", ex)
             Okay = False
             Exit Sub
         End Try

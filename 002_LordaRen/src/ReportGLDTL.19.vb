@@ -43,9 +43,7 @@ Partial Module ReportGLDTL
             End While
             Progress.Text = "Reading Time Billing Sales"
         Catch Ex As Exception
-            sX = "Error while reading Time Billing Sales: " & vbCrLf
-            sX += SelreliaExceptionInterpreter.InterpretMYOBException(Ex)
-            MessageBox.Show(sX, "An Error has occured ")
+            GLD_ShowReadError("Time Billing Sales", Ex)
             Okay = False
             ReadingDBase.Close()
             Exit Sub

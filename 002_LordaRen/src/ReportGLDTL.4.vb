@@ -172,9 +172,7 @@ Partial Module ReportGLDTL
             Loop
             Progress.Text = "Reading General Journal"
         Catch ex As Exception
-            sX = "Error when reading General Journal: " & vbCrLf
-            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
-            MessageBox.Show(sX, "An Error has occured ")
+            GLD_ShowReadError("General Journal", ex)
             Okay = False
             Exit Sub
         End Try

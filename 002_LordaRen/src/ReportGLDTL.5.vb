@@ -40,9 +40,7 @@ Partial Module ReportGLDTL
         Catch ex As Exception
             ' A failure on any page, including a later one, drops every record already gathered
             ' and returns with Okay set to False.
-            sX = "Error when reading Journal Transactions: " & vbCrLf
-            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
-            MessageBox.Show(sX, "An Error has occured ")
+            GLD_ShowReadError("Journal Transactions", ex)
             Okay = False
             Return
         End Try

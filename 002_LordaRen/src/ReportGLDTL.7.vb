@@ -54,9 +54,7 @@ Partial Module ReportGLDTL
 			
 		Catch Excep As Exception
 			
-			sX = "Error when reading Service Sales: " & vbCrLf
-			sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(Excep)
-			MessageBox.Show(sX, "An Error has occured ")
+			GLD_ShowReadError("Service Sales", Excep)
 			
 			Okay = False
 			

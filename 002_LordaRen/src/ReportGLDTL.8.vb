@@ -47,9 +47,7 @@ Partial Module ReportGLDTL
             End While
             Progress.Text = "Reading Item Sales"
         Catch Ex As Exception
-            sX = "Error while reading Item Sales: " & vbCrLf
-            sX += SelreliaExceptionInterpreter.InterpretMYOBException(Ex)
-            MessageBox.Show(sX, "An Error has occured ")
+            GLD_ShowReadError("Item Sales", Ex)
             Okay = False
             ReadingDBase.Close()
             Exit Sub
@@ -263,6 +261,14 @@ Partial Module ReportGLDTL
 
 NxtInvc:
         Next
+    End Sub
+
+    ' Shows why a read failed: what was being read and the interpreted API error, the message
+    ' kept in sX.
+    Private Sub GLD_ShowReadError(sWhat As String, ex As Exception)
+        sX = "Error while reading " & sWhat & ": " & vbCrLf
+        sX += SelreliaExceptionInterpreter.InterpretMYOBException(ex)
+        MessageBox.Show(sX, "An Error has occured ")
     End Sub
 
 End Module

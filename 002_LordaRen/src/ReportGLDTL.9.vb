@@ -32,9 +32,7 @@ Partial Module ReportGLDTL
             Loop
             Progress.Text = "Reading Professional Sales"
         Catch ex As Exception
-            sX = "Error when reading Professional Sales: " & vbCrLf
-            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
-            MessageBox.Show(sX, "An Error has occured ")
+            GLD_ShowReadError("Professional Sales", ex)
             Okay = False
             Exit Sub
         End Try

@@ -34,9 +34,7 @@ Partial Module ReportGLDTL
             Progress.Text = "Reading Transfer Money"
 
         Catch ex As Exception
-            sX = "Error when reading Transfer Money: " & vbCrLf
-            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
-            MessageBox.Show(sX, "An Error has occured ")
+            GLD_ShowReadError("Transfer Money", ex)
             Okay = False
             Exit Sub
         End Try
@@ -138,9 +136,7 @@ Partial Module ReportGLDTL
             Progress.Text = "Reading Inventory Adjustments"
 
         Catch ex As Exception
-            sX = "Error when reading Inventory Adjustments: " & vbCrLf
-            sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
-            MessageBox.Show(sX, "An Error has occured ")
+            GLD_ShowReadError("Inventory Adjustments", ex)
             Okay = False
             Exit Sub
         End Try
