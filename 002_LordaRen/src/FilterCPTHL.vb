@@ -32,12 +32,7 @@ Friend Class FilterCPTHL
         ' The text is read as a number in the current culture, so "1,000" saves 1000; otherwise
         ' Val reads only the leading number and gives 0 for text with none, so "12abc" saves 12
         ' and "abc" saves 0.
-        Dim ParsedThreshold As Decimal
-        If Decimal.TryParse(TxtTHold.Text, System.Globalization.NumberStyles.Number, System.Globalization.CultureInfo.CurrentCulture, ParsedThreshold) Then
-            PmtThreshold = ParsedThreshold
-        Else
-            PmtThreshold = CDec(Val(TxtTHold.Text))
-        End If
+        If Not Decimal.TryParse(TxtTHold.Text, PmtThreshold) Then PmtThreshold = CDec(Val(TxtTHold.Text))
         ' CheckState <> 0 also counts Indeterminate as on, saved as -1.
         If ChkAddress.CheckState <> 0 Then
             IncludeAddress = -1

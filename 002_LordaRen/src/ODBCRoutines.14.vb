@@ -145,11 +145,7 @@ Partial Module ODBCRoutines
             ' the foreign amount equals the local net amount.
             Try
                 sCrtForeignCode = MyBill.ForeignCurrency.Code
-                Try
-                    XExchRate = MyBill.CurrencyExchangeRate.Value
-                Catch
-                    XExchRate = 0
-                End Try
+                XExchRate = MyBill.CurrencyExchangeRate.GetValueOrDefault()
                 Try
                     TotForeignV = MyBill.TotalAmountForeign.Value
                 Catch
