@@ -76,7 +76,7 @@ Partial Module ReportINVS
             'Need to sort out Column Widths to spread report across all
             sRightCol = Chr(64 + RightXLCol)
             XLCol = 1
-            XLWS.ResetAllPageBreaks()
+            If SomethingPrinted = 0 Then XLWS.ResetAllPageBreaks()
             XLWS.PageSetup.FitToPagesTall = False
             XLWS.PageSetup.FitToPagesWide = 1
             XLWS.PageSetup.Zoom = False
