@@ -100,8 +100,9 @@ Module ReportINVSFM
                 End If
             End If
             ' This repeats the list filter used for the tick box list, so the sheet gets a row for
-            ' every item that passed that filter.
+            ' every item that passed that filter and is still ticked.
             If SelectedListID > 0 And XListID <> SelectedListID Then GoTo NextItem1
+            If PartialSelection And AryTBItemSelected(ItemSub) = False Then GoTo NextItem1
             sXSub = ItemSub
             SortSub = SortSub + 1
             ' The Mid$ statement replaces characters but never lengthens a string, so each entry
