@@ -345,10 +345,10 @@ Module ReportINVVAL
             If NeedHdg Or NewPage Then DoNewPage()
             If PrtCancelled Then Exit For
             If SortByGroup Then
-                If sCrtGroup <> sLastGroup Then
+                If sCrtGroup <> sLastGroup Or SortSub = 1 Then
                     ' The previous group's subtotal is written before the new group's heading.
-                    ' Nothing is written before the first group because sLastGroup starts empty.
-                    If sLastGroup <> "" Then
+                    ' Nothing is written before the first group.
+                    If SortSub > 1 Then
                         QtyV = GroupQty : ValueV = GroupValue
                         PrintSubTotals()
                     End If
@@ -365,8 +365,8 @@ Module ReportINVVAL
                 sLastGroup = sCrtGroup
             End If
             If SortBySupplier Then
-                If sCrtSupplName <> sLastSupplName Then
-                    If sLastSupplName <> "" Then
+                If sCrtSupplName <> sLastSupplName Or SortSub = 1 Then
+                    If SortSub > 1 Then
                         QtyV = SupplierQty : ValueV = SupplierValue
                         PrintSubTotals()
                     End If
@@ -600,11 +600,12 @@ PrintError:     If InStr(Err.Description, "Location ignored") > 0 Then Resume Ne
         End If
 
         ' Margin is the percentage above cost, rounded to a whole number, so a price of 40 against
-        ' a cost of 25 gives 60. When price or cost is not positive, PercentV keeps whatever value
-        ' it last held.
+        ' a cost of 25 gives 60. When price or cost is not positive, PercentV is set to zero.
         If XPrice > 0 And CrtCostV > 0 Then
             PercentV = CDec((CDbl(XPrice) / CrtCostV - 1) * 100)
             Roundup(PercentV, 0)
+        Else
+            PercentV = 0
         End If
     End Sub
 
