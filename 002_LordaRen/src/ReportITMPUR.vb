@@ -60,6 +60,7 @@ Module ReportITMPUR
         sLastDate = ""
         sLastRef = ""
         sLastSupplName = ""
+        sLastCurrencyCode = ""
 
         ' DatefromKeys picks which date dialog is shown; both hand back the same four values.
         If Not DatefromKeys Then
@@ -178,7 +179,8 @@ Module ReportITMPUR
                     AryItmForeignItemCode(ItemSub, CurrencySub) = InvItemCode(PurchItemSub(ArySub))
                     AryItmForeignFXCode(ItemSub, CurrencySub) = PurchForeignCode(ArySub)
                     AryItmForeignQty(ItemSub, CurrencySub) += PurchQty(ArySub)
-                    AryItmForeignPurch(ItemSub, CurrencySub) += PurchForeignExclAmt(ArySub)
+                    ' Local purchases carry no foreign amount, so their slot takes the local amount.
+                    If PurchForeignCode(ArySub) = "" Then AryItmForeignPurch(ItemSub, CurrencySub) += PurchAmt(ArySub) Else AryItmForeignPurch(ItemSub, CurrencySub) += PurchForeignExclAmt(ArySub)
                 End If
             Next
         Next ArySub
@@ -267,7 +269,7 @@ Module ReportITMPUR
         'SUMMARY IS READY - NOW SORT into ASCENDING ORDER
         '******************************
         If ReportFormat = "S" Then
-            ReDim SortArray(0 To CInt(TotItemSub))
+            ReDim SortArray(0 To CInt(TotItemSub) * CInt(TotItemCurrSub))
             SortLen = 31
             SortSub = ZeroValue
             For CurrencySub = 1 To TotItemCurrSub
@@ -315,8 +317,6 @@ Module ReportITMPUR
                     ' to the field.
                     SortArray(SortSub) = Space(SortLen)
                     If SortByCurrency = True Then
-                        SortSub = CShort(SortSub + 1)
-                        SortArray(SortSub) = Space(SortLen)
                         ' Summary key with currency: currency 1-5, code or name 6-25, item index
                         ' 26-31. SortLen 31 ends exactly at the index so Right$(key, 6) reads it
                         ' back.
@@ -332,15 +332,17 @@ Module ReportITMPUR
                         End If
                     End If
                     ' Key without currency: code or name 1-20, blanks 21-25, item index 26-31.
-                    If SortbyItemCode = True Then
-                        Mid$(SortArray(SortSub), 1, 20) = InvItemCode(ItemSub)
-                        Mid$(SortArray(SortSub), 21, 5) = Space(5)
-                        Mid$(SortArray(SortSub), 26, 6) = sXSub
-                    End If
-                    If SortbyName = True Then
-                        Mid$(SortArray(SortSub), 1, 20) = InvItemName(ItemSub)
-                        Mid$(SortArray(SortSub), 21, 5) = Space(5)
-                        Mid$(SortArray(SortSub), 26, 6) = sXSub
+                    If SortbyItem = True Then
+                        If SortbyItemCode = True Then
+                            Mid$(SortArray(SortSub), 1, 20) = InvItemCode(ItemSub)
+                            Mid$(SortArray(SortSub), 21, 5) = Space(5)
+                            Mid$(SortArray(SortSub), 26, 6) = sXSub
+                        End If
+                        If SortbyName = True Then
+                            Mid$(SortArray(SortSub), 1, 20) = InvItemName(ItemSub)
+                            Mid$(SortArray(SortSub), 21, 5) = Space(5)
+                            Mid$(SortArray(SortSub), 26, 6) = sXSub
+                        End If
                     End If
 MovingOnS:
                 Next ItemSub
@@ -556,7 +558,7 @@ MovingOn:
             ' Finds this item's slot for the currency; it stays 0 when no slot holds the code.
             CurrencySub = ZeroValue
             For I = 1 To TotItemCurrSub
-                If AryItmForeignFXCode(ItemSub, I) = sCrtForeignCode Then
+                If AryItmForeignFXCode(ItemSub, I) = sCrtForeignCode Or (sCrtForeignCode = "  LOC" And AryItmForeignFXCode(ItemSub, I) = "") Then
                     CurrencySub = I
                     Exit For
                 End If
@@ -708,6 +710,8 @@ MovingOn:
             GTTotal = GTTotal + TrnExclAmt
             TotQty = TotQty + QtyV
             ForeignSubTotal = ForeignSubTotal + TrnExclAmt
+            ForeignTotUnits = ForeignTotUnits + QtyV
+            ForeignTotSales = ForeignTotSales + TrnExclAmt
             sLastItemCode = sCrtItemCode
             SomethingPrinted = True
 MovingOnP:
