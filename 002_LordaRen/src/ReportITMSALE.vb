@@ -219,8 +219,14 @@ Module ReportITMSALE
                     AryItmForeignItemCode(ItemSub, CurrencySub) = InvceItemCode(ArySub)
                     AryItmForeignFXCode(ItemSub, CurrencySub) = InvceForeignCode(ArySub)
                     AryItmForeignQty(ItemSub, CurrencySub) += InvceQty(ArySub)
-                    AryItmForeignSales(ItemSub, CurrencySub) += InvceForeignExclAmt(ArySub)
-                    AryItmForeignCost(ItemSub, CurrencySub) += InvceForeignCOS(ArySub)
+                    If InvceForeignCode(ArySub) = "" Then
+                        ' Local lines carry no foreign amounts, so their slot takes the local ones.
+                        AryItmForeignSales(ItemSub, CurrencySub) += InvceExclSales(ArySub)
+                        AryItmForeignCost(ItemSub, CurrencySub) += InvceCOS(ArySub)
+                    Else
+                        AryItmForeignSales(ItemSub, CurrencySub) += InvceForeignExclAmt(ArySub)
+                        AryItmForeignCost(ItemSub, CurrencySub) += InvceForeignCOS(ArySub)
+                    End If
                     TotProfit = AryItmForeignSales(ItemSub, CurrencySub) - InvceForeignCOS(ArySub)
                     AryItmForeignProfit(ItemSub, CurrencySub) += TotProfit
                 End If
@@ -328,13 +334,16 @@ Module ReportITMSALE
         End If
 
         If ReportFormat = "S" Then
-            ReDim SortArray(TotItemSub)
+            ReDim SortArray(TotItemSub * TotItemCurrSub)
             SortLen = 36
             SortSub = 0
             For CurrencySub = 1 To TotItemCurrSub
                 For ItemSub = 1 To TotItemSub
                     ' Items with no sales in the range are left out.
                     If System.Math.Abs(ItemSales(ItemSub)) = 0 Then
+                        ' With conversion to local, only the item's first used slot gives a row,
+                        ' since the row carries the item's full totals.
+                    ElseIf ConvertToLocal AndAlso CurrencySub <> FirstItemSlot(ItemSub) Then
                     ElseIf AryItmForeignItemCode(ItemSub, CurrencySub) = InvItemCode(ItemSub) Then
                         If ConvertToLocal = 0 Then
                             sCrtForeignCode = AryItmForeignFXCode(ItemSub, CurrencySub)
@@ -743,7 +752,7 @@ Module ReportITMSALE
                     End If
                     If sCrtForeignCode = "  LOC" And Not ConvertToLocal Then
                         TrnExclAmt = AryItmForeignSales(ItemSub, CurrencySub) : Roundup(TrnExclAmt, 2)
-                        TrnCOS = ItemCOS(ItemSub)
+                        TrnCOS = AryItmForeignCost(ItemSub, CurrencySub)
                         TrnMargin = TrnExclAmt - TrnCOS
                         QtyV = AryItmForeignQty(ItemSub, CurrencySub)
                         If TrnExclAmt <> 0 And QtyV <> 0 Then
@@ -811,11 +820,11 @@ Module ReportITMSALE
                     If sCrtForeignCode = "  LOC" Or ConvertToLocal Then
                         TrnExclAmt = InvceExclSales(CrtSub) : Roundup(TrnExclAmt, 2)
                         TrnCOS = InvceCOS(CrtSub)
-                        TrnMargin = TrnExclAmt = TrnCOS
+                        TrnMargin = TrnExclAmt - TrnCOS
                     End If
                     If sCrtForeignCode <> "  LOC" And Not ConvertToLocal Then
                         TrnExclAmt = InvceForeignExclAmt(CrtSub) : Roundup(TrnExclAmt, 2)
-                        TrnCOS = InvceCOS(CrtSub)
+                        TrnCOS = InvceForeignCOS(CrtSub)
                         TrnMargin = TrnExclAmt - TrnCOS
                     End If
                     XLWS.Cells(XLRow, DateCol).Value = "'" & sCrtDate
@@ -827,8 +836,8 @@ Module ReportITMSALE
                     If XDiscount <> 0 Then XLWS.Cells(XLRow, DiscCol).Value = CStr(XDiscount)
                     XLWS.Cells(XLRow, TotalCol).Value = CStr(TrnExclAmt)
                     If UsingInventoryItems Then
-                        XLWS.Cells(XLRow, COSCol).Value = CStr(InvceCOS(CrtSub))
-                        TotV = TrnExclAmt - InvceCOS(CrtSub) : Roundup(TotV, 2)
+                        XLWS.Cells(XLRow, COSCol).Value = CStr(TrnCOS)
+                        TotV = TrnMargin : Roundup(TotV, 2)
                         XLWS.Cells(XLRow, MarginCol).Value = CStr(TotV)
                     End If
                     XLRow += 1
@@ -934,6 +943,16 @@ Module ReportITMSALE
             End If
         Next
     End Sub
+
+    ''' <summary>
+    ''' Returns the lowest currency slot that holds the given item, or 0 if none does.
+    ''' </summary>
+    Private Function FirstItemSlot(ByVal ItmSub As Integer) As Integer
+        For Slot As Integer = 1 To TotItemCurrSub
+            If AryItmForeignItemCode(ItmSub, Slot) = InvItemCode(ItmSub) Then Return Slot
+        Next
+        Return 0
+    End Function
 
     ''' <summary>
     ''' Prints one totals row from QtyV, TrnExclAmt, TrnCOS, TrnMargin and sTxt, then leaves a blank
