@@ -276,7 +276,7 @@ Module ReportITMSHIP
                     LscpLines = 48
                 End If
             End If
-            RptLines = PTLines
+            RptLines = PtrtLines
             PrintToFile = True
             OutputFileType = "EXCEL"
             Call GetOutputFileName(ExitOkay, OutputFileType)
