@@ -353,6 +353,7 @@ Module ReportITMWLY
         N = Val(Left(sFlippedFromDate, 2))
         N -= 1
         sLastYrFromDate = CStr(N) & Mid(sFlippedFromDate, 3, 4)
+        If Mid(sFlippedFromDate, 3, 4) = "0229" Then sLastYrFromDate = CStr(N) & "0228"
         N = Val(Left(sFlippedToDate, 2))
         N -= 1
         YY = 2000 + N
@@ -542,11 +543,11 @@ Module ReportITMWLY
         Do
             Try
                 PageSkipV += 100
-                ' The OData filter asks for invoices dated after last year's start and before the
+                ' The OData filter asks for invoices dated on or after last year's start and before the
                 ' day after the To date, so the whole To day is included. $skip starts at -100 and
                 ' gains 100 before each request, so the first page is read with skip 0. Reading
                 ' stops when a page comes back empty.
-                sX = "?$filter=Date gt datetime'" & sODBCLastYrFromYMD & "' and Date lt datetime'" & sAPIToDatePlusOne & "'" & "&$top=" & PageTopV & "&$skip=" & PageSkipV
+                sX = "?$filter=Date ge datetime'" & sODBCLastYrFromYMD & "' and Date lt datetime'" & sAPIToDatePlusOne & "'" & "&$top=" & PageTopV & "&$skip=" & PageSkipV
                 oItemInvoices = APIInvoiceService.GetRange(APIDataFile, sX, APICredentials, Nothing)
                 If oItemInvoices.Items.Count = 0 Then Exit Do
                 For Each oItemInvoice In oItemInvoices.Items
@@ -879,12 +880,15 @@ Module ReportITMWLY
             For ArySub = 1 To TotArySub
                 XCardUID = AryCustUID(ArySub)
                 CustSub = BinarySearch(DT_CardUID, XCardUID, TotCustSub)   'Find Customer 
-                If AryTBItemSelected(CustSub) = 0 Then Continue For
+                If CustSub <= 0 OrElse AryTBItemSelected(CustSub) = 0 Then Continue For
 
                 sCrtCustName = Left(DT_CustName(CustSub), 30)
                 XItemUID = AryItemUID(ArySub)
                 ItemSub = BinarySearch(InvItemUID, XItemUID, TotItemSub)    'Finds the location before the insertion point   'v3.9.1
                 If ItemSub = 0 Then Continue For
+                If SelectedList = 1 And Not InvItemList1ID(ItemSub) = SelectedListID Then Continue For
+                If SelectedList = 2 And Not InvItemList2ID(ItemSub) = SelectedListID Then Continue For
+                If SelectedList = 3 And Not InvItemList3ID(ItemSub) = SelectedListID Then Continue For
 
                 sCrtItemNbr = Left(InvItemCode(ItemSub), 20)
                 If Len(InvItemCode(ItemSub)) > LongestItemCode Then                 'Added v3.9.3
