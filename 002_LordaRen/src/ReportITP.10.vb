@@ -46,7 +46,7 @@ Partial Module ReportITP
             Catch Excp As Exception
                 ' Any failure while fetching, not just an empty result, ends the report here with
                 ' Okay False.
-                sX = "No Item Sale Orders found"
+                sX = "Error reading Item Sale Orders: " & Excp.Message
                 iMsgR = MsgBox(sX)
                 Okay = False
                 ReadingDBase.Close()
@@ -267,7 +267,7 @@ Partial Module ReportITP
                                 ElseIf InvItemQtyOH(ItemSub) > 0 Then
                                     TotV = InvItemValOH(ItemSub) / InvItemQtyOH(ItemSub)
                                 Else
-                                    XCOS = 0
+                                    TotV = 0
                                 End If
                                 ' Cost of sales is per unit times ship quantity, rounded to 2
                                 ' places.
