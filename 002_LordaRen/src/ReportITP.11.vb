@@ -111,6 +111,7 @@ Partial Module ReportITP
                     sCrtForeignCode = "NZD"
                 End If
                 ForeignV = AmtV
+                ForeignExclAmt = AmtV
             End Try
             If XExchRate = 0.0 Then XExchRate = 1.0
             ITSub = 0
@@ -164,11 +165,11 @@ Partial Module ReportITP
             ItmShipCustSub(ITSub) = 0
             ItmInvNo(ITSub) = sXInvNo
             ItmInvDate(ITSub) = sXDate
-            ItmJob(ITSub) = InvceJob(LineSub)
+            ItmJob(ITSub) = JobSub
             ItmSales(ITSub) += AmtV
             ItmCost(ITSub) += 0
             ItmProfit(ITSub) += 0
-            ItmGST(ITSub) += TotGST
+            ItmGST(ITSub) += XTotalTax
             ItmQtySold(ITSub) += 0
             ItmForeignCode(ITSub) = sCrtForeignCode
             ItmForeignInclSales(ITSub) += 0
@@ -176,7 +177,7 @@ Partial Module ReportITP
             ItmLocationUID(ITSub) = XLocationUID
             ItmMerged(ITSub) = 0
             ItmStatus(ITSub) = sXStatus
-            ItmTotalInvTax(ITSub) = TotalTax
+            ItmTotalInvTax(ITSub) = XTotalTax
             ItmInvoiceType(ITSub) = sCrtInvoiceType
 ' Skipped invoices still advance the count, so the bar reaches its maximum.
 Bottom:
