@@ -26,8 +26,9 @@ Partial Module ReportITP
         End If
         MergeCols = "DF"
         If NoCostCols Then MergeCols = "BD"
-        ' Clears earlier breaks first, so each page leaves only the breaks added here.
-        XLWS.ResetAllPageBreaks()
+        ' Clears any breaks left on the sheet before the first output, so later pages keep the
+        ' breaks added for earlier groups.
+        If SomethingPrinted = False Then XLWS.ResetAllPageBreaks()
         ' Converts the right-hand column letter to a number and adds one, so the break falls just
         ' past the last column. For example "H" gives 72 - 64 + 1 = 9. Asc reads only the first
         ' character, so sRightCol must be a single letter.
