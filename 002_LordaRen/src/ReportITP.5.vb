@@ -65,7 +65,7 @@ Partial Module ReportITP
 
         If NoCostCols = 0 Then
             ' Average cost is total cost over units: cost 500 on 20 units gives 25.
-            If TotCost <> 0 And TotUnits <> 0 Then AmtV = TotCost / TotUnits
+            If TotCost <> 0 And TotUnits <> 0 Then AmtV = TotCost / TotUnits Else AmtV = 0
             Roundit(AmtV, 2)
             TotAvCost = AmtV
             FmtStr = TotAvCost
@@ -76,7 +76,7 @@ Partial Module ReportITP
         ' This runs after the average cost step, so in deduction format the column shows profit
         ' per unit instead. Profit 300 on 20 units gives 15.
         If DeductionFormat Then
-            If TotProfit <> 0 And TotUnits <> 0 Then AmtV = TotProfit / TotUnits
+            If TotProfit <> 0 And TotUnits <> 0 Then AmtV = TotProfit / TotUnits Else AmtV = 0
             Roundit(AmtV, 2)
             TotAvCost = AmtV
             FmtStr = TotAvCost
@@ -236,15 +236,15 @@ Partial Module ReportITP
             If ShipCustNotFound > 0 Then
                 sX = "Note: " & ShipCustNotFound & " Shipping addresses with no Customer Cards excluded"
                 XLWS.Cells(XLRow, "A") = sX : XLRow += 1
-                If UseLastCost Then
-                    sX = "Note: Cost of Sales based on Last Cost"
-                ElseIf UseStandardCost Then
-                    sX = "Note: Cost of Sales based on Standard Cost"
-                Else
-                    sX = "Note: Cost of Sales based on Average Cost"
-                End If
-                XLWS.Cells(XLRow, "A") = sX
             End If
+            If UseLastCost Then
+                sX = "Note: Cost of Sales based on Last Cost"
+            ElseIf UseStandardCost Then
+                sX = "Note: Cost of Sales based on Standard Cost"
+            Else
+                sX = "Note: Cost of Sales based on Average Cost"
+            End If
+            XLWS.Cells(XLRow, "A") = sX
         End If
 
         If sSummaryType = "GT" And RptNo = "ITSITM" Then
