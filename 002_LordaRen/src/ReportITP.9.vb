@@ -157,7 +157,7 @@ CG2:
                                         sX = Mid$(sXIdents, I, 1)
                                         N = Asc(sX) - 64 'Account for first character being A
                                         If IDFSelected(N) Then sXIdentName = IDFDescr(N) : CustGroupID = N
-                                        If ItmCustIdent(ArySub) = sXIdentName And ItmItemSub(ArySub) = ItemSub Then
+                                        If IDFSelected(N) AndAlso ItmCustIdent(ArySub) = sXIdentName And ItmItemSub(ArySub) = ItemSub Then
                                             ITSub = ArySub : Exit For
                                         End If
                                     Next I
@@ -175,7 +175,7 @@ CG2:
                                         End If
                                     End If
                                 End If
-                                Exit For
+                                Continue For
                             End If
 
                             If ReportByItemGroup Then
