@@ -123,6 +123,12 @@ Module ReportITSCS
         ReDim AryTBItemSub(MaxArySub)
         ReDim AryFreight(MaxArySub)
         ReDim SortArray(MaxArySub)
+        ReDim DataTransfer.AryForeignCode(MaxArySub)
+        ReDim DataTransfer.AryForeignSales(MaxArySub)
+        ReDim DataTransfer.AryForeignCost(MaxArySub)
+        ReDim DataTransfer.AryForeignProfit(MaxArySub)
+        ReDim DataTransfer.AryForeignQTY(MaxArySub)
+        ReDim DataTransfer.AryForeignGST(MaxArySub)
         MaxGroupSub = 0
         ReDim GroupName(MaxGroupSub)
         ReDim GroupTotCust(MaxGroupSub)
@@ -148,22 +154,26 @@ Module ReportITSCS
         ForeignTotCost = 0
         ForeignTotProfit = 0
         ForeignTotUnits = 0
+        ForeignTotGST = 0
         GrTotSales = 0
         GrTotCost = 0
         GrTotProfit = 0
         GrTotUnits = 0
+        GrTotGST = 0
         GrTotOnHand = 0
         GrTotSOHValue = 0
         RestTotSales = 0
         RestTotCost = 0
         RestTotProfit = 0
         RestTotUnits = 0
+        RestTotGST = 0
         RestTotOnHand = 0
         RestTotSOHValue = 0
         TopTotSales = 0
         TopTotCost = 0
         TopTotProfit = 0
         TopTotUnits = 0
+        TopTotGST = 0
         FreightSales = 0
         IncludeNoSP = -1
         IncludePCentCol = 0
@@ -845,7 +855,7 @@ RestartItems2:
                 If SalesByCustomer = "A" Then
                     XAccCode = AryAccCode(CrtSub)
                     XAccUID = AryAccUID(CrtSub)
-                    If XAccUID <> "" Then
+                    If XAccCode <> "" Then
                         For I = 1 To TotAcSub
                             If AcCode(I) = XAccCode Then
                                 sCrtAcCode = AcCode(I)
@@ -925,14 +935,14 @@ NextCrtSub2:
         ' AllSalesTotal is the denominator for the percentage column and the top-customer share
         ' line.
         For SortSub = 1 To TotSortSub
+            CrtSub = Val(Right(SortArray(SortSub), 5))
             If SelectedCurrCode = "" Then
-                AllSalesTotal = AllSalesTotal + ArySales(SortSub)
-                AllSalesTotal = AllSalesTotal + FreightSales
+                AllSalesTotal = AllSalesTotal + ArySales(CrtSub)
             Else
-                AllSalesTotal = AllSalesTotal + AryForeignSales(SortSub)
-                AllSalesTotal = AllSalesTotal + FreightSales
+                AllSalesTotal = AllSalesTotal + AryForeignSales(CrtSub)
             End If
         Next SortSub
+        AllSalesTotal = AllSalesTotal + FreightSales
         'Part : Now print out all Customer lines
         NbrCustomers = 0
         For SortSub = 1 To TotSortSub
@@ -975,15 +985,18 @@ NextCrtSub2:
                             SalesV = AryForeignSales(CrtSub)
                             CostV = AryForeignCost(CrtSub)
                             ProfitV = AryForeignProfit(CrtSub)
+                            GSTV = AryForeignGST(CrtSub)
                         Else
                             SalesV = ArySales(CrtSub)
                             CostV = AryCost(CrtSub)
                             ProfitV = AryProfit(CrtSub)
+                            GSTV = AryGST(CrtSub)
                         End If
                         RestTotSales = RestTotSales + SalesV
                         RestTotCost = RestTotCost + CostV
                         RestTotProfit = RestTotProfit + ProfitV
                         RestTotUnits = RestTotUnits + AryQtySold(CrtSub)
+                        RestTotGST = RestTotGST + GSTV
                         GoTo NextSortSub
                     End If
                 End If
@@ -1292,6 +1305,7 @@ NextSortSub:
             GrTotCost += CostV
             GrTotProfit += ProfitV
             GrTotUnits += AryQtySold(CrtSub)
+            GrTotGST += GSTV
             ' DoEvents lets the progress bar repaint during the Excel writes.
             If PrintToFile <> 0 Then
                 Progress.PBar.Value = SortSub
@@ -1353,6 +1367,7 @@ NextSortSub:
                         If IncludeFreight <> 0 Then
                             sTotalType = "FREIGHT"
                             TotSales = FreightSales
+                            TotGST = 0
                             Underline = -1
                             PrintTotals()
                             ' Freight is printed as its own line and only then added to the grand
@@ -1727,7 +1742,7 @@ NextSortSub:
                 sX = sX & ReportDate
                 .ChartTitle.Text = sX
                 .ChartTitle.Font.Size = 12
-                .ChartTitle.Font.Color = System.Drawing.Color.BlueViolet
+                .ChartTitle.Font.Color = System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.BlueViolet)
                 .HasLegend = True
                 .Legend.Font.ColorIndex = 5
                 .Legend.Font.Size = 12
