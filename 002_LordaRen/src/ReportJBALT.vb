@@ -219,7 +219,7 @@ Module ReportJBALT
         Else
             ' These are the default dates when not reporting by date. The range runs from
             ' 01/01/2001 to today. The financial year is the one ending in the month before
-            ' FirstMonthForReporting. The Mid positions assume Now prints as dd/mm/yyyy.
+            ' FirstMonthForReporting. The month and year are taken from Now directly.
             sX = Left(DateTime.Now, 10)
             sFromDate = "01/01/2001"
             sToDate = sX
@@ -229,8 +229,8 @@ Module ReportJBALT
             If N = 0 Then
                 N = 12
             End If
-            MM = Val(Mid(sX, 4, 2))
-            YY = Val(Mid(sX, 7, 4))
+            MM = DateTime.Now.Month
+            YY = DateTime.Now.Year
             ' Steps forward to the year-end month, bumping the year on wrap. If this month is the
             ' year-end month, the loop does not run. Example: today 15/08/2023 with first month 7
             ' gives a year end in 06/2024 and a start of 01/07/2023.
@@ -471,6 +471,8 @@ Module ReportJBALT
             Catch ex As Exception
                 sX = "No Job transactions found"
                 iMsgR = MsgBox(sX)
+                ReadingDBase.Close()
+                MainWrapup()
                 Exit Sub
             End Try
 
@@ -568,6 +570,10 @@ Module ReportJBALT
                     End If
                 Else
                     ALT_GetMYOBJobBudgets()
+                    If Not Okay Then
+                        MainWrapup()
+                        Exit Sub
+                    End If
                 End If
 
                 For JobSub = 1 To TotJobSub
@@ -900,12 +906,9 @@ Module ReportJBALT
                         sCrtJobName = JobName(JobSub)
                         GetJobSortPercent(sCrtPC)
                         Okay = False
-                        For I = 1 To TotSelectedJobs
-                            If RptJobCode(I) = sCrtJobCode Then
-                                Okay = True
-                                Exit For
-                            End If
-                        Next I
+                        If Not SelectJobs OrElse AryTBJobSelected(JobSub) Then
+                            Okay = True
+                        End If
 
                         If JobFinish(JobSub) = "" Then
                             Okay = True
@@ -1464,7 +1467,7 @@ NextSortLine:
 
                 XLRow += 1
 
-                XLWS.ResetAllPageBreaks()
+                If Not SomethingPrinted Then XLWS.ResetAllPageBreaks()
                 XLWS.VPageBreaks.Add(Before:=XLWS.Cells(52, 15))
                 XLWS.PageSetup.FitToPagesTall = False
                 XLWS.PageSetup.FitToPagesWide = 1
@@ -1550,7 +1553,7 @@ NextSortLine:
 
     ''' <summary>
     ''' Builds a job's sort key from its net variance (actual minus budget) plus 100000. Example:
-    ''' actual 1500 and budget 1000 give "100500". A zero variance or a zero budget gives "0". It
+    ''' actual 1500 and budget 1000 give "000000100500.00". A zero variance or a zero budget gives "0". It
     ''' reads the module-level JobSub, so the caller must set JobSub first. It also overwrites VarV
     ''' and TotV.
     ''' </summary>
@@ -1558,7 +1561,7 @@ NextSortLine:
         VarV = RptJobTotAct(JobSub) - RptJobTotBgt(JobSub)
         If VarV <> 0 And RptJobTotBgt(JobSub) <> 0 Then
             TotV = 100000 + VarV
-            sCrtPC = CStr(TotV)
+            sCrtPC = Format(TotV, "000000000000.00")
         Else
             sCrtPC = "0"
         End If
@@ -1626,9 +1629,16 @@ NextSortLine:
         Dim budgetService As New JobBudgetService(APIConfig, Nothing, APITokens)
 
         Dim jobBudgets As PagedCollection(Of JobBudget)
+        Dim budgetList As New List(Of JobBudget)
         BudgetsFound = 0
+        Okay = True
         Try
             jobBudgets = budgetService.GetRange(APIDataFile, "", APICredentials)
+            budgetList.AddRange(jobBudgets.Items)
+            While jobBudgets.NextPageLink IsNot Nothing
+                jobBudgets = budgetService.GetRange(APIDataFile, jobBudgets.NextPageLink.Query, APICredentials)
+                budgetList.AddRange(jobBudgets.Items)
+            End While
         Catch ex As Exception
             sX = "No Job Budgets found"
             iMsgR = MsgBox(sX)
@@ -1636,7 +1646,7 @@ NextSortLine:
             Exit Sub
         End Try
 
-        For Each budget In jobBudgets.Items
+        For Each budget In budgetList
 
             sCrtJobCode = UCase(budget.Job.Number)
 
@@ -1750,6 +1760,7 @@ NextSortLine:
             SheetStarted = 0
             SheetName = XLWB.Worksheets(SheetNbr).Name
             sThisJobCode = ""
+            YearValue = 0.0
             For RowNbr = 1 To LastRow
 
                 RowFields = 0
@@ -1804,11 +1815,11 @@ NextSortLine:
                                             End If
                                         Next I
 
-                                        ' For an unselected job, Exit For leaves the row loop, so
-                                        ' the rest of this sheet is not read.
+                                        ' For an unselected job, Continue For skips this row, and
+                                        ' reading goes on with the next row of this sheet.
                                         If SelectJobs Then
                                             If AryTBJobSelected(JobSub) = False Then
-                                                Exit For
+                                                Continue For
                                             End If
                                         Else
                                             Okay = True
@@ -1844,8 +1855,8 @@ NextSortLine:
                                                     ' the Jul to Dec columns.
                                                     If YearValue = 0 Then
                                                         If ArySub > 0 Then
-                                                            If sXDate >= sFromMth Then
-                                                                If sXDate <= sToMth Then
+                                                            If sXDate >= sFromMth Or (sFromMth > sToMth And sXDate <= sToMth) Then
+                                                                If sXDate <= sToMth Or sFromMth > sToMth Then
                                                                     If ColumnIsMonth(ColNbr) Then
                                                                         AryAcBudget(ArySub) = AryAcBudget(ArySub) + XAmt
                                                                     End If
