@@ -143,9 +143,9 @@ Partial Module ReportJBCOMP
 
         If EscapeKeyPressed Then Exit Sub
 
-        ' Overwrites the first two characters with "01". Under DMY this moves the start to the
-        ' first day of its month. Under the other format the first two characters are the month.
-        Mid(sFromDate, 1, 2) = "01"
+        ' Overwrites the day characters with "01", which moves the start to the first day of its
+        ' month. Under DMY the day is the first two characters, under the other format the next two.
+        If WinDateFormat = "DMY" Then Mid(sFromDate, 1, 2) = "01" Else Mid(sFromDate, 4, 2) = "01"
         SetDatesForODBC(sFromDate, sToDate, sODBCStartDate, sODBCFromDate, sODBCToDate, sFromYMD, sToYMD, sStartFY, sEndFY, sStartYMD, sEndYMD, ReportDate)
 
         ' Set after SetDatesForODBC so the caption shows the adjusted from-date.
@@ -434,7 +434,7 @@ Partial Module ReportJBCOMP
                         ' 10000 gives 990000, so the 250000 job sorts ahead.
                         TotV = 1000000 - TotV
 
-                        sX1 = TotV
+                        sX1 = Format(TotV + 100000000000D, "000000000000.00")
                         ' Left-pad with zeros to 15 characters so that comparing the keys as
                         ' strings gives the same order as comparing the numbers.
                         Do While Len(sX1) < 15 : sX1 = "0" & sX1 : Loop
@@ -622,10 +622,13 @@ Partial Module ReportJBCOMP
                         For I = 1 To 26
                             sX = sX & Mid(sX1, I, 1) & " "
                         Next I
-                        For I = 1 To 26
-                            ' This table covers only columns A to AZ.
-                            sX = sX & "A" & Mid(sX1, I, 1)
-                        Next I
+                        For JobSet = 2 To Math.Max(TotJobSets, 2)
+                            ' Each further set adds 26 two-letter columns, AA to AZ, then BA to BZ, and so on.
+                            sX2 = Mid(sX1, JobSet - 1, 1)
+                            For I = 1 To 26
+                                sX = sX & sX2 & Mid(sX1, I, 1)
+                            Next I
+                        Next JobSet
 
                         ReDim ValueCol(TotSortedJobs + 2)
                         ReDim PercentageCol(TotSortedJobs + 2)
@@ -932,8 +935,9 @@ DetailsFinished:
                                 TotJob = 0
                                 TotJobLY = 0
                                 For I = 1 To 12
+                                    If I > 1 And MthNbr = LastMonth Then Exit For
                                     MthNbr = MthNbr + 1
-                                    If MthNbr > LastMonth Then Exit For
+                                    If MthNbr > 12 Then MthNbr = 1
                                     If IncludeThisYear Then
                                         ColNbr = HdgCols + (I * 2) - 1
                                         XLWS.Cells(XLRow, ColNbr).Value = AryAcMonth(MthNbr, JobSub)
