@@ -56,14 +56,14 @@ Partial Module ReportJBCOMP
                 CType(XLWS, Excel._Worksheet).Range(XLWS.Cells(XLRow - 1, sLeftCol), XLWS.Cells(XLRow - 1, sRightCol)).Borders(Excel.XlBordersIndex.xlEdgeBottom).LineStyle = Excel.XlLineStyle.xlContinuous
 
                 CType(XLWS, Excel._Worksheet).Range(XLWS.Cells(XLRow, sLeftCol), XLWS.Cells(XLRow, sRightCol)).Interior.Color = RGB(RGBC1, RGBC2, RGBC3)
-                ' Months run from the from-month to the to-month within one calendar year. If the
-                ' from-month is later than the to-month, the loop exits at once and writes no
-                ' month totals.
+                ' Months run from the from-month to the to-month, wrapping from 12 to 1 when the
+                ' range crosses a year end.
                 MthNbr = Val(Mid(sFromYMD, 5, 2)) - 1
                 LastMonth = Val(Mid(sToYMD, 5, 2))
                 For I = 1 To 12
+                    If I > 1 And MthNbr = LastMonth Then Exit For
                     MthNbr = MthNbr + 1
-                    If MthNbr > LastMonth Then Exit For
+                    If MthNbr > 12 Then MthNbr = 1
                     If IncludeThisYear <> 0 Then
                         ' Each month takes a pair of columns, this year first. With HdgCols = 2,
                         ' month one uses columns 3 and 4.
@@ -165,6 +165,7 @@ Partial Module ReportJBCOMP
 
     Private Sub JBCol_UpdateAccountBalance(ByRef AryAcBal() As Decimal)
         Dim ListMonths As Short
+        Dim ValidFigure As Boolean
         ListMonths = 0
         Okay = True
         AcSub = BinarySearch(AcCode, sCrtAcCode, TotAcSub)
@@ -181,6 +182,7 @@ Partial Module ReportJBCOMP
 
         ' Zero amounts are skipped before rounding, so they never create a matrix slot.
         If XAmt = 0 Then Okay = False
+        ValidFigure = Okay
         Roundup(XAmt, 0)
         ListMonths = 0
         If Okay Then
@@ -196,7 +198,7 @@ Partial Module ReportJBCOMP
         End If
         ' A figure outside this year's period is retried against last year's period, but only when
         ' month totals are shown.
-        If Okay = False Then
+        If Okay = False And ValidFigure Then
             If ShowMonthTotals Then
                 If sXThisDate >= sFromYMDLY And sXThisDate <= sToYMDLY Then
                     'Okay
@@ -242,7 +244,7 @@ Partial Module ReportJBCOMP
                     If sCrtLD = "6" And (InclExp Or InclNP Or InclSurplus) Then Okay = True
                     If sCrtLD = "8" And (InclOInc Or InclSurplus) Then Okay = True
                     If sCrtLD = "9" And (InclOexp Or InclSurplus) Then Okay = True
-                    If ListMonths = 0 Then
+                    If Okay And ListMonths = 0 Then
                         ' Income (4) and other income (8) add, while the other account groups
                         ' subtract, so each month nets toward the surplus figure.
                         If sCrtLD = "4" Or sCrtLD = "8" Then
@@ -250,7 +252,7 @@ Partial Module ReportJBCOMP
                         Else
                             AryAcMonth(MM, JobSub) = AryAcMonth(MM, JobSub) - XAmt
                         End If
-                    Else
+                    ElseIf Okay Then
                         If sCrtLD = "4" Or sCrtLD = "8" Then
                             AryAcMonthLY(MM, JobSub) = AryAcMonthLY(MM, JobSub) + XAmt
                         Else
@@ -284,9 +286,10 @@ Partial Module ReportJBCOMP
             ReDim Preserve AryParentSub(MaxArySub)
             ReDim Preserve AryAcBal(MaxArySub)
             ' ReDim Preserve can only resize the last dimension, so the month index must stay
-            ' first and fixed at 12. Only the second bound grows here.
-            ReDim Preserve AryAcMonth(12, MaxArySub)
-            ReDim Preserve AryAcMonthLY(12, MaxArySub)
+            ' first and fixed at 12. Only the second bound grows here. The month arrays are
+            ' indexed by JobSub, so they take at least one slot per job.
+            ReDim Preserve AryAcMonth(12, Math.Max(MaxArySub, TotJobSub))
+            ReDim Preserve AryAcMonthLY(12, Math.Max(MaxArySub, TotJobSub))
         End If
         AryJobCode(TotArySub) = sCrtJobCode
         AryJobSub(TotArySub) = JobSub
@@ -296,12 +299,8 @@ Partial Module ReportJBCOMP
         AryAcType(TotArySub) = AcType(AcSub)
         AryParentAcCode(TotArySub) = AcParentCode(AcSub)
 
-        ' Clears the new slot so it starts from zero, whatever the arrays held before.
+        ' Clears the new slot so it starts from zero, whatever the array held before.
         AryAcBal(TotArySub) = 0
-        For I = 1 To 12
-            AryAcMonth(I, TotArySub) = 0
-            AryAcMonthLY(I, TotArySub) = 0
-        Next 'I
     End Sub
 
 End Module
