@@ -185,6 +185,10 @@ Partial Module ReportJBCOMP
             Application.DoEvents()
         Next
 
+        If R3 = 0 Then
+            ReadingDBase.Close()
+        End If
+
         If ProgressShowing Then
             Progress.Hide()
             Progress.Close()
@@ -233,7 +237,7 @@ Partial Module ReportJBCOMP
                 sX += ReportDate
                 .ChartTitle.Text = sX
                 .ChartTitle.Font.Size = 12
-                .ChartTitle.Font.Color = Color.BlueViolet
+                .ChartTitle.Font.Color = ColorTranslator.ToOle(Color.BlueViolet)
 
                 .HasLegend = True
                 .Legend.Font.ColorIndex = 5
