@@ -328,7 +328,7 @@ Partial Module ReportJBGT
                             End If
                             ' Mid past the end of the text returns an empty string, so the length
                             ' check keeps Asc from being called on it.
-                            If Len(sChr) = 1 AndAlso Asc(sChr) >= 48 And Asc(sChr) <= 57 Then sTxt = sTxt & sChr
+                            If Len(sChr) = 1 AndAlso Asc(sChr) >= 48 AndAlso Asc(sChr) <= 57 Then sTxt = sTxt & sChr
                         Next I
 
                         'So do we have an account code.
