@@ -90,10 +90,12 @@ Partial Module ReportJBGT
         Dim RangeServerJB As JobBudgetService
         RangeServerJB = New JobBudgetService(APIConfig, Nothing, APITokens)
         BudgetsFound = 0
+        Dim sPageQuery As String = ""
 
+        Do
         Try
             ' Any failure of the request is reported as no budgets, and Okay is set to False.
-            APIBudgets = RangeServerJB.GetRange(APIDataFile, "", APICredentials, Nothing)
+            APIBudgets = RangeServerJB.GetRange(APIDataFile, sPageQuery, APICredentials, Nothing)
         Catch ex As Exception
             sX = "No Job Budgets found"
             iMsgR = MsgBox(sX)
@@ -139,6 +141,9 @@ Partial Module ReportJBGT
             Next AcNbr
 
         Next oJB
+        If APIBudgets.NextPageLink Is Nothing Then Exit Do
+        sPageQuery = APIBudgets.NextPageLink.Query
+        Loop
 
     End Sub
 
