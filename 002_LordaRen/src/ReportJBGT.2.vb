@@ -722,6 +722,7 @@ Partial Module ReportJBGT
                     sX = "No Category transactions found"
                     iMsgR = MsgBox(sX)
                     Okay = False
+                    ReadingDBase.Close()
                     Exit Sub
                 End Try
 
@@ -1240,7 +1241,7 @@ Partial Module ReportJBGT
             For JobSub = 1 To TotJobSub
                 If AryTBItemSelected(JobSub) Then
                     sCrtJobCode = UCase(JobCode(JobSub))
-                    sConsFlag = RptJobCons(JobSub)
+                    sConsFlag = ""
                     For AcSub = 1 To TotAcSub
                         If AcType(AcSub) = "H" Then
                             J = 0
@@ -1293,6 +1294,7 @@ Partial Module ReportJBGT
                 If sConsFlag <> "S" Then    'Skip Job Subtotal lines'
                     sXJob = UCase(RptJobCode(RptSub))
                     JobSub = RptJobSub(RptSub)
+                    JobHdrSub = JobSub
                     ' With job headers on, header jobs are skipped. A child's figures go to its
                     ' parent's one-line row, and rows of jobs with no parent are skipped.
                     If UseJobHeaders Then
