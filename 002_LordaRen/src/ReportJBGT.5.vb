@@ -20,6 +20,7 @@ Partial Module ReportJBGT
             XLWS.Cells(XLRow, BgtAnnCol).NumberFormat = "#,##0%;(#,##0%)"
             If sPcActYtd <> "" Then XLWS.Cells(XLRow, ActYtdCol).Value = sPcActYtd
             If sPcBgtYtd <> "" Then XLWS.Cells(XLRow, BgtYtdCol).Value = sPcBgtYtd
+            If sPcTotBgt <> "" Then XLWS.Cells(XLRow, BgtAnnCol).Value = sPcTotBgt
             If IncludeLastYTDANN Then
                 XLWS.Cells(XLRow, LyYtdCol).NumberFormat = "#,##0%;(#,##0%)"
                 XLWS.Cells(XLRow, LyAnnCol).NumberFormat = "#,##0%;(#,##0%)"
@@ -265,7 +266,7 @@ Partial Module ReportJBGT
 
         If IncludeLastYTDANN Then
             If sXThisDate >= sLyFromYMD And sXThisDate <= sLyToYMD Then LyYTDOkay = True
-            If sXThisDate >= sLyStartYMD And sXThisDate < sStartYMD Then LyAnnOkay = True
+            If sXThisDate >= Left(sLyStartYMD, 6) And sXThisDate < Left(sStartYMD, 6) Then LyAnnOkay = True
         ElseIf IncludeLastMTHYTD Then
             ' The last-year period matches only the month of sLyToYMD.
             If Left(sXThisDate, 6) = Left(sLyToYMD, 6) Then LyPdOkay = True
