@@ -179,7 +179,7 @@ Partial Module ReportJBGT
                 ' Whole-column formats only need setting while JobsFound is 0; later headings
                 ' leave them as they are.
                 If JobsFound = 0 Then XLWS.Columns(sActPdCol & ":" & sVarPdCol).NumberFormat = "#,##0;[Red](#,##0);0"
-                If IncludeVarPercent Then XLWS.Cells(XLRow, PcnPdCol + 4).Value = "  %  "
+                If IncludeVarPercent Then XLWS.Cells(XLRow, PcnPdCol).Value = "  %  "
                 If IncludeVarPercent Then XLWS.Columns(sPcnPdCol & ":" & sPcnPdCol).NumberFormat = "#,##0%;[Red](#,##0%);0%"
             End If
 
