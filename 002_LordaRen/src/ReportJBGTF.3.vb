@@ -37,7 +37,7 @@ Partial Module ReportJBGTF
 
         If AllCommonStuff.PrintToFile Then
             AllCommonStuff.MergeCols = "FH"
-            AllCommonStuff.XLWS.ResetAllPageBreaks()
+            If Not AllCommonStuff.SomethingPrinted Then AllCommonStuff.XLWS.ResetAllPageBreaks()
             If AllCommonStuff.PrintAcNbrs Then
                 AllCommonStuff.sX = "P"
             Else
@@ -135,7 +135,7 @@ Partial Module ReportJBGTF
                     .Range(.Cells(AllCommonStuff.XLRow, AcNameCol + 1), .Cells(AllCommonStuff.XLRow, AllCommonStuff.sLastCol)).Borders(Excel.XlBordersIndex.xlEdgeBottom).LineStyle = Excel.XlLineStyle.xlContinuous
                 End With
                 AllCommonStuff.XLRow = AllCommonStuff.XLRow + 1
-                AllCommonStuff.XLWS.ResetAllPageBreaks()
+                If Not AllCommonStuff.SomethingPrinted Then AllCommonStuff.XLWS.ResetAllPageBreaks()
                 AllCommonStuff.XLWS.VPageBreaks.Add(AllCommonStuff.XLWS.Cells(52, 15))
                 AllCommonStuff.XLWS.PageSetup.FitToPagesTall = False
                 AllCommonStuff.XLWS.PageSetup.FitToPagesWide = 1
