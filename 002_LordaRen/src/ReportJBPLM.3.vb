@@ -186,7 +186,9 @@ Partial Module ReportJBPLM
                                         sMthPC = ""
                                     End If
                                 End If
-                                XLWS.Range(XLWS.Cells(XLRow, PercentageCol(iNbr)), XLWS.Cells(XLRow, PercentageCol(iNbr))).Interior.Color = RGB(RGBC1, RGBC2, RGBC3)
+                                If NeedRGB Then
+                                    XLWS.Range(XLWS.Cells(XLRow, PercentageCol(iNbr)), XLWS.Cells(XLRow, PercentageCol(iNbr))).Interior.Color = RGB(RGBC1, RGBC2, RGBC3)
+                                End If
                                 XLWS.Cells(XLRow, PercentageCol(iNbr)).Value = sMthPC
                             End If
                         Else
@@ -410,7 +412,7 @@ Partial Module ReportJBPLM
                     End If
                 End If
 
-                If PrintOneLastYear Then
+                If PrintPLSLastYear Then
                     TotV = JobLastYearSalesPLS(LastJobSub)
                     If PLSGroupTotActLastYr <> 0 And TotV <> 0 Then
                         Pcnt = PLSGroupTotActLastYr / TotV * 100
