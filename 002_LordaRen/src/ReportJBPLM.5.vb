@@ -183,9 +183,9 @@ Partial Module ReportJBPLM
                     Pcnt = (LevelTotalLastYr(CrtLevel) / TotV) * 100
                     FmtStr = LTrim(Str(Pcnt))
                     PreparePercent(FmtStr)
-                    sYtdPC = Space(6) & FmtStr
+                    sLastYearPC = Space(6) & FmtStr
                 Else
-                    sYtdPC = ""
+                    sLastYearPC = ""
                 End If
             End If
             If IncludeCents Then
@@ -220,7 +220,7 @@ Partial Module ReportJBPLM
                 XLWS.Cells.Item(XLRow, ActYtdCol).Value = sActLastYear
                 If IncludePercentCols Then
                     XLWS.Columns(ActYtdPcntCol & ":" & ActYtdPcntCol).NumberFormat = "##0%;(##0%);0%"
-                    XLWS.Cells.Item(XLRow, ActYtdPcntCol).Value = sYtdPC
+                    XLWS.Cells.Item(XLRow, ActYtdPcntCol).Value = sLastYearPC
                 End If
             End If
 
