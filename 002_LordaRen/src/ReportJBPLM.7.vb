@@ -121,7 +121,11 @@ Partial Module ReportJBPLM
             ' Dates are turned from dd/mm/yyyy text into yyyymmdd keys, so plain string comparison
             ' orders them correctly. A date before this year counts only if it falls in the
             ' last-year window; otherwise it is dropped.
-            sX = Mid$(sXDate, 7) & Mid$(sXDate, 4, 2) & Left$(sXDate, 2)
+            If WinDateFormat = "DMY" Then
+                sX = Mid$(sXDate, 7) & Mid$(sXDate, 4, 2) & Left$(sXDate, 2)
+            Else
+                sX = Mid$(sXDate, 7) & Left$(sXDate, 2) & Mid$(sXDate, 4, 2)
+            End If
             If sX < sThisYearFrom Then
                 If sX >= sLastYearFrom And sX <= sLastYearTo Then
                     IsLastYear = True
@@ -143,7 +147,7 @@ Partial Module ReportJBPLM
                         AryLastYear(TranMonth, ArySub) -= DebitV
                     End If
                 End If
-                UpdateArray = False : sX = Mid$(sXDate, 7) & Mid$(sXDate, 4, 2) & Left$(sXDate, 2)
+                UpdateArray = False : If WinDateFormat = "DMY" Then sX = Mid$(sXDate, 7) & Mid$(sXDate, 4, 2) & Left$(sXDate, 2) Else sX = Mid$(sXDate, 7) & Left$(sXDate, 2) & Mid$(sXDate, 4, 2)
                 If RptNo = "JBPLM" Or RptNo = "CTPLM" Then UpdateArray = True
                 If RptNo = "JBPLS" Or RptNo = "CTPLS" Then
                     ' For these reports AryCrtPd takes only dates within sFromYMD..sToYMD.
@@ -284,6 +288,7 @@ Partial Module ReportJBPLM
             ' DoEvents keeps the progress form repainting during the long loop.
             Progress.PBar.Value = RecCount : Application.DoEvents()
         Next
+        If RecCount = 0 Then ReadingDBase.Close()
         If ProgressShowing Then Progress.Hide() : Progress.Close() : ProgressShowing = False
     End Sub
 
