@@ -554,6 +554,8 @@ Partial Module ReportJBPLM
                 sX = "No Category transactions found"
                 iMsgR = MsgBox(sX)
                 Okay = False
+                ReadingDBase.Close()
+                MainWrapup()
                 Exit Sub
             End Try
 
@@ -602,7 +604,7 @@ Partial Module ReportJBPLM
                 ' the last-year start instead.
                 sX = sYY & sMM
                 Okay = False
-                If Not PrintPLSLastYear Then
+                If Not (PrintPLSLastYear Or PrintTwelveLastYear Or PrintOneLastYear) Then
                     sX1 = CStr(Left(sThisYearFrom, 6))
                     sX2 = CStr(Left(sThisYearTo, 6))
                     If sX >= sX1 And sX <= sX2 Then Okay = True
