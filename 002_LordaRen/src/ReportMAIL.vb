@@ -441,108 +441,108 @@ Module ReportMAIL
                 AllCommonStuff.XLRow += 1
             End If
             If AllCommonStuff.OutputFileType = "TAB" Or AllCommonStuff.OutputFileType = "COMMA" Then
-                ' Card ID needs no delimiter test because it is always first when ticked. Values
-                ' go in as they stand, with no quoting or escaping. An empty value still sets
+                ' Card ID needs no delimiter test because it is always first when ticked. In comma
+                ' output a value holding a comma, quote or line break is wrapped in quotes. An empty value still sets
                 ' SomethingPrinted, so the columns stay aligned: card "C1", blank salutation and
                 ' first name "Ann" give "C1,,Ann".
                 If TxtFieldChosen(1) = "Y" Then
-                    AllCommonStuff.sTxt += AllCommonStuff.sCrtCardID
+                    AllCommonStuff.sTxt += CsvValue(AllCommonStuff.sCrtCardID)
                     AllCommonStuff.SomethingPrinted = True
                 End If
                 If TxtFieldChosen(2) = "Y" Then
                     If Not AllCommonStuff.SomethingPrinted = False Then AllCommonStuff.sTxt += AllCommonStuff.sDelimiter
-                    AllCommonStuff.sTxt += sCrtSalutation
+                    AllCommonStuff.sTxt += CsvValue(sCrtSalutation)
                     AllCommonStuff.SomethingPrinted = True
                 End If
                 If TxtFieldChosen(3) = "Y" Then
                     If Not AllCommonStuff.SomethingPrinted = False Then AllCommonStuff.sTxt += AllCommonStuff.sDelimiter
-                    AllCommonStuff.sTxt += AllCommonStuff.sCrtFirstName
+                    AllCommonStuff.sTxt += CsvValue(AllCommonStuff.sCrtFirstName)
                     AllCommonStuff.SomethingPrinted = True
                 End If
                 If TxtFieldChosen(4) = "Y" Then
                     If Not AllCommonStuff.SomethingPrinted = False Then AllCommonStuff.sTxt += AllCommonStuff.sDelimiter
-                    AllCommonStuff.sTxt += AllCommonStuff.sCrtLastName
+                    AllCommonStuff.sTxt += CsvValue(AllCommonStuff.sCrtLastName)
                     AllCommonStuff.SomethingPrinted = True
                 End If
                 If TxtFieldChosen(5) = "Y" Then
                     If Not AllCommonStuff.SomethingPrinted = False Then AllCommonStuff.sTxt += AllCommonStuff.sDelimiter
-                    AllCommonStuff.sTxt += AllCommonStuff.sCrtAddr1
+                    AllCommonStuff.sTxt += CsvValue(AllCommonStuff.sCrtAddr1)
                     AllCommonStuff.SomethingPrinted = True
                 End If
                 If TxtFieldChosen(6) = "Y" Then
                     If Not AllCommonStuff.SomethingPrinted = False Then AllCommonStuff.sTxt += AllCommonStuff.sDelimiter
 
-                    AllCommonStuff.sTxt += AllCommonStuff.sCrtAddr2
+                    AllCommonStuff.sTxt += CsvValue(AllCommonStuff.sCrtAddr2)
                     AllCommonStuff.SomethingPrinted = True
                 End If
                 If TxtFieldChosen(7) = "Y" Then
                     If Not AllCommonStuff.SomethingPrinted = False Then AllCommonStuff.sTxt += AllCommonStuff.sDelimiter
-                    AllCommonStuff.sTxt += AllCommonStuff.sCrtAddr3
+                    AllCommonStuff.sTxt += CsvValue(AllCommonStuff.sCrtAddr3)
                     AllCommonStuff.SomethingPrinted = True
                 End If
                 If TxtFieldChosen(8) = "Y" Then
                     If Not AllCommonStuff.SomethingPrinted = False Then AllCommonStuff.sTxt += AllCommonStuff.sDelimiter
-                    AllCommonStuff.sTxt += AllCommonStuff.sCrtAddr4
+                    AllCommonStuff.sTxt += CsvValue(AllCommonStuff.sCrtAddr4)
                     AllCommonStuff.SomethingPrinted = True
                 End If
                 If TxtFieldChosen(9) = "Y" Then
                     If Not AllCommonStuff.SomethingPrinted = False Then AllCommonStuff.sTxt += AllCommonStuff.sDelimiter
-                    AllCommonStuff.sTxt += AllCommonStuff.sCrtCity
+                    AllCommonStuff.sTxt += CsvValue(AllCommonStuff.sCrtCity)
                     AllCommonStuff.SomethingPrinted = True
                 End If
                 If TxtFieldChosen(10) = "Y" Then
                     If Not AllCommonStuff.SomethingPrinted = False Then AllCommonStuff.sTxt += AllCommonStuff.sDelimiter
-                    AllCommonStuff.sTxt += AllCommonStuff.sCrtState
+                    AllCommonStuff.sTxt += CsvValue(AllCommonStuff.sCrtState)
                     AllCommonStuff.SomethingPrinted = True
                 End If
                 If TxtFieldChosen(11) = "Y" Then
                     If Not AllCommonStuff.SomethingPrinted = False Then AllCommonStuff.sTxt += AllCommonStuff.sDelimiter
-                    AllCommonStuff.sTxt += AllCommonStuff.sCrtPostCode
+                    AllCommonStuff.sTxt += CsvValue(AllCommonStuff.sCrtPostCode)
                     AllCommonStuff.SomethingPrinted = True
                 End If
                 If TxtFieldChosen(12) = "Y" Then
                     If Not AllCommonStuff.SomethingPrinted = False Then AllCommonStuff.sTxt += AllCommonStuff.sDelimiter
-                    AllCommonStuff.sTxt += AllCommonStuff.sCrtPhone1
+                    AllCommonStuff.sTxt += CsvValue(AllCommonStuff.sCrtPhone1)
                     AllCommonStuff.SomethingPrinted = True
                 End If
                 If TxtFieldChosen(13) = "Y" Then
                     If Not AllCommonStuff.SomethingPrinted = False Then AllCommonStuff.sTxt += AllCommonStuff.sDelimiter
-                    AllCommonStuff.sTxt += sCrtEmail
+                    AllCommonStuff.sTxt += CsvValue(sCrtEmail)
                     AllCommonStuff.SomethingPrinted = True
                 End If
                 If TxtFieldChosen(14) = "Y" Then
                     If Not AllCommonStuff.SomethingPrinted = False Then AllCommonStuff.sTxt += AllCommonStuff.sDelimiter
-                    AllCommonStuff.sTxt += AllCommonStuff.sCrtContact
+                    AllCommonStuff.sTxt += CsvValue(AllCommonStuff.sCrtContact)
                     AllCommonStuff.SomethingPrinted = True
                 End If
                 If TxtFieldChosen(15) = "Y" Then
                     If Not AllCommonStuff.SomethingPrinted = False Then AllCommonStuff.sTxt += AllCommonStuff.sDelimiter
-                    AllCommonStuff.sTxt += AllCommonStuff.sCrtList1
+                    AllCommonStuff.sTxt += CsvValue(AllCommonStuff.sCrtList1)
                     AllCommonStuff.SomethingPrinted = True
                 End If
                 If TxtFieldChosen(16) = "Y" Then
                     If Not AllCommonStuff.SomethingPrinted = False Then AllCommonStuff.sTxt += AllCommonStuff.sDelimiter
-                    AllCommonStuff.sTxt += AllCommonStuff.sCrtList2
+                    AllCommonStuff.sTxt += CsvValue(AllCommonStuff.sCrtList2)
                     AllCommonStuff.SomethingPrinted = True
                 End If
                 If TxtFieldChosen(17) = "Y" Then
                     If Not AllCommonStuff.SomethingPrinted = False Then AllCommonStuff.sTxt += AllCommonStuff.sDelimiter
-                    AllCommonStuff.sTxt += AllCommonStuff.sCrtList3
+                    AllCommonStuff.sTxt += CsvValue(AllCommonStuff.sCrtList3)
                     AllCommonStuff.SomethingPrinted = True
                 End If
                 If TxtFieldChosen(18) = "Y" Then
                     If Not AllCommonStuff.SomethingPrinted = False Then AllCommonStuff.sTxt += AllCommonStuff.sDelimiter
-                    AllCommonStuff.sTxt += AllCommonStuff.sCrtField1
+                    AllCommonStuff.sTxt += CsvValue(AllCommonStuff.sCrtField1)
                     AllCommonStuff.SomethingPrinted = True
                 End If
                 If TxtFieldChosen(19) = "Y" Then
                     If Not AllCommonStuff.SomethingPrinted = False Then AllCommonStuff.sTxt += AllCommonStuff.sDelimiter
-                    AllCommonStuff.sTxt += AllCommonStuff.sCrtField2
+                    AllCommonStuff.sTxt += CsvValue(AllCommonStuff.sCrtField2)
                     AllCommonStuff.SomethingPrinted = True
                 End If
                 If TxtFieldChosen(20) = "Y" Then
                     If Not AllCommonStuff.SomethingPrinted = False Then AllCommonStuff.sTxt += AllCommonStuff.sDelimiter
-                    AllCommonStuff.sTxt += AllCommonStuff.sCrtField3
+                    AllCommonStuff.sTxt += CsvValue(AllCommonStuff.sCrtField3)
                     AllCommonStuff.SomethingPrinted = True
                 End If
                 ' One line is written per ticked customer, even when every chosen value is empty.
@@ -574,5 +574,12 @@ Module ReportMAIL
         AllCommonStuff.MainWrapup()
 
     End Sub
+
+    Private Function CsvValue(ByVal sValue As String) As String
+        If AllCommonStuff.CSVFile AndAlso (InStr(sValue, ",") > 0 OrElse InStr(sValue, """") > 0 OrElse InStr(sValue, vbCr) > 0 OrElse InStr(sValue, vbLf) > 0) Then
+            Return """" & Replace(sValue, """", """""") & """"
+        End If
+        Return sValue
+    End Function
 
 End Module
