@@ -152,15 +152,17 @@ Module ReportPLBFC
                     If APIFile.UIAccessFlags = 2 Then sFileType = "ESS" : Okay = False
                     If Okay Then
                         FilesFound += 1
-                        If FilesFound <= 50 Then
-                            AryAPIFileID(FilesFound) = sX
-                            AryAPIFile(FilesFound) = APIFile
-                            AryAPIFileName(FilesFound) = sX3
-                            AryAPIFileVersion(FilesFound) = sX2
+                        If FilesFound > UBound(AryAPIFileID) Then
+                            ReDim Preserve AryAPIFileID(FilesFound), AryAPIFile(FilesFound), AryAPIFileName(FilesFound), AryAPIFileVersion(FilesFound), AryAPIFileInValid(FilesFound)
                         End If
+                        AryAPIFileID(FilesFound) = sX
+                        AryAPIFile(FilesFound) = APIFile
+                        AryAPIFileName(FilesFound) = sX3
+                        AryAPIFileVersion(FilesFound) = sX2
                     End If
                 Next apcount
-            Catch
+            Catch ex As Exception
+                N = MsgBox("Unable to read the company file list: " & ex.Message)
             End Try
             If FilesFound = 0 Then
                 N = MsgBox("No files found to consolidate")
@@ -788,7 +790,7 @@ L2:
             ' Page-break headroom rules: a level-1 heading needs 15 free lines, other headings
             ' need 10, and grand total lines need 6.
             If sCrtAcType = "H" And CrtAcLevel = 1 Then If TotLines >= RptLines - 15 Then NewPage = -1 : NeedHdg = 0
-            If sCrtAcType = "H" And Not TotalLine Then If TotLines >= RptLines - 10 Then NewPage = -1 : NeedHdg = 0
+            If sCrtAcType = "H" And TotalLine = 0 Then If TotLines >= RptLines - 10 Then NewPage = -1 : NeedHdg = 0
             If TotalLine = 10 Then If TotLines >= RptLines - 6 Then NewPage = -1 : NeedHdg = 0
             If TotLines >= RptLines Then NewPage = -1 : NeedHdg = 0
         End If
@@ -1181,7 +1183,7 @@ L2:
             FmtStr = LTrim(Str(LyVarV)) : FmtDecimals = -1 : If sTotalType = "P" Then FmtDlsn = -1 Else FmtDlsn = 0
             Call PrepareFigs(FmtStr, FmtDecimals, FmtLen, NbrWdth, FmtDlsn, "", FmtBrktFound)
             sLyVar = FmtStr
-            If LyAnnV = 0 And SpacesforZeroValues Then sLyVar = ""
+            If LyVarV = 0 And SpacesforZeroValues Then sLyVar = ""
         End If
         If BudgetAnnual > 0 Then '  to cater for multi period 2002-09-16
             FmtStr = LTrim(Str(FCastV)) : FmtDecimals = -1 : If sTotalType = "P" Then FmtDlsn = -1 Else FmtDlsn = 0
