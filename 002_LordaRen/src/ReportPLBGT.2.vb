@@ -247,8 +247,10 @@ Partial Module ReportPLBGT
                         End If
                     End If
                 Next
-            Catch
+            Catch ex As Exception
+                N = MsgBox("Unable to read the company file list: " & ex.Message)
             End Try
+            If FilesFound > 50 Then FilesFound = 50
 
             If FilesFound = 0 Then
                 N = MsgBox("No files found to consolidate")
@@ -378,6 +380,7 @@ Partial Module ReportPLBGT
 
 
         'start of Get Actuals
+        sPeriodFromYMD = ""
         For FileNbr = 1 To FilesFound
             Okay = False
             If ConsolidateFiles = False Then
@@ -396,7 +399,7 @@ Partial Module ReportPLBGT
                 ' date is rewritten as YYYY-MM-DD for the query.
                 If ShowSelectedYTD Then
                     sODBCFromDate = Left(sStartYMD, 4) & "-" & Mid(sStartYMD, 5, 2) & "-" & Mid(sStartYMD, 7, 2)
-                    sPeriodFromYMD = sFromYMD
+                    If sPeriodFromYMD = "" Then sPeriodFromYMD = sFromYMD
                     sPeriodToYMD = sToYMD
                     'Report from start of Financial Year to end of full period
                     sFromYMD = sStartYMD
@@ -499,8 +502,8 @@ Partial Module ReportPLBGT
                         ' With option 4, RptBgtTot is cleared so that last year's actuals fill the
                         ' annual column.
                         If BudgetAnnual = 4 Then
+                            If BgtTotisLYAct = 0 Then ReDim RptBgtTot(MaxRptSub)
                             BgtTotisLYAct = -1
-                            ReDim RptBgtTot(MaxRptSub)
                         End If
 
                         GetLastYearFromMYOB(AcCode, TotAcSub, RptLastMth, RptLastYtd, RptLastAnn, RptBgtTot, AryAcSub, TotRptSub, MaxAcSub, BgtTotisLYAct, FullYear, sODBCFromDate, sODBCToDate, sFromYMD, sToYMD, sStartYMD, sEndYMD, sPeriodLYFromYMD, sPeriodLYToYMD)
@@ -1153,7 +1156,7 @@ SkipAccount:
                                     DoNewPage()
                                 End If
                                 XLRow += 1
-                                XLWS.Cells(XLRow, "A").Value = sCrtAcName      '"Grand Totals"
+                                If PrintToFile Then XLWS.Cells(XLRow, "A").Value = sCrtAcName      '"Grand Totals"
                                 XLRow += 1
                                 ' Counts the heading and its two spacing rows against the page
                                 ' length.
