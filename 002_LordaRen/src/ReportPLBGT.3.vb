@@ -149,7 +149,7 @@ Partial Module ReportPLBGT
                NeedHdg = 0
             End If
          End If
-         If sCrtAcType = "H" And Not TotalLine Then
+         If sCrtAcType = "H" And TotalLine = 0 Then
             If TotLines >= RptLines - 10 Then
                NewPage = True
                NeedHdg = 0
