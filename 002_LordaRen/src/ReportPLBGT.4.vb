@@ -75,7 +75,6 @@ Partial Module ReportPLBGT
                 TempTot = TempTot + ActYtdV
                 TempTot = TempTot + BgtYtdV
                 TempTot = TempTot + BgtTotV
-                TempTot = TempTot + LyYtdV
                 If ShowVarLastYear Or ShowLastYearCol Then
                     TempTot = TempTot + DiffPdV
                     TempTot = TempTot + DiffYtdV
