@@ -7,22 +7,22 @@ Partial Module ReportPLBGT
     Private Sub ProcessAccount()
 
         TempTot = 0
-        If ShowLastYearMth <> 0 Then TempTot = TempTot + RptLastMth(NextAc)
-        TempTot = TempTot + RptActPd(NextAc)
-        TempTot = TempTot + RptActYtd(NextAc)
-        TempTot = TempTot + RptBgtTot(NextAc)
+        If ShowLastYearMth <> 0 Then TempTot = TempTot + Math.Abs(RptLastMth(NextAc))
+        TempTot = TempTot + Math.Abs(RptActPd(NextAc))
+        TempTot = TempTot + Math.Abs(RptActYtd(NextAc))
+        TempTot = TempTot + Math.Abs(RptBgtTot(NextAc))
         If ShowLastYearAsBGT <> 0 Then
-            TempTot = TempTot + RptLastMth(NextAc)
-            TempTot = TempTot + RptLastYtd(NextAc)
+            TempTot = TempTot + Math.Abs(RptLastMth(NextAc))
+            TempTot = TempTot + Math.Abs(RptLastYtd(NextAc))
         End If
         If ShowVarLastYear Or ShowLastYearCol Then
-            TempTot = TempTot + RptDiffPd(NextAc)
-            TempTot = TempTot + RptDiffYtd(NextAc)
+            TempTot = TempTot + Math.Abs(RptDiffPd(NextAc))
+            TempTot = TempTot + Math.Abs(RptDiffYtd(NextAc))
         End If
-        If BudgetAnnual > 0 Then TempTot = TempTot + RptBgtTot(NextAc)
+        If BudgetAnnual > 0 Then TempTot = TempTot + Math.Abs(RptBgtTot(NextAc))
         If ShowLastYearYTD Or ShowLastYearBoth Or (BudgetAnnual = 4) Then
-            TempTot = TempTot + RptLastYtd(NextAc)
-            TempTot = TempTot + RptLastAnn(NextAc)
+            TempTot = TempTot + Math.Abs(RptLastYtd(NextAc))
+            TempTot = TempTot + Math.Abs(RptLastAnn(NextAc))
         End If
         If TempTot <> 0 Then
             PrintAccount = -1
