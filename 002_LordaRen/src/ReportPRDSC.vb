@@ -233,13 +233,23 @@ PRDSC_FormatOK:
         End If
 
         If crtformat = 2 Then
+            DateCol = "A"
 
+            NextCol = 2
             If ExcludeJobCode = False Then    '14.03.1
                 JobCol = Mid(sX, NextCol, 1)
                 NextCol = NextCol + 1
             End If
 
             QtyCol = Mid(sX, NextCol, 1)
+            NextCol = NextCol + 1
+
+            If ExcludeItemCode = False Then  '14.03.1
+                ItemCodeCol = Mid(sX, NextCol, 1)
+                NextCol = NextCol + 1
+            End If
+
+            ItemNameCol = Mid(sX, NextCol, 1)
             NextCol = NextCol + 1
 
             If NeedCustColumn = True Then
@@ -416,7 +426,7 @@ PRDSC_DoTheZerosAgain:
             SortArray(SortSub) = Space(86)
 
             If SortbyDate = True Then
-                Mid(SortArray(SortSub), 1, 6) = sXPD
+                Mid(SortArray(SortSub), 1, 6) = sXDate
                 Mid(SortArray(SortSub), 7, 25) = Left(sXCust, 25)
                 Mid(SortArray(SortSub), 32, 25) = Left(sCrtItemCode, 25)
                 Mid(SortArray(SortSub), 57, 25) = Left(sXJob, 25)
@@ -454,7 +464,7 @@ PRDSC_DoTheZerosAgain:
                 Mid(SortArray(SortSub), 1, 6) = sXPD
                 Mid(SortArray(SortSub), 7, 25) = Left(sXCust, 25)
                 Mid(SortArray(SortSub), 32, 25) = Left(sCrtItemCode, 25)
-                Mid(SortArray(SortSub), 57, 6) = Left(sXJob, 25)
+                Mid(SortArray(SortSub), 57, 25) = Left(sXJob, 25)
 
             End If
 
