@@ -170,8 +170,7 @@ Module ReportSALEBKO
                 ' A blank promised date takes the order date, but only for the sort key. It is
                 ' reread unchanged on output, so the sheet shows it blank and promised-date
                 ' grouping compares the blank value.
-                If AllCommonStuff.sCrtPrmDate = "" Then AllCommonStuff.sCrtPrmDate = AllCommonStuff.sCrtDate
-                AllCommonStuff.FlipDateNZ(AllCommonStuff.sCrtPrmDate)
+                If AllCommonStuff.sCrtPrmDate = "" Then AllCommonStuff.sCrtPrmDate = AllCommonStuff.sCrtDate Else AllCommonStuff.FlipDateNZ(AllCommonStuff.sCrtPrmDate)
                 AllCommonStuff.sCrtRef = DataTransfer.InvceInvNo(AllCommonStuff.InvceSub)
                 AllCommonStuff.ItemSub = DataTransfer.InvceItemSub(AllCommonStuff.InvceSub)
                 AllCommonStuff.sCrtItemCode = DataTransfer.InvItemCode(AllCommonStuff.ItemSub)
@@ -537,7 +536,7 @@ Module ReportSALEBKO
                     If AllCommonStuff.SortbyCustomer = False Then AllCommonStuff.XLWS.Cells(AllCommonStuff.XLRow, AllCommonStuff.CustNameCol).Value = AllCommonStuff.sCrtCustName
                     If AllCommonStuff.SortbyDate = False Then AllCommonStuff.XLWS.Cells(AllCommonStuff.XLRow, AllCommonStuff.DateCol).Value = AllCommonStuff.sCrtInvDate
                     AllCommonStuff.XLWS.Cells(AllCommonStuff.XLRow, AllCommonStuff.RefCol).Value = AllCommonStuff.sCrtOrderNo
-                    If AllCommonStuff.SortbyPrmDate = False Then AllCommonStuff.XLWS.Cells(AllCommonStuff.XLRow, AllCommonStuff.PrmDateCol).Value = AllCommonStuff.sCrtPrmDate
+                    If AllCommonStuff.SortbyPrmDate = False Then AllCommonStuff.XLWS.Cells(AllCommonStuff.XLRow, AllCommonStuff.PrmDateCol).Value = "'" & AllCommonStuff.sCrtPrmDate
 
                     If AllCommonStuff.SortbyItemCode = False Then
                         AllCommonStuff.XLWS.Cells(AllCommonStuff.XLRow, AllCommonStuff.ItemCodeCol).Value = "'" & AllCommonStuff.sCrtItemCode
