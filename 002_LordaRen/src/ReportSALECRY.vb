@@ -133,6 +133,7 @@ Module ReportSALECRY
         GrandTotForeign = 0
         GrandTotForeignLocal = 0
         GrandTotLocal = 0
+        GrandTotNow = 0
         GrandTotDiff = 0
         GrandTotRate = 0
         GrandTotalSales = 0
@@ -498,7 +499,7 @@ Module ReportSALECRY
                     ' Sort key layout: currency code in 1-5, customer name in 6-35, date from 36,
                     ' and row index in the last five characters. Sorting groups rows by currency
                     ' and then by customer, and the break tests further down depend on that order.
-                    SortLen = 45
+                    SortLen = 46
                     SortArray(SortSub) = Space(SortLen)
                     Mid(SortArray(SortSub), 1, 5) = sXCurrCode
                     Mid(SortArray(SortSub), 6, 30) = sXCustName
@@ -737,6 +738,7 @@ Module ReportSALECRY
             CurrTotRate = CurrTotRate + TotQtySold
 
             GrandTotForeign = GrandTotForeign + TotForeign
+            GrandTotNow = GrandTotNow + TotNow
 
             GrandTotDiff = GrandTotDiff + TotDiff
             GrandTotRate = GrandTotRate + TotRate
@@ -775,6 +777,7 @@ Module ReportSALECRY
 
                     TotForeign = GrandTotForeign
                     TotLocal = GrandTotForeignLocal
+                    TotNow = GrandTotNow
                     TotDiff = GrandTotDiff
                     TotRate = GrandTotRate
                     sCrtCurr = ""
