@@ -310,6 +310,7 @@ Module ReportSALECUSTDTL
         Next SortSub
 
         If SomethingPrinted Then
+            If IncludeSubTotals And TotItemlines > 1 Then Call PrintCustTotals()
             Call PrintSummary()
         Else
             sTxt = "No Sales found in the date range for the Report " : iMsgR = MsgBox(sTxt, vbOKOnly, "No data for report")
@@ -320,11 +321,11 @@ Module ReportSALECUSTDTL
         ' XLRow has already moved past the last detail line, so XLRow - 1 puts the rule under that
         ' line.
         XLWS.Range(XLWS.Cells(XLRow - 1, AmountCol), XLWS.Cells(XLRow - 1, sRightCol)).Borders(Excel.XlBordersIndex.xlEdgeBottom).LineStyle = Excel.XlLineStyle.xlContinuous
-        Call Roundup(TotSales, 2)
+        Call Roundup(TotCustSales, 2)
         FmtStr = TotCustSales : FmtDecimals = 2 : FmtLen = NbrWdth + 2 : Call PrepareFigs(FmtStr, FmtDecimals, FmtLen, NbrWdth, -1, "", FmtBrktFound) : sCrtSales = FmtStr
-        Call Roundup(TotCost, 2)
+        Call Roundup(TotCustCost, 2)
         FmtStr = TotCustCost : FmtDecimals = 2 : FmtLen = NbrWdth + 2 : Call PrepareFigs(FmtStr, FmtDecimals, FmtLen, NbrWdth, -1, "", FmtBrktFound) : sCrtCost = FmtStr
-        Call Roundup(TotProfit, 2)
+        Call Roundup(TotCustProfit, 2)
         FmtStr = TotCustProfit : FmtDecimals = 2 : FmtLen = NbrWdth + 2 : Call PrepareFigs(FmtStr, FmtDecimals, FmtLen, NbrWdth, -1, "", FmtBrktFound) : sCrtMargin = FmtStr
         XLWS.Range(XLWS.Cells(XLRow, AmountCol), XLWS.Cells(XLRow, GMCol)).NumberFormat = "$##,###,###.00"
         XLWS.Cells(XLRow, AmountCol).Value = sCrtSales : XLWS.Cells(XLRow, COSCol).Value = sCrtCost : XLWS.Cells(XLRow, GMCol).Value = sCrtMargin
