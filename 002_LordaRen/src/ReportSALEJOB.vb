@@ -659,7 +659,7 @@ Module ReportSALEJOB
         PrepareFigs(FmtStr, FmtDecimals, FmtLen, NbrWdth, FmtDlsn, "", FmtBrktFound)
         sX2 = FmtStr
 
-        If sTotalType = "CT" Then XLWS.Cells(XLRow, "B").Value = "Totals (Incl)"
+        If sTotalType = "CT" Then XLWS.Cells(XLRow, If(ReportFormat = "D", DateCol, CustNameCol)).Value = "Totals (Incl)"
         If sTotalType = "JT" Then XLWS.Cells(XLRow, "A").Value = "   " & JobDefinition & " Totals (Incl)"
         If sTotalType = "GT" Then XLWS.Cells(XLRow, "A").Value = "Grand totals (Incl)"
         XLWS.Cells(XLRow, AmountCol).Value = sX1
