@@ -225,10 +225,10 @@ Module ReportSALELCN
             End If
             If ReportFormat = "S" Then
                 If SortByLocation = True Then
-                    ReDim SortArray(TotItemSub * TotLocnSub) : SortLen = 46
+                    ReDim SortArray(TotInvceSub) : SortLen = 46
                 End If
                 If SortByCurrency = True Then
-                    ReDim SortArray(TotItemSub * TotCurrencySub) : SortLen = 51
+                    ReDim SortArray(TotInvceSub) : SortLen = 51
                 End If
                 SortSub = 0 : SortbyItemCode = True : SortbyName = False : SortbySales = False : SortByMargin = False
                 For ArySub = 1 To TotInvceSub
@@ -265,6 +265,7 @@ Module ReportSALELCN
                         ElseIf sCrtForeignCode = SelectedCurrCode Then
                             Okay = True
                         End If
+                        If Okay = False And Not ConvertToLocal Then GoTo InvSumNxtLine
                         If InvceForeignCode(ArySub) = "" Then
                             ' Local lines get a marker that fills the five-character currency
                             ' field exactly.
@@ -328,6 +329,7 @@ InvSumNxtLine:
                         End If
                     End If
                     If SortByCurrency = True Then
+                        Okay = True
                         If ConvertToLocal = False Then
 
                             sCrtForeignCode = InvceForeignCode(ArySub)
@@ -503,17 +505,17 @@ InvDetNxtLine:
                     'Two methods in choden.one because Excl Amt does have FX but for Pay Book in local
                     'curr we have amount but no code!! - so assume that the Excl amout there is
                     'is the local amount.
-                    If (sCrtForeignCode = "") Or ConvertToLocal Or
+                    If (InvceForeignCode(ArySub) = "") Or ConvertToLocal Or
                         AryLocnMixedCurrency(LocnSub) Then
                         ' Local amounts are used when converting to local or when this location
                         ' mixes currencies, so its totals stay in one currency.
                         TrnExclAmt = InvceExclSales(ArySub) : Roundup(TrnExclAmt, 2)
                         TrnCOS = InvceCOS(ArySub) : TrnMargin = (TrnExclAmt - TrnCOS)
                     End If
-                    If (sCrtForeignCode <> "") And Not ConvertToLocal And
+                    If (InvceForeignCode(ArySub) <> "") And Not ConvertToLocal And
                         Not AryLocnMixedCurrency(LocnSub) Then
                         TrnExclAmt = InvceForeignExclAmt(ArySub) : Roundup(TrnExclAmt, 2)
-                        TrnCOS = InvceCOS(ArySub) : TrnMargin = (TrnExclAmt - TrnCOS)
+                        TrnCOS = InvceForeignCOS(ArySub) : TrnMargin = (TrnExclAmt - TrnCOS)
                     End If
 
                     If ReportFormat = "S" Then
@@ -541,7 +543,7 @@ InvDetNxtLine:
                         If NoTotals Then XLWS.Cells(XLRow, DescrCol).Value = sCrtItemName
                         XLWS.Cells(XLRow, QtyCol).Value = CStr(QtyV)
                         XLWS.Cells(XLRow, PriceCol).Value = CStr(XPrice) : XLWS.Cells(XLRow, SalesCol).Value = CStr(TrnExclAmt)
-                        XLWS.Cells(XLRow, CostCol).Value = CStr(InvceCOS(ArySub)) : TotV = (TrnExclAmt - InvceCOS(ArySub)) : Roundup(TotV, 2)
+                        XLWS.Cells(XLRow, CostCol).Value = CStr(TrnCOS) : TotV = (TrnExclAmt - TrnCOS) : Roundup(TotV, 2)
                         XLWS.Cells(XLRow, MarginCol).Value = CStr(TotV) : XLRow += 1 : ItemTotLines += 1
                     End If
                     ' Group prices are the plain average of line prices that have a positive
