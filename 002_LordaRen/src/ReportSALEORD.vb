@@ -350,6 +350,7 @@ Module ReportSALEORD
                 ' BinarySearch needs InvItemUID in UID order, as loaded by ReadItemsByID. A result
                 ' below 1 is treated as not found.
                 ItemSub = BinarySearch(InvItemUID, XItemUID, TotItemSub)
+                If ItemSub < 1 Then Continue For
                 If SelectedList = 1 Then
                     XListID = InvItemList1ID(ItemSub)
                 End If
@@ -546,6 +547,7 @@ Module ReportSALEORD
                 sX = DT_CustName(CustSub)
                 ' Names stored in the progress file may have ", " replaced by " ", for example "A,
                 ' B" as "A B". Both forms are compared below.
+                sNameNoComma = sX
                 N = InStr(sX, ",")
                 If N > 0 Then
                     sNameNoComma = RTrim(sX.Replace(", ", " "))
@@ -602,7 +604,7 @@ NextInvce:
 
             ' Lists without an Excel file are treated as Invce data
 
-            If UpdateFromExcel Then
+            If UpdateFromExcel And ArrayType = "Invce" Then
                 If sListText <> "" Then
                     For I = 1 To TotListItemSub
                         If ListItemText(I) = sListText Then
@@ -640,8 +642,9 @@ NextInvce:
                 sCrtPrmDate = InvcePrmDate(InvceSub)
                 If sCrtPrmDate = "" Then
                     sCrtPrmDate = sCrtDate
+                Else
+                    FlipDateNZ(sCrtPrmDate)
                 End If
-                FlipDateNZ(sCrtPrmDate)
                 sCrtCustPO = InvceCustPO(InvceSub)
                 ' Zero-balance lines are left out unless closed invoices are asked for. The print
                 ' loop checks this again.
@@ -814,7 +817,7 @@ NextInvce:
                 ' comparing list text instead.
                 If ReportbyCustomer Then
                     ' CHECK IF List Selected.  If so does it BELONG to OutputList Key
-                    If SelectedCustListID > 0 And sCrtCustListText <> SelectedListText Then
+                    If SelectedCustListID > 0 And sCrtCustListText <> SelectedCustListText Then
                         Continue For
                     End If
                 End If
@@ -1216,7 +1219,7 @@ NextInvce:
                     XLWS.Cells(XLRow, "A").Font.Bold = False
                     TotLines = TotLines + 1
 
-                    sListText = sCrtItemListText
+                    sListText = sCrtCustListText
 
                     HdrQtyTotal = 0.0
                     sCrtSide = "L"
@@ -1521,13 +1524,13 @@ NextSort:
         XLWS.Range(XLWS.Cells(XLRow, CustomerCol), XLWS.Cells(XLRow, CustomerCol)).HorizontalAlignment = Constants.xlLeft
 
         XLWS.Cells(XLRow, CustomerCol).Value = sCrtNote
-        XLWS.Cells(XLRow, CustomerCol).Font.Color = Drawing.Color.Blue
+        XLWS.Cells(XLRow, CustomerCol).Font.Color = ColorTranslator.ToOle(Drawing.Color.Blue)
         XLWS.Cells(XLRow, CustomerCol).Font.Bold = True
         XLRow = XLRow + 1
 
         ' The next row is set unmerged and back to plain black text, so the data row written there
         ' does not take on the note's format.
-        XLWS.Cells(XLRow, CustomerCol).Font.Color = Drawing.Color.Black
+        XLWS.Cells(XLRow, CustomerCol).Font.Color = ColorTranslator.ToOle(Drawing.Color.Black)
         XLWS.Range(XLWS.Cells(XLRow, sX1), XLWS.Cells(XLRow, sX2)).MergeCells = False
         XLWS.Cells(XLRow, CustomerCol).Font.Bold = False
     End Sub
@@ -1837,6 +1840,7 @@ NextSort:
         Try
             ' A separate Excel instance is started just for reading. If opening fails, the routine
             ' returns with no rows from this file.
+            XLAPP = Nothing
             XLAPP = New Excel.Application
             XLWB = XLAPP.Workbooks.Open(PROGRESSPath & "\" & PROGRESSFile)
         Catch ex As Exception
@@ -1844,6 +1848,12 @@ NextSort:
             sX = sX & SelreliaExceptionInterpreter.InterpretMYOBException(ex)
             MessageBox.Show(sX, "An Error has occured ")
             Okay = False
+            If XLAPP IsNot Nothing Then
+                XLAPP.Quit()
+                If System.Runtime.InteropServices.Marshal.IsComObject(XLAPP) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(XLAPP)
+                XLAPP = Nothing
+            End If
+            ExitOkay = False
             ReadingDBase.Close()
             Exit Sub
 
@@ -1961,7 +1971,11 @@ NextSort:
                             OldExcelOrderNo(TotOldExcelSub) = ExcelField(OrderNbrCol)
                             OldExcelCustomer(TotOldExcelSub) = ExcelField(CustomerCol)
                             OldExcelItem(TotOldExcelSub) = ExcelField(ItemCol)
-                            OldExcelQty(TotOldExcelSub) = ExcelField(QtyCol)
+                            Try
+                                OldExcelQty(TotOldExcelSub) = ExcelField(QtyCol)
+                            Catch ex As Exception
+                                OldExcelQty(TotOldExcelSub) = 0
+                            End Try
                             OldExcelReady(TotOldExcelSub) = ExcelField(ExcelReadyCol)
                             OldExcelText1(TotOldExcelSub) = ExcelField(ProgressCol1)
                             OldExcelText2(TotOldExcelSub) = ExcelField(ProgressCol2)
