@@ -164,6 +164,7 @@ Module ReportSALEREC
         LastShipSub = 0
         LastCustSub = 0
         CustBalance = 0
+        SPBalance = 0
         TotBalance = 0
         CustTotAge1 = 0
         CustTotAge2 = 0
@@ -195,10 +196,11 @@ Module ReportSALEREC
         sX = sToDate
         ' Characters 7–10 of the dd/mm/yyyy to-date hold the year. The from date keeps the first
         ' six characters (day, month and separators) and uses the year less five, so the invoice
-        ' query covers the five years up to the as-at date.
+        ' query covers the five years up to the as-at date. 29 February becomes the 28th.
         sYY = Mid(sX, 7, 4) : YY = Val(sYY)
         YY = CShort(YY - 5) : sYY = YY
         sFromDate = Left(sToDate, 6) & sYY
+        If Left(sFromDate, 2) = "29" And Mid(sFromDate, 4, 2) = "02" Then sFromDate = "28" & Mid(sFromDate, 3)
         Call SetDatesForODBC(sFromDate, sToDate, sODBCStartDate, sODBCFromDate, sODBCToDate, sFromYMD, sToYMD, sStartFY, sEndFY, sStartYMD, sEndYMD, ReportDate)
         Call GetFlippedDates(sFromDate, sToDate, sFlippedFromDate, sFlippedToDate, sFlippedStartFinYear, sFlippedEndFinYear)
 
@@ -241,7 +243,7 @@ Module ReportSALEREC
             If ExitOkay = False Then Exit Sub
         End If
         ' Customer arrays are sized to the card count and indexed by the card subscript, so index
-        ' 0 is never used.
+        ' 0 is never used. The age arrays grow with the invoice rows and are indexed by row.
         ReDim AryCustOverdue(TotMainCrdSub)
         ReDim AryCustDays(TotMainCrdSub)
         ReDim AryCustNbrInv(TotMainCrdSub)
@@ -270,7 +272,7 @@ Module ReportSALEREC
             ' dated on the as-at day are included.
             sX = "?$filter=Date ge datetime'" & sODBCFromDate & "' and Date lt datetime'" & sAPIToDatePlusOne & "'"
             ' All result pages are gathered before any invoice is processed. Any exception while
-            ' paging ends the report with "No Invoices found", even if some pages were already
+            ' paging ends the report with the error message, even if some pages were already
             ' read.
             page = service.GetRange(APIDataFile, sX, APICredentials)
 
@@ -284,10 +286,11 @@ Module ReportSALEREC
                 Next
             Loop
         Catch ex As Exception
-            sX = "No Invoices found"
+            sX = "Invoices could not be read: " & ex.Message
             iMsgR = CShort(MsgBox(sX))
             Okay = False
-            Exit Sub
+            ReadingDBase.Close()
+            MainWrapup() : Exit Sub
         End Try
 
         For Each XSale In InvCollection
@@ -412,15 +415,11 @@ Module ReportSALEREC
                 MM = Val(Mid(sXDate, 4, 2)) : sX2 = sFlippedToDate
                 Call FindTheAgeColumn(N)
                 '   Update AryCustAge array
-                If sCrtForeignCode = "" Then
+                If sCrtForeignCode = "" Or ConvertToLocal Then
                     TotV = XBalance
                 Else
                     TotV = XBalanceForeign
                 End If
-                If N = 1 Then AryCustAge1(CustSub) = AryCustAge1(CustSub) + TotV
-                If N = 2 Then AryCustAge2(CustSub) = AryCustAge2(CustSub) + TotV
-                If N = 3 Then AryCustAge3(CustSub) = AryCustAge3(CustSub) + TotV
-                If N = 4 Then AryCustAge4(CustSub) = AryCustAge4(CustSub) + TotV
             End If
             ' And binds tighter than Or, so this reads (SummaryReport And ArySub = 0) Or
             ' DetailReport. A summary adds a row only when no matching row was found, while a
@@ -450,6 +449,10 @@ Module ReportSALEREC
                     ReDim Preserve ArySaleForeignCode(MaxInvSub)
                     ReDim Preserve AryTotalForeign(MaxInvSub)
                     ReDim Preserve AryBalanceForeign(MaxInvSub)
+                    ReDim Preserve AryCustAge1(MaxInvSub)
+                    ReDim Preserve AryCustAge2(MaxInvSub)
+                    ReDim Preserve AryCustAge3(MaxInvSub)
+                    ReDim Preserve AryCustAge4(MaxInvSub)
                 End If
                 If UseShippingAddress Then
                     AryCustSub(TotInvSub) = CustSub
@@ -494,6 +497,10 @@ Module ReportSALEREC
             If SummaryReport = True Then
                 If ArySub = 0 Then ArySub = TotInvSub
                 ArySaleForeignCode(ArySub) = sCrtForeignCode
+                If N = 1 Then AryCustAge1(ArySub) = AryCustAge1(ArySub) + TotV
+                If N = 2 Then AryCustAge2(ArySub) = AryCustAge2(ArySub) + TotV
+                If N = 3 Then AryCustAge3(ArySub) = AryCustAge3(ArySub) + TotV
+                If N = 4 Then AryCustAge4(ArySub) = AryCustAge4(ArySub) + TotV
                 AryBalance(ArySub) = AryBalance(ArySub) + XBalance
                 AryBalanceForeign(ArySub) = AryBalanceForeign(ArySub) + XBalanceForeign
 
@@ -593,6 +600,7 @@ L7:
             SortSub = 0 : ReDim SortArray(TotInvSub)
             For CrtSub = 1 To TotInvSub
                 sCrtForeignCode = ArySaleForeignCode(CrtSub)
+                Okay = True
                 If ForeignSalesFound Then
                     If ConvertToLocal = 0 Then
                         Okay = False
@@ -652,6 +660,7 @@ L7:
             ReDim SortArray(TotInvSub)
             For CrtSub = 1 To TotInvSub
                 sCrtForeignCode = ArySaleForeignCode(CrtSub)
+                Okay = True
                 If ForeignSalesFound Then
                     If ConvertToLocal = 0 Then
                         Okay = False
@@ -706,15 +715,16 @@ L7:
                     Call FlipDateUS(sX)
                 End If
                 sXDue = sX
+                CustSub = AryCustSub(CrtSub)
                 TotBal = AryCustTotal(CustSub)
                 ' A customer total of zero is replaced by 1 when sorting by balance, so it still
                 ' produces a normal key.
                 If TotBal = 0 And SortByBalance Then TotBal = 1
                 ' Subtracting the customer total from a large constant makes bigger balances sort
                 ' first when keys are compared as ascending text. For example, a total of 1200
-                ' gives 499998800, which is padded to "0499998800". Mid then keeps only the first
+                ' gives 499998800, which is formatted as "0499998800.00". Mid then keeps only the first
                 ' 10 characters of the value.
-                sXBal = 500000000 - TotBal
+                sXBal = Format(500000000 - TotBal, "0000000000.00")
                 Do While Len(sXBal) < 10 : sXBal = "0" & sXBal : Loop
                 EmplSub = ArySalesPersonSub(CrtSub)
                 If EmplSub > 0 Then
@@ -902,7 +912,7 @@ L7:
                     '   Print the total for the salesperson
                     sTotalType = "SALESP" : Call PrintCustSummary()
                     CustBalance = 0 : CustTotAge1 = 0 : CustTotAge2 = 0 : CustTotAge3 = 0 : CustTotAge4 = 0
-                    SPTotAge1 = 0 : SPTotAge2 = 0 : SPTotAge3 = 0 : SPTotAge4 = 0
+                    SPBalance = 0 : SPTotAge1 = 0 : SPTotAge2 = 0 : SPTotAge3 = 0 : SPTotAge4 = 0
                 End If
                 ' Five lines are kept free so a group total and the next group's header are not
                 ' split across a page.
@@ -971,19 +981,18 @@ L7:
             If SummaryReport Then
                 XLWS.Cells(XLRow, NameCol).Value = sCrtCustName
                 XLWS.Cells(XLRow, BalCol).Value = sCrtBalance
-                ' Age figures come from the per-customer arrays, so every summary row for the same
-                ' customer shows the same four values. Each of those rows also adds them into the
-                ' grand age totals.
-                XLWS.Cells(XLRow, Age1Col).Value = AryCustAge1(CustSub)
-                XLWS.Cells(XLRow, Age2Col).Value = AryCustAge2(CustSub)
-                XLWS.Cells(XLRow, Age3Col).Value = AryCustAge3(CustSub)
-                XLWS.Cells(XLRow, Age4Col).Value = AryCustAge4(CustSub)
+                ' Age figures come from the row's own entries in the age arrays, and each row adds
+                ' them once into the grand age totals.
+                XLWS.Cells(XLRow, Age1Col).Value = AryCustAge1(CrtSub)
+                XLWS.Cells(XLRow, Age2Col).Value = AryCustAge2(CrtSub)
+                XLWS.Cells(XLRow, Age3Col).Value = AryCustAge3(CrtSub)
+                XLWS.Cells(XLRow, Age4Col).Value = AryCustAge4(CrtSub)
                 XLRow = XLRow + 1
                 TotLines = TotLines + 1
-                SubTotAge1 = SubTotAge1 + AryCustAge1(CustSub)
-                SubTotAge2 = SubTotAge2 + AryCustAge2(CustSub)
-                SubTotAge3 = SubTotAge3 + AryCustAge3(CustSub)
-                SubTotAge4 = SubTotAge4 + AryCustAge4(CustSub)
+                SubTotAge1 = SubTotAge1 + AryCustAge1(CrtSub)
+                SubTotAge2 = SubTotAge2 + AryCustAge2(CrtSub)
+                SubTotAge3 = SubTotAge3 + AryCustAge3(CrtSub)
+                SubTotAge4 = SubTotAge4 + AryCustAge4(CrtSub)
             End If
             If DetailReport Then
                 If NbrCustItems = 1 Then
