@@ -181,7 +181,7 @@ Module ReportSPRATE
                     For I = 1 To 10
                         If CombineNameA(I) = sX Then N = I : Exit For
                     Next
-                    If N = 0 Then
+                    If N = 0 And TotCombineSub < 10 Then
                         TotCombineSub += 1
                         If Not TotCombineSub > 10 Then
                             CombineNameA(TotCombineSub) = sX
@@ -205,6 +205,7 @@ Module ReportSPRATE
                 sX = CombineNameB(CombineSub)
                 BlenheimSub = CombineNameASub(CombineSub)
                 EmplSub = CombineNameBSub(CombineSub)
+                If EmplSub = 0 Then Continue For
                 For MM = 1 To 12
                     AryLastYrSalesVal(EmplSub, MM) += AryLastYrSalesVal(BlenheimSub, MM)
                     AryLastYrSalesGST(EmplSub, MM) += AryLastYrSalesGST(BlenheimSub, MM)
@@ -315,7 +316,7 @@ Module ReportSPRATE
                 LscpLines = 48
             End If
         End If
-        RptLines = PTLines
+        RptLines = PtrtLines
         sFirstCol = MthCol
         ' The chart source covers the month, last-year and this-year columns, giving the two
         ' series that AddTheChart names.
@@ -531,7 +532,7 @@ NextFile:
                 sX = sX & ReportDate      'has both date range and generated string
                 .ChartTitle.Text = sX
                 .ChartTitle.Font.Size = 12
-                .ChartTitle.Font.Color = System.Drawing.Color.BlueViolet
+                .ChartTitle.Font.Color = System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.BlueViolet)
                 .HasLegend = True
                 .Legend.Font.ColorIndex = 5
                 .Legend.Font.Size = 12
@@ -689,7 +690,7 @@ NextFile:
         Catch ex As Exception
             ' Any failure while fetching shows this message and returns with nothing added. The
             ' report still goes on with orders and quotes.
-            sX = "No Invoices found"
+            sX = "Error reading Invoices: " & ex.Message
             iMsgR = MsgBox(sX)
             Okay = False
             Exit Sub
@@ -788,7 +789,7 @@ NextFile:
                 Next
             Loop
         Catch ex As Exception
-            sX = "No Orders found"
+            sX = "Error reading Orders: " & ex.Message
             iMsgR = MsgBox(sX)
             Okay = False
             Exit Sub
