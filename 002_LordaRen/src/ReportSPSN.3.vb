@@ -304,7 +304,11 @@ Partial Module ReportSPSN
             End If
 
             XSPersonID = 0
-            XSPersonUID = Inv.Salesperson.UID.ToString
+            Try
+                XSPersonUID = Inv.Salesperson.UID.ToString
+            Catch ex As Exception
+                XSPersonUID = ""
+            End Try
 
 
             CrtSPSub = 0
@@ -346,6 +350,7 @@ Partial Module ReportSPSN
             End If
 
             sCrtCustName = ""
+            sXCustomer = ""
             XCustUID = Inv.Customer.UID.ToString
 
             CustSub = BinarySearch(DT_CardUID, XCustUID, TotCustSub)
