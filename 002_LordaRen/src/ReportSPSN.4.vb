@@ -232,9 +232,9 @@ Partial Module ReportSPSN
                 Try
                     XItemUID = CType(i1.Lines.ElementAtOrDefault(LineNbr), Sale.ItemInvoiceLine).Item.UID.ToString
                 Catch XEx As Exception
-                    ' A line whose item UID cannot be read ends the scan of the rest of that
-                    ' invoice's lines.
-                    Exit For
+                    ' A line whose item UID cannot be read is skipped and the scan moves on to
+                    ' the next line of that invoice.
+                    Continue For
                 End Try
 
                 ' Lines with a zero total are skipped and add nothing to commission or the rate
