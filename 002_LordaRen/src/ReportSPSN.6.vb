@@ -35,7 +35,7 @@ Partial Module ReportSPSN
         ' Stop if printing was cancelled, before any columns are formatted.
         If PrtCancelled Then Exit Sub
         XLCol = 1
-        XLWS.ResetAllPageBreaks()
+        If Not SomethingPrinted Then XLWS.ResetAllPageBreaks()
         ' This vertical break comes before column N (14), so columns A to M make up the printed
         ' width.
         XLWS.VPageBreaks.Add(Before:=XLWS.Cells(52, 14))
