@@ -245,7 +245,7 @@ Partial Module ReportSPSales
                             XLWS.Cells(XLRow, MthBgtCol).Value = "Budget"
                             XLWS.Columns(MthBgtCol & ":" & MthBgtCol).NumberFormat = "$###,###,##0.00"
                         End If
-                        XLWS.Columns(MthPCentCol & ":" & MthUnitsSoldCol).NumberFormat = "###,###,##0.00"
+                        XLWS.Columns(MthUnitsSoldCol & ":" & MthUnitsSoldCol).NumberFormat = "###,###,##0.00"
                     End If
                     XLWS.Range(XLWS.Cells(XLRow, SalesCol), XLWS.Cells(XLRow, AvCostCol)).HorizontalAlignment = Excel.Constants.xlRight
                     XLWS.Cells(XLRow, SalesCol).Value = "Sales"
@@ -260,7 +260,7 @@ Partial Module ReportSPSales
                         XLWS.Cells(XLRow, YtdBgtCol).Value = "Budget"
                         XLWS.Columns(YtdBgtCol & ":" & YtdBgtCol).NumberFormat = "$###,###,##0.00"
                     End If
-                    XLWS.Columns(PCentCol & ":" & UnitsSoldCol).NumberFormat = "###,###,##0.00"
+                    XLWS.Columns(UnitsSoldCol & ":" & UnitsSoldCol).NumberFormat = "###,###,##0.00"
                     XLRow += 1
                     TotLines = TotLines + 1
                     XLWS.Range(XLWS.Cells(XLRow, SalesCol), XLWS.Cells(XLRow, AvCostCol)).HorizontalAlignment = Excel.Constants.xlRight
@@ -442,9 +442,9 @@ Partial Module ReportSPSales
                         XLWS.Columns(MthUnitsSoldCol & ":" & MthUnitsSoldCol).NumberFormat = "###,###,##0.00"
                         XLWS.Range(XLWS.Cells(XLRow, MthUnitsSoldCol), XLWS.Cells(XLRow, MthUnitsSoldCol)).HorizontalAlignment = Excel.Constants.xlRight
                         If Not UnitsOnly Then
-                            XLWS.Cells(XLRow, AvCostCol).Value = "Av. Price"
-                            XLWS.Columns(AvCostCol & ":" & AvCostCol).NumberFormat = "$###,###,##0.00"
-                            XLWS.Range(XLWS.Cells(XLRow, AvCostCol), XLWS.Cells(XLRow, AvCostCol)).HorizontalAlignment = Excel.Constants.xlRight
+                            XLWS.Cells(XLRow, MthAvCostCol).Value = "Av. Price"
+                            XLWS.Columns(MthAvCostCol & ":" & MthAvCostCol).NumberFormat = "$###,###,##0.00"
+                            XLWS.Range(XLWS.Cells(XLRow, MthAvCostCol), XLWS.Cells(XLRow, MthAvCostCol)).HorizontalAlignment = Excel.Constants.xlRight
                         End If
                     End If
                     XLWS.Cells(XLRow, UnitsSoldCol).Value = "Units"
