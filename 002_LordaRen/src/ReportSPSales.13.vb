@@ -44,7 +44,7 @@ Partial Module ReportSPSales
                 AllCommonStuff.sX = AllCommonStuff.sX & AllCommonStuff.ReportDate
                 .ChartTitle.Text = AllCommonStuff.sX
                 .ChartTitle.Font.Size = 12
-                .ChartTitle.Font.Color = Drawing.Color.BlueViolet
+                .ChartTitle.Font.Color = Drawing.ColorTranslator.ToOle(Drawing.Color.BlueViolet)
                 .HasLegend = True
                 .Legend.Font.ColorIndex = 5
                 .Legend.Font.Size = 12
