@@ -55,7 +55,7 @@ Partial Module ReportSPSales
             sCrtMthSales = FmtStr
             FmtStr = LTrim(Str(TotMthCost))
             PrepareFigs(FmtStr, 2, FmtLen, NbrWdth, FmtDlsn, "", FmtBrktFound)
-            If Math.Abs(TotCost) < 1000 Then
+            If Math.Abs(TotMthCost) < 1000 Then
                 FmtStr = FmtStr & "  "
             End If
             sCrtMthCost = FmtStr
