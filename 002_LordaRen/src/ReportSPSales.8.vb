@@ -58,7 +58,7 @@ Partial Module ReportSPSales
                 FmtDecimals = DecimalsForQty
             End If
             FmtLen = 6
-            PrepareFigs(FmtStr, FmtDecimals, FmtLen, NbrWdth, FmtDlsn, Currsn, FmtBrktFound)
+            PrepareFigs(FmtStr, 2, FmtLen, NbrWdth, -1, "", FmtBrktFound)
             sCrtMthFreight = FmtStr
 
             ' With CalculatePCSales the figure is margin on sales, otherwise markup on cost. For
