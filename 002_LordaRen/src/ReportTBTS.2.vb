@@ -570,17 +570,17 @@ Partial Module ReportTBTS
                     Mid$(SortArray(SortSub), 1, 30) = sXDate
                     Mid$(SortArray(SortSub), 31, 30) = sCrtActivity
                     Mid$(SortArray(SortSub), 61, 30) = sCrtCustName
-                    Mid$(SortArray(SortSub), 91, 5) = sXSub
+                    Mid$(SortArray(SortSub), 97, 5) = sXSub
                 ElseIf SortText = "DC" Then
                     Mid$(SortArray(SortSub), 1, 30) = sXDate
                     Mid$(SortArray(SortSub), 31, 30) = sCrtCustName
                     Mid$(SortArray(SortSub), 61, 30) = sCrtActivity
-                    Mid$(SortArray(SortSub), 91, 5) = sXSub
+                    Mid$(SortArray(SortSub), 97, 5) = sXSub
                 ElseIf SortText = "DE" Then
                     Mid$(SortArray(SortSub), 1, 30) = sXDate
                     Mid$(SortArray(SortSub), 31, 30) = sCrtEmployee
                     Mid$(SortArray(SortSub), 61, 30) = sCrtActivity
-                    Mid$(SortArray(SortSub), 91, 5) = sXSub
+                    Mid$(SortArray(SortSub), 97, 5) = sXSub
                 End If
                 ' This group runs after the one above. For AC and CA it writes over fields already
                 ' placed there, and because Mid$ replaces only as many characters as the new text
@@ -589,7 +589,7 @@ Partial Module ReportTBTS
                     Mid$(SortArray(SortSub), 1, 30) = sCrtActivity
                     Mid$(SortArray(SortSub), 31, 30) = sXJob
                     Mid$(SortArray(SortSub), 61, 30) = sXDate
-                    Mid$(SortArray(SortSub), 91, 5) = sXSub
+                    Mid$(SortArray(SortSub), 97, 5) = sXSub
                 ElseIf SortText = "AC" Then
                     Mid$(SortArray(SortSub), 1, 30) = sCrtActivity
                     Mid$(SortArray(SortSub), 31, 30) = sCrtCustName
@@ -604,17 +604,17 @@ Partial Module ReportTBTS
                     Mid$(SortArray(SortSub), 1, 30) = sCrtCustName
                     Mid$(SortArray(SortSub), 31, 30) = sXJob
                     Mid$(SortArray(SortSub), 61, 30) = sXDate
-                    Mid$(SortArray(SortSub), 91, 5) = sXSub
+                    Mid$(SortArray(SortSub), 97, 5) = sXSub
                 ElseIf SortText = "JA" Then
                     Mid$(SortArray(SortSub), 1, 30) = sXJob
                     Mid$(SortArray(SortSub), 31, 30) = sCrtActivity
                     Mid$(SortArray(SortSub), 61, 30) = sXDate
-                    Mid$(SortArray(SortSub), 91, 5) = sXSub
+                    Mid$(SortArray(SortSub), 97, 5) = sXSub
                 ElseIf SortText = "JC" Then
                     Mid$(SortArray(SortSub), 1, 30) = sXJob
                     Mid$(SortArray(SortSub), 31, 30) = sCrtCustName
                     Mid$(SortArray(SortSub), 61, 30) = sXDate
-                    Mid$(SortArray(SortSub), 91, 5) = sXSub
+                    Mid$(SortArray(SortSub), 97, 5) = sXSub
                 End If
 
             Next DtlSub
@@ -746,6 +746,7 @@ Partial Module ReportTBTS
                 sCrtCustName = Dtl_CustName(CrtSub)
                 sCrtActivity = Dtl_Activity(CrtSub)
                 sCrtEmployee = Dtl_Employee(CrtSub)
+                sCrtJob = Dtl_JobCode(CrtSub)
             End If
 
             ' The sort code's letters pick the fields that act as the first and second group
@@ -1209,7 +1210,7 @@ ExitReport:
 
                 If DetailReport Then
                     If RptNo = "TBACT" And SortTBThird = "T" Then
-                        If sCrtThirdSetting <> sLastThirdSetting Or sCrtFirstSetting <> sLastFirstSetting Then
+                        If EndOfReport Or sCrtThirdSetting <> sLastThirdSetting Or sCrtFirstSetting <> sLastFirstSetting Then
                             If sLastThirdSetting <> "" And Not ThirdAmount = 0 Then
                                 SettingTotalFlag = "T"
                                 SecondarySubTotals()
