@@ -33,15 +33,16 @@ Partial Module ReportTBTS
                 If WinDateFormat = "DMY" Then
                     sXDate = Right(RptCol(I, 1), 2) & "/" & Mid(RptCol(I, 1), 5, 2) & "/" & Left(RptCol(I, 1), 4)
                 Else
-                    sXDate = Mid(RptCol(I, 1), 5, 2) & "/" & Mid(RptCol(I, 1), 7, 2) & "/" & Left(RptCol(I, 1), 4)
+                    sXDate = Right(RptCol(I, 1), 2) & "/" & Mid(RptCol(I, 1), 5, 2) & "/" & Left(RptCol(I, 1), 4)
                 End If
                 If sXDate <> "" Then
                     YY = Val(Mid(sXDate, 7, 4))
                     MM = Val(Mid(sXDate, 4, 2))
                     DD = Val(Mid(sXDate, 1, 2))
-                    ' Show the weekday of the day before the column date. A day of zero steps back
-                    ' into the previous month, taking its day from MthDays; January steps back to
-                    ' December of the previous year.
+                    ' Step back to the day before the column date. A day of zero steps back into the
+                    ' previous month, taking its day from MthDays; January steps back to December of
+                    ' the previous year. Its weekday, counted from Sunday and named from Monday, is
+                    ' the column date's own weekday.
                     DD = DD - 1
                     If DD = 0 Then
                         MM = MM - 1
@@ -58,7 +59,7 @@ Partial Module ReportTBTS
                     If Len(sDD) = 1 Then sDD = "0" & sDD
                     ' sX is always built as day/month/year, whatever WinDateFormat is.
                     sX = sDD & "/" & sMM & "/" & sYY
-                    sX1 = WeekdayName(Weekday(CDate(sX), FirstDayOfWeek.Sunday), False, FirstDayOfWeek.System)
+                    sX1 = WeekdayName(Weekday(DateSerial(YY, MM, DD), FirstDayOfWeek.Sunday), True, FirstDayOfWeek.Monday)
                     If sX1 = "Thu" Then
                         sX1 = "Thurs"
                     End If
