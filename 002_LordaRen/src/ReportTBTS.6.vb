@@ -27,8 +27,10 @@ Partial Module ReportTBTS
             Loop
 
         Catch ex As Exception
-            sX = "No transactions found"
+            sX = ex.Message
+            iMsgR = MsgBox(sX, vbOKOnly)
             Okay = False
+            ReadingDBase.Close()
             Exit Sub
         End Try
 
@@ -212,7 +214,7 @@ Partial Module ReportTBTS
                                 If AryEmployee(I) <> sActEmployee Then Continue For
                             End If
                             If SortText = "AC" Or SortText = "AE" Or SortText = "AJ" Or SortText = "CA" Or SortText = "EA" Or SortText = "JA" Then
-                                If AryActivity(I) <> sCrtActivityCode Then Continue For
+                                If AryActivity(I) <> If(UseActivityNames <> 0, sCrtActivityName, sCrtActivityCode) Then Continue For
                             End If
                             If SortText = "AJ" Or SortText = "JA" Then
                                 If AryJobCode(I) <> sCrtJobCode Then Continue For
@@ -271,7 +273,7 @@ Partial Module ReportTBTS
                             If Dtl_CustName(I) <> sActCustomer Then Continue For
                             If Dtl_Employee(I) <> sActEmployee Then Continue For
 
-                            If Dtl_Activity(I) <> sCrtActivityCode Then Continue For
+                            If Dtl_Activity(I) <> If(UseActivityNames <> 0, sCrtActivityName, sCrtActivityCode) Then Continue For
 
                             If Dtl_Date(I) <> sTrnDate Then Continue For
 
