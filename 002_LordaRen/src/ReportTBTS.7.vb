@@ -34,8 +34,10 @@ Partial Module ReportTBTS
 			Loop
 
 		Catch ex As Exception
-			sX = "No transactions found"
+			sX = ex.Message
+			iMsgR = MsgBox(sX, vbOKOnly)
 			Okay = False
+			ReadingDBase.Close()
 			Exit Sub
 		End Try
 
@@ -61,6 +63,8 @@ Partial Module ReportTBTS
 			sActIsHourly = ""
 
 			Try
+				sCrtActivityCode = ""
+				sCrtActivityName = ""
 				sCrtUID = b.Activity.UID.ToString
 				For I = 1 To TotActivitySub
 					If DT_ActivityUID(I) = sCrtUID Then
@@ -161,7 +165,7 @@ Partial Module ReportTBTS
 				If sActIsHourly = "Y" Then
 					ActHours = ActHours
 				Else
-					ActHours = ActUnits
+					ActHours = b.UnitCount
 				End If
 
 				' Only the last slip's rate is kept for a row and column.
