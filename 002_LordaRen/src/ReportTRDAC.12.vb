@@ -29,7 +29,7 @@ Partial Module ReportTRDAC
 
 	Private Sub PrintBFStatistics(ByRef BgtFigsRequired As Short, ByRef BudgetAnnual As Short, ByRef SubTotLevel As Short, ByRef TotLines As Short)
 		
-		Dim TotRmsAvail, RmsSold, TotActRmsSold As Short
+		Dim TotRmsAvail, RmsSold, TotActRmsSold As Integer
 		Dim TotActRev As Decimal
         Dim XAvRate As Decimal
         Dim TempSBN, TempRA As Decimal
@@ -37,7 +37,7 @@ Partial Module ReportTRDAC
         FmtStr = "Occupancy Details"
         XLWS.Cells(XLRow, "A").Font.Bold = True
         XLWS.Cells(XLRow, "A").Value = FmtStr
-        XLWS.Cells(XLRow, "A").Font.Bold = False
+        XLWS.Cells(XLRow + 1, "A").Font.Bold = False
 
         XLRow = XLRow + 1
         FmtStr = "Rooms Available"
@@ -336,6 +336,7 @@ Partial Module ReportTRDAC
                 CurrentGroupNbr = GroupSub
             End If
 
+            sTxt = Mid(AccountGroup(GroupSub), 70, 1)
             ' Codes are compared as strings, so ranges rely on the fixed "n-nnnn" form. The first
             ' matching group wins.
             If sXCode >= sIncFirst And sXCode <= sIncLast Then
@@ -358,7 +359,6 @@ Partial Module ReportTRDAC
                 OExpGroup = -1
                 Exit For
             End If
-            sTxt = Mid(AccountGroup(GroupSub), 70, 1)
         Next GroupSub
 
         ' An account in no group gets flag "9" and is grouped under its own code.
