@@ -13,8 +13,8 @@ Partial Module ReportTRDAC
 
         XLWS.Cells(XLRow, "A").Font.Bold = True
         XLWS.Cells(XLRow, "A").Value = "Occupancy Details"
-        XLWS.Cells(XLRow, "A").Font.Bold = False
         XLRow += 1
+        XLWS.Cells(XLRow, "A").Font.Bold = False
 
         FmtStr = "Rooms Available"
         XLWS.Cells(XLRow, "A").Value = FmtStr
@@ -22,15 +22,15 @@ Partial Module ReportTRDAC
 
         'First Line is the Occupancy Stats
         Dim PeriodToPrintDate As Short = Val(Mid(sToYMD, 5, 2))
-        ' These totals are Short, so each sum of monthly rooms must stay within 32,767.
-        Dim MthLstYrRmsAvlbl, YtdLYRmsAvlb, YtdLstYr, YtdLYBget, YrLYRmsAvlb, YrLYBget As Short
+        ' These totals are Integer, so sums of monthly rooms may go past 32,767.
+        Dim MthLstYrRmsAvlbl, YtdLYRmsAvlb, YtdLstYr, YtdLYBget, YrLYRmsAvlb, YrLYBget As Integer
         Dim RmsAvlblForM As Short = OccupancyRmsAvail(PeriodToPrintDate, OccupancySub)
         MthLstYrRmsAvlbl = OccupancyLYRmsAvail(PeriodToPrintDate, OccupancySub)
 
         FmtStr = RmsAvlblForM
         Dim RmsSoldThisYrM, RmsSoldBegetT As Short
         Dim AvRmRateAct, AvRmRateBgt As Decimal
-        Dim YtdRmsAvlb, YtdThisYr, YtdTotalBget, YrRmsAvlb, YtdThisBget, FmtInt As Short
+        Dim YtdRmsAvlb, YtdThisYr, YtdTotalBget, YrRmsAvlb, YtdThisBget, FmtInt As Integer
         Dim PcFig1, PcFig2 As Decimal
         PrepareFigs(FmtStr, -1, FmtLen, NbrWdth, FmtDlsn, "", FmtBrktFound)
         XLWS.Cells(XLRow, MthActCol).Value = FmtStr
@@ -397,6 +397,8 @@ Partial Module ReportTRDAC
         End If
         'Full Year Occupancy %
         If BudgetAnnual > 0 Then
+            PcFig1 = 0
+            PcFig2 = 0
             If BudgetAnnual = 1 Then
                 If YtdThisBget <> 0 And YrRmsAvlb <> 0 Then
                     PcFig1 = YtdThisBget
@@ -425,9 +427,13 @@ Partial Module ReportTRDAC
                     PcFig2 = YtdLYRmsAvlb
                 End If
             End If
-            XLen = 10
-            CalculatePercent(PcFig1, PcFig2, XPC, NegativePC, XLen)
-            OccPcB = XPC
+            FmtStr = ""
+            OccPcB = 0
+            If PcFig1 <> 0 And PcFig2 <> 0 Then
+                XLen = 10
+                CalculatePercent(PcFig1, PcFig2, XPC, NegativePC, XLen)
+                OccPcB = XPC
+            End If
             XLWS.Cells(XLRow, TotBgtCol).Value = FmtStr
         End If
         If ShowPercent <> 0 Then
