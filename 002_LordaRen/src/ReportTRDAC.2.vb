@@ -595,6 +595,7 @@ Partial Module ReportTRDAC
         If RptNo = "BFTRD" Then
             AcNameCol = "A"
             MthCol(1) = "B"
+            LastMthCol = MthCol(1)
             iNbr = 2
             Do
                 If sColType = "A" Or sColType = "B" Then
@@ -1297,9 +1298,9 @@ Partial Module ReportTRDAC
                                 TotalGrossMthInc = 0                                        'R2.5
                                 TotalGrossYTDInc = 0                                        'R2.5
                                 TotalGrossTotInc = 0                                        'R2.5
-                                For J = 1 To TotSortSub
+                                For J = 1 To TotRptSub
                                     'pick out sales accounts which are being totalled
-                                    N = AryAcSub(J)
+                                    N = RptAcSub(J)
                                     sX = AcCode(N)
                                     ' Only class 4 detail accounts inside the group's
                                     ' first-to-last code range, compared as text, add to the
