@@ -116,7 +116,7 @@ Partial Module ReportTRDAC
                             OccupancyActPd = 0 : OccupancyBgtPd = 0
                             OccupancyActYtd = 0 : OccupancyBgtYtd = 0 : OccupancyRightCol = 0
                             For TempSub = 1 To TotRptSub
-                                I = AryAcSub(TempSub)
+                                I = RptAcSub(TempSub)
                                 ' The income-account range is inclusive, from row 1 to row 2 of
                                 ' OccupancyIncAcs.
                                 If AcCode(I) >= OccupancyIncAcs(1, OccupancySub) And AcCode(I) <= OccupancyIncAcs(2, OccupancySub) Then
