@@ -266,7 +266,7 @@ Continueonfrmthpc:
                         ElseIf sThisCol = "B" Then
                             XOver = JallaraBgt12Mths(JallaraGroup, MthNbr, 1) - JallaraBgt12Mths(JallaraGroup, MthNbr, 2)
                             If JallaraSub = 3 Then XOver -= JallaraBgt12Mths(JallaraGroup, MthNbr, 3)
-                            SalesV = CDec(TrdAcMonthTotalBgt(1, MthNbr)) : TrdAcV = CDec(TrdAcMonthTotalBgt(2, MthNbr))
+                            SalesV = CDec(JallaraBgt12Mths(JallaraGroup, MthNbr, 1)) : TrdAcV = CDec(TrdAcMonthTotalBgt(2, MthNbr))
                         End If
                     End If
                     ' These running totals feed the thirteenth column. Its percentage is the ratio
