@@ -72,7 +72,7 @@ Partial Module ReportTRDAC
         End If
         ''''% Of GROSS
         If ShowPCGross <> 0 Then
-            If ((HnbyAcMthAct(HnbyGroup, HnbySub) <> 0) And (TotalGrossMthInc <> 0)) Then
+            If ((HnbyAcMthAct(HnbyGroup, HnbySub) <> 0) And (Hnby_TotalGrossMthInc <> 0)) Then
                 XOver = HnbyAcMthAct(HnbyGroup, HnbySub)
                 XUnder = Hnby_TotalGrossMthInc
                 XLen = 4
