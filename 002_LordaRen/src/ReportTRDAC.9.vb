@@ -75,7 +75,7 @@ Partial Module ReportTRDAC
                 XLWS.Range(XLWS.Cells(XLRow, YtdActCol), XLWS.Cells(XLRow, RightHandCol)).Interior.Color = RGB(RGBVLG1, RGBVLG2, RGBVLG3)
             End If
 
-            If sLineType <> "Under" And (sTotalType = "TINC" Or sTotalType = "TCOS" Or sTotalType = "TEXP" Or sTotalType = "NP" Or sTotalType = "NS" Or sTotalType = "GP" Or sTotalType = "GT" Or sTotalType = "TGP") Then
+            If sLineType <> "Under" And (sTotalType = "TINC" Or sTotalType = "TCOS" Or sTotalType = "TEXP" Or sTotalType = "NP" Or sTotalType = "NS" Or sTotalType = "GP" Or sTotalType = "GT" Or sTotalType = "TGP" Or sTotalType = "TOINC" Or sTotalType = "TOEXP") Then
                 XLWS.Range(XLWS.Cells(XLRow, YtdActCol), XLWS.Cells(XLRow, RightHandCol)).Interior.Color = RGB(RGBC1, RGBC2, RGBC3)
                 ' Bold starts at the YTD column here, where the other two blocks start at column
                 ' A.
