@@ -44,7 +44,7 @@ Partial Friend Class Reports
         If N < 1 Then Exit Sub
         If ShowFavourites = 0 Then
             'do favourite add
-            iRow = N - 1
+            iRow = RptNameSub(N)
             iRptNbr = iRow + 1
             ' Report number 37, for example, falls in the second block and sets position 37 - 25 =
             ' 12 of RptB25. Mid$ assignment overwrites in place and never lengthens the string,
@@ -457,9 +457,9 @@ Partial Friend Class Reports
         Next
         'autorun highlight
         If AutoRunKey <> "" And AutoRunType = "Reports" Then
-            For I = 0 To TotalReports - 1
-                If RptNames(I).Contains(AutoRunKey) Then
-                    AutoRunRow = I
+            For I = 1 To DGReports.Rows.Count
+                If RptNames(RptNameSub(I)).Contains(AutoRunKey) Then
+                    AutoRunRow = I - 1
                     Me.DGReports.Rows(AutoRunRow).DefaultCellStyle.BackColor = AutoColor
                     CmdAutoRun.BackColor = AutoColor
                     Exit For
@@ -518,7 +518,7 @@ Partial Friend Class Reports
     End Sub
     Public Sub MnuMyobFile_Click(eventSender As Object, eventArgs As EventArgs) Handles MnuMyobFile.Click
         DataSource.ShowDialog()
-        LblUser.Text = ReportCompany
+        LblUser.Text = Replace(ReportCompany, "&", "&&")
     End Sub
     Public Sub MnuPrefs_Click(eventSender As Object, eventArgs As EventArgs) Handles MnuPrefs.Click
         Preferences.ShowDialog()
@@ -605,19 +605,21 @@ Partial Friend Class Reports
             AutoRunRow = DGReports.CurrentRow.Index 'row of list selected 
             ' The 3-digit report number is stored as the key. LoadGrid later finds the autorun
             ' report by searching RptNames for it.
-            AutoRunKey = Mid$(RptNames(AutoRunRow), RptNbrPos, 3) 'use report number as a key
+            AutoRunKey = Mid$(RptNames(RptNameSub(AutoRunRow + 1)), RptNbrPos, 3) 'use report number as a key
             AutoRunType = "Reports" 'key to a report name
             ' Moving the selection off the marked row keeps its AutoColor background from being
             ' hidden under the selection colours. On the last row the selection moves up instead.
-            If AutoRunRow < TotalReports - 1 Then
+            If AutoRunRow < DGReports.Rows.Count - 1 Then
                 'set new autorun color
                 Me.DGReports.Rows(AutoRunRow).DefaultCellStyle.BackColor = AutoColor
                 DGReports.CurrentCell = DGReports.Rows(AutoRunRow + 1).Cells(0)
                 DGReports.Rows(AutoRunRow + 1).Selected = True
             Else
                 Me.DGReports.Rows(AutoRunRow).DefaultCellStyle.BackColor = AutoColor
-                DGReports.CurrentCell = DGReports.Rows(AutoRunRow - 1).Cells(0)
-                DGReports.Rows(AutoRunRow - 1).Selected = True
+                If AutoRunRow > 0 Then
+                    DGReports.CurrentCell = DGReports.Rows(AutoRunRow - 1).Cells(0)
+                    DGReports.Rows(AutoRunRow - 1).Selected = True
+                End If
             End If
             CmdAutoRun.BackColor = AutoColor 'show button selected
         Else
