@@ -144,7 +144,7 @@ Friend Class Searches
     Public Sub MnuMyobFile_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MnuMyobFile.Click
         TargetPath = MYOBPath
         TargetFile = MYOBFile
-        FilePath.Show()
+        FilePath.ShowDialog()
         MYOBPath = TargetPath
         MYOBFile = TargetFile
     End Sub
