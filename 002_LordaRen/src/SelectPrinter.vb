@@ -69,6 +69,10 @@ Friend Class SelectPrinter
 
     Private Sub cmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOK.Click
         ' Load selects an item whenever any printer is listed.
+        If lstPrinters.SelectedIndex < 0 Then
+            CmdCancel_Click(eventSender, eventArgs)
+            Exit Sub
+        End If
         SelectedPrinterName = lstPrinters.Items(lstPrinters.SelectedIndex)
         Printer.FontName = "B" 'reset printer font to report default
         Copies = 1
