@@ -84,11 +84,13 @@ Module ToolFoodStuffs
         ReDim SaleBalance(MaxArySub)
 
         ReadFSItemInvoices()
+        If EscapeKeyPressed Then Exit Sub
         ' Service invoices are appended after the item invoices in the same arrays, so TotArySub
         ' must not be reset between the two reads.
         ReadFSServiceInvoices()
+        If EscapeKeyPressed Then Exit Sub
 
-        ' A zero here means neither read kept an invoice, or a read was abandoned after an error.
+        ' A zero here means neither read kept an invoice.
         If TotArySub = 0 Then
             sTxt = "Unable to find Foodstuffs Sales in the data file "
             iMsgR = MsgBox(sTxt, , "No Foodstuffs Sales")
@@ -169,7 +171,7 @@ Module ToolFoodStuffs
             OutputFileType = "CSV"
             MainWrapup()
         Else
-            sX = "Processing has been cancelled " & sX & vbCrLf
+            sX = "Processing has been cancelled " & vbCrLf
             N = MsgBox(sX, MsgBoxStyle.OkCancel, "Processing cancelled")
         End If
 
