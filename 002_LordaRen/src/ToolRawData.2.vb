@@ -229,6 +229,8 @@ Partial Module ToolRawData
                     sX2 = sTxt
                     sTxt = ""
                 End If
+            Else
+                Exit Do
             End If
             If TotV >= Val(sX2) Then
                 sX = sX1
