@@ -286,6 +286,12 @@ Partial Module ToolRawData
                     AllCommonStuff.ItemSub = AllCommonStuff.BinarySearch(DataTransfer.InvItemUID, DataTransfer.Trn.ItemUID, AllCommonStuff.TotItemSub)
                     If AllCommonStuff.ItemSub < 1 Then GoTo NEXT20
 
+                    Try
+                        AllCommonStuff.XUnitPrice = SalesTransactionLine.Lines(AllCommonStuff.LineNbr).UnitPrice
+                    Catch
+                        AllCommonStuff.XUnitPrice = 0D
+                    End Try
+
                     If SalesTransactionLine.IsTaxInclusive = True Then
                         AllCommonStuff.sX = "Y"
                     Else
@@ -320,6 +326,8 @@ Partial Module ToolRawData
                     Catch ex As Exception
                         AllCommonStuff.sCrtTaxCode = ""
                         AllCommonStuff.XTaxRate = 0D
+                        AllCommonStuff.TrnInclAmt = AllCommonStuff.TotV
+                        AllCommonStuff.TrnExclAmt = AllCommonStuff.TotV
                     End Try
 
                     ' Both amounts go through Roundup to 2 places before GST is taken. GST is
@@ -336,12 +344,6 @@ Partial Module ToolRawData
                         AllCommonStuff.XCOS = SalesTransactionLine.Lines(AllCommonStuff.LineNbr).CostOfGoodsSold
                     Catch
                         AllCommonStuff.XCOS = 0D
-                    End Try
-
-                    Try
-                        AllCommonStuff.XUnitPrice = SalesTransactionLine.Lines(AllCommonStuff.LineNbr).UnitPrice
-                    Catch
-                        AllCommonStuff.XUnitPrice = 0D
                     End Try
 
                     ' XDiscount
@@ -443,8 +445,8 @@ NEXT20:
                         AllCommonStuff.sCrtJobName = ""
                     End If
 
-                    ' XDiscount is not reset for freight, so this call receives the value left
-                    ' from the last item line read.
+                    ' Freight carries no discount.
+                    AllCommonStuff.XDiscount = 0D
                     UpdateSalesArray(AllCommonStuff.XQty, AllCommonStuff.sCrtJobCode, AllCommonStuff.XUnitPrice, AllCommonStuff.XDiscount, AllCommonStuff.TotV, AllCommonStuff.XCOS, AllCommonStuff.XExchRate)
 
                 End If
@@ -461,6 +463,8 @@ NEXT20:
 NextRec10:
 
         Next
+
+        If lstSalesTransactions.Count = 0 Then ReadingDBase.Close()
 
         ' ****************************************************
 
