@@ -191,6 +191,8 @@ Partial Module ToolRawData
                         Catch ex As Exception
                             sCrtTaxCode = ""
                             XTaxRate = 0
+                            TrnInclAmt = TotV
+                            TrnExclAmt = TotV
                         End Try
 
 
@@ -253,6 +255,8 @@ NextLineFound:
             If EscapeKeyPressed = True Then Exit For
 
         Next
+
+        If RecCount = 0 Then ReadingDBase.Close()
 
         If ProgressShowing Then
             Progress.Close()
