@@ -42,6 +42,7 @@ Partial Module ToolRawData
 
         sXDate = "01/" & Mid(sODBCFromDate, 6, 2) & "/" & Left(sODBCFromDate, 4)
 
+        Do
         For Each ARec In XData.Items
 
             sCrtAcCode = ARec.Account.DisplayID
@@ -64,6 +65,9 @@ Partial Module ToolRawData
 
             End If
         Next
+            If XData.NextPageLink Is Nothing Then Exit Do
+            XData = Trns.GetRange(APIDataFile, XData.NextPageLink.Query, APICredentials)
+        Loop
 
         For AcSub = 1 To TotAcSub
             If AcOpeningBal(AcSub) <> 0 Then
@@ -142,6 +146,7 @@ Partial Module ToolRawData
                                     If Left(sCrtAcCode, 1) = "2" Or Left(sCrtAcCode, 1) = "3" Or Left(sCrtAcCode, 1) = "4" Or Left(sCrtAcCode, 1) = "8" Then XAmt = 0 - XAmt
                                     sXDate = "01/" & sMM & "/" & XYear
 
+                                    sX = XYear & sMM & "01"
                                     If XAmt <> 0 And (sX >= sXFromDate And sX <= sXToDate) Then
                                         If AcSub > 0 Then
                                             TotArySub += 1
