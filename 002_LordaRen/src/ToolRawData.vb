@@ -94,6 +94,7 @@ Partial Module ToolRawData
         FTTotTot = 0
 
         SomethingPrinted = 0
+        DontPrintLine = 0
         TotArySub = 0
         TotAryRDSub = 0
 
@@ -1004,6 +1005,8 @@ Stop11:
                     Else
                         sCrtSupplName = ""
                     End If
+                Else
+                    sCrtSupplName = ""
                 End If
             End If
 
@@ -1387,11 +1390,11 @@ suppress1:
                         XLWS.Cells(XLRow, FinYearCol).Value = sX
                         N = Val(Mid(AryRDDate(ArySub), 4, 2))
                         ' Shifts the calendar month so that FirstMonthForReporting becomes month
-                        ' 1. Example: with FirstMonthForReporting 7, month 3 gives 3 + 7 - 1 = 9,
-                        ' and month 8 gives 14, which wraps to 2.
-                        N = N + FirstMonthForReporting - 1
-                        If N > 12 Then
-                            N = N - 12
+                        ' 1. Example: with FirstMonthForReporting 7, month 8 gives 8 - 7 + 1 = 2,
+                        ' and month 3 gives -3, which wraps to 9.
+                        N = N - FirstMonthForReporting + 1
+                        If N < 1 Then
+                            N = N + 12
                         End If
                         XLWS.Cells(XLRow, FinMonthCol).Value = CStr(N)
 
