@@ -284,7 +284,7 @@ Module ToolSaleOrders
             SortSub += 1
             SortArray(SortSub) = Space(SortLen)
             Mid(SortArray(SortSub), 1, 20) = sX
-            Mid(SortArray(SortSub), 16, 5) = sXSub
+            Mid(SortArray(SortSub), 16, 5) = Right(Space(5) & sXSub, 5)
         Next Ordersub
         '
         TotSortSub = SortSub
@@ -709,10 +709,16 @@ Module ToolSaleOrders
         End If
         '
         Try																					'An error will occur if the Customer Order file can't be opened
+            XLAPP = Nothing
             XLAPP = New Excel.Application
             XLWB = XLAPP.Workbooks.Open(CUSTORDERPath & CUSTORDERFile)
             XLWS = XLWB.Worksheets(1)															'Get Sheet 1 of the spreadsheet
         Catch ex As Exception
+            If XLAPP IsNot Nothing Then
+                XLAPP.Quit()
+                If System.Runtime.InteropServices.Marshal.IsComObject(XLAPP) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(XLAPP)
+                XLAPP = Nothing
+            End If
             sTxt = "Sidekick is unable to open the Customer Order file " & CUSTORDERFile & vbCrLf
             iMsgR = MsgBox(sTxt, , "Invalid file format")
             Exit Sub
