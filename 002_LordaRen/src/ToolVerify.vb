@@ -107,7 +107,7 @@ Module ToolVerify
             Dim Invoice = New Contracts.Version2.Purchase.Bill
 
             Try
-                sX = "?$filter=UID eq guid'" & XSourceUID & "'"
+                sX = "?$orderby=UID"
                 SourceData2 =
                     apiController2.GetRange(APIDataFile, sX, APICredentials, Nothing)
                 For Each Invoice In SourceData2.Items
@@ -263,6 +263,7 @@ Module ToolVerify
         End If
 
         FileOpen(2, ImportPath & ImportFile, OpenMode.Input)
+        Try
         RecsRead = 0
         LastInvNbr = ""
 
@@ -513,8 +514,9 @@ Bypass:
                 If EOFin Then Exit Do
             End If
         Loop Until EOF(2)
-
-        FileClose()
+        Finally
+            FileClose()
+        End Try
 
         ' ProblemFound is a Short holding 0 or -1 (True stored as -1), so Not gives -1 or 0
         ' bitwise.
@@ -599,7 +601,7 @@ Wrapup:
         ProbText(TotProbSub) = sX1
         ProbData(TotProbSub) = sX2
         If sX1 = "Item not in MYOB" Then
-            ProbPrice(TotProbSub) = CDec(sPrice)
+            ProbPrice(TotProbSub) = If(IsNumeric(sPrice), CDec(sPrice), 0D)
         Else
             ProbPrice(TotProbSub) = 0
         End If
