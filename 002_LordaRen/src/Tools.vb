@@ -58,9 +58,9 @@ Friend Class Tools
         ' AutoRun is marked only when a key exists and belongs to Tools; it colours the first
         ' entry containing the key and the AutoRun button.
         If AutoRunKey <> "" And AutoRunType = "Tools" Then
-            For I = 0 To TotalReports - 1
-                If ToolNames(I).Contains(AutoRunKey) Then
-                    AutoRunRow = I
+            For I = 1 To N
+                If ToolNames(RptNameSub(I)).Contains(AutoRunKey) Then
+                    AutoRunRow = I - 1
                     DGTools.Rows(AutoRunRow).DefaultCellStyle.BackColor = AutoColor
                     CmdAutoRun.BackColor = AutoColor
                     Exit For
@@ -262,18 +262,20 @@ Friend Class Tools
         If AutoRunKey = "" Then
             AutoRunRow = CInt(DGTools.CurrentRow.Index)
             ' The stored key is the 3-character tool number.
-            AutoRunKey = Mid(ToolNames(AutoRunRow), ToolRptNbrPos, 3)
+            AutoRunKey = Mid(ToolNames(RptNameSub(AutoRunRow + 1)), ToolRptNbrPos, 3)
             AutoRunType = "Tools"
             ' Selection moves to the next row, or the previous one on the last row, so the marked
             ' row's colour is not covered by the selection colour.
-            If AutoRunRow < TotalTools - 1 Then
+            If AutoRunRow < DGTools.Rows.Count - 1 Then
                 DGTools.Rows(AutoRunRow).DefaultCellStyle.BackColor = AutoColor
                 DGTools.CurrentCell = DGTools.Rows(AutoRunRow + 1).Cells(0)
                 DGTools.Rows(AutoRunRow + 1).Selected = True
             Else
                 DGTools.Rows(AutoRunRow).DefaultCellStyle.BackColor = AutoColor
-                DGTools.CurrentCell = DGTools.Rows(AutoRunRow - 1).Cells(0)
-                DGTools.Rows(AutoRunRow - 1).Selected = True
+                If AutoRunRow > 0 Then
+                    DGTools.CurrentCell = DGTools.Rows(AutoRunRow - 1).Cells(0)
+                    DGTools.Rows(AutoRunRow - 1).Selected = True
+                End If
             End If
             CmdAutoRun.BackColor = AutoColor
         Else
