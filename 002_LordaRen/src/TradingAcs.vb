@@ -67,7 +67,7 @@ Friend Class TradingAcs
         ' 13-character slots of two codes), so 12 rows leave room.
         ReDim AcGroupCopy(12, TotalGroups)       ' 13 accounts per group
         For I = 1 To TotalGroups       ' for all groups
-            sGroup = AccountGroup(I)       ' one group
+            sGroup = Microsoft.VisualBasic.Left(AccountGroup(I), 69)       ' one group, without the sort digit at 70
             J = 0
             Do
                 ' Pieces keep their leading spaces, so an empty slot yields a string of spaces.
@@ -193,6 +193,8 @@ AddRows:
             iMsgR = MsgBox(sTxt, , "File not found")
         Else
             XLAPP = New Microsoft.Office.Interop.Excel.Application
+            XLWS = Nothing
+            Try
             XLWB = XLAPP.Workbooks.Open(TRDACPath & TRDACFile)
             Sheets = XLWB.Worksheets.Count
             ' Only the first worksheet is scanned, and the loop runs once.
@@ -304,11 +306,15 @@ AddRows:
                 iMsgR = MsgBox(sTxt, , sX)
                 ExitOkay = False
             End If
-            '******* close the spreadsheet *********************************
-            XLWB.Close()
-            XLWB = Nothing
-            XLAPP.Quit()
-            XLAPP = Nothing
+            Finally
+                '******* close the spreadsheet *********************************
+                If XLWS IsNot Nothing AndAlso Marshal.IsComObject(XLWS) Then Marshal.ReleaseComObject(XLWS)
+                XLWS = Nothing
+                If XLWB IsNot Nothing Then XLWB.Close()
+                XLWB = Nothing
+                XLAPP.Quit()
+                XLAPP = Nothing
+            End Try
         End If
     End Sub
 
