@@ -272,7 +272,7 @@ Partial Class UserReports
 		Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
 		Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
 		Me.BackColor = System.Drawing.SystemColors.Control
-		Me.CancelButton = Me.CmdDelete
+		Me.CancelButton = Me.Command1
 		Me.ClientSize = New System.Drawing.Size(554, 635)
 		Me.ControlBox = False
 		Me.Controls.Add(Me.Frame4)
