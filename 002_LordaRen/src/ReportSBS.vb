@@ -342,10 +342,11 @@ Module ReportSBS
                 End While
 
             Catch ex As Exception
-                sX = "No Invoices found"
+                sX = "Invoices could not be read: " & ex.Message
                 iMsgR = MsgBox(sX)
                 Okay = False
-                Exit Sub
+                ReadingDBase.Close()
+                MainWrapup() : Exit Sub
             End Try
 
             For Each Invoice In SaleList
@@ -1303,7 +1304,7 @@ NextInvoiceLine:
 
         XLCol = 1
 
-        XLWS.ResetAllPageBreaks()
+        If Not SomethingPrinted Then XLWS.ResetAllPageBreaks()
         ' A vertical break after column N keeps the printed width to one page.
         XLWS.VPageBreaks.Add(XLWS.Cells(52, 14))
 
