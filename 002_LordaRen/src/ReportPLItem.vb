@@ -458,7 +458,7 @@ NewItemRead:
         Dim PurchReadings As New Collection
 
         Try
-            sX = "?$filter=Date gt datetime'" & sODBCFromDate & "' and Date lt datetime'" & sAPIToDatePlusOne & "'"
+            sX = "?$filter=Date ge datetime'" & sODBCFromDate & "' and Date lt datetime'" & sAPIToDatePlusOne & "'"
             ItemBoughtPage = ItemBoughtService.GetRange(APIDataFile, sX, APICredentials)
             For Each ItemBoughtRead In ItemBoughtPage.Items
                 PurchReadings.Add(ItemBoughtRead)
