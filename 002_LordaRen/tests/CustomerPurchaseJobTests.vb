@@ -261,6 +261,22 @@ Public Class CustomerPurchaseJobTests
     End Sub
 
     <Fact>
+    Public Sub PurchasesByItemInEachCurrencyShowsItsAmounts()
+        ' Sorted by currency, not converted, all currencies: the rows showed nothing but zeros.
+        Dim a = Answers("FilterITMPUR", Sub(f) Tick(f, "OptSummary", "OptInvoices", "OptSortCurrency", "OptSortItemNbr", "ChkRetain"))
+        a("FilterCurrency") = Sub(f)
+                                  Dim l = CType(f, FilterCurrency).LstCurrency
+                                  l.SelectedIndex = l.Items.Count - 1
+                                  Harness.Click(f, "Exit_Renamed")
+                              End Sub
+        Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptPurchItem.PerformClick(), a)
+        ' WIDGET-A: 50 on local bill 00000001, then 25 for USD 290 on bill 00000009.
+        Assert.Equal({50D, 20D, 1000D}, Figures(wb, "WIDGET-A"))
+        Assert.Equal({80D, 31.25D, 2500D}, Figures(wb, "Total Local Currency"))
+        Assert.Equal({25D, 11.6D, 290D}, wb.NumbersIn(wb.Sheets.Values.First().Last(Function(r) r(0) = "WIDGET-A")))
+    End Sub
+
+    <Fact>
     Public Sub JobComparisonSetsTheJobsSideBySide()
         Dim wb = Run(Harness.Forms.Main_Form.MnuRptJobComp, "FilterJBCOL", Sub(f)
                                                                          CType(f, FilterJBCOL).CmbLevel.SelectedIndex = 3

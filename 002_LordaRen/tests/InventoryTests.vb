@@ -154,6 +154,16 @@ Public Class InventoryTests
     End Sub
 
     <Fact>
+    Public Sub SalesOrderFormLeavesOutTheUntickedItems()
+        ' Only WIDGET-A ticked in the item list: the form still listed every item.
+        Dim a = Answers("FilterINVSFM")
+        a("FilterTickBoxes") = TickBoxes(item:="WIDGET-A")
+        Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuInvSaleForm.PerformClick(), a)
+        Assert.Contains("Widget Standard", wb.RowOf("WIDGET-A"))
+        Assert.DoesNotContain("KIT-1", wb.Text)
+    End Sub
+
+    <Fact>
     Public Sub PurchasesOrderFormListsTheChosenSuppliersItems()
         Dim a = Answers("FilterINVPFM", Sub(f)
                                             CType(f, FilterINVPFM).OptSortSuppl.Checked = True

@@ -167,6 +167,14 @@ Public Class SalesReportTests
     End Sub
 
     <Fact>
+    Public Sub SalesByItemKeepingCurrenciesListsEachItemOnce()
+        ' WIDGET-B, sold in NZD and AUD, took a full row for each currency.
+        Dim wb = Run(Function(m) m.MnuRptSalesItem2, "OptSummary,OptInvoices,OptSortItem,OptSortItemNbr,OptSelectNone,ChkRetain", "ChkNoTotals")
+        Assert.Single(wb.Sheets.Values.First().Where(Function(r) r(0) = "WIDGET-B"))
+        Assert.Equal({58D, 81.9D, 4750D, 2490D, 2260D}, Figures(wb, "Grand Totals"))
+    End Sub
+
+    <Fact>
     Public Sub SalesByItemMonthlyTotalsTheMonths()
         Dim wb = Run(Function(m) m.MnuRptSalesSBItemMonthly2, "OptValue,SortName,OptSortItemCust", "ChkSummary,ChkSummGrp,ChkExclCust,ChkInclOrders")
         Assert.Equal({590D, 360D, 3800D, 4750D, 396D}, Figures(wb, "Monthly Totals"))
