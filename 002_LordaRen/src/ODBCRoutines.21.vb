@@ -45,7 +45,7 @@ Partial Module ODBCRoutines
             End While
 
         Catch ex As Exception
-            sX = "No Professional Sales Orders found"
+            sX = "Error reading Professional Sales Orders: " & ex.Message
             iMsgR = MsgBox(sX)
             Okay = False
             Exit Sub
