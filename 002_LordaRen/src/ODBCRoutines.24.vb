@@ -52,7 +52,7 @@ Partial Module ODBCRoutines
                 Next CrtSale
             End While
         Catch ex As Exception
-            sX = "No TimeBilling Sales Orders found"
+            sX = "Error reading TimeBilling Sales Orders: " & ex.Message
             iMsgR = MsgBox(sX)
             Okay = False
             Exit Sub
