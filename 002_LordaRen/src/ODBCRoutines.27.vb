@@ -58,7 +58,7 @@ Partial Module ODBCRoutines
         Catch ex As Exception
             ' Any exception while fetching ends up here, not only an empty result, and the whole
             ' read is abandoned.
-            AllCommonStuff.sX = "No Miscellaneous Sales Orders found"
+            AllCommonStuff.sX = "Error reading Miscellaneous Sales Orders: " & ex.Message
             AllCommonStuff.iMsgR = MsgBox(AllCommonStuff.sX)
             AllCommonStuff.Okay = False
             Exit Sub
