@@ -188,7 +188,7 @@ Partial Module ODBCRoutines
             Loop
         Catch ex As Exception
             ReadingDBase.Close()
-            iMsgR = MsgBox("No Item Purchase Orders found")
+            iMsgR = MsgBox("Error reading Item Purchase Orders: " & ex.Message)
             Okay = False
             Exit Sub
         End Try
