@@ -640,7 +640,7 @@ Module ReportCSTRN
                 End If
                 .ChartTitle.Text = sX
                 .ChartTitle.Font.Size = 14
-                .ChartTitle.Font.Color = Color.BlueViolet
+                .ChartTitle.Font.Color = ColorTranslator.ToOle(Color.BlueViolet)
                 If CompanySerialNumber = "644214014009" Then    'TorsaRel
                     .HasLegend = True
                 Else
@@ -828,7 +828,7 @@ Module ReportCSTRN
             End While
 
         Catch ex As Exception
-            sX = "No Orders found"
+            sX = "Error reading Orders: " & ex.Message
             iMsgR = CShort(MsgBox(sX))
             Okay = False
             Exit Sub
