@@ -320,7 +320,7 @@ Bypass:
             Loop
         Catch ex As Exception
             ReadingDBase.Close()
-            sX = "No Time Billing Orders found"
+            sX = "Error reading Time Billing Orders: " & ex.Message
             iMsgR = MsgBox(sX, MsgBoxStyle.OkOnly)
             Okay = False
             Exit Sub
