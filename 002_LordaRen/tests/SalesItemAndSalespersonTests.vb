@@ -50,6 +50,25 @@ Public Class SalesItemAndSalespersonTests
     End Sub
 
     <Fact>
+    Public Sub SalesByCustomerItemOrdersCostNothingForAnItemWithNoneOnHand()
+        ' Orders only, with their cost of sales set from the value on hand: KIT-1, with none on
+        ' hand, costs nothing on order 00000021 (1 at 160), not its price.
+        OnACopy(Sub()
+                    Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptSalesSBCItem2.PerformClick(),
+                                            Answers("FilterITSC", Choose("ChkOrders,ChkSetCOS,SrtName", "ChkInvoices,ChkOther,ChkLastCost,ChkStdCost,ChkRetain,ChkInvNo,ChkNoCost,ChkInvoiceOnly,ChkMergeCust,ChkShipAddr,ChkDeduction,ChkPeriod,ChkFilterGrp,ChkCustGroup,ChkItemGroup")))
+                    ' Cost of sales: 80 for WIDGET-A and 100 for WIDGET-B, none for KIT-1.
+                    Assert.Equal({510D, 180D, 330D}, Figures(wb, "Total all Customers").Take(3))
+                End Sub,
+                Sub(folder)
+                    Dim file = IO.Path.Combine(folder, "Inventory", "Item.json")
+                    Dim items = Newtonsoft.Json.Linq.JArray.Parse(IO.File.ReadAllText(file))
+                    Dim kit = items.Children(Of Newtonsoft.Json.Linq.JObject)().First(Function(i) CStr(i("Number")) = "KIT-1")
+                    kit("QuantityOnHand") = 0 : kit("CurrentValue") = 0
+                    IO.File.WriteAllText(file, items.ToString())
+                End Sub)
+    End Sub
+
+    <Fact>
     Public Sub SalesByCustomerItemAfterAGroupSortedReportKeepsEachItem()
         ' Sales by Item (With Last Year) sorted by item group leaves the group sort set; Sales by
         ' Customer (Item) then put all of a customer's items on one line (WIDGET-B 590, 12 units).

@@ -60,6 +60,14 @@ Public Class SalesReportTests
     End Sub
 
     <Fact>
+    Public Sub SalesByCustomerSalesAndGstOnlyTotalsTheGstAndCountsFreightOnce()
+        Dim wb = Run(Function(m) m.MnuRptSalesSBC2, ItscsTicks & ",ChkSalesOnly,ChkPCent,OptFreight", "OptItemOnly,ChkClosed,ChkTotalsOnly,ChkRetain,ChkNewPage,ChkShipAddr")
+        ' Freight of 40 counts once in all sales (9,460), so Harbour Cafe's 4,040 is 43 %.
+        Assert.Equal("43 %", wb.RowOf("Harbour Cafe Ltd")(3).Trim())
+        Assert.Equal({9460D, 843D}, Figures(wb, "Total Customer Sales"))
+    End Sub
+
+    <Fact>
     Public Sub SalesByCustomerGroupTotalsOnlyListsNoCustomers()
         Dim wb = Run(Function(m) m.MnuRptSalesSBC2, "OptGroup,Opt1,ChkTotalsOnly,OptSales", "OptItemOnly,OptFreight,ChkSalesOnly,ChkClosed,ChkRetain,ChkNewPage,ChkShipAddr")
         ' Grouped by Region (customer list 1), totals only: a line per region, no customer rows.
