@@ -314,6 +314,16 @@ Public Class CustomerPurchaseJobTests
         Assert.Equal({1780D, 190D, 1590D, 300D, 1290D, 0D, 125D, 1165D}, wb.NumbersIn(data.First(Function(r) r(0) = "J200")))
     End Sub
 
+    ' Month totals over April 2025 to March 2026, a range that crosses the year end, of income only.
+    <Fact>
+    Public Sub JobListChartGivesEachJobsIncomeByMonth()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuChartJobList, "FilterJBList", Sub(f) Tick(f, "OptMonths", "ChkTY", "SrtJBNbr", "ChkCode", "ChkName", "ChkInc"))
+        Dim data = wb.Sheets("Data Sheet")
+        ' J200 (Smith Residence), April to March, then its income 1,780; then every job's months.
+        Assert.Equal({0D, 0D, 200D, 0D, 360D, 0D, 0D, 0D, 50D, 600D, 250D, 320D, 1780D}, wb.NumbersIn(data.First(Function(r) r(1) = "Smith Residence")))
+        Assert.Equal({0D, 590D, 650D, 0D, 360D, 2500D, 400D, 0D, 50D, 600D, 250D, 320D}, wb.NumbersIn(data(data.FindIndex(Function(r) r(0).StartsWith("Note:")) - 1)))
+    End Sub
+
     ' The comparison reads the profit and loss accounts only (from 4); a job after it that reads the
     ' accounts gets the whole ledger again.
     <Fact>
@@ -327,6 +337,32 @@ Public Class CustomerPurchaseJobTests
         Dim wb = Run(Harness.Forms.Main_Form.MnuRptJobAlert, "FilterJBALT")
         Assert.Equal({2395D, 3400D, 1005D}, Figures(wb, "J100").Take(3).ToList())
         Assert.Equal({1165D, 1500D, 335D}, Figures(wb, "J200").Take(3).ToList())
+    End Sub
+
+    ' A budget workbook whose months run July to June with no year, over April 2025 to March 2026,
+    ' and whose unticked job J200 comes before the ticked J100.
+    <Fact>
+    Public Sub JobBudgetAlertReadsEveryTickedJobInTheBudgetWorkbook()
+        IO.File.WriteAllText(IO.Path.Combine(Harness.OutputFolder, "jobbudget.xlsx"), String.Join(vbLf, "[Budgets]", "Code,Account,Name,Jul,Aug,Sep,Oct,Nov,Dec,Jan,Feb,Mar,Apr,May,Jun",
+                             "J200", "4-2000,,Sales - Services,50,50,50,50,50,50,50,50,50,50,50,50", "J100", "4-2000,,Sales - Services,100,100,100,100,100,100,100,100,100,100,100,100"))
+        Dim a = Answers("FilterJBALT", Sub(f)
+                                           JOBBGTPath = Harness.OutputFolder & "/" : JOBBGTFile = "jobbudget.xlsx"
+                                           Tick(f, "OptJob", "OptAll", "OptRange", "ChkFinished", "OptBgtExcel")
+                                           CType(f, FilterJBALT).ChkExpenses.Checked = False
+                                       End Sub)
+        a("FilterTickBoxes") = Sub(f)
+                                   Harness.Click(f, "CmdAll")
+                                   Dim l = CType(f, FilterTickBoxes).LstGroup
+                                   l.SetItemChecked(l.FindString("J200"), False)
+                                   Harness.Click(f, "Exit_Renamed")
+                               End Sub
+        Try
+            Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptJobAlert.PerformClick(), a)
+            ' J100's actual 2,395 against its twelve months of 100.
+            Assert.Equal({2395D, 1200D, -1195D}, Figures(wb, "J100").Take(3).ToList())
+        Finally
+            JobBudgetFileRqd = False : ReportByDate = False : SelectJobs = False
+        End Try
     End Sub
 
     <Fact>
