@@ -135,8 +135,10 @@ Partial Module ReportJBGTF
 
         Dim JobBudgetService As New JobBudgetService(APIConfig, Nothing, APITokens)
         Dim itemsJobBudget As PagedCollection(Of JobBudget)
+        Dim sPageQuery As String = ""
+        Do
         Try
-            itemsJobBudget = JobBudgetService.GetRange(APIDataFile, "", APICredentials, Nothing)
+            itemsJobBudget = JobBudgetService.GetRange(APIDataFile, sPageQuery, APICredentials, Nothing)
         Catch ex As Exception
             sX = "No Job Budgets found"
             iMsgR = MsgBox(sX) : Okay = False : Exit Sub
@@ -176,6 +178,9 @@ Partial Module ReportJBGTF
             Next
 
         Next
+        If itemsJobBudget.NextPageLink Is Nothing Then Exit Do
+        sPageQuery = itemsJobBudget.NextPageLink.Query
+        Loop
     End Sub
 
     Private Sub GetMonthValues(ByRef RptSub As Short, ByRef AcSub As Short, ByRef sCrtAcCode As String)
