@@ -1,5 +1,6 @@
 Imports System.Windows.Forms
 Imports LordaRen
+Imports Newtonsoft.Json.Linq
 
 ' Budget, Category, General Ledger and GST reports (issue 16), run from their menu items against the
 ' sample company file for April 2025 to March 2026 on the accrual basis. Sales - Services (4-2000)
@@ -342,6 +343,35 @@ Public Class BudgetLedgerGstTests
         Assert.Equal({300D, 190D, 40D, 2000D}, wb.NumbersIn(wb.RowOf("Cost of Goods Sold")))
         wb = Run(Menu.MnuRptGLTradAc)
         Assert.Equal({4520D, 3600D, 920D}, wb.NumbersIn(wb.RowOf("Sales - Services")).Skip(3))
+    End Sub
+
+    ' Issue 45.
+    <Fact>
+    Public Sub BudgetComparisonJobsReadsEveryPageOfJobBudgets()
+        ' 400 empty job budgets (one page of the service's answer) ahead of J100's: its 2,500 came
+        ' on the second page, which was never read.
+        OnACopy(Sub() AssertServices(Run(Menu.MnuRptBudgetCompJobsPL), 208D, -208D, 3350D, 2500D, 850D, 2500D),
+                Sub(folder)
+                    Dim file = IO.Path.Combine(folder, "GeneralLedger", "JobBudget.json")
+                    Dim budgets = JArray.Parse(IO.File.ReadAllText(file))
+                    Dim job = budgets.Last()("Job")
+                    For n = 1 To 400
+                        budgets.AddFirst(New JObject(New JProperty("UID", Guid.NewGuid()), New JProperty("Job", job), New JProperty("Budgets", New JArray())))
+                    Next
+                    IO.File.WriteAllText(file, budgets.ToString())
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub BudgetComparisonJobsGivesTheAnnualBudgetsGrossProfitPercent()
+        ' J100's budget: gross profit 3,400 of income 4,000 is 85%, also in the annual budget
+        ' column, which was formatted but left empty; the actual 3,600 of 3,940 is 91%.
+        Dim wb = Run(Menu.MnuRptBudgetCompJobsPL, Tuple.Create(Of String, Action(Of Form))("FilterJBGT", Sub(f)
+                                                                                                        CType(f, FilterJBGT).OptAccrual.Checked = True
+                                                                                                        CType(f, FilterJBGT).ChkInclGPP.Checked = True
+                                                                                                        Harness.Click(f, "Exit_Renamed")
+                                                                                                    End Sub))
+        Assert.Equal({"Gross Profit %", "", "85%", "", "", "91%", "85%", "", "", "85%"}, wb.RowOf("Gross Profit %").Select(Function(c) c.Trim()))
     End Sub
 
 End Class
