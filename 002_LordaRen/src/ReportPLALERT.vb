@@ -312,8 +312,10 @@ Module ReportPLALERT
                     End If
 
                 Next tmpFile
-            Catch
+            Catch ex As Exception
+                N = MsgBox("Unable to read the company file list: " & ex.Message)
             End Try
+            If FilesFound > 50 Then FilesFound = 50
             If FilesFound = 0 Then
                 N = MsgBox("No files found to consolidate")
                 MainWrapup()
