@@ -388,8 +388,10 @@ Module ReportCFLow
                     End If
 
                 Next
-            Catch
+            Catch ex As Exception
+                N = MsgBox("Unable to read the company file list: " & ex.Message)
             End Try
+            If FilesFound > 50 Then FilesFound = 50
 
             'Interactive Consolidate Files form
             If FilesFound = 0 Then
@@ -1987,7 +1989,7 @@ LoopEng:
 
             'Then Continiue Printing balance details ..
 
-            XLWS.ResetAllPageBreaks()
+            If Not SomethingPrinted Then XLWS.ResetAllPageBreaks()
             XLWS.VPageBreaks.Add(XLWS.Cells(52, 15))
 
             ' FitToPagesWide of 1 with Zoom off scales the sheet to one page wide. FitToPagesTall
