@@ -272,7 +272,8 @@ Partial Module ReportCBS
                     AryAPIFileInclude(TotNbrFiles) = False
                 End If
             Next
-        Catch
+        Catch ex As Exception
+            N = MsgBox("Unable to read the company file list: " & ex.Message)
         End Try
         FilesFound = TotNbrFiles
 
