@@ -557,7 +557,7 @@ ErrorTrap:
                 ' repeat heading.
                 If TotLines >= RptLines - 20 Then NewPage = True : NeedHdg = False
             End If
-            If sCrtAcType = "H" And Not TotalLine Then
+            If sCrtAcType = "H" And TotalLine = 0 Then
                 If TotLines >= RptLines - 10 Then NewPage = True : NeedHdg = False
             End If
             If TotalLine = 10 Then
