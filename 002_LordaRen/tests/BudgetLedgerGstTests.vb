@@ -14,7 +14,7 @@ Public Class BudgetLedgerGstTests
     ' Every options window is accepted as it comes (accrual basis where offered, files consolidated
     ' only by the consolidated jobs), the consolidated ones with a holding company name and title;
     ' the dates are the whole financial year.
-    Private Shared Function Run(item As ToolStripMenuItem, Optional fill As Tuple(Of String, Action(Of Form)) = Nothing) As Workbook
+    Private Shared Function Run(item As ToolStripMenuItem, ParamArray fills As Tuple(Of String, Action(Of Form))()) As Workbook
         Dim a As New Dictionary(Of String, Action(Of Form)) From {
             {"FilterCons", Sub(f)
                                CType(f, FilterCons).TxtName.Text = "Sample Group"
@@ -32,7 +32,9 @@ Public Class BudgetLedgerGstTests
                                                     Harness.Click(f, "Exit_Renamed")
                                                 End Sub
         Next
-        If fill IsNot Nothing Then a(fill.Item1) = fill.Item2
+        For Each fill In fills
+            a(fill.Item1) = fill.Item2
+        Next
         Return Harness.RunJob(Sub()
                                   CashBasis = 0
                                   ConsolidateFiles = False
@@ -372,6 +374,46 @@ Public Class BudgetLedgerGstTests
                                                                                                         Harness.Click(f, "Exit_Renamed")
                                                                                                     End Sub))
         Assert.Equal({"Gross Profit %", "", "85%", "", "", "91%", "85%", "", "", "85%"}, wb.RowOf("Gross Profit %").Select(Function(c) c.Trim()))
+    End Sub
+
+    ' The months of the financial year to March 2026 from one to another (0 is April).
+    Private Shared Function Months(fromMonth As Integer, toMonth As Integer) As Tuple(Of String, Action(Of Form))
+        Return Tuple.Create(Of String, Action(Of Form))("DateRangeMth", Sub(f)
+                                                                            Dim d = CType(f, DateRangeMth)
+                                                                            d.CmbFinYear.SelectedIndex = d.CmbFinYear.Items.Cast(Of Object).ToList().FindIndex(Function(i) CStr(i.ToString()).EndsWith("2026"))
+                                                                            d.FromMth.SelectedIndex = fromMonth
+                                                                            d.ToMth.SelectedIndex = toMonth
+                                                                            d.CmdOkay.PerformClick()
+                                                                        End Sub)
+    End Function
+
+    <Fact>
+    Public Sub BudgetForecastTradingAccountsOfTheFirstMonthOnly()
+        ' Actuals only, to April 2025, the year's first month, without all 12 columns: April and the
+        ' total beside it. The total column followed a last month column that was never set, so the
+        ' run stopped (or took an earlier report's).
+        Dim wb = Run(Menu.MnuRptBudgetForeCastTA, Months(0, 0), Tuple.Create(Of String, Action(Of Form))("FilterBFTRD", Sub(f)
+                                                                                                                          CType(f, FilterBFTRD).OptAct.Checked = True
+                                                                                                                          CType(f, FilterBFTRD).Chk12Cols.Checked = False
+                                                                                                                          Harness.Click(f, "Exit_Renamed")
+                                                                                                                      End Sub))
+        Assert.Equal({"Wages & Salaries", "2,200", "2,200"}, wb.RowOf("Wages & Salaries").Take(3).Select(Function(c) c.Trim()))
+    End Sub
+
+    <Fact>
+    Public Sub ConsolidatedBudgetComparisonOfBothFilesForTheSelectedPeriod()
+        ' October to March in a column of its own: Sales - Services 400 + 600 + 250 + 320 = 1,570
+        ' against 6 x 300, and to date 4,520 + the subsidiary's 3,000 of June. The second file's
+        ' period started at the year's start, so its June 3,000 went into October to March too.
+        Try
+            Dim wb = Run(Menu.MnuRptGLConBgtComp, Months(6, 11), Tuple.Create(Of String, Action(Of Form))("FilterPLBGT", Sub(f)
+                                                                                                                          CType(f, FilterPLBGT).OptSelectedPd.Checked = True
+                                                                                                                          Harness.Click(f, "Exit_Renamed")
+                                                                                                                      End Sub))
+            Assert.Equal({1570D, 1800D, -230D, 7520D, 3600D, 3920D}, wb.NumbersIn(wb.RowOf("Sales - Services")).Take(6))
+        Finally
+            ShowSelectedYTD = 0 ' the options window shows the choice again next time
+        End Try
     End Sub
 
 End Class
