@@ -457,11 +457,11 @@ Module ReportPCHCRY
                 ' of the percentage base too.
                 GrandTotForeignLocal += SBC_LocalAmount(ArySub)
 
-                ' The sort key is 45 characters: currency code from 1, supplier name from 6,
+                ' The sort key is 46 characters: currency code from 1, supplier name from 6,
                 ' flipped date from 36, and the five-digit row subscript as the last five
                 ' characters. Sorting therefore groups rows by currency, then supplier, then date.
                 If SortBySupplier = True Then
-                    SortLen = 45
+                    SortLen = 46
                     SortArray(SortSub) = Space(SortLen)
                     ' Mid assignment never changes the string's length, so a longer value is cut
                     ' to its slot and a shorter one leaves the spaces from Space(SortLen).
