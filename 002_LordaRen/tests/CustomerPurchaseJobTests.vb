@@ -422,6 +422,15 @@ Public Class CustomerPurchaseJobTests
     End Sub
 
     <Fact>
+    Public Sub ProductionScheduleInTheSecondFormatPutsEachValueUnderItsHeading()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptProdSch, "FilterPRDSCH", Sub(f) Tick(f, "SrtItem", "OptFmt2"))
+        Harness.OnUi(Sub() Harness.Forms.FilterPRDSCH.PSFormat = 1) ' the format, as chosen, stays for the next run of the form
+        ' Invoice 00000003 of 5 November: Sydney Imports' 40 WIDGET-B (Widget Deluxe); the date leads the row.
+        Dim heading = wb.RowOf("Item Name"), row = wb.RowOf("Sydney Imports Pty Ltd")
+        Assert.Equal({"Date", "Widget Deluxe"}, {heading(0), row(Array.IndexOf(heading, "Item Name"))})
+    End Sub
+
+    <Fact>
     Public Sub SalesByCurrencyValuesForeignSalesAtTodaysRate()
         Dim wb = Run(Harness.Forms.Main_Form.MnuRptSalesbyCurrency, "FilterCRYFormat", Sub(f) Tick(f, "OptSummary"))
         ' Invoice 00000003: AUD 3,496 booked as 3,800 at 0.92; today 1 NZD = 0.90 AUD makes it 3,884.44.

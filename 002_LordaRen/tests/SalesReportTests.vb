@@ -222,6 +222,16 @@ Public Class SalesReportTests
     End Sub
 
     <Fact>
+    Public Sub SalesByLocationTotalsALocationOfLocalSalesInLocalCurrency()
+        ConvertToLocal = 0 ' as a report that asks for it leaves it; this report has no choice of its own
+        Dim wb = Run(Function(m) m.MnuRptSalesLocn, "OptDetail,OptSortLocation")
+        ConvertToLocal = -1 ' the setting's default, for the later reports
+        ' SHOP, the second location, sold only invoice 2's KIT-1: 1 at 160, cost 90.
+        Dim totals = wb.Sheets.Values.First().Where(Function(r) r(0).Trim() = "Location Totals").ToList()
+        Assert.Equal({1D, 160D, 160D, 90D, 70D}, wb.NumbersIn(totals(1)))
+    End Sub
+
+    <Fact>
     Public Sub SalesBySupplierListsItemsBoughtFromSuppliers()
         Dim wb = Run(Function(m) m.MnuRptSaleSuppl)
         Assert.Equal({40D, 3800D}, Figures(wb, "CUS003"))
@@ -232,6 +242,19 @@ Public Class SalesReportTests
         Dim wb = Run(Function(m) m.MnuRptSalesRecv)
         Assert.Equal({6D, 2875D}, Figures(wb, "00000006").Take(2))
         Assert.Equal({3D, 1900D}, Figures(wb, "00000003").Take(2))
+    End Sub
+
+    <Fact>
+    Public Sub SalesReceivableInLocalCurrencyListsTheInvoicesWhenTheLastOneReadIsPaid()
+        ConvertToLocal = -1 ' the setting's default: foreign invoices in local currency, no currency to pick
+        ' Time billing invoice 00000009, the last one read, paid in full: the other open invoices stay listed.
+        OnACopy(Sub() Assert.Equal({6D, 2875D}, Figures(Run(Function(m) m.MnuRptSalesRecv, "OptDetail"), "00000006").Take(2)),
+                Sub(folder)
+                    Dim file = IO.Path.Combine(folder, "Sale", "Invoice", "TimeBilling.json")
+                    Dim invoices = Newtonsoft.Json.Linq.JArray.Parse(IO.File.ReadAllText(file))
+                    invoices.Children(Of Newtonsoft.Json.Linq.JObject)().First(Function(i) CStr(i("Number")) = "00000009")("BalanceDueAmount") = 0
+                    IO.File.WriteAllText(file, invoices.ToString())
+                End Sub)
     End Sub
 
     <Fact>
