@@ -155,12 +155,13 @@ Module ReportPAYABLES
         sX = sToDate
         ' The year is at positions 7 to 10 of sToDate. Reducing it by 5 and keeping the first 6
         ' characters moves the query start five years before the report date, with the same day
-        ' and month.
+        ' and month. 29 February becomes the 28th.
         sYY = Mid(sX, 7, 4)
         YY = Val(sYY)
         YY = YY - 5
         sYY = CStr(YY)
         sFromDate = Left(sToDate, 6) + sYY
+        If Left(sFromDate, 2) = "29" And Mid(sFromDate, 4, 2) = "02" Then sFromDate = "28" & Mid(sFromDate, 3)
         '
         SetDatesForODBC(sFromDate, sToDate, sODBCStartDate, sODBCFromDate, sODBCToDate, sFromYMD, sToYMD, sStartFY, sEndFY, sStartYMD, sEndYMD, ReportDate)
         GetFlippedDates(sFromDate, sToDate, sFlippedFromDate, sFlippedToDate, sFlippedStartFinYear, sFlippedEndFinYear)
@@ -375,16 +376,11 @@ Module ReportPAYABLES
                     sX2 = sFlippedToDate
                     FindTheAgeColumn(N)
                     '
-                    If sCrtForeignCode = "" Then
+                    If sCrtForeignCode = "" Or ConvertToLocal Then
                         TotV = XBalance
                     Else
                         TotV = XBalanceForeign
                     End If
-
-                    If N = 1 Then ArySupplAge1(SupplSub) = ArySupplAge1(SupplSub) + TotV
-                    If N = 2 Then ArySupplAge2(SupplSub) = ArySupplAge2(SupplSub) + TotV
-                    If N = 3 Then ArySupplAge3(SupplSub) = ArySupplAge3(SupplSub) + TotV
-                    If N = 4 Then ArySupplAge4(SupplSub) = ArySupplAge4(SupplSub) + TotV
                     '
                 End If
                 '
@@ -406,6 +402,10 @@ Module ReportPAYABLES
                         ReDim Preserve AryPurchaseForeignCode(MaxInvSub)
                         ReDim Preserve AryTotalForeign(MaxInvSub)
                         ReDim Preserve AryBalanceForeign(MaxInvSub)
+                        ReDim Preserve ArySupplAge1(MaxInvSub)
+                        ReDim Preserve ArySupplAge2(MaxInvSub)
+                        ReDim Preserve ArySupplAge3(MaxInvSub)
+                        ReDim Preserve ArySupplAge4(MaxInvSub)
                     End If
                     If UseShippingAddress Then
                         ArySupplSub(TotInvSub) = SupplSub
@@ -428,6 +428,10 @@ Module ReportPAYABLES
                     ' row in summary mode but are assigned per bill in detail mode.
                     If ArySub = 0 Then ArySub = TotInvSub
                     AryPurchaseForeignCode(ArySub) = sCrtForeignCode
+                    If N = 1 Then ArySupplAge1(ArySub) = ArySupplAge1(ArySub) + TotV
+                    If N = 2 Then ArySupplAge2(ArySub) = ArySupplAge2(ArySub) + TotV
+                    If N = 3 Then ArySupplAge3(ArySub) = ArySupplAge3(ArySub) + TotV
+                    If N = 4 Then ArySupplAge4(ArySub) = ArySupplAge4(ArySub) + TotV
                     AryBalance(ArySub) = AryBalance(ArySub) + XBalance
                     AryBalanceForeign(ArySub) = AryBalanceForeign(ArySub) + XBalanceForeign
                     ArySupplTotal(SupplSub) = ArySupplTotal(SupplSub) + XBalance
@@ -515,6 +519,7 @@ NxtInvoice:
             For CrtSub = 1 To TotInvSub
                 '
                 sCrtForeignCode = AryPurchaseForeignCode(CrtSub)
+                Okay = True
                 If ForeignPurchFound <> 0 Then
                     If ConvertToLocal = 0 Then
                         Okay = False
@@ -568,6 +573,7 @@ NxtInvoice:
             ReDim SortArray(TotInvSub)
             For CrtSub = 1 To TotInvSub
                 sCrtForeignCode = AryPurchaseForeignCode(CrtSub)
+                Okay = True
                 If ForeignPurchFound <> 0 Then
                     If ConvertToLocal = 0 Then
                         Okay = False
@@ -611,7 +617,7 @@ NxtInvoice:
                 ' Subtracting from 500000000 makes larger supplier balances give smaller keys.
                 ' Zero-padding to 10 characters keeps the text comparison in numeric order. For
                 ' example, a whole balance of 1250 gives 0499998750.
-                sXBal = CStr(500000000 - TotBal)
+                sXBal = Format(500000000 - TotBal, "0000000000.00")
                 Do While Len(sXBal) < 10 : sXBal = "0" + sXBal : Loop
                 '
                 SortSub = SortSub + 1
@@ -819,21 +825,20 @@ NxtInvoice:
 
             NbrCustItems = NbrCustItems + 1
 
-            ' The age columns come from the per-supplier totals built while reading. Only the
-            ' balance column comes from this row.
+            ' The age columns, like the balance column, come from this row's own totals.
             If SummaryReport = True Then
                 XLWS.Cells(XLRow, NameCol).Value = sCrtSupplName
                 XLWS.Cells(XLRow, BalCol).Value = sCrtBalance
-                XLWS.Cells(XLRow, Age1Col).Value = ArySupplAge1(SupplSub)
-                XLWS.Cells(XLRow, Age2Col).Value = ArySupplAge2(SupplSub)
-                XLWS.Cells(XLRow, Age3Col).Value = ArySupplAge3(SupplSub)
-                XLWS.Cells(XLRow, Age4Col).Value = ArySupplAge4(SupplSub)
+                XLWS.Cells(XLRow, Age1Col).Value = ArySupplAge1(CrtSub)
+                XLWS.Cells(XLRow, Age2Col).Value = ArySupplAge2(CrtSub)
+                XLWS.Cells(XLRow, Age3Col).Value = ArySupplAge3(CrtSub)
+                XLWS.Cells(XLRow, Age4Col).Value = ArySupplAge4(CrtSub)
                 XLRow = XLRow + 1
                 TotLines = TotLines + 1
-                SubTotAge1 = SubTotAge1 + ArySupplAge1(SupplSub)
-                SubTotAge2 = SubTotAge2 + ArySupplAge2(SupplSub)
-                SubTotAge3 = SubTotAge3 + ArySupplAge3(SupplSub)
-                SubTotAge4 = SubTotAge4 + ArySupplAge4(SupplSub)
+                SubTotAge1 = SubTotAge1 + ArySupplAge1(CrtSub)
+                SubTotAge2 = SubTotAge2 + ArySupplAge2(CrtSub)
+                SubTotAge3 = SubTotAge3 + ArySupplAge3(CrtSub)
+                SubTotAge4 = SubTotAge4 + ArySupplAge4(CrtSub)
             End If
             '
             If DetailReport = True Then
