@@ -15,7 +15,7 @@ Partial Module ReportSPSales
             FmtStr = TotMthCustCost
             If FmtLen = 0 Then FmtLen = NbrWdth
             PrepareFigs(FmtStr, FmtDecimals, FmtLen, NbrWdth, FmtDlsn, "", FmtBrktFound)
-            If Math.Abs(TotCustCost) < 1000 Then FmtStr = FmtStr & "  "
+            If Math.Abs(TotMthCustCost) < 1000 Then FmtStr = FmtStr & "  "
             sCrtMthCost = FmtStr
             FmtStr = TotMthCustProfit
             If FmtLen = 0 Then FmtLen = NbrWdth
