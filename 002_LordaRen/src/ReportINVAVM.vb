@@ -626,7 +626,7 @@ NextSortSub:
 
         If PrintToFile <> 0 Then
             XLCol = 1
-            XLWS.ResetAllPageBreaks()
+            If SomethingPrinted = 0 Then XLWS.ResetAllPageBreaks()
             ' Fits the sheet to one page wide and any number of pages tall. Zoom must be False for
             ' the fit settings to take effect.
             XLWS.PageSetup.FitToPagesTall = False
