@@ -400,7 +400,7 @@ PopulatetheItems:
         End If
 
         XLCol = 1
-        XLWS.ResetAllPageBreaks()
+        If Not SomethingPrinted Then XLWS.ResetAllPageBreaks()
         ' The vertical break sits before column N.
         XLWS.VPageBreaks.Add(XLWS.Cells(52, 14)) ' .91.51 Should make it printable on the A4 Paper
         XLWS.PageSetup.FitToPagesTall = False
