@@ -203,9 +203,10 @@ Module ReportINVPL
             ' heading is written.
             If NewPageFlag Then XLWS.HPageBreaks.Add(Before:=XLWS.Cells(XLRow, 14)) : NeedHdg = -1 : PageNbr = 0       ' New Page
         End If
-        ' All earlier breaks are cleared, then a vertical break is set at column 14. Fitting one
-        ' page wide keeps the price columns on the same sheet.
-        XLCol = 1 : XLWS.ResetAllPageBreaks() : XLWS.VPageBreaks.Add(Before:=XLWS.Cells(52, 14))
+        ' Before the first page earlier breaks are cleared, then a vertical break is set at column
+        ' 14. Fitting one page wide keeps the price columns on the same sheet.
+        XLCol = 1 : If Not SomethingPrinted Then XLWS.ResetAllPageBreaks()
+        XLWS.VPageBreaks.Add(Before:=XLWS.Cells(52, 14))
         With XLWS.PageSetup
             .FitToPagesTall = False : .FitToPagesWide = 1 : .Zoom = False : .BottomMargin = 1
         End With
