@@ -1,8 +1,8 @@
 Imports System.Windows.Forms
 Imports LordaRen
 
-' Jobs ASJD, PAYTS, INVCSO and INVLCN (issue 14), each run from its menu item against the sample
-' company file.
+' Jobs ASJD, PAYTS, INVCSO, INVLCN (issue 14) and TBACT (issue 45), each run from its menu item
+' against the sample company file.
 Public Class TimeBillingAndBuiltItemTests
     Inherits JobTest
 
@@ -57,6 +57,50 @@ Public Class TimeBillingAndBuiltItemTests
         Assert.Equal({58D, 4D, 30D, 84D}, wb.NumbersIn(wb.RowOf("WIDGET-A")))
         ' The 100 of opening stock no line places.
         Assert.Contains("Not Allocated", wb.Text)
+    End Sub
+
+    ' Issue 45: each row of a detail report sorted by date is found again after the sort.
+    <Fact>
+    Public Sub TimeBillingActivityDetailByDateListsEachSlip()
+        Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptOtherTBActSum.PerformClick(),
+                                Answers("FilterTBACT", Sub(f)
+                                                           Dim t = CType(f, FilterTBACT)
+                                                           t.OptDetail.Checked = True
+                                                           t.SrtDate.Checked = True
+                                                           t.SSAct.Checked = True
+                                                           t.OptValBilled.Checked = True
+                                                       End Sub))
+        Assert.Equal({"28/09/2025", "INSTALL", "Taylor, John", "Harbour Cafe Ltd"}, wb.RowOf("AS000001").Take(4))
+        Assert.Equal({5D, 80D, 400D, 400D, 0D}, wb.NumbersIn(wb.RowOf("AS000001")))
+    End Sub
+
+    ' Issue 45: a slip of an activity that is not hourly counts its units as hours in the summary.
+    ' On a copy Consulting is made not hourly under a new UID (its 3 units on 3 March 2026), so the
+    ' slip is not hourly whether or not an earlier job has read the activities.
+    <Fact>
+    Public Sub TimeBillingActivitySummaryCountsTheUnitsOfANonHourlyActivity()
+        OnACopy(Sub()
+                    Dim a = Answers("FilterTBACT", Sub(f)
+                                                       Dim t = CType(f, FilterTBACT)
+                                                       t.OptSummary.Checked = True
+                                                       t.OptDaily.Checked = True
+                                                       t.SrtAct.Checked = True
+                                                       t.SSCust.Checked = True
+                                                       t.OptHours.Checked = True
+                                                   End Sub)
+                    a("DateRange") = Sub(f)
+                                         CType(f, DateRange).TxtFromDate.Text = "02/03/2026"
+                                         CType(f, DateRange).CmdOkay.PerformClick()
+                                     End Sub
+                    Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptOtherTBActSum.PerformClick(), a)
+                    Assert.Equal({3D, 3D}, wb.NumbersIn(wb.RowOf("Smith, Jane")))
+                End Sub,
+                Sub(d)
+                    For Each name In {"Activity.json", "ActivitySlip.json"}
+                        Dim file = IO.Path.Combine(d, "TimeBilling", name)
+                        IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("fa338e06-ce57-5153-81b5-29c37631e649", "fa338e06-ce57-5153-81b5-29c37631e650").Replace("Consulting per hour"",""Type"":""Hourly", "Consulting per hour"",""Type"":""NonHourly"))
+                    Next
+                End Sub)
     End Sub
 
 End Class
