@@ -114,14 +114,40 @@ Public Class ToolsTests
         Assert.Equal(5, wb.Sheets("Sheet1").Count) ' a heading and the four customers
     End Sub
 
-    ' Create Raw Data in the general ledger format, for months of 2025-26 (the whole year by default).
-    Friend Shared Function RawDataWorkbook(Optional first As Integer = 0, Optional last As Integer = 11) As Workbook
+    <Fact>
+    Public Sub MailMergeCommaFileQuotesANameWithAComma()
+        ' Comma output, with the card name "Harbour Cafe, Wharf Branch": the name is one quoted
+        ' value, and the row has as many values as the heading.
+        Dim lines As String() = Nothing
+        OnACopy(Sub()
+                    Harness.RunDialogJob(Sub() MailModule("MERGE"), New Dictionary(Of String, Action(Of Form)) From {
+                                             {"FilterMail", Sub(f)
+                                                                CType(f, FilterMail).OptComma.Checked = True : CType(f, FilterMail).OptNone.Checked = True
+                                                                Harness.Click(f, "Exit_Renamed")
+                                                            End Sub}})
+                    lines = File.ReadAllLines(OutputFilePath & OutputFileName)
+                End Sub,
+                Sub(folder)
+                    Dim cards = Path.Combine(folder, "Contact", "Customer.json")
+                    File.WriteAllText(cards, File.ReadAllText(cards).Replace("Harbour Cafe Ltd", "Harbour Cafe, Wharf Branch"))
+                End Sub)
+        Using row As New FileIO.TextFieldParser(New StringReader(lines.First(Function(l) l.StartsWith("CUS001")))) With {.Delimiters = {","}, .HasFieldsEnclosedInQuotes = True}
+            Dim values = row.ReadFields()
+            Assert.Equal("Harbour Cafe, Wharf Branch", values(3))
+            Assert.Equal(lines(0).Split(","c).Length, values.Length)
+        End Using
+    End Sub
+
+    ' Create Raw Data in the general ledger format (or another, with invoice totals only), for
+    ' months of 2025-26 (the whole year by default).
+    Friend Shared Function RawDataWorkbook(Optional first As Integer = 0, Optional last As Integer = 11, Optional format As Integer = 0, Optional totalsOnly As Boolean = False) As Workbook
         Return Harness.RunJob(Sub()
                                   Refused("RAWDATA")
                                   RawData("RAWDATA")
                               End Sub, New Dictionary(Of String, Action(Of Form)) From {
                                   {"FilterRAW", Sub(f)
-                                                    CType(f, FilterRAW).CmbFormat.SelectedIndex = 0
+                                                    CType(f, FilterRAW).CmbFormat.SelectedIndex = format
+                                                    CType(f, FilterRAW).ChkTotalOnly.Checked = totalsOnly
                                                     Harness.Click(f, "Exit_Renamed")
                                                 End Sub},
                                   {"DateRangeMth", Sub(f)
@@ -167,6 +193,23 @@ Public Class ToolsTests
         Dim rows = RawDataWorkbook(9, 9).Sheets.First().Value.Where(Function(r) r.Contains("IJ000002"))
         Assert.Equal({"Move stock to shop", "Move stock to shop"}, rows.Select(Function(r) r(6)))
         Assert.Equal({"Move stock to shop", "Move stock to shop"}, rows.Select(Function(r) r(12)))
+    End Sub
+
+    <Fact>
+    Public Sub RawDataGivesTheMonthOfTheFinancialYear()
+        ' Item Sales by Wine Producers: the sample file's year starts in April, so invoice 00000001
+        ' of 12 May 2025 is in month 2 of the year 2026, not month 8.
+        Dim rows = RawDataWorkbook(format:=2).Sheets.First().Value
+        Dim month = Array.IndexOf(rows.First(Function(r) r.Contains("Financial Year")), "Month")
+        Assert.Equal({"2"}, rows.Where(Function(r) r.Contains("00000001")).Select(Function(r) r(month)).Distinct())
+    End Sub
+
+    <Fact>
+    Public Sub RawDataKeepsEveryLedgerRowAfterInvoiceTotals()
+        ' Invoice totals only, April to August: the last line read, of invoice 00000002, is left
+        ' out. The ledger run after it still writes each row on its own line.
+        RawDataWorkbook(0, 4, 1, True)
+        Assert.Equal("701.5", RawDataWorkbook().RowOf("CR000001")(13))
     End Sub
 
     <Fact>
