@@ -1,5 +1,6 @@
 Imports System.Windows.Forms
 Imports LordaRen
+Imports Newtonsoft.Json.Linq
 
 ' Budget, Category, General Ledger and GST reports (issue 16), run from their menu items against the
 ' sample company file for April 2025 to March 2026 on the accrual basis. Sales - Services (4-2000)
@@ -13,7 +14,7 @@ Public Class BudgetLedgerGstTests
     ' Every options window is accepted as it comes (accrual basis where offered, files consolidated
     ' only by the consolidated jobs), the consolidated ones with a holding company name and title;
     ' the dates are the whole financial year.
-    Private Shared Function Run(item As ToolStripMenuItem, Optional fill As Tuple(Of String, Action(Of Form)) = Nothing) As Workbook
+    Private Shared Function Run(item As ToolStripMenuItem, ParamArray fills As Tuple(Of String, Action(Of Form))()) As Workbook
         Dim a As New Dictionary(Of String, Action(Of Form)) From {
             {"FilterCons", Sub(f)
                                CType(f, FilterCons).TxtName.Text = "Sample Group"
@@ -31,7 +32,9 @@ Public Class BudgetLedgerGstTests
                                                     Harness.Click(f, "Exit_Renamed")
                                                 End Sub
         Next
-        If fill IsNot Nothing Then a(fill.Item1) = fill.Item2
+        For Each fill In fills
+            a(fill.Item1) = fill.Item2
+        Next
         Return Harness.RunJob(Sub()
                                   CashBasis = 0
                                   ConsolidateFiles = False
@@ -342,6 +345,75 @@ Public Class BudgetLedgerGstTests
         Assert.Equal({300D, 190D, 40D, 2000D}, wb.NumbersIn(wb.RowOf("Cost of Goods Sold")))
         wb = Run(Menu.MnuRptGLTradAc)
         Assert.Equal({4520D, 3600D, 920D}, wb.NumbersIn(wb.RowOf("Sales - Services")).Skip(3))
+    End Sub
+
+    ' Issue 45.
+    <Fact>
+    Public Sub BudgetComparisonJobsReadsEveryPageOfJobBudgets()
+        ' 400 empty job budgets (one page of the service's answer) ahead of J100's: its 2,500 came
+        ' on the second page, which was never read.
+        OnACopy(Sub() AssertServices(Run(Menu.MnuRptBudgetCompJobsPL), 208D, -208D, 3350D, 2500D, 850D, 2500D),
+                Sub(folder)
+                    Dim file = IO.Path.Combine(folder, "GeneralLedger", "JobBudget.json")
+                    Dim budgets = JArray.Parse(IO.File.ReadAllText(file))
+                    Dim job = budgets.Last()("Job")
+                    For n = 1 To 400
+                        budgets.AddFirst(New JObject(New JProperty("UID", Guid.NewGuid()), New JProperty("Job", job), New JProperty("Budgets", New JArray())))
+                    Next
+                    IO.File.WriteAllText(file, budgets.ToString())
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub BudgetComparisonJobsGivesTheAnnualBudgetsGrossProfitPercent()
+        ' J100's budget: gross profit 3,400 of income 4,000 is 85%, also in the annual budget
+        ' column, which was formatted but left empty; the actual 3,600 of 3,940 is 91%.
+        Dim wb = Run(Menu.MnuRptBudgetCompJobsPL, Tuple.Create(Of String, Action(Of Form))("FilterJBGT", Sub(f)
+                                                                                                        CType(f, FilterJBGT).OptAccrual.Checked = True
+                                                                                                        CType(f, FilterJBGT).ChkInclGPP.Checked = True
+                                                                                                        Harness.Click(f, "Exit_Renamed")
+                                                                                                    End Sub))
+        Assert.Equal({"Gross Profit %", "", "85%", "", "", "91%", "85%", "", "", "85%"}, wb.RowOf("Gross Profit %").Select(Function(c) c.Trim()))
+    End Sub
+
+    ' The months of the financial year to March 2026 from one to another (0 is April).
+    Private Shared Function Months(fromMonth As Integer, toMonth As Integer) As Tuple(Of String, Action(Of Form))
+        Return Tuple.Create(Of String, Action(Of Form))("DateRangeMth", Sub(f)
+                                                                            Dim d = CType(f, DateRangeMth)
+                                                                            d.CmbFinYear.SelectedIndex = d.CmbFinYear.Items.Cast(Of Object).ToList().FindIndex(Function(i) CStr(i.ToString()).EndsWith("2026"))
+                                                                            d.FromMth.SelectedIndex = fromMonth
+                                                                            d.ToMth.SelectedIndex = toMonth
+                                                                            d.CmdOkay.PerformClick()
+                                                                        End Sub)
+    End Function
+
+    <Fact>
+    Public Sub BudgetForecastTradingAccountsOfTheFirstMonthOnly()
+        ' Actuals only, to April 2025, the year's first month, without all 12 columns: April and the
+        ' total beside it. The total column followed a last month column that was never set, so the
+        ' run stopped (or took an earlier report's).
+        Dim wb = Run(Menu.MnuRptBudgetForeCastTA, Months(0, 0), Tuple.Create(Of String, Action(Of Form))("FilterBFTRD", Sub(f)
+                                                                                                                          CType(f, FilterBFTRD).OptAct.Checked = True
+                                                                                                                          CType(f, FilterBFTRD).Chk12Cols.Checked = False
+                                                                                                                          Harness.Click(f, "Exit_Renamed")
+                                                                                                                      End Sub))
+        Assert.Equal({"Wages & Salaries", "2,200", "2,200"}, wb.RowOf("Wages & Salaries").Take(3).Select(Function(c) c.Trim()))
+    End Sub
+
+    <Fact>
+    Public Sub ConsolidatedBudgetComparisonOfBothFilesForTheSelectedPeriod()
+        ' October to March in a column of its own: Sales - Services 400 + 600 + 250 + 320 = 1,570
+        ' against 6 x 300, and to date 4,520 + the subsidiary's 3,000 of June. The second file's
+        ' period started at the year's start, so its June 3,000 went into October to March too.
+        Try
+            Dim wb = Run(Menu.MnuRptGLConBgtComp, Months(6, 11), Tuple.Create(Of String, Action(Of Form))("FilterPLBGT", Sub(f)
+                                                                                                                          CType(f, FilterPLBGT).OptSelectedPd.Checked = True
+                                                                                                                          Harness.Click(f, "Exit_Renamed")
+                                                                                                                      End Sub))
+            Assert.Equal({1570D, 1800D, -230D, 7520D, 3600D, 3920D}, wb.NumbersIn(wb.RowOf("Sales - Services")).Take(6))
+        Finally
+            ShowSelectedYTD = 0 ' the options window shows the choice again next time
+        End Try
     End Sub
 
 End Class

@@ -60,6 +60,14 @@ Public Class SalesReportTests
     End Sub
 
     <Fact>
+    Public Sub SalesByCustomerSalesAndGstOnlyTotalsTheGstAndCountsFreightOnce()
+        Dim wb = Run(Function(m) m.MnuRptSalesSBC2, ItscsTicks & ",ChkSalesOnly,ChkPCent,OptFreight", "OptItemOnly,ChkClosed,ChkTotalsOnly,ChkRetain,ChkNewPage,ChkShipAddr")
+        ' Freight of 40 counts once in all sales (9,460), so Harbour Cafe's 4,040 is 43 %.
+        Assert.Equal("43 %", wb.RowOf("Harbour Cafe Ltd")(3).Trim())
+        Assert.Equal({9460D, 843D}, Figures(wb, "Total Customer Sales"))
+    End Sub
+
+    <Fact>
     Public Sub SalesByCustomerGroupTotalsOnlyListsNoCustomers()
         Dim wb = Run(Function(m) m.MnuRptSalesSBC2, "OptGroup,Opt1,ChkTotalsOnly,OptSales", "OptItemOnly,OptFreight,ChkSalesOnly,ChkClosed,ChkRetain,ChkNewPage,ChkShipAddr")
         ' Grouped by Region (customer list 1), totals only: a line per region, no customer rows.
@@ -167,6 +175,14 @@ Public Class SalesReportTests
     End Sub
 
     <Fact>
+    Public Sub SalesByItemKeepingCurrenciesListsEachItemOnce()
+        ' WIDGET-B, sold in NZD and AUD, took a full row for each currency.
+        Dim wb = Run(Function(m) m.MnuRptSalesItem2, "OptSummary,OptInvoices,OptSortItem,OptSortItemNbr,OptSelectNone,ChkRetain", "ChkNoTotals")
+        Assert.Single(wb.Sheets.Values.First().Where(Function(r) r(0) = "WIDGET-B"))
+        Assert.Equal({58D, 81.9D, 4750D, 2490D, 2260D}, Figures(wb, "Grand Totals"))
+    End Sub
+
+    <Fact>
     Public Sub SalesByItemMonthlyTotalsTheMonths()
         Dim wb = Run(Function(m) m.MnuRptSalesSBItemMonthly2, "OptValue,SortName,OptSortItemCust", "ChkSummary,ChkSummGrp,ChkExclCust,ChkInclOrders")
         Assert.Equal({590D, 360D, 3800D, 4750D, 396D}, Figures(wb, "Monthly Totals"))
@@ -206,6 +222,16 @@ Public Class SalesReportTests
     End Sub
 
     <Fact>
+    Public Sub SalesByLocationTotalsALocationOfLocalSalesInLocalCurrency()
+        ConvertToLocal = 0 ' as a report that asks for it leaves it; this report has no choice of its own
+        Dim wb = Run(Function(m) m.MnuRptSalesLocn, "OptDetail,OptSortLocation")
+        ConvertToLocal = -1 ' the setting's default, for the later reports
+        ' SHOP, the second location, sold only invoice 2's KIT-1: 1 at 160, cost 90.
+        Dim totals = wb.Sheets.Values.First().Where(Function(r) r(0).Trim() = "Location Totals").ToList()
+        Assert.Equal({1D, 160D, 160D, 90D, 70D}, wb.NumbersIn(totals(1)))
+    End Sub
+
+    <Fact>
     Public Sub SalesBySupplierListsItemsBoughtFromSuppliers()
         Dim wb = Run(Function(m) m.MnuRptSaleSuppl)
         Assert.Equal({40D, 3800D}, Figures(wb, "CUS003"))
@@ -216,6 +242,19 @@ Public Class SalesReportTests
         Dim wb = Run(Function(m) m.MnuRptSalesRecv)
         Assert.Equal({6D, 2875D}, Figures(wb, "00000006").Take(2))
         Assert.Equal({3D, 1900D}, Figures(wb, "00000003").Take(2))
+    End Sub
+
+    <Fact>
+    Public Sub SalesReceivableInLocalCurrencyListsTheInvoicesWhenTheLastOneReadIsPaid()
+        ConvertToLocal = -1 ' the setting's default: foreign invoices in local currency, no currency to pick
+        ' Time billing invoice 00000009, the last one read, paid in full: the other open invoices stay listed.
+        OnACopy(Sub() Assert.Equal({6D, 2875D}, Figures(Run(Function(m) m.MnuRptSalesRecv, "OptDetail"), "00000006").Take(2)),
+                Sub(folder)
+                    Dim file = IO.Path.Combine(folder, "Sale", "Invoice", "TimeBilling.json")
+                    Dim invoices = Newtonsoft.Json.Linq.JArray.Parse(IO.File.ReadAllText(file))
+                    invoices.Children(Of Newtonsoft.Json.Linq.JObject)().First(Function(i) CStr(i("Number")) = "00000009")("BalanceDueAmount") = 0
+                    IO.File.WriteAllText(file, invoices.ToString())
+                End Sub)
     End Sub
 
     <Fact>
