@@ -433,7 +433,7 @@ Public Class ToolsTests
     End Sub
 
     ' The input files of the tools that post records, as the Excel stand-in or the program reads them.
-    Private Shared ReadOnly DataFolder As String = Path.Combine(Harness.RepoRoot(), "002_LordaRen", "tests", "data") & "/"
+    Private Shared ReadOnly DataFolder As String = Path.Combine(Harness.RepoRoot(), "LordaRen", "tests", "data") & "/"
 
     Private Const MainWarehouse As String = "d2384698-26a1-535d-a396-4803757a7832"
 
