@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 Imports LordaRen
 Imports Newtonsoft.Json.Linq
 
-' Budget, Category, General Ledger and GST reports (issue 16), run from their menu items against the
+' Budget, Category, General Ledger and GST reports, run from their menu items against the
 ' sample company file for April 2025 to March 2026 on the accrual basis. Sales - Services (4-2000)
 ' is 450 Jun + 2,500 Sep + 400 Oct + 600 Jan + 250 Feb + 320 Mar = 4,520, budget 300 a month;
 ' of it, category NTH and job J100 hold 450 + 2,500 + 400 = 3,350 (J100's job budget 2,500).
@@ -319,7 +319,6 @@ Public Class BudgetLedgerGstTests
         Assert.Equal({18425D}, wb.NumbersIn(wb.RowOf("Cheque Account")))
     End Sub
 
-    ' Issue 31.
     <Fact>
     Public Sub BudgetAlertForOneMonthReadsTheActualsFromTheYearStart()
         ' October 2025 alone: Sales - Services April to October 450 + 2,500 + 400 = 3,350 against
@@ -347,7 +346,6 @@ Public Class BudgetLedgerGstTests
         Assert.Equal({4520D, 3600D, 920D}, wb.NumbersIn(wb.RowOf("Sales - Services")).Skip(3))
     End Sub
 
-    ' Issue 45.
     <Fact>
     Public Sub BudgetComparisonJobsReadsEveryPageOfJobBudgets()
         ' 400 empty job budgets (one page of the service's answer) ahead of J100's: its 2,500 came

@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 Imports LordaRen
 Imports Newtonsoft.Json.Linq
 
-' Jobs of issue 18 (Customer, Currency, Purchases, Job, Time Billing and Other reports), each run
+' Jobs of the Customer, Currency, Purchases, Job, Time Billing and Other reports, each run
 ' from its menu item against the sample company file.
 Public Class CustomerPurchaseJobTests
     Inherits JobTest
@@ -137,7 +137,6 @@ Public Class CustomerPurchaseJobTests
         Assert.Contains(Harness.Messages, Function(m) m.StartsWith(mails.Count & " files have now been emailed"))
     End Sub
 
-    ' Issue 36.
     <Fact>
     Public Sub PurchasesSummaryAfterPurchasesPayableSaysNoEntriesMatch()
         ' Supplier Shenzhen Parts and job J100 ticked: none of Shenzhen's bills carries J100. The
@@ -158,7 +157,6 @@ Public Class CustomerPurchaseJobTests
         Assert.Contains("No entries found matching the selection details", Harness.RunDialogJob(Sub() Harness.Forms.Main_Form.MnuRptPurchSumm.PerformClick(), a))
     End Sub
 
-    ' Issue 36.
     <Fact>
     Public Sub PurchasesSummaryWithSeparateFilesInTheTrialSavesOneWorkbook()
         ' The trial refuses separate files and makes one workbook, with the output options the tick
@@ -172,7 +170,6 @@ Public Class CustomerPurchaseJobTests
         Assert.Equal({6740D}, Figures(wb, "Grand Total"))
     End Sub
 
-    ' Issue 36.
     <Fact>
     Public Sub PurchasesDetailLeavesEveryJobToTheNextJobReport()
         ' Customer Payments reads the jobs J000, J100, J200; Purchases Detail put its bills' J200 in
@@ -183,7 +180,6 @@ Public Class CustomerPurchaseJobTests
         Assert.Equal({208D, -208D, 3350D, 2500D, 850D, 2500D}, Figures(wb, "Sales - Services"))
     End Sub
 
-    ' Issue 40.
     <Fact>
     Public Sub JobActivityAfterPurchasesDetailFindsEveryJob()
         ' A third job, J300, on Shenzhen's bill 00000009: Purchases Detail met J200, J300, J100 and
@@ -455,7 +451,6 @@ Public Class CustomerPurchaseJobTests
         Assert.Equal({"2875", "2875", "NZD"}, owed("00000006"))
     End Sub
 
-    ' Issue 31.
     <Fact>
     Public Sub PurchasesByCurrencyDetailTotalsEveryCurrencyAtTodaysRate()
         ' Dates typed in (Preferences), March to December 2025: bill 00000017 of AUD 460 at today's

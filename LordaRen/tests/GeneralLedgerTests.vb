@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 Imports LordaRen
 Imports Newtonsoft.Json.Linq
 
-' Jobs GLDTL, GLDSC, GLGST, GLJOB and GLCAT (issue 11) against the sample company file, April 2025
+' Jobs GLDTL, GLDSC, GLGST, GLJOB and GLCAT against the sample company file, April 2025
 ' to March 2026, profit and loss accounts. The trial refuses the four searches, so their tests run
 ' GLReportModule as the search handlers do after InitialiseReport.
 Public Class GeneralLedgerTests

@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Imports LordaRen
 
-' The Inventory reports (issue 17), each run from its menu item against the sample company file.
+' The Inventory reports, each run from its menu item against the sample company file.
 Public Class InventoryTests
     Inherits JobTest
 
@@ -315,7 +315,7 @@ Public Class InventoryTests
         Assert.False(enabled)
     End Sub
 
-    ' Issue 31: Aged Balances in six-monthly bands to March 2026 (October-March, April-September,
+    ' Aged Balances in six-monthly bands to March 2026 (October-March, April-September,
     ' October 2024-March 2025), unless other bands are given.
     Private Shared Function AgedBalances(basis As String, Optional ages As Integer = 2, Optional columns As String = "Three Columns") As Workbook
         Return Run(Harness.Forms.Main_Form.MnuRptInvAB, "FilterITSAB", Sub(f)
@@ -331,7 +331,7 @@ Public Class InventoryTests
         ' WIDGET-A holds 158 (3,160) at the end of March 2026; October-March 25 bought (500) less
         ' the 2 written off (40) on 31/10/2025 in their own band, April-September 50 bought
         ' (1,000) less 15 sold (cost 300): 135 (2,700) at the end of September 2025 and 100
-        ' (2,000), bought before the bands, at the end of March 2025 (issue 35). The sales were
+        ' (2,000), bought before the bands, at the end of March 2025. The sales were
         ' added (88, 63), and a second run added onto the first's bands.
         For pass As Integer = 1 To 2
             Dim wb = AgedBalances("OptOnHand")
@@ -342,7 +342,7 @@ Public Class InventoryTests
     <Fact>
     Public Sub AgedBalancesFifoKeepsTheStockOnHand()
         ' WIDGET-A: the 15 sold and 2 written off come out of the 100 held before the bands,
-        ' leaving 83 (1,660) in the oldest band (issue 35), April's 50 (1,000) and December's 25
+        ' leaving 83 (1,660) in the oldest band, April's 50 (1,000) and December's 25
         ' (500); on hand stays 158 (3,160), not 158 + 58.
         Dim wb = AgedBalances("OptFifo")
         Assert.Equal({158D, 3160D, 25D, 500D, 50D, 1000D, 83D, 1660D}, wb.NumbersIn(wb.RowOf("WIDGET-A")))
@@ -350,7 +350,7 @@ Public Class InventoryTests
 
     <Fact>
     Public Sub AgedBalancesMovementsInFiveMonthsTotalTheMonths()
-        ' Issue 35, five monthly columns, November 2025 to March 2026. WIDGET-B: 40 sold (cost
+        ' Five monthly columns, November 2025 to March 2026. WIDGET-B: 40 sold (cost
         ' 2,000) in November; January's transfer out and back (5, 250) nets nil in January. The
         ' total is the months' movements, not the 28 on hand plus them.
         Dim wb = AgedBalances("OptMovements", 0, "Five Columns")

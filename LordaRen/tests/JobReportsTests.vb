@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Imports LordaRen
 
-' Jobs JBPROF, JBORD, JBRSLT, JBWMGN and JBTRN (issue 15), each run from its menu item against the
+' Jobs JBPROF, JBORD, JBRSLT, JBWMGN and JBTRN, each run from its menu item against the
 ' sample company file for job J100 (Harbour Cafe Fitout), over the financial year April 2025 to
 ' March 2026 unless a test ends it earlier.
 Public Class JobReportsTests

@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Imports LordaRen
 
-' The main window's own jobs (issue 10): its buttons and its File, Setup and Help menus, run from
+' The main window's own jobs: its buttons and its File, Setup and Help menus, run from
 ' the program's start against the sample company file.
 Public Class MainWindowTests
 
@@ -185,7 +185,7 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub UserAccessControlOkSavesTheShownUsersReports()
-        ' OK on the form as it opens (issue 29): the access file beside the program gets the user
+        ' OK on the form as it opens: the access file beside the program gets the user
         ' the form shows, Administrator, with the reports ticked for that user.
         Dim access = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SKUserAccess.txt")
         Dim shown As String = Nothing

@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Imports LordaRen
 
-' Jobs of issue 13: margins (CSMGN, SPMGN and its chart), sales volumes (ITSVOL) and sales by
+' Jobs of margins (CSMGN, SPMGN and its chart), sales volumes (ITSVOL) and sales by
 ' currency details (SALCRD), each run from its menu item over the sample's year to March 2026.
 Public Class MarginVolumeCurrencyTests
     Inherits JobTest

@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Imports LordaRen
 
-' Jobs ITSCIT, ITSITM, ITSSPC, ITSSPD, ITSSPS (report and chart) and ITSSPU (issue 12), each run
+' Jobs ITSCIT, ITSITM, ITSSPC, ITSSPD, ITSSPS (report and chart) and ITSSPU, each run
 ' from its menu item against the sample company file, April 2025 to March 2026.
 Public Class SalesItemAndSalespersonTests
     Inherits JobTest
@@ -125,7 +125,7 @@ Public Class SalesItemAndSalespersonTests
         Assert.Equal({1450D, 1000D, 450D, 1110D, 1150D}, Figures(chart, "Taylor, John", "Data Sheet"))
     End Sub
 
-    ' Issue 30: Harbour Cafe's subtotal (the row above Jane Smith's name) as Excel sums it, its item
+    ' Harbour Cafe's subtotal (the row above Jane Smith's name) as Excel sums it, its item
     ' subtotals left out: WIDGET-A 400 + WIDGET-B 190.
     <Fact>
     Public Sub SalespersonSalesByItemCustomerSubtotalCountsItsItemsOnce()

@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Imports LordaRen
 
-' Sales and Salesperson report jobs (issue 19), each run from its menu item against the sample
+' Sales and Salesperson report jobs, each run from its menu item against the sample
 ' company file, April 2025 to March 2026, with the filter forms' own options.
 Public Class SalesReportTests
     Inherits JobTest
@@ -396,7 +396,7 @@ Public Class SalesReportTests
         Assert.Equal({590D, 360D, 3800D, 4750D, 396D}, Figures(wb, "Total Jones, Mary"))
     End Sub
 
-    ' Issue 30: figures left behind for the next run or report, and rows out of place.
+    ' Figures left behind for the next run or report, and rows out of place.
 
     <Fact>
     Public Sub SalesByCustomerInvoiceGrandTotalIsTheSameOnTheNextRun()

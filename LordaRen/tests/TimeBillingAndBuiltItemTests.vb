@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Imports LordaRen
 
-' Jobs ASJD, PAYTS, INVCSO, INVLCN (issue 14) and TBACT (issue 45), each run from its menu item
+' Jobs ASJD, PAYTS, INVCSO, INVLCN and TBACT, each run from its menu item
 ' against the sample company file.
 Public Class TimeBillingAndBuiltItemTests
     Inherits JobTest
@@ -59,7 +59,7 @@ Public Class TimeBillingAndBuiltItemTests
         Assert.Contains("Not Allocated", wb.Text)
     End Sub
 
-    ' Issue 45: each row of a detail report sorted by date is found again after the sort.
+    ' Each row of a detail report sorted by date is found again after the sort.
     <Fact>
     Public Sub TimeBillingActivityDetailByDateListsEachSlip()
         Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptOtherTBActSum.PerformClick(),
@@ -74,7 +74,7 @@ Public Class TimeBillingAndBuiltItemTests
         Assert.Equal({5D, 80D, 400D, 400D, 0D}, wb.NumbersIn(wb.RowOf("AS000001")))
     End Sub
 
-    ' Issue 45: a slip of an activity that is not hourly counts its units as hours in the summary.
+    ' A slip of an activity that is not hourly counts its units as hours in the summary.
     ' On a copy Consulting is made not hourly under a new UID (its 3 units on 3 March 2026), so the
     ' slip is not hourly whether or not an earlier job has read the activities.
     <Fact>

@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Windows.Forms
 Imports LordaRen
 
-' The Tools menu's jobs (issue 20). A trial refuses tools, so each test checks the refusal and then
+' The Tools menu's jobs. A trial refuses tools, so each test checks the refusal and then
 ' runs what the menu handler opens after InitialiseReport.
 Public Class ToolsTests
     Inherits JobTest
