@@ -12,7 +12,7 @@ Namespace Microsoft.Office.Interop.Excel
         xlRight = -4152
     End Enum
 
-    ' xlRight and xlLeft are the program's own uses (ReportJBGT.7); Excel's XlHAlign lacks them.
+    ' xlRight and xlLeft are the program's own uses (ReportJBGT); Excel's XlHAlign lacks them.
     Public Enum XlHAlign
         xlHAlignCenter = -4108
         xlHAlignLeft = -4131
