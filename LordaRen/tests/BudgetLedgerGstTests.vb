@@ -327,7 +327,7 @@ Public Class BudgetLedgerGstTests
         Harness.RunJob(Sub() Menu.MnuRptItemWLY2.PerformClick(), New Dictionary(Of String, Action(Of Form)) From {{"FilterITMWLY", Sub(f) Harness.Click(f, "Exit_Renamed")}})
         Dim wb = Run(Menu.MnuBgtAlert, Tuple.Create(Of String, Action(Of Form))("DateRangeMth", Sub(f)
                                                                                                  Dim d = CType(f, DateRangeMth)
-                                                                                                 d.CmbFinYear.SelectedIndex = d.CmbFinYear.Items.Cast(Of Object).ToList().FindIndex(Function(i) CStr(i.ToString()).EndsWith("2026"))
+                                                                                                 d.CmbFinYear.SelectedIndex = d.CmbFinYear.Items.Cast(Of Object).ToList().FindIndex(Function(i) i.ToString().EndsWith("2026"))
                                                                                                  d.FromMth.SelectedIndex = 6
                                                                                                  d.ToMth.SelectedIndex = 6
                                                                                                  d.CmdOkay.PerformClick()
@@ -378,7 +378,7 @@ Public Class BudgetLedgerGstTests
     Private Shared Function Months(fromMonth As Integer, toMonth As Integer) As Tuple(Of String, Action(Of Form))
         Return Tuple.Create(Of String, Action(Of Form))("DateRangeMth", Sub(f)
                                                                             Dim d = CType(f, DateRangeMth)
-                                                                            d.CmbFinYear.SelectedIndex = d.CmbFinYear.Items.Cast(Of Object).ToList().FindIndex(Function(i) CStr(i.ToString()).EndsWith("2026"))
+                                                                            d.CmbFinYear.SelectedIndex = d.CmbFinYear.Items.Cast(Of Object).ToList().FindIndex(Function(i) i.ToString().EndsWith("2026"))
                                                                             d.FromMth.SelectedIndex = fromMonth
                                                                             d.ToMth.SelectedIndex = toMonth
                                                                             d.CmdOkay.PerformClick()

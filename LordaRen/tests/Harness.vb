@@ -170,7 +170,7 @@ Public Module Harness
                       End Sub},
         {"DateRangeMth", Sub(f)
                              Dim d = CType(f, DateRangeMth)
-                             d.CmbFinYear.SelectedIndex = d.CmbFinYear.Items.Cast(Of Object).ToList().FindIndex(Function(i) CStr(i.ToString()).EndsWith("2026"))
+                             d.CmbFinYear.SelectedIndex = d.CmbFinYear.Items.Cast(Of Object).ToList().FindIndex(Function(i) i.ToString().EndsWith("2026"))
                              d.FromMth.SelectedIndex = 0
                              d.ToMth.SelectedIndex = 11
                              d.CmdOkay.PerformClick()

@@ -370,7 +370,7 @@ Public Class ToolsTests
                              End Sub, New Dictionary(Of String, Action(Of Form)) From {
                                  {"DateRangeMth", Sub(f)
                                                       Dim d = CType(f, DateRangeMth)
-                                                      d.CmbFinYear.SelectedIndex = d.CmbFinYear.Items.Cast(Of Object).ToList().FindIndex(Function(i) CStr(i.ToString()).EndsWith("2027"))
+                                                      d.CmbFinYear.SelectedIndex = d.CmbFinYear.Items.Cast(Of Object).ToList().FindIndex(Function(i) i.ToString().EndsWith("2027"))
                                                       d.FromMth.SelectedIndex = 0 : d.ToMth.SelectedIndex = 0
                                                       d.CmdOkay.PerformClick()
                                                   End Sub},
