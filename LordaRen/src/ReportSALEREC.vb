@@ -192,7 +192,7 @@ Module ReportSALEREC
         sEndFY = DateRange.EndFinancialYear
         DateRange.Dispose()
         If EscapeKeyPressed Then Exit Sub
-        '   Fix for database start date bug JIRA REPORT-32
+        '   Fix for database start date bug
         sX = sToDate
         ' Characters 7–10 of the dd/mm/yyyy to-date hold the year. The from date keeps the first
         ' six characters (day, month and separators) and uses the year less five, so the invoice
@@ -312,7 +312,7 @@ Module ReportSALEREC
             If CustSub < 1 Then GoTo L7
             sCrtInvNo = XSale.Number
             sXDate = Left(XSale.Date, 10)
-            '   Fix for database start date bug JIRA REPORT-32
+            '   Fix for database start date bug
             sX = sXDate
             Call FlipDateNZ(sX)
             ' Flipped dates compare correctly as strings because year, month and day are in
@@ -345,7 +345,7 @@ Module ReportSALEREC
             ' balance qualifies. AryCustOverdue marks customers that have at least one qualifying
             ' invoice, and it drives the customer pick list.
             If ShowOverdueOnly = True Then
-                '   Fix for database start date bug JIRA REPORT-32
+                '   Fix for database start date bug
                 sX = sBalDueDate
                 Call FlipDateNZ(sX)
                 If sX > sFlippedToDate Then GoTo L7
@@ -1137,7 +1137,7 @@ L7:
         If sCrtPaymentDue = "OnADayOfTheMonth" Or sCrtPaymentDue = "DayOfMonthAfterEOM" Then
             sBalDueDate = sXDate
         End If
-        '   Fix for database start date bug JIRA REPORT-32
+        '   Fix for database start date bug
         sX = sBalDueDate : Call FlipDateNZ(sX)
         If sX <= AgeColDate(4) Then
             N = 4
