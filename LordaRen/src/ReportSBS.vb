@@ -1085,14 +1085,14 @@ NextInvoiceLine:
         ' sales or 50/100 = 0.5 on cost. It is rounded to 2 places before scaling to a percent.
         If CalculatePCSales Then
             ' A zero divisor or zero profit leaves the margin at 0, and no " %" is appended.
-            If TotProfit <> 0 And TotSales <> 0 Then TotV = CDec(TotProfit / TotSales)
+            If TotProfit <> 0 And TotSales <> 0 Then TotV = TotProfit / TotSales
         Else
-            If TotProfit <> 0 And TotCost <> 0 Then TotV = CDec(TotProfit / TotCost)
+            If TotProfit <> 0 And TotCost <> 0 Then TotV = TotProfit / TotCost
         End If
 
         Call Roundup(TotV, 2)
 
-        TotPercent = CDec(TotV * 100)
+        TotPercent = TotV * 100
         FmtStr = CStr(TotPercent)
         FmtDecimals = True
         FmtLen = 4
@@ -1104,7 +1104,7 @@ NextInvoiceLine:
         If DecimalsForQty = 0 Then
             FmtDecimals = True
         Else
-            FmtDecimals = CShort(DecimalsForQty)
+            FmtDecimals = DecimalsForQty
         End If
         FmtLen = 6
 
