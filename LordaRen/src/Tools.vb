@@ -260,7 +260,7 @@ Friend Class Tools
         ' The button toggles: with no key it sets AutoRun on the current row, otherwise it clears
         ' it.
         If AutoRunKey = "" Then
-            AutoRunRow = CInt(DGTools.CurrentRow.Index)
+            AutoRunRow = DGTools.CurrentRow.Index
             ' The stored key is the 3-character tool number.
             AutoRunKey = Mid(ToolNames(RptNameSub(AutoRunRow + 1)), ToolRptNbrPos, 3)
             AutoRunType = "Tools"
