@@ -540,7 +540,7 @@ Partial Friend Class Reports
         Else
             On Error Resume Next
             ' Command 15 is HH_HELP_CONTEXT, so the last argument is a help context ID.
-            HtmlHelp(0, HelpFileName, 15, 4100)
+            HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, 4100)
             ' On Error Resume Next lets a failure in the HtmlHelp call, such as hhctrl.ocx not
             ' loading, be reported through Err instead of being thrown.
             If Err.Number <> 0 Then
@@ -566,7 +566,7 @@ Partial Friend Class Reports
             Dim s As String = My.Application.Info.DirectoryPath
             SampleFile = FixPath(s) & "LordaRen.CHM"
             'show sample
-            HtmlHelp(0, SampleFile, 15, SampleID)
+            HtmlHelp(0, SampleFile, HH_HELP_CONTEXT, SampleID)
         End If
     End Sub
     Public Sub Notes_Click(eventSender As Object, eventArgs As EventArgs) Handles Notes.Click
@@ -583,7 +583,7 @@ Partial Friend Class Reports
             Dim s As String = My.Application.Info.DirectoryPath
             YZ = FixPath(s) & "SK2Help.CHM"
             'show Notes
-            HtmlHelp(0, YZ, 15, HelpContextID)
+            HtmlHelp(0, YZ, HH_HELP_CONTEXT, HelpContextID)
         End If
     End Sub
     Private Sub Timer2_Tick(sender As Object, e As EventArgs) Handles Timer2.Tick
