@@ -121,7 +121,7 @@ Friend Class Searches
         Else
             RptFileName = FixPath(My.Application.Info.DirectoryPath) & "SK2Help.CHM"
             ' &HF is HH_HELP_CONTEXT, which opens the topic whose context ID is passed in dwData.
-            HtmlHelp(0, RptFileName, &HF, HelpContextID)
+            HtmlHelp(0, RptFileName, HH_HELP_CONTEXT, HelpContextID)
         End If
     End Sub
 
@@ -169,7 +169,7 @@ Friend Class Searches
 
         On Error Resume Next
 
-        HtmlHelp(0, HelpFileName, &HF, 2000)
+        HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, 2000)
         If Err.Number <> 0 Then
             MsgBox(Err.Description)
         End If
