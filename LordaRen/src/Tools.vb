@@ -194,7 +194,7 @@ Friend Class Tools
 
         ' The help file is expected in the program's own folder.
         HelpFileName = FixPath(My.Application.Info.DirectoryPath) & "SK2Help.CHM"
-        HtmlHelp(0, HelpFileName, &HF, HelpContextID)
+        HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
 
     End Sub
     Public Sub MnuExit_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MnuExit.Click
@@ -228,7 +228,7 @@ Friend Class Tools
             Dim x As Integer
             ' Errors from the native help call are caught and shown instead of raised.
             On Error Resume Next
-            x = HtmlHelp(0, HelpFileName, &HF, 3000)
+            x = HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, 3000)
             If (Err.Number <> 0) Then MsgBox(Err.Description)
         End If
     End Sub
