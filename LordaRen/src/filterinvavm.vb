@@ -373,7 +373,7 @@ Friend Class FilterINVAVM
         'Show help with F1
         If e.KeyCode = Keys.F1 Then
             HelpIDAllocate.AssignHelpID(HelpContextID)
-            HtmlHelp(0, HelpFileName, 15, HelpContextID) '15 = HH_HELP_CONTEXT
+            HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
         End If
         '************
     End Sub
