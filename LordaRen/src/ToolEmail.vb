@@ -86,8 +86,8 @@ TryAgain:
             sTxt = sTxt & Space(10) & "Shall we send the Email?"
             N = MsgBox(sTxt, MsgBoxStyle.YesNoCancel, "Email file")
             ' MsgBox returns 2 for Cancel and 7 for No.
-            If N = 2 Then sAction = "CANCEL" : Exit Sub
-            If N = 7 Then sAction = "NO SEND" : Exit Sub
+            If N = MsgBoxResult.Cancel Then sAction = "CANCEL" : Exit Sub
+            If N = MsgBoxResult.No Then sAction = "NO SEND" : Exit Sub
             sAction = "SEND"
 
         End If
