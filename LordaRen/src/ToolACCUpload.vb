@@ -163,7 +163,7 @@ DoAgain1:
                     N = MsgBox(sX, MsgBoxStyle.OkCancel, "Invalid Activity Code")
                     ' Cancel stops the run. OK still writes the line, with whatever sDisplayID
                     ' holds.
-                    If N = 2 Then
+                    If N = MsgBoxResult.Cancel Then
                         ProcessCancelled = True
                         Exit For
                     End If
@@ -187,7 +187,7 @@ DoAgain1:
                         N = MsgBox(sX, MsgBoxStyle.OkCancel, "Invalid Claim No")
                         ' Cancel (result 2) jumps past the loop to close the file. OK keeps the
                         ' line with the claim number as it stands.
-                        If N = 2 Then
+                        If N = MsgBoxResult.Cancel Then
                             ProcessCancelled = True
                             GoTo Bypass
                         End If
