@@ -632,8 +632,8 @@ Wrapup:
             XLWS.Cells(XLRow, "C").value = "Problem"
             XLWS.Cells(XLRow, "D").value = "Data to Check"
             XLWS.Cells(XLRow, "E").value = "Buy Price"
-            ' Underline the column titles (9 is the bottom edge, 1 a continuous line).
-            XLWS.Range(XLWS.Cells(XLRow, "A"), XLWS.Cells(XLRow, "E")).Borders(9).LineStyle = 1
+            ' Underline the column titles.
+            XLWS.Range(XLWS.Cells(XLRow, "A"), XLWS.Cells(XLRow, "E")).Borders(Microsoft.Office.Interop.Excel.XlBordersIndex.xlEdgeBottom).LineStyle = Microsoft.Office.Interop.Excel.XlLineStyle.xlContinuous
             XLRow += 2
             TotLines = 12
 
