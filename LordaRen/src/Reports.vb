@@ -570,7 +570,7 @@ Partial Friend Class Reports
         End If
     End Sub
     Public Sub Notes_Click(eventSender As Object, eventArgs As EventArgs) Handles Notes.Click
-        Dim YZ As String = ""
+        Dim NotesFile As String = ""
         N = DGReports.CurrentRow.Index + 1
         If N < 1 Then Exit Sub
         N = RptNameSub(N)
@@ -581,9 +581,9 @@ Partial Friend Class Reports
             iMsgR = MsgBox("Notes are not available for this report")
         Else
             Dim s As String = My.Application.Info.DirectoryPath
-            YZ = FixPath(s) & "SK2Help.CHM"
+            NotesFile = FixPath(s) & "SK2Help.CHM"
             'show Notes
-            HtmlHelp(0, YZ, HH_HELP_CONTEXT, HelpContextID)
+            HtmlHelp(0, NotesFile, HH_HELP_CONTEXT, HelpContextID)
         End If
     End Sub
     Private Sub Timer2_Tick(sender As Object, e As EventArgs) Handles Timer2.Tick
