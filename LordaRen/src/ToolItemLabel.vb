@@ -15,7 +15,7 @@ Module ToolItemLabel
     Private GotPrinter As Integer
     Private NextExcelColumn As Short
     Private NextExcelRow As Short
-    ' BS-228 26/10/2024 replaced old printer routine with a new code module
+    ' 26/10/2024 replaced old printer routine with a new code module
     Private iCol As Integer
     Private iRow As Integer
     Private iSomeAdded As Integer
@@ -27,7 +27,7 @@ Module ToolItemLabel
     Private RowsPrinted As Integer
     'end of my code
     Public Sub PrintItemLabels(ByVal RptNo As Object)
-        ' BS-675 18-08-2022 added this routine for item label printing
+        ' 18-08-2022 added this routine for item label printing
         Dim BarcodeWriter = New ZXing.BarcodeWriter
         BarcodeWriter.Format = ZXing.BarcodeFormat.CODE_128
         Dim LinesPerCycle As Integer
@@ -39,7 +39,7 @@ Module ToolItemLabel
         ReDim LblName(LblsPerRow)
         ReDim LblCtgy(LblsPerRow)
         ReDim LblText(15, 5)
-        'BS-675 18-08-2022 added defaults in case labels not set-up
+        '18-08-2022 added defaults in case labels not set-up
         If LblsPerRow = 0 Then
             LblFontSize = 11
             LblsPerRow = 2
