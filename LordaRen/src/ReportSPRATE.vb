@@ -508,9 +508,9 @@ NextFile:
     ''' embedded on the first worksheet below the totals.
     ''' </summary>
     Private Sub AddTheChart()
-        Dim d As Object
+        Dim ChartSheet As Object
         Try
-            d = XLWB.Sheets("Sheet1")
+            ChartSheet = XLWB.Sheets("Sheet1")
             XLWS = XLWB.Sheets("Sheet1")
             XLWS.Activate()
             ChartNbr += 1
@@ -550,7 +550,7 @@ NextFile:
             End With
             ' The embedded chart is found by the name "Chart " & ChartNbr, so this counter has to
             ' stay in step with the charts Excel has created on the sheet.
-            With d.ChartObjects("Chart " & ChartNbr).Chart        'The small chart in a page so can see it
+            With ChartSheet.ChartObjects("Chart " & ChartNbr).Chart        'The small chart in a page so can see it
                 .Parent.Width = 460
                 .Parent.Height = NHeight
                 .Parent.Left = NLeft
