@@ -170,19 +170,19 @@ Partial Module NewTableTrans
 
         Dim AService As New Services.Sale.CustomerPaymentService(APIConfig, Nothing, APITokens)
         Dim mycol As New Collection
-        Dim Company As CustomerPayment = New CustomerPayment()
+        Dim CustPayment As CustomerPayment = New CustomerPayment()
         Try
             sX = "?$filter=Date ge datetime'" & sODBCFromDate & "' and Date lt datetime'" & sAPIToDatePlusOne & "'"
 
             Rng22 = AService.GetRange(APIDataFile, sX, APICredentials)
-            For Each Company In Rng22.Items
-                mycol.Add(Company)
+            For Each CustPayment In Rng22.Items
+                mycol.Add(CustPayment)
             Next
 
             Do Until Rng22.NextPageLink Is Nothing
                 Rng22 = AService.GetRange(APIDataFile, Rng22.NextPageLink.Query, APICredentials)
-                For Each Company In Rng22.Items
-                    mycol.Add(Company)
+                For Each CustPayment In Rng22.Items
+                    mycol.Add(CustPayment)
                 Next
             Loop
             Progress.Text = "Reading Customer Payments"
@@ -191,14 +191,14 @@ Partial Module NewTableTrans
             Okay = False
             Exit Sub
         End Try
-        For Each Company In mycol
+        For Each CustPayment In mycol
             sXSrce = "CP"
             sXTypeID = "CP"
-            sCardUID = Company.Customer.UID.ToString
-            sXRef = Company.ReceiptNumber
-            sXDate = Left(Company.Date, 10)
+            sCardUID = CustPayment.Customer.UID.ToString
+            sXRef = CustPayment.ReceiptNumber
+            sXDate = Left(CustPayment.Date, 10)
             sCashDate = sXDate
-            sXDescr = Company.Memo
+            sXDescr = CustPayment.Memo
             sXMemo = sXDescr
             XTaxRMthd = "S"
             GSTAccount = 0
@@ -206,23 +206,23 @@ Partial Module NewTableTrans
             ' per receipt when it is not a GST report.
             LastSourceUID = ""
             ' In cash basis the source is set for each invoice applied, not for the receipt.
-            If Not CashBasis Then XSourceUID = Company.UID.ToString
-            sCrtAcCode = Company.Account.DisplayID.ToString
+            If Not CashBasis Then XSourceUID = CustPayment.UID.ToString
+            sCrtAcCode = CustPayment.Account.DisplayID.ToString
             Try
-                sCrtCurrencyCode = Company.ForeignCurrency.Code
+                sCrtCurrencyCode = CustPayment.ForeignCurrency.Code
             Catch ex As Exception
                 sCrtCurrencyCode = ""
             End Try ' if fails, sCrtCurrencyCode will stay "" and will be treated as home curr in write
             ' This stays True for the whole loop and is cleared only after the last receipt.
             FromCustPayment = True
-            XAmtReceived = Company.AmountReceived
-            XTrnAmt = Company.AmountReceived
+            XAmtReceived = CustPayment.AmountReceived
+            XTrnAmt = CustPayment.AmountReceived
             XAmt = XTrnAmt
             XGSTAmt = 0
             XGSTCopy = 0
             Try
-                XAmtReceivedForeign = Company.AmountReceivedForeign
-                XTrnAmtForeign = Company.AmountReceivedForeign
+                XAmtReceivedForeign = CustPayment.AmountReceivedForeign
+                XTrnAmtForeign = CustPayment.AmountReceivedForeign
                 XAmtForeign = XTrnAmtForeign
                 XGSTAmtForeign = 0
                 XGSTCopyForeign = 0
@@ -243,9 +243,9 @@ Partial Module NewTableTrans
                 If XSourceUID <> LastSourceUID And GSTReport = False Then ' This is only done for the 1st transaction line involved in 1 receipt.
                     If LinkedAccountsRead = False Then Call ReadLinkedAccounts() ' Data refreshed if needed in here.
                     sCrtAcCode = CompanyInfo.LinkedReceivablesAcCode
-                    XTrnAmt = Company.AmountReceived
+                    XTrnAmt = CustPayment.AmountReceived
                     Try
-                        XTrnAmtForeign = Company.AmountReceivedForeign
+                        XTrnAmtForeign = CustPayment.AmountReceivedForeign
                     Catch ex As Exception
                         XTrnAmtForeign = 0
                     End Try
@@ -260,12 +260,12 @@ Partial Module NewTableTrans
                 ' Tax totals are reset for each receipt, one slot for each linked tax code.
                 ReDim TranTaxAmt(0 To TotLinkedTaxSub)
                 ReDim TranTaxAmtForeign(0 To TotLinkedTaxSub)
-                For ThisLine = 0 To Company.Invoices.Count - 1  ' This is the line wherein the Receipt is applied to various invoice lines
+                For ThisLine = 0 To CustPayment.Invoices.Count - 1  ' This is the line wherein the Receipt is applied to various invoice lines
                     ' A zero receipt skips all its invoice lines, which also protects the division
                     ' by AmountReceived below.
-                    If Company.AmountReceived = 0 Then Continue For ' 3rd check for skipped lines
-                    XLineID = Company.Invoices(ThisLine).RowID
-                    TrnTotal = Company.AmountReceived
+                    If CustPayment.AmountReceived = 0 Then Continue For ' 3rd check for skipped lines
+                    XLineID = CustPayment.Invoices(ThisLine).RowID
+                    TrnTotal = CustPayment.AmountReceived
                     TrnInclAmt = TrnTotal
                     TrnExclAmt = TrnTotal
                     ' Both amounts come from the same total and get the same rounding, so XGSTAmt
@@ -275,7 +275,7 @@ Partial Module NewTableTrans
                     XGSTAmt = TrnInclAmt - TrnExclAmt
                     XGSTCopy = XGSTAmt
                     XTrnAmt = TrnExclAmt
-                    XAmtApplied = Company.Invoices(ThisLine).AmountApplied
+                    XAmtApplied = CustPayment.Invoices(ThisLine).AmountApplied
                     ' This is the share of the receipt applied to this invoice; for example, 40
                     ' applied out of 100 received gives 0.4.
                     PerCentPaid = XAmtApplied / XAmtReceived
@@ -283,7 +283,7 @@ Partial Module NewTableTrans
                     XAppliedSoFar = 0
                     ' for CashBasis it must be Invoice we need to look at here
                     Try  ' This can fail if the system file is not MultiCurrency and if the fields are not populated on the Invoice
-                        TrnTotalForeign = Company.AmountReceivedForeign
+                        TrnTotalForeign = CustPayment.AmountReceivedForeign
                         TrnInclAmtForeign = TrnTotalForeign
                         TrnExclAmtForeign = TrnTotalForeign
                         Call Roundup(TrnInclAmtForeign, 2S)
@@ -291,7 +291,7 @@ Partial Module NewTableTrans
                         XGSTAmtForeign = TrnInclAmtForeign - TrnExclAmtForeign
                         XGSTCopyForeign = XGSTAmtForeign
                         XTrnAmtForeign = TrnExclAmtForeign
-                        XAmtAppliedForeign = Company.Invoices(ThisLine).AmountAppliedForeign
+                        XAmtAppliedForeign = CustPayment.Invoices(ThisLine).AmountAppliedForeign
                         ' When the foreign fields are present, the foreign ratio replaces the home
                         ' ratio.
                         PerCentPaid = XAmtAppliedForeign / XAmtReceivedForeign
@@ -308,7 +308,7 @@ Partial Module NewTableTrans
                         PerCentPaid = 1
                     End Try
                     ' Each applied invoice becomes the source for the lines written from it.
-                    XSourceUID = Company.Invoices(ThisLine).UID.ToString
+                    XSourceUID = CustPayment.Invoices(ThisLine).UID.ToString
                     Call ReadSalesInvoice(XSourceUID) ' This should alter XGSTCopy and XTrnAmt when run in NewTable mode
                 Next
             End If
