@@ -605,12 +605,12 @@ Partial Module ReportJBPLM
                 sX = sYY & sMM
                 Okay = False
                 If Not (PrintPLSLastYear Or PrintTwelveLastYear Or PrintOneLastYear) Then
-                    sX1 = CStr(Left(sThisYearFrom, 6))
-                    sX2 = CStr(Left(sThisYearTo, 6))
+                    sX1 = Left(sThisYearFrom, 6)
+                    sX2 = Left(sThisYearTo, 6)
                     If sX >= sX1 And sX <= sX2 Then Okay = True
                 Else
-                    sX1 = CStr(Left(sLastYearFrom, 6))
-                    sX2 = CStr(Left(sThisYearTo, 6))
+                    sX1 = Left(sLastYearFrom, 6)
+                    sX2 = Left(sThisYearTo, 6)
                     If sX >= sX1 And sX <= sX2 Then Okay = True
                 End If
                 If Okay And AmtV <> 0 Then
