@@ -1197,15 +1197,15 @@ NextSort:
                     XLWS.Cells(XLRow, RefCol).Value = sXRef
                     XLWS.Cells(XLRow, CardNameCol).Value = sCrtCardName
                     ' Only positive amounts are written. Zero columns stay blank.
-                    If TotActIn > 0 Then XLWS.Cells(XLRow, ActInCol).Value = CDec(TotActIn)
-                    If TotActOut > 0 Then XLWS.Cells(XLRow, ActOutCol).Value = CDec(TotActOut)
-                    If TotDueIn > 0 Then XLWS.Cells(XLRow, DueInCol).Value = CDec(TotDueIn)
-                    If TotDueOut > 0 Then XLWS.Cells(XLRow, DueOutCol).Value = CDec(TotDueOut)
-                    If TotPredicted > 0 Then XLWS.Cells(XLRow, PredictedCol).Value = CDec(TotPredicted)
+                    If TotActIn > 0 Then XLWS.Cells(XLRow, ActInCol).Value = TotActIn
+                    If TotActOut > 0 Then XLWS.Cells(XLRow, ActOutCol).Value = TotActOut
+                    If TotDueIn > 0 Then XLWS.Cells(XLRow, DueInCol).Value = TotDueIn
+                    If TotDueOut > 0 Then XLWS.Cells(XLRow, DueOutCol).Value = TotDueOut
+                    If TotPredicted > 0 Then XLWS.Cells(XLRow, PredictedCol).Value = TotPredicted
                     TotNet = TotActIn - TotActOut + TotDueIn - TotDueOut - TotPredicted
                     SubTotNet += TotNet : TotBalance = XPreviousBalance + SubTotNet
-                    If TotNet > 0 Then XLWS.Cells(XLRow, NetCol).Value = CDec(TotNet)
-                    If TotBalance > 0 Then XLWS.Cells(XLRow, BalanceCol).Value = CDec(TotBalance)
+                    If TotNet > 0 Then XLWS.Cells(XLRow, NetCol).Value = TotNet
+                    If TotBalance > 0 Then XLWS.Cells(XLRow, BalanceCol).Value = TotBalance
                     XLRow += 1
                     SomethingPrinted = True
 
