@@ -909,14 +909,14 @@ DoNextSub:
 
                 ' Printing only level 1, or excluding subtotals, suppresses both subtotal and
                 ' section total lines.
-                If CBool(PrintLevel = 1) Or ExcludeSubTotals Then
+                If (PrintLevel = 1) Or ExcludeSubTotals Then
                     NeedSubTot = False
                     NeedSectionTot = False
                 End If
 
                 If NeedSubTot Or NeedSectionTot Then
 
-                    If CBool(Not LastHdrClass(LastHdrLevel) = "") And FiguresPrinted Then
+                    If (Not LastHdrClass(LastHdrLevel) = "") And FiguresPrinted Then
                         TotalPrinted = 0
                         If RptNo = "CONBS" Then
                             NewHdrLevel = CrtLevel
