@@ -66,7 +66,7 @@ Module ReportINVPL
             Next
             If TickBoxEntries = 0 Then sTxt = "No Items found matching your selection" : iMsgR = MsgBox(sTxt, , "No data for report") : Call MainWrapup() : Exit Sub
             For I = 0 To .LstGroup.Items.Count - 1 : .LstGroup.SetItemChecked(I, True) : Next I
-            .Text = "Items" : .LblHeading.Text = "Select your Items" : .CanPreSelect = CBool(True) : .Showing = 0
+            .Text = "Items" : .LblHeading.Text = "Select your Items" : .CanPreSelect = True : .Showing = 0
             .ShowDialog() : If ExitOkay = False Then Call MainWrapup() : Exit Sub
         End With
         ReDim ItemPriceCol(TopBreak) : sX = "ABCDEFGHIJ" : ItemCodeCol = "A" : ItemNameCol = "B" : SellUnitCol = "C" : PriceLevelCol = "D"
