@@ -152,7 +152,7 @@ Module ReportINVUSAGE
         If Not FullItemsHaveBeenRead Then
             Do
                 ReadItemsByID(MaxItemSub, TotItemSub)
-                If CBool(EscapeKeyPressed) Or Not CBool(ExitOkay) Then Exit Sub
+                If EscapeKeyPressed Or Not ExitOkay Then Exit Sub
                 If Not TimeOutError Then Exit Do
             Loop
         End If
