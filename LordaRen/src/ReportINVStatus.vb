@@ -1060,7 +1060,7 @@ NextSortItem:
                                             ' gives 0.8167, which is lifted to 1. A negative
                                             ' total, possible when purchases are included, also
                                             ' becomes 1.
-                                            AverageV = CDec(CDec(TotQty) / CDec(UserMthsYtd))
+                                            AverageV = TotQty / CDec(UserMthsYtd)
                                             'Adds 0.4 to average before rounding up
                                             AverageV = AverageV + 0.4
                                             'ensure average is at least one
