@@ -513,7 +513,7 @@ MovingOn:
             ' count is known.
             If (SortSub = 1) And PrintToFile Then
                 Progress.PBar.Minimum = ZeroValue
-                Progress.PBar.Maximum = CInt(TotSortSub)
+                Progress.PBar.Maximum = TotSortSub
                 Progress.Text = "Writing to Excel ..."
                 Progress.Show()
                 ProgressShowing = True
@@ -529,7 +529,7 @@ MovingOn:
             ' In Demo run mode output stops with sCeasePrinting once more than 30 lines are
             ' counted, unless Lorlaro is set.
             If SKRunMode = "Demo" And TotLines > 30 And Not Lorlaro Then
-                XLRow = CInt(XLRow + 1)
+                XLRow = XLRow + 1
                 XLWS.Cells(XLRow, "A").Value = sCeasePrinting
                 PrtCancelled = True
                 GoTo MovingOnP
@@ -591,7 +591,7 @@ MovingOn:
                     XLWS.Range(XLWS.Cells(XLRow, "A"), XLWS.Cells(XLRow, "A")).Font.Bold = True
                     XLWS.Cells(XLRow, "A").Font.Color = ColorTranslator.ToOle(Color.DarkBlue)
                     XLWS.Cells(XLRow, "A").Value = sCurrencyText
-                    XLRow = CInt(XLRow + 1)
+                    XLRow = XLRow + 1
                     XLWS.Range(XLWS.Cells(XLRow, "A"), XLWS.Cells(XLRow, "A")).Font.Bold = False
                     ForeignTotUnits = Nothing
                     ForeignTotSales = Nothing
@@ -606,7 +606,7 @@ MovingOn:
                     Roundup(TrnExclAmt, 2)
                     QtyV = ItemQuantity(ItemSub)
                     If TrnExclAmt <> ZeroValue And QtyV <> ZeroValue Then
-                        XPrice = CDec(TrnExclAmt / QtyV)
+                        XPrice = TrnExclAmt / QtyV
                         Roundup(XPrice, 2)
                     Else
                         XPrice = Nothing
@@ -617,7 +617,7 @@ MovingOn:
                     Roundup(TrnExclAmt, 2)
                     QtyV = AryItmForeignQty(ItemSub, CurrencySub)
                     If TrnExclAmt <> ZeroValue And QtyV <> ZeroValue Then
-                        XPrice = CDec(TrnExclAmt / QtyV)
+                        XPrice = TrnExclAmt / QtyV
                         Roundup(XPrice, 2)
                     Else
                         XPrice = Nothing
@@ -628,7 +628,7 @@ MovingOn:
                     Roundup(TrnExclAmt, 2)
                     QtyV = AryItmForeignQty(ItemSub, CurrencySub)
                     If TrnExclAmt <> ZeroValue And QtyV <> ZeroValue Then
-                        XPrice = CDec(TrnExclAmt / QtyV)
+                        XPrice = TrnExclAmt / QtyV
                         Roundup(XPrice, 2)
                     Else
                         XPrice = Nothing
@@ -641,7 +641,7 @@ MovingOn:
                 XLWS.Cells(XLRow, QtyCol).Value = CStr(QtyV)
                 XLWS.Cells(XLRow, PriceCol).Value = CStr(XPrice)
                 XLWS.Cells(XLRow, TotalCol).Value = CStr(TrnExclAmt)
-                XLRow = CInt(XLRow + 1)
+                XLRow = XLRow + 1
             End If
 
             If ReportFormat = "D" Then
@@ -666,7 +666,7 @@ MovingOn:
                             XLWS.Range(XLWS.Cells(XLRow, ItemCodeCol), XLWS.Cells(XLRow, ItemNameCol)).Font.Bold = True
                             XLWS.Cells(XLRow, ItemCodeCol).Value = "'" & sCrtItemCode
                             XLWS.Cells(XLRow, ItemNameCol).Value = sCrtItemName
-                            XLRow = CInt(XLRow + 1)
+                            XLRow = XLRow + 1
                             XLWS.Range(XLWS.Cells(XLRow, ItemCodeCol), XLWS.Cells(XLRow, ItemNameCol)).Font.Bold = False
                         End If
                     End If
@@ -679,7 +679,7 @@ MovingOn:
                     TrnExclAmt = PurchAmt(CrtSub)
                     Roundup(TrnExclAmt, 2)
                     If TrnExclAmt <> ZeroValue And QtyV <> ZeroValue Then
-                        XPrice = CDec(TrnExclAmt / QtyV)
+                        XPrice = TrnExclAmt / QtyV
                         Roundup(XPrice, 2)
                     Else
                         XPrice = Nothing
@@ -689,7 +689,7 @@ MovingOn:
                     TrnExclAmt = PurchForeignExclAmt(CrtSub)
                     Roundup(TrnExclAmt, 2)
                     If TrnExclAmt <> ZeroValue And QtyV <> ZeroValue Then
-                        XPrice = CDec(TrnExclAmt / QtyV)
+                        XPrice = TrnExclAmt / QtyV
                         Roundup(XPrice, 2)
                     Else
                         XPrice = Nothing
@@ -701,7 +701,7 @@ MovingOn:
                 XLWS.Cells(XLRow, QtyCol).Value = CStr(QtyV)
                 XLWS.Cells(XLRow, PriceCol).Value = CStr(XUnitPrice)
                 XLWS.Cells(XLRow, TotalCol).Value = CStr(TrnExclAmt)
-                XLRow = CInt(XLRow + 1)
+                XLRow = XLRow + 1
                 ItemLines = CShort(ItemLines + 1)
             End If
             ' Running totals take every printed row; skipped rows jump to MovingOnP and add
@@ -814,7 +814,7 @@ MovingOnP:
     Private Sub PrintItemTotals()
         Roundup(TrnExclAmt, 2)
         If TrnExclAmt <> ZeroValue And QtyV <> ZeroValue Then
-            XPrice = CDec(TrnExclAmt / QtyV)
+            XPrice = TrnExclAmt / QtyV
             Roundup(XPrice, 2)
         Else
             XPrice = Nothing
@@ -839,7 +839,7 @@ MovingOnP:
             XLWS.Range(XLWS.Cells(XLRow, QtyCol), XLWS.Cells(XLRow, TotalCol)).Interior.Color = RGB(RGBC1, RGBC2, RGBC3)
         End If
         ' Leaves one blank row after the totals.
-        XLRow = CInt(XLRow + 2)
+        XLRow = XLRow + 2
         ItemLines = Nothing
         sTotalType = ""
     End Sub
@@ -851,7 +851,7 @@ MovingOnP:
     Private Sub PrintSubTotal()
         Roundup(ForeignSubTotal, 2)
         If ForeignSubTotal <> ZeroValue And QtyV <> ZeroValue Then
-            XPrice = CDec(ForeignSubTotal / QtyV)
+            XPrice = ForeignSubTotal / QtyV
             Roundup(XPrice, 2)
         Else
             XPrice = Nothing
@@ -865,7 +865,7 @@ MovingOnP:
         XLWS.Cells(XLRow, QtyCol).Value = CStr(QtyV)
         XLWS.Cells(XLRow, PriceCol).Value = CStr(XPrice)
         XLWS.Cells(XLRow, TotalCol).Value = CStr(ForeignSubTotal)
-        XLRow = CInt(XLRow + 2)
+        XLRow = XLRow + 2
         ItemLines = Nothing
     End Sub
 
@@ -923,7 +923,7 @@ MovingOnP:
             XLWS.Cells(XLRow, PriceCol).Value = "Price"
             XLWS.Cells(XLRow, TotalCol).Value = "Total"
             XLWS.Range(XLWS.Cells(XLRow, sLeftCol), XLWS.Cells(XLRow, sRightCol)).Borders(XlBordersIndex.xlEdgeBottom).LineStyle = XlLineStyle.xlContinuous
-            XLRow = CInt(XLRow + 1)
+            XLRow = XLRow + 1
         End If
 
         If ReportFormat = "D" Then
@@ -945,7 +945,7 @@ MovingOnP:
             XLWS.Cells(XLRow, PriceCol).Value = "Price"
             XLWS.Cells(XLRow, TotalCol).Value = "Total"
             XLWS.Range(XLWS.Cells(XLRow, sLeftCol), XLWS.Cells(XLRow, sRightCol)).Borders(XlBordersIndex.xlEdgeBottom).LineStyle = XlLineStyle.xlContinuous
-            XLRow = CInt(XLRow + 1)
+            XLRow = XLRow + 1
         End If
 
 TakeItFromHere:
