@@ -436,7 +436,7 @@ Module ReportINVVAL
 
             ' DoEvents lets the progress bar repaint during a long write.
             If PrintToFile And OutputFileType = "EXCEL" Then
-                Progress.PBar.Value = CInt(SortSub)
+                Progress.PBar.Value = SortSub
                 Application.DoEvents()
             End If
 
