@@ -65,7 +65,7 @@ Partial Module ToolRawData
                 XLWS.Cells(XLRow, "J").HorizontalAlignment = Microsoft.Office.Interop.Excel.XlHAlign.xlHAlignRight
                 XLWS.Cells(XLRow, "K").HorizontalAlignment = Microsoft.Office.Interop.Excel.XlHAlign.xlHAlignRight
                 XLWS.Cells(XLRow, "L").HorizontalAlignment = Microsoft.Office.Interop.Excel.XlHAlign.xlHAlignRight
-                XLWS.Range(XLWS.Cells(XLRow, "A"), XLWS.Cells(XLRow, "L")).Interior.Color = CInt(RGB(RGBC1, RGBC2, RGBC3))
+                XLWS.Range(XLWS.Cells(XLRow, "A"), XLWS.Cells(XLRow, "L")).Interior.Color = RGB(RGBC1, RGBC2, RGBC3)
             Else
                 ' The column variables must already hold 1-based column numbers. Excel rejects a
                 ' column index of 0.
