@@ -88,7 +88,7 @@ Partial Module ToolRawData
                     AllCommonStuff.sX = AllCommonStuff.sX & "  Do you wish to continue? "
                     AllCommonStuff.iMsgR = MsgBox(AllCommonStuff.sX, (MsgBoxStyle.YesNo), "An Error has occured")
                     ' A MsgBox result of 7 is No, which cancels the read.
-                    If AllCommonStuff.iMsgR = 7 Then AllCommonStuff.EscapeKeyPressed = True
+                    If AllCommonStuff.iMsgR = vbNo Then AllCommonStuff.EscapeKeyPressed = True
                 End If
                 If AllCommonStuff.EscapeKeyPressed Then
                     ReadingDBase.Close()
