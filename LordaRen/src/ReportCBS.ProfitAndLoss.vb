@@ -23,7 +23,7 @@ Partial Module ReportCBS
             ReadingDBase.Close()
             sX = "Error while reading Profit & Loss: " & vbNewLine
             sX = sX & InterpretMYOBException(ex) & vbNewLine
-            N = MsgBox(sX, 0, "Error reading Profit & Loss")
+            N = MsgBox(sX, vbOKOnly, "Error reading Profit & Loss")
             ' Okay = False tells the caller the read failed.
             Okay = False
             Exit Sub
