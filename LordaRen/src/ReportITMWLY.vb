@@ -455,7 +455,7 @@ Module ReportITMWLY
         'Check that there is at least 1 Item in the array
         If TotItemSub = 0 Then
             sTxt = "No Items found in the data file "
-            iMsgR = MsgBox(sTxt, 0, "No data for report")
+            iMsgR = MsgBox(sTxt, vbOKOnly, "No data for report")
             MainWrapup()
             Exit Sub
         End If
@@ -559,7 +559,7 @@ Module ReportITMWLY
                 sX &= SelreliaExceptionInterpreter.InterpretMYOBException(ex)
                 If TimeOutError Then
                     sX &= "  Do you wish to continue? "
-                    iMsgR = MsgBox(sX, 0 + 4, "An Error has occured")
+                    iMsgR = MsgBox(sX, vbOKOnly + vbYesNo, "An Error has occured")
                     If iMsgR = vbNo Then EscapeKeyPressed = True
                 Else
                     MessageBox.Show(sX, "An Error has occured ")
@@ -797,7 +797,7 @@ Module ReportITMWLY
         If EscapeKeyPressed Then Exit Sub
         If SalesFound = 0 Then
             sTxt = "No sales found for selected date range "
-            iMsgR = MsgBox(sTxt, 0, "No transactions found")
+            iMsgR = MsgBox(sTxt, vbOKOnly, "No transactions found")
             MainWrapup()
             Exit Sub
         End If
@@ -1017,7 +1017,7 @@ Module ReportITMWLY
         End If
         TotSortSub = SortSub
         If TotSortSub = 0 Then
-            N = MsgBox("No entries found matching the selection details", 1, "No entries found")
+            N = MsgBox("No entries found matching the selection details", vbOKCancel, "No entries found")
         Else
             ' QSort orders only positions 1 to TotSortSub, which are the keys actually filled.
             QSort(SortArray, 1, TotSortSub, sSortOrder)
@@ -1496,7 +1496,7 @@ NextSubP:
                 End If
             Else
                 sTxt = "No output to print for Report "
-                iMsgR = MsgBox(sTxt, 0, "No data for report")
+                iMsgR = MsgBox(sTxt, vbOKOnly, "No data for report")
             End If
             MainWrapup()
         End If
