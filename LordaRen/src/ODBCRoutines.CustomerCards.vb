@@ -96,7 +96,7 @@ Partial Module ODBCRoutines
                 If TimeOutError <> 0 Then
                     sX = sX & "  Do you wish to continue? "
                     iMsgR = MsgBox(sX, vbYesNo, "An Error has occured")
-                    If iMsgR = 7 Then 'NO
+                    If iMsgR = vbNo Then 'NO
                         EscapeKeyPressed = True
                     End If
                 Else

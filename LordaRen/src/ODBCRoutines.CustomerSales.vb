@@ -63,7 +63,7 @@ Getmore2:
             If TimeOutError Then
                 ' A reply of 7 is No, which ends the read.
                 sX = sX & "  Do you wish to continue? " : iMsgR = MsgBox(sX, vbYesNo, "An Error has occured")
-                If iMsgR = 7 Then EscapeKeyPressed = True
+                If iMsgR = vbNo Then EscapeKeyPressed = True
             Else
                 MessageBox.Show(sX, "An Error has occured ") : EscapeKeyPressed = True
             End If

@@ -55,7 +55,7 @@ Partial Module ODBCRoutines
                     sX += "  Do you wish to continue? "
                     iMsgR = MsgBox(sX, MsgBoxStyle.YesNo, "An Error has occured")
                     ' An answer of 7 is No, which stops the read.
-                    If iMsgR = 7 Then EscapeKeyPressed = True
+                    If iMsgR = vbNo Then EscapeKeyPressed = True
                 Else
                     MessageBox.Show(sX, "An Error has occured ")
                     EscapeKeyPressed = True

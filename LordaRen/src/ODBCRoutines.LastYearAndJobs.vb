@@ -215,7 +215,7 @@ Partial Module ODBCRoutines
                 If TimeOutError <> 0 Then
                     sX = sX & "  Do you wish to continue? "
                     iMsgR = MsgBox(sX, MsgBoxStyle.YesNo, "An Error has occured")
-                    If iMsgR = 7 Then
+                    If iMsgR = vbNo Then
                         EscapeKeyPressed = True
                     End If
                 Else

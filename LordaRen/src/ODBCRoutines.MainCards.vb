@@ -105,7 +105,7 @@ Partial Module ODBCRoutines
                     AllCommonStuff.sX = AllCommonStuff.sX & "  Do you wish to continue? "
                     AllCommonStuff.iMsgR = MsgBox(AllCommonStuff.sX, MsgBoxStyle.YesNo, "An Error has occured")
                     ' 7 is the No answer, which stops the read. Yes retries.
-                    If AllCommonStuff.iMsgR = 7 Then
+                    If AllCommonStuff.iMsgR = vbNo Then
                         AllCommonStuff.EscapeKeyPressed = True
                     End If
                 Else

@@ -256,7 +256,7 @@ Partial Module ODBCRoutines
                     sX = sX & "  Do you wish to continue? "
                     iMsgR = MsgBox(sX, MsgBoxStyle.YesNo, "An Error has occured")
                     ' 7 is the No button of the Yes/No box.
-                    If iMsgR = 7 Then EscapeKeyPressed = True
+                    If iMsgR = vbNo Then EscapeKeyPressed = True
                 Else
                     MessageBox.Show(sX, "An Error has occured ")
                     EscapeKeyPressed = True

@@ -52,7 +52,7 @@ Partial Module ODBCRoutines
                     sX += "  Do you wish to continue? "
                     iMsgR = MsgBox(sX, vbYesNo, "An Error has occured")
                     ' 7 is the No answer, which cancels the whole read.
-                    If iMsgR = 7 Then EscapeKeyPressed = True
+                    If iMsgR = vbNo Then EscapeKeyPressed = True
                 Else
                     MessageBox.Show(sX, "An Error has occured ")
                     EscapeKeyPressed = True

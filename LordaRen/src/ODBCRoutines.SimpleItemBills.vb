@@ -48,7 +48,7 @@ Partial Module ODBCRoutines
                     sX = sX & "  Do you wish to continue? "
                     iMsgR = MsgBox(sX, vbYesNo, "An Error has occured")
                     ' A reply of 7 is No, which stops the read.
-                    If iMsgR = 7 Then EscapeKeyPressed = True
+                    If iMsgR = vbNo Then EscapeKeyPressed = True
                 Else
                     MessageBox.Show(sX, "An Error has occured ")
                     EscapeKeyPressed = True

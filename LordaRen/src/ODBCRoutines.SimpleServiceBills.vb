@@ -51,7 +51,7 @@ READAGAIN:
                 sX += "  Do you wish to continue? "
                 iMsgR = MsgBox(sX, MsgBoxStyle.YesNo, "An Error has occured")
                 ' A result of 7 is No, which stops the read.
-                If iMsgR = 7 Then
+                If iMsgR = vbNo Then
                     EscapeKeyPressed = True
                 End If
             Else

@@ -78,8 +78,8 @@ Partial Module ODBCRoutines
                 sX += SelreliaExceptionInterpreter.InterpretMYOBException(ez)
                 If TimeOutError Then
                     sX += "  Do you wish to continue? "
-                    iMsgR = MsgBox(sX, 4, "An Error has occured")
-                    If iMsgR = 7 Then EscapeKeyPressed = True
+                    iMsgR = MsgBox(sX, vbYesNo, "An Error has occured")
+                    If iMsgR = vbNo Then EscapeKeyPressed = True
                 Else
                     MessageBox.Show(sX, "An Error has occured ")
                     EscapeKeyPressed = True
