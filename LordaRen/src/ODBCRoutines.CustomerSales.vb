@@ -97,8 +97,8 @@ Getmore2:
             '    print this record
             AcSub = 0
             sXDate = Left(APIInvoice.Date, 10)
-            sXPONbr = CType(APIInvoice.CustomerPurchaseOrderNumber, String)
-            sXRef = CType(APIInvoice.Number, String) : sXComment = APIInvoice.Comment
+            sXPONbr = APIInvoice.CustomerPurchaseOrderNumber
+            sXRef = APIInvoice.Number : sXComment = APIInvoice.Comment
             sXMemo = APIInvoice.JournalMemo : sXSrce = "SJ"
             sXStatus = APIInvoice.Status.ToString
             JobSub = 0
