@@ -249,10 +249,10 @@ Partial Module ODBCRoutines
 
             Using Reader As New System.IO.StreamReader(Request.GetResponse().GetResponseStream())
                 Try
-                    Dim TemporaryVariable As Newtonsoft.Json.Linq.JObject
-                    TemporaryVariable = Newtonsoft.Json.JsonConvert.DeserializeObject(Reader.ReadToEnd())
+                    Dim ResponseJson As Newtonsoft.Json.Linq.JObject
+                    ResponseJson = Newtonsoft.Json.JsonConvert.DeserializeObject(Reader.ReadToEnd())
                     Dim X1 As Newtonsoft.Json.Linq.JObject
-                    X1 = TemporaryVariable.GetValue("conversion_rates")
+                    X1 = ResponseJson.GetValue("conversion_rates")
                     XTemp = X1.GetValue(RequestedCurrency.ToString)
                 Catch ex As Exception
                     sTxt = "There is a problem obtaining todays exchange rate for " & sCrtForeignCode
@@ -278,10 +278,10 @@ Partial Module ODBCRoutines
 
             Using Reader As New System.IO.StreamReader(Request.GetResponse().GetResponseStream())
                 Try
-                    Dim TemporaryVariable As Newtonsoft.Json.Linq.JObject
-                    TemporaryVariable = Newtonsoft.Json.JsonConvert.DeserializeObject(Reader.ReadToEnd())
+                    Dim ResponseJson As Newtonsoft.Json.Linq.JObject
+                    ResponseJson = Newtonsoft.Json.JsonConvert.DeserializeObject(Reader.ReadToEnd())
                     Dim X1 As Newtonsoft.Json.Linq.JObject
-                    X1 = TemporaryVariable.GetValue("conversion_rates")
+                    X1 = ResponseJson.GetValue("conversion_rates")
                     XTemp = X1.GetValue(RequestedCurrency.ToString)
                 Catch ex As Exception
                     sTxt = "There is a problem obtaining todays exchange rate for " & sCrtForeignCode

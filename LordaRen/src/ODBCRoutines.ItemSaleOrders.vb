@@ -15,7 +15,7 @@ Partial Module ODBCRoutines
             ReadingDBase.Msg.Text = "Requesting Item Sales Orders ..."
             ReadingDBase.Show()
         End If
-        Dim Xesponse As PagedCollection(Of ItemOrder)
+        Dim response As PagedCollection(Of ItemOrder)
         Dim service As New ItemOrderService(APIConfig, Nothing, APITokens)
         Dim AllSOItms As New Collection
         Dim xItmSO As New ItemOrder
@@ -27,15 +27,15 @@ Partial Module ODBCRoutines
                 ' after the end date, so orders on the last day are included.
                 sX = "?$filter=Date ge datetime'" & sODBCFromDate & "' and Date lt datetime'" & sAPIToDatePlusOne & Chr(39)
             End If
-            Xesponse = service.GetRange(APIDataFile, sX, APICredentials)
-            For Each xItmSO In Xesponse.Items
+            response = service.GetRange(APIDataFile, sX, APICredentials)
+            For Each xItmSO In response.Items
                 AllSOItms.Add(xItmSO)
             Next
             ' Pages are followed until no next link remains, and every order is collected before
             ' any is processed, so the progress bar maximum can be the full count.
-            Do While Not (Xesponse.NextPageLink Is Nothing)
-                Xesponse = service.GetRange(APIDataFile, Xesponse.NextPageLink.Query, APICredentials)
-                For Each xItmSO In Xesponse.Items
+            Do While Not (response.NextPageLink Is Nothing)
+                response = service.GetRange(APIDataFile, response.NextPageLink.Query, APICredentials)
+                For Each xItmSO In response.Items
                     AllSOItms.Add(xItmSO)
                 Next
             Loop

@@ -18,7 +18,7 @@ Partial Module ODBCRoutines
         ' cancelled, so a failed or cancelled read is repeated on the next call.
         If MainItemsHaveBeenRead Then Exit Sub
         ExitOkay = False
-        Dim XYIX1 As Integer, XYIX2 As Integer
+        Dim XItemIncAcID As Integer, XItemCOSAcID As Integer
         MaxMainItemSub = 0
         RecCount = 0
         TotMainItemSub = 0
@@ -198,7 +198,7 @@ Partial Module ODBCRoutines
                 End If
             Next I
 
-            Dt_UpdateMainItems(sCrtItemCode, sCrtItemName, XYIX1, XYIX2, sItemIncAcUID, sItemCOSAcUID, TotMainItemSub, MaxMainItemSub)
+            Dt_UpdateMainItems(sCrtItemCode, sCrtItemName, XItemIncAcID, XItemCOSAcID, sItemIncAcUID, sItemCOSAcUID, TotMainItemSub, MaxMainItemSub)
 Mnext:
             RecCount = RecCount + 1
             Progress.PBar.Value = RecCount
