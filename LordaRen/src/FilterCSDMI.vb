@@ -376,7 +376,7 @@ Public Class FilterCSDMI
         End If
         If e.KeyCode = Keys.F1 Then
             HelpIDAllocate.AssignHelpID(AllCommonStuff.HelpContextID)
-            AllCommonStuff.HtmlHelp(CInt(0), AllCommonStuff.HelpFileName, CInt(&HF), AllCommonStuff.HelpContextID)
+            AllCommonStuff.HtmlHelp(0, AllCommonStuff.HelpFileName, &HF, AllCommonStuff.HelpContextID)
         End If
     End Sub
 End Class
