@@ -647,7 +647,7 @@ L0:   'Mod 4.3.44
 
     Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Click
 		HelpContextID = 6010
-		HtmlHelp(0, HelpFileName, 15, HelpContextID)
+		HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
 	End Sub
 	Sub GetFileInfo()
         'Temp 2.0.3
@@ -915,7 +915,7 @@ L0:
         End If
         If e.KeyCode = Keys.F1 Then
             HelpContextID = 6015
-            HtmlHelp(0, HelpFileName, 15, HelpContextID) ' Used to implement the help file   'ver1.45.2
+            HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID) ' Used to implement the help file   'ver1.45.2
         End If
     End Sub
 
