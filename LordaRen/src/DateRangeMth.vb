@@ -403,7 +403,7 @@ Friend Class DateRangeMth
         End If
         If (e.KeyCode = System.Windows.Forms.Keys.F1) Then
             My.Forms.HelpIDAllocate.AssignHelpID(AllCommonStuff.HelpContextID)
-            AllCommonStuff.HtmlHelp(0, AllCommonStuff.HelpFileName, 15, AllCommonStuff.HelpContextID)
+            AllCommonStuff.HtmlHelp(0, AllCommonStuff.HelpFileName, AllCommonStuff.HH_HELP_CONTEXT, AllCommonStuff.HelpContextID)
         End If
     End Sub
 
