@@ -44,7 +44,7 @@ Public Class FIlterSALELCN
         If e.KeyCode = Keys.F1 Then
             ' Assign the help ID before HtmlHelp uses HelpContextID.
             HelpIDAllocate.AssignHelpID(HelpContextID)
-            HtmlHelp(0, HelpFileName, 15, HelpContextID)
+            HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
         End If
     End Sub
 End Class
