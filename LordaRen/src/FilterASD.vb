@@ -104,7 +104,7 @@ Friend Class FilterASD
         If e.KeyCode = Keys.F1 Then
             HelpIDAllocate.AssignHelpID(AllCommonStuff.HelpContextID)
             'f1
-            AllCommonStuff.HtmlHelp(0, AllCommonStuff.HelpFileName, 15, AllCommonStuff.HelpContextID)
+            AllCommonStuff.HtmlHelp(0, AllCommonStuff.HelpFileName, AllCommonStuff.HH_HELP_CONTEXT, AllCommonStuff.HelpContextID)
         End If
     End Sub
 End Class
