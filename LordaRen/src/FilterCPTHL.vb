@@ -108,7 +108,7 @@ Friend Class FilterCPTHL
         If e.KeyCode = Keys.Escape Then ExitOkay = False : Me.Close() 'trap ESCape key to close form
         If e.KeyCode = Keys.F1 Then 'trap for Help key
             HelpIDAllocate.AssignHelpID(HelpContextID)
-            HtmlHelp(0, HelpFileName, &HF, HelpContextID)
+            HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
         End If
     End Sub
 
