@@ -436,7 +436,7 @@ Friend Class FilterCSDMC
 		End If
 		If e.KeyCode = System.Windows.Forms.Keys.F1 Then
 			Call HelpIDAllocate.AssignHelpID(HelpContextID)
-			Call HtmlHelp(0, HelpFileName, 15, HelpContextID)
+			Call HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
 		End If
 	End Sub
 
