@@ -376,7 +376,7 @@ Public Class FilterCSDMI
         End If
         If e.KeyCode = Keys.F1 Then
             HelpIDAllocate.AssignHelpID(AllCommonStuff.HelpContextID)
-            AllCommonStuff.HtmlHelp(0, AllCommonStuff.HelpFileName, &HF, AllCommonStuff.HelpContextID)
+            AllCommonStuff.HtmlHelp(0, AllCommonStuff.HelpFileName, AllCommonStuff.HH_HELP_CONTEXT, AllCommonStuff.HelpContextID)
         End If
     End Sub
 End Class
