@@ -66,7 +66,7 @@ Public Class FilterCSVAR
     End Sub
     Private Sub FilterCSVAR_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = System.Windows.Forms.Keys.Escape Then Me.Close()
-        If e.KeyCode = System.Windows.Forms.Keys.F1 Then HelpIDAllocate.AssignHelpID(HelpContextID) : HtmlHelp(0, HelpFileName, 15, HelpContextID)
+        If e.KeyCode = System.Windows.Forms.Keys.F1 Then HelpIDAllocate.AssignHelpID(HelpContextID) : HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
     End Sub
 
 End Class
