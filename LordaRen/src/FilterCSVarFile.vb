@@ -89,7 +89,7 @@ Partial Public Class FilterCSVarFile
         End If
         If e.KeyCode = Keys.F1 Then
             Call HelpIDAllocate.AssignHelpID(HelpContextID)
-            HtmlHelp(0, HelpFileName, 15, HelpContextID)
+            HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
         End If
     End Sub
 End Class
