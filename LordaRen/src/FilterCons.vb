@@ -77,7 +77,7 @@ Friend Class FilterCons
                 ' Escape reaches this handler because the form has KeyPreview set.
                 AllCommonStuff.ExitOkay = False : Me.Close()
             Case System.Windows.Forms.Keys.F1
-                HelpIDAllocate.AssignHelpID(AllCommonStuff.HelpContextID) : AllCommonStuff.HtmlHelp(0, AllCommonStuff.HelpFileName, 15, AllCommonStuff.HelpContextID)
+                HelpIDAllocate.AssignHelpID(AllCommonStuff.HelpContextID) : AllCommonStuff.HtmlHelp(0, AllCommonStuff.HelpFileName, AllCommonStuff.HH_HELP_CONTEXT, AllCommonStuff.HelpContextID)
         End Select
     End Sub
 End Class
