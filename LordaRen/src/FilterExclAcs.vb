@@ -227,7 +227,7 @@ Public Class FilterExclAcs
 
         If keyCode = Keys.F1 Then
             HelpIDAllocate.AssignHelpID(HelpContextID)
-            HtmlHelp(0, HelpFileName, 15, HelpContextID)
+            HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
 
         End If
 
