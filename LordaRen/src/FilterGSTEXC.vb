@@ -33,7 +33,7 @@ Friend Class FilterGSTEXC
         If e.KeyCode = System.Windows.Forms.Keys.F1 Then
             ' HelpContextID is assigned before HtmlHelp reads it.
             HelpIDAllocate.AssignHelpID(HelpContextID)
-            HtmlHelp(0, HelpFileName, 15, HelpContextID)
+            HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
         End If
     End Sub
 
