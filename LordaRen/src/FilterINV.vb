@@ -561,7 +561,7 @@ Partial Friend Class FilterINV
         End If
         If e.KeyCode = Keys.F1 Then
             HelpIDAllocate.AssignHelpID(HelpContextID)
-            Call HtmlHelp(0, HelpFileName, 15, HelpContextID)
+            Call HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
         End If
     End Sub
 End Class
