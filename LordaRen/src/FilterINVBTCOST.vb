@@ -281,7 +281,7 @@ Public Class FilterINVBTCOST
         End If
         If e.KeyCode = Keys.F1 Then
             My.Forms.HelpIDAllocate.AssignHelpID(AllCommonStuff.HelpContextID)
-            AllCommonStuff.HtmlHelp(0, AllCommonStuff.HelpFileName, 15, AllCommonStuff.HelpContextID)
+            AllCommonStuff.HtmlHelp(0, AllCommonStuff.HelpFileName, AllCommonStuff.HH_HELP_CONTEXT, AllCommonStuff.HelpContextID)
         End If
 
     End Sub
