@@ -429,7 +429,7 @@ Friend Class FilterINVLCN
 
         If e.KeyCode = Keys.F1 Then
             Call HelpIDAllocate.AssignHelpID(HelpContextID)
-            HtmlHelp(0, HelpFileName, 15, HelpContextID)
+            HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
         End If
     End Sub
 
