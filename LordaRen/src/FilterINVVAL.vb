@@ -354,7 +354,7 @@ EndSub:
         If e.KeyCode = Keys.F1 Then
             ' The help ID is assigned before the help file is opened with it.
             HelpIDAllocate.AssignHelpID(HelpContextID)
-            HtmlHelp(0, HelpFileName, 15, HelpContextID)
+            HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
         End If
     End Sub
 
