@@ -440,7 +440,7 @@ Friend Class FilterITMWLY
 
         If e.KeyCode = System.Windows.Forms.Keys.F1 Then
             Call HelpIDAllocate.AssignHelpID(HelpContextID)
-            HtmlHelp(0, HelpFileName, 15, HelpContextID)
+            HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
         End If
 
     End Sub
