@@ -417,7 +417,7 @@ Friend Class FilterITSCS
     If e.KeyCode = Keys.Escape Then Me.Close()
     If e.KeyCode = Keys.F1 Then
       HelpIDAllocate.AssignHelpID(HelpContextID)
-      HtmlHelp(0, HelpFileName, 15, HelpContextID)
+      HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
     End If
   End Sub
 End Class
