@@ -609,7 +609,7 @@ Friend Class FilterITSM
 			Case System.Windows.Forms.Keys.F1
 
 				HelpIDAllocate.AssignHelpID(HelpContextID)
-				HtmlHelp(0, HelpFileName, 15, HelpContextID)
+				HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
 		End Select
 
 	End Sub
