@@ -247,7 +247,7 @@ Friend Class FilterITSSPC
         End If
         If e.KeyCode = Keys.F1 Then
             HelpIDAllocate.AssignHelpID(HelpContextID)
-            HtmlHelp(CLng(0), HelpFileName, 15, HelpContextID)
+            HtmlHelp(CLng(0), HelpFileName, HH_HELP_CONTEXT, HelpContextID)
 
         End If
     End Sub
