@@ -204,7 +204,7 @@ Public Class FilterEmail
                 sX = sX & "     Do you wish to continue?"
                 N = MsgBox(sX, MsgBoxStyle.YesNo, "Custom List required")
                 ' 7 is the No answer of a Yes/No message box. On No the dialog stays open.
-                If N = 7 Then
+                If N = vbNo Then
                     Exit Sub
                 End If
             End If
