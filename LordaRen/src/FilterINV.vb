@@ -210,7 +210,7 @@ Partial Friend Class FilterINV
             N = MsgBox(sTxt, MsgBoxStyle.YesNo, "Custom List selection")
             ' A result of 7 is No. The shared settings above are already written, but the form
             ' stays open and nothing is printed.
-            If N = 7 Then Exit Sub
+            If N = vbNo Then Exit Sub
         End If
         ' The form closes only if ExitOkay is True once the print dialog returns. Otherwise the
         ' user can change options and press OK again.
