@@ -173,7 +173,7 @@ Friend Class FilterINVCS
 			sX = sX & "     Do you wish to continue?"
 			N = MsgBox(sX, vbYesNo, "Custom List required")
 			' 7 is vbNo: the user declined, so the dialog stays open.
-			If N = 7 Then Exit Sub
+			If N = vbNo Then Exit Sub
 		End If
         ' ExitOkay is read after the print options close. When it is False, this dialog stays open
         ' so the choices can be changed.
