@@ -77,7 +77,7 @@ Friend Class DateRange
             ' April to 1 April a year later is 13 and is rejected.
             N = DateDiff(DateInterval.Month, CDate(sFromDate), CDate(sToDate)) + 1
             If N > 12 Then
-                iMsgR = MsgBox("You have more than 12 months in the date range", 16, "Error in dates")
+                iMsgR = MsgBox("You have more than 12 months in the date range", vbCritical, "Error in dates")
                 ExitOkay = False
             End If
         End If
