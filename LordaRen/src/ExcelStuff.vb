@@ -27,7 +27,7 @@ Module ExcelStuff
         If Not FileExists(BGTFilePath, GotError) Then
             sTxt = "The Budget file " & JOBBGTFile & " does not exist." & vbCrLf
             sTxt = sTxt & " " & vbCrLf
-            iMsgR = MsgBox(sTxt, 0, "File not found")
+            iMsgR = MsgBox(sTxt, vbOKOnly, "File not found")
         Else
             XLAPP = New Excel.Application : XLStarted = True
             XLWB = XLAPP.Workbooks.Open(JOBBGTPath & JOBBGTFile)
@@ -128,7 +128,7 @@ Module ExcelStuff
             sTxt = ""
             If FullAC <> "" Then
                 FullAC = FullAC & vbCrLf & "Please correct and try again. "
-                sX = "Invalid Accounts" : N = MsgBox(FullAC, 0, sX) : JBGTFileOkay = 0
+                sX = "Invalid Accounts" : N = MsgBox(FullAC, vbOKOnly, sX) : JBGTFileOkay = 0
             Else
                 If BudgetsFound Then
                     JBGTFileOkay = -1
@@ -144,7 +144,7 @@ Module ExcelStuff
                         sX = "External file for Job Budgets"
                     End If
                 End If
-                If sTxt <> "" Then iMsgR = MsgBox(sTxt, 0, sX)
+                If sTxt <> "" Then iMsgR = MsgBox(sTxt, vbOKOnly, sX)
             End If
             ' Values are written only to sheet 1, at the rows where valid accounts were recorded.
             If JBGTFileOkay Then
@@ -175,7 +175,7 @@ Module ExcelStuff
                 sTxt = "The Budget file " & JOBBGTFile & " has been updated" & vbCrLf & vbCrLf
                 sTxt = sTxt & "Folder: " & JOBBGTPath & vbCrLf
                 sHdg = "File updated"
-                iMsgR = MsgBox(sTxt, 0, sHdg)
+                iMsgR = MsgBox(sTxt, vbOKOnly, sHdg)
             End If
             ' The COM objects are released and Excel quit so no Excel process is left running.
             If System.Runtime.InteropServices.Marshal.IsComObject(XLWS) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(XLWS)
@@ -190,7 +190,7 @@ Module ExcelStuff
 L0:
         sHdg = "Error Message"
         sTxt = "An error has occurred - " & Err.Description & vbCrLf
-        iMsgR = MsgBox(sTxt, 0, sHdg)
+        iMsgR = MsgBox(sTxt, vbOKOnly, sHdg)
         If XLStarted Then CloseBudgetExcel()
     End Sub
     Private Sub CloseBudgetExcel()
@@ -244,7 +244,7 @@ L0:
                     sTxt = "An error has occurred - " & Err.Description
             End Select
             sHdg = "Opening Excel file"
-            iMsgR = MsgBox(sTxt, 0, sHdg)
+            iMsgR = MsgBox(sTxt, vbOKOnly, sHdg)
         End Try
     End Sub
 
@@ -323,7 +323,7 @@ L0:     Select Case Err.Number
                 sTxt = "An error has occurred - " & Err.Description
         End Select
         sHdg = "Saving Excel file"
-        iMsgR = MsgBox(sTxt, 0, sHdg)
+        iMsgR = MsgBox(sTxt, vbOKOnly, sHdg)
         ExcelFile = 0
     End Sub
 End Module
