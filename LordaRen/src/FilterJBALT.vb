@@ -204,7 +204,7 @@ Public Class FilterJBALT
             If Not CheckDate(sX) Then BadDate = True
         End If
         ' On a valid date the box shows sX as CheckFinishDate left it.
-        If BadDate Then sTxt = MsgBox("Please enter a valid date", 1, "Date error") Else TxtFinDate.Text = sX
+        If BadDate Then sTxt = MsgBox("Please enter a valid date", vbOKCancel, "Date error") Else TxtFinDate.Text = sX
     End Sub
 
     Private Sub TxtFinDate_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs) Handles TxtFinDate.PreviewKeyDown
