@@ -39,7 +39,7 @@ Friend Class FilterASD
 		
 		'set page flag for next report
 		AllCommonStuff.IncludePurchases = False
-		If ChkNewPage.CheckState = 1 Then
+		If ChkNewPage.CheckState = System.Windows.Forms.CheckState.Checked Then
             AllCommonStuff.NewPageFlag = True
 		Else
             AllCommonStuff.NewPageFlag = False
@@ -81,14 +81,14 @@ Friend Class FilterASD
             OptJobName.Checked = True
 		End If
         If IncludeUnallocated = True Then
-            ChkUnallocated.CheckState = 1
+            ChkUnallocated.CheckState = System.Windows.Forms.CheckState.Checked
         Else
-            ChkUnallocated.CheckState = 0
+            ChkUnallocated.CheckState = System.Windows.Forms.CheckState.Unchecked
         End If
         If AllCommonStuff.NewPageFlag <> False Then
-            ChkNewPage.CheckState = 1
+            ChkNewPage.CheckState = System.Windows.Forms.CheckState.Checked
         Else
-            ChkNewPage.CheckState = 0
+            ChkNewPage.CheckState = System.Windows.Forms.CheckState.Unchecked
         End If
 
         ' Reset here so that closing by Escape or Cancel reports not okay.
