@@ -170,7 +170,7 @@ Friend Class FilterBGTFC
         End If
 
         If PrintAcNbrs Then
-            ChkAcNbrs.CheckState = 1
+            ChkAcNbrs.CheckState = System.Windows.Forms.CheckState.Checked
         End If
 
         If GLBudgetFileRqd Then
