@@ -18,11 +18,11 @@ Friend Class FilterCSDMC
     Private Sub ChkRankOverAll_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ChkRankOverAll.CheckStateChanged
         ' Checking one rank box clears the other. The other box's handler then sees Unchecked and
         ' does nothing, so the two handlers never loop.
-        If ChkRankOverAll.CheckState = System.Windows.Forms.CheckState.Checked Then ChkRankPerCust.CheckState = 0
+        If ChkRankOverAll.CheckState = System.Windows.Forms.CheckState.Checked Then ChkRankPerCust.CheckState = System.Windows.Forms.CheckState.Unchecked
     End Sub
 
     Private Sub ChkRankPerCust_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ChkRankPerCust.CheckStateChanged
-        If ChkRankPerCust.CheckState = System.Windows.Forms.CheckState.Checked Then ChkRankOverAll.CheckState = 0
+        If ChkRankPerCust.CheckState = System.Windows.Forms.CheckState.Checked Then ChkRankOverAll.CheckState = System.Windows.Forms.CheckState.Unchecked
     End Sub
 	'*****************************************************
 
@@ -180,7 +180,7 @@ Friend Class FilterCSDMC
 		UsingCustGroup = False
 		UsingItemGroup = False
 
-		If ChkShipping.CheckState = 0 Then
+		If ChkShipping.CheckState = System.Windows.Forms.CheckState.Unchecked Then
 			UseShippingAddress = False
 		Else
 			UseShippingAddress = True
@@ -240,7 +240,7 @@ Friend Class FilterCSDMC
 				End If
 			End If
 
-			If ChkSummGrp.CheckState = 1 Then
+			If ChkSummGrp.CheckState = System.Windows.Forms.CheckState.Checked Then
 				SummariseGroups = True
 			Else
 				SummariseGroups = False
@@ -272,21 +272,21 @@ Friend Class FilterCSDMC
 		End If
 
         If UseShippingAddress = 0 Then
-            ChkShipping.CheckState = 0
+            ChkShipping.CheckState = System.Windows.Forms.CheckState.Unchecked
         Else
-            ChkShipping.CheckState = 1
+            ChkShipping.CheckState = System.Windows.Forms.CheckState.Checked
         End If
 
         If ExcludeItems = False Then
-            ChkExclItem.CheckState = 0
+            ChkExclItem.CheckState = System.Windows.Forms.CheckState.Unchecked
         Else
-            ChkExclItem.CheckState = 1
+            ChkExclItem.CheckState = System.Windows.Forms.CheckState.Checked
         End If
 
         If PrintContact = False Then
-            ChkContact.CheckState = 0
+            ChkContact.CheckState = System.Windows.Forms.CheckState.Unchecked
         Else
-            ChkContact.CheckState = 1
+            ChkContact.CheckState = System.Windows.Forms.CheckState.Checked
         End If
 
         If ShowQty Then
@@ -314,17 +314,17 @@ Friend Class FilterCSDMC
 
         ' Rank-over-all is applied last, so if both flags are True, it wins.
         If SortByUnitsWithin = True Then
-            ChkRankPerCust.CheckState = 1
-            ChkRankOverAll.CheckState = 0
+            ChkRankPerCust.CheckState = System.Windows.Forms.CheckState.Checked
+            ChkRankOverAll.CheckState = System.Windows.Forms.CheckState.Unchecked
         Else
-            ChkRankPerCust.CheckState = 0
+            ChkRankPerCust.CheckState = System.Windows.Forms.CheckState.Unchecked
         End If
 
         If SortByUnitsOverAll = True Then
-            ChkRankOverAll.CheckState = 1
-            ChkRankPerCust.CheckState = 0
+            ChkRankOverAll.CheckState = System.Windows.Forms.CheckState.Checked
+            ChkRankPerCust.CheckState = System.Windows.Forms.CheckState.Unchecked
         Else
-            ChkRankOverAll.CheckState = 0
+            ChkRankOverAll.CheckState = System.Windows.Forms.CheckState.Unchecked
         End If
 
         ' Cleared on every load, so a group sort makes OK reopen the group dialog unless it is
@@ -347,9 +347,9 @@ Friend Class FilterCSDMC
         End If
 
         If SummariseGroups = True Then
-            ChkSummGrp.CheckState = 1
+            ChkSummGrp.CheckState = System.Windows.Forms.CheckState.Checked
         Else
-            ChkSummGrp.CheckState = 0
+            ChkSummGrp.CheckState = System.Windows.Forms.CheckState.Unchecked
         End If
 
         Call HelpIDAllocate.AssignHelpID(1000)
