@@ -15,7 +15,7 @@ Friend Class FilterINVCS
     Dim cmbEntry As DataTransfer.CLstItem = New DataTransfer.CLstItem
 	Private Sub ChkNewPageGroup_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ChkNewPageGroup.CheckStateChanged
 		
-		If ChkNewPageGroup.CheckState = 1 Then
+		If ChkNewPageGroup.CheckState = System.Windows.Forms.CheckState.Checked Then
 			' -1 is the integer form of True used by the shared flags.
 			NewPageFlag = - 1
 		Else
@@ -193,28 +193,28 @@ Friend Class FilterINVCS
         'Add option to sort by preferred supplier in Inventory reports.
         If SortBySupplier = True Then OptSortSuppl.Checked = True
         If NewPageFlag <> 0 Then
-            ChkNewPageGroup.CheckState = 1
+            ChkNewPageGroup.CheckState = System.Windows.Forms.CheckState.Checked
         Else
-            ChkNewPageGroup.CheckState = 0
+            ChkNewPageGroup.CheckState = System.Windows.Forms.CheckState.Unchecked
         End If
         If DoubleSpacing <> 0 Then
-            ChkSpacing.CheckState = 1
+            ChkSpacing.CheckState = System.Windows.Forms.CheckState.Checked
         Else
-            ChkSpacing.CheckState = 0
+            ChkSpacing.CheckState = System.Windows.Forms.CheckState.Unchecked
         End If
 
         If PrintRight = True Then
-            ChkPrintRight.CheckState = 1
+            ChkPrintRight.CheckState = System.Windows.Forms.CheckState.Checked
         Else
-            ChkPrintRight.CheckState = 0
+            ChkPrintRight.CheckState = System.Windows.Forms.CheckState.Unchecked
         End If
 
         OptAll.Checked = True	 'Default set to All items
 
         If IncludeNoSales <> 0 Then
-            ChkNoSales.CheckState = 1
+            ChkNoSales.CheckState = System.Windows.Forms.CheckState.Checked
         Else
-            ChkNoSales.CheckState = 0
+            ChkNoSales.CheckState = System.Windows.Forms.CheckState.Unchecked
         End If
 
         iActiveItems1 = 0
@@ -341,9 +341,9 @@ Friend Class FilterINVCS
         If iActiveItems1 And SortByGroup Then
             OptSortGroup.Checked = True
             If NewPageFlag <> 0 Then
-                ChkNewPageGroup.CheckState = 1
+                ChkNewPageGroup.CheckState = System.Windows.Forms.CheckState.Checked
             Else
-                ChkNewPageGroup.CheckState = 0
+                ChkNewPageGroup.CheckState = System.Windows.Forms.CheckState.Unchecked
             End If
             OptSortCat1.Checked = True
         Else
@@ -389,9 +389,9 @@ Friend Class FilterINVCS
                 EnableSortOptions()
                 ChkNewPageGroup.Enabled = True
                 If NewPageFlag <> 0 Then
-                    ChkNewPageGroup.CheckState = 1
+                    ChkNewPageGroup.CheckState = System.Windows.Forms.CheckState.Checked
                 Else
-                    ChkNewPageGroup.CheckState = 0
+                    ChkNewPageGroup.CheckState = System.Windows.Forms.CheckState.Unchecked
                 End If
             Else
                 FrameSort.Enabled = False
