@@ -19,7 +19,7 @@ Friend Class FilterINVSUM
         SortBySupplier = False
         ShowStatus = False
         ShowPromisedDate = False
-        If ChkMemo.CheckState = 1 Then
+        If ChkMemo.CheckState = System.Windows.Forms.CheckState.Checked Then
             ShowMemo = True
         Else
             ShowMemo = False
@@ -87,7 +87,7 @@ Friend Class FilterINVSUM
             ChkPDate.Checked = True
         End If
         If ShowStatus Then ChkStatus.Checked = True
-        If ShowMemo Then ChkMemo.CheckState = 1 Else ChkMemo.CheckState = 0
+        If ShowMemo Then ChkMemo.CheckState = System.Windows.Forms.CheckState.Checked Else ChkMemo.CheckState = System.Windows.Forms.CheckState.Unchecked
         If sInvoiceType = "" Then sInvoiceType = "I"
         OptItem.Checked = True
         If sInvoiceType = "S" Then OptService.Checked = True
