@@ -4,11 +4,11 @@ Friend Class FilterITSCS
   Private Sub ChkSalesOnly_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ChkSalesOnly.CheckStateChanged
     ' A CheckState of 1 means Checked. The percent column is only offered with sales-and-GST only,
     ' and unchecking that option also clears the percent column.
-    If ChkSalesOnly.CheckState = 1 Then
+    If ChkSalesOnly.CheckState = System.Windows.Forms.CheckState.Checked Then
       ChkPCent.Enabled = True
     Else
       ChkPCent.Enabled = False
-      ChkPCent.CheckState = 0
+      ChkPCent.CheckState = System.Windows.Forms.CheckState.Unchecked
     End If
   End Sub
 
@@ -117,7 +117,7 @@ Friend Class FilterITSCS
         N = MsgBox("Please select a Group", MsgBoxStyle.Critical, "")
         Exit Sub
       Else
-        If ChkNewPage.CheckState = 1 Then
+        If ChkNewPage.CheckState = System.Windows.Forms.CheckState.Checked Then
           NewPageFlag = -1
         Else
           NewPageFlag = 0
@@ -263,9 +263,9 @@ Friend Class FilterITSCS
       ChkRetain.Checked = False
     End If
     If NewPageFlag = 0 Then
-      ChkNewPage.CheckState = 0
+      ChkNewPage.CheckState = System.Windows.Forms.CheckState.Unchecked
     Else
-      ChkNewPage.CheckState = 1
+      ChkNewPage.CheckState = System.Windows.Forms.CheckState.Checked
     End If
     ExitOkay = 0
     HelpIDAllocate.AssignHelpID(1700)
