@@ -13,9 +13,9 @@ Friend Class FilterITSSPC
     Private Sub ChkMthCols_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ChkMthCols.CheckStateChanged
         ' Month columns and the invoice number column cannot both be on. Ticking month columns
         ' clears and locks the invoice number box.
-        If ChkMthCols.CheckState = 1 Then
+        If ChkMthCols.CheckState = System.Windows.Forms.CheckState.Checked Then
             ChkInvNo.Enabled = False
-            ChkInvNo.CheckState = 0
+            ChkInvNo.CheckState = System.Windows.Forms.CheckState.Unchecked
         Else
             ChkInvNo.Enabled = True
         End If
@@ -120,7 +120,7 @@ Friend Class FilterITSSPC
         Else
             ConvertToLocal = -1
         End If
-        If ChkMerge.CheckState = 1 Then MergeSalesPersons = -1 Else MergeSalesPersons = 0
+        If ChkMerge.CheckState = System.Windows.Forms.CheckState.Checked Then MergeSalesPersons = -1 Else MergeSalesPersons = 0
         PrintOptions.ShowDialog()
         ' The form closes only if the print options step leaves ExitOkay true. Otherwise it stays
         ' open for another try.
