@@ -11,9 +11,6 @@ Friend Class FilterCSDMC
 	Public ExcludeItems As Short
 	Public PrintContact As Short
 	Dim GroupConfirmed As Short
-	'==================================================================================================
-	'THESE TWO CALLS ARE PART OF THE FIX FOR SK-119
-	'==================================================================================================
 
     Private Sub ChkRankOverAll_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ChkRankOverAll.CheckStateChanged
         ' Checking one rank box clears the other. The other box's handler then sees Unchecked and
