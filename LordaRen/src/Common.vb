@@ -91,8 +91,7 @@ Public Class Common
             Using request As HttpRequestMessage = BuildHTTPRequest(HttpMethod.Get, urlWithFilter, token, config)
                 Using response As HttpResponseMessage = Await client.SendAsync(request)
                     If response.IsSuccessStatusCode Then
-                        Dim result As String = Await response.Content.ReadAsStringAsync
-                        Return result
+                        Return Await response.Content.ReadAsStringAsync
                     Else 'cannot use await inside catch
                         Dim error422 As APIErrorResult
                         Dim e As Exception
