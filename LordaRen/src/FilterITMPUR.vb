@@ -52,17 +52,17 @@ Partial Public Class FilterITMPUR
         If NoTotals <> 0 Then ChkNoTotals.Checked = True Else ChkNoTotals.Checked = False
 
 		Dim iReply As Short
-		Dim bX70 As Short
-		Dim bX71 As Short
-		Dim bX72 As Short
-		Dim bDone7 As Short
-		Dim bDone8 As Short
-		Dim bDone9 As Short
-		Dim iItem7 As Short
+		Dim iActiveItems1 As Short
+		Dim iActiveItems2 As Short
+		Dim iActiveItems3 As Short
+		Dim iList1Named As Short
+		Dim iList2Named As Short
+		Dim iList3Named As Short
+		Dim AlreadyThere As Short
 		Dim iListNbr As Short
-		Dim lst7 As Short
-		Dim lst8 As Short
-		Dim lst9 As Short
+		Dim iNbrLst1 As Short
+		Dim iNbrLst2 As Short
+		Dim iNbrLst3 As Short
 		Dim ItemCode As String
 		
 		' LOAD custom list options
@@ -71,9 +71,9 @@ Partial Public Class FilterITMPUR
 		iReply = 0
 		sListType = "I"
 		GetCustomLists(iReply, sListType, TotListSub, MaxListSub)
-		bX70 = 0
-		bX71 = 0
-		bX72 = 0
+		iActiveItems1 = 0
+		iActiveItems2 = 0
+		iActiveItems3 = 0
 		CmbList1.Items.Clear()
 		CmbList2.Items.Clear()
 		CmbList3.Items.Clear()
@@ -84,94 +84,94 @@ Partial Public Class FilterITMPUR
             If CustomListType(iNbr) = "I" Then
                 iListNbr = CustomListNbr(iNbr)
                 ' The first entry seen for each list number names its label and ItemList variable.
-                ' The bDone flags stop later entries from renaming it.
-                If iListNbr = 1 And bDone7 = 0 Then
+                ' The iList1Named to iList3Named flags stop later entries from renaming it.
+                If iListNbr = 1 And iList1Named = 0 Then
                     LblList1.Text = CustomListName(iNbr)
-                    bDone7 = True
+                    iList1Named = True
                     ItemList1 = CustomListName(iNbr)
-                ElseIf iListNbr = 2 And bDone8 = 0 Then
+                ElseIf iListNbr = 2 And iList2Named = 0 Then
                     LblList2.Text = CustomListName(iNbr)
-                    bDone8 = True
+                    iList2Named = True
                     ItemList2 = CustomListName(iNbr)
-                ElseIf iListNbr = 3 And bDone9 = 0 Then
+                ElseIf iListNbr = 3 And iList3Named = 0 Then
                     LblList3.Text = CustomListName(iNbr)
-                    bDone9 = True
+                    iList3Named = True
                     ItemList3 = CustomListName(iNbr)
                 End If
                 If iListNbr = 1 Then
-                    ' iItem7 only ever holds 0 or True (-1), so the bitwise Not in the test below
+                    ' AlreadyThere only ever holds 0 or True (-1), so the bitwise Not in the test below
                     ' acts as a logical not. Any other nonzero value would break that test.
-                    iItem7 = 0
+                    AlreadyThere = 0
                     For K = 0 To CmbList1.Items.Count - 1
                         cListItem = CmbList1.Items(K)
                         If cListItem.Text = CustomListText(iNbr) Then
-                            iItem7 = True
+                            AlreadyThere = True
                             Exit For
                         End If
                     Next K
-                    If Not iItem7 And CustomListType(iNbr) = ItemCode Then
+                    If Not AlreadyThere And CustomListType(iNbr) = ItemCode Then
                         ' " All entries" is added once, with ID 0, before the first real entry.
                         ' Its leading space is removed by LTrim when the selection is read on OK.
-                        If lst7 = 0 Then
+                        If iNbrLst1 = 0 Then
                             CmbList1.Items.Add(New CLstItem(" All entries", 0))
                         End If
-                        lst7 = lst7 + 1
+                        iNbrLst1 = iNbrLst1 + 1
                         CmbList1.Items.Add(New CLstItem(CustomListText(iNbr), CustomListID(iNbr)))
-                        bX70 = True
+                        iActiveItems1 = True
                     End If
                 End If
 
                 If iListNbr = 2 Then
-                    iItem7 = 0
+                    AlreadyThere = 0
                     For K = 0 To CmbList2.Items.Count - 1
                         cListItem = CmbList2.Items(K)
                         If cListItem.Text = CustomListText(iNbr) Then
-                            iItem7 = True
+                            AlreadyThere = True
                             Exit For
                         End If
                     Next K
-                    If Not iItem7 And CustomListType(iNbr) = ItemCode Then
-                        If lst8 = 0 Then
+                    If Not AlreadyThere And CustomListType(iNbr) = ItemCode Then
+                        If iNbrLst2 = 0 Then
                             CmbList2.Items.Add(New CLstItem(" All entries", 0))
                         End If
-                        lst8 = lst8 + 1
+                        iNbrLst2 = iNbrLst2 + 1
                         CmbList2.Items.Add(New CLstItem(CustomListText(iNbr), CustomListID(iNbr)))
-                        bX71 = True
+                        iActiveItems2 = True
                     End If
                 End If
 
                 If iListNbr = 3 Then
-                    iItem7 = 0
+                    AlreadyThere = 0
                     For K = 0 To CmbList3.Items.Count - 1
                         cListItem = CmbList3.Items(K)
                         If cListItem.Text = CustomListText(iNbr) Then
-                            iItem7 = True
+                            AlreadyThere = True
                             Exit For
                         End If
                     Next K
-                    If Not iItem7 And CustomListType(iNbr) = ItemCode Then
-                        If lst9 = 0 Then
+                    If Not AlreadyThere And CustomListType(iNbr) = ItemCode Then
+                        If iNbrLst3 = 0 Then
                             CmbList3.Items.Add(New CLstItem(" All entries", 0))
                         End If
-                        lst9 = lst9 + 1
+                        iNbrLst3 = iNbrLst3 + 1
                         CmbList3.Items.Add(New CLstItem(CustomListText(iNbr), CustomListID(iNbr)))
-                        bX72 = True
+                        iActiveItems3 = True
                     End If
                 End If
             End If 'was "I"
         Next iNbr
 		' With no entries for a list, its option button is disabled so that list can't be picked.
-		If bX70 Then
+		If iActiveItems1 Then
 			CmbList1.Text = CmbList1.Items(0).ToString
 		Else
 			Opt1.Enabled = False
 		End If
-		If bX71 Then
+		If iActiveItems2 Then
 			CmbList2.Text = CmbList2.Items(0).ToString
 		Else
 			Opt2.Enabled = False
 		End If
-		If bX72 Then
+		If iActiveItems3 Then
 			CmbList3.Text = CmbList3.Items(0).ToString
 		Else
 			Opt3.Enabled = False
