@@ -38,9 +38,9 @@ Public Class FilterITMVAR
         Dim Item2CLOk As Short
         Dim Item3CLOk As Short
 
-        Dim ife As Short
-        Dim ifee As Short
-        Dim ifeee As Short
+        Dim iNbrLst1 As Short
+        Dim iNbrLst2 As Short
+        Dim iNbrLst3 As Short
         Dim SelType As Short
         Dim cLs1 As Short
         Dim cLs2 As Short
@@ -92,8 +92,8 @@ Public Class FilterITMVAR
                 ' Only lists whose type matches GroupType ("I") are added.
                 If Not OrgItem And CustomListType(iNbr) = GroupType Then
                     'add the text string and the Id to the Combo box
-                    If ife = 0 Then CmbList1.Items.Add(New DataTransfer.CLstItem(" All entries", 0))
-                    ife = ife + 1
+                    If iNbrLst1 = 0 Then CmbList1.Items.Add(New DataTransfer.CLstItem(" All entries", 0))
+                    iNbrLst1 = iNbrLst1 + 1
                     CmbList1.Items.Add(New DataTransfer.CLstItem(CustomListText(iNbr), CustomListID(iNbr)))
                     cLs1 = True
                 End If
@@ -108,8 +108,8 @@ Public Class FilterITMVAR
                 Next K
                 If Not OrgItem And CustomListType(iNbr) = GroupType Then
                     'add the text string and the Id to the Combo box
-                    If ifee = 0 Then CmbList2.Items.Add(New DataTransfer.CLstItem(" All entries", 0))
-                    ifee = ifee + 1
+                    If iNbrLst2 = 0 Then CmbList2.Items.Add(New DataTransfer.CLstItem(" All entries", 0))
+                    iNbrLst2 = iNbrLst2 + 1
                     CmbList2.Items.Add(New DataTransfer.CLstItem(CustomListText(iNbr), CustomListID(iNbr)))
                     cLs2 = True
                 End If
@@ -124,8 +124,8 @@ Public Class FilterITMVAR
                 Next K
                 If Not OrgItem And CustomListType(iNbr) = GroupType Then
                     'add the text string and the Id to the Combo box
-                    If ifeee = 0 Then CmbList3.Items.Add(New DataTransfer.CLstItem(" All entries", 0))
-                    ifeee = ifeee + 1
+                    If iNbrLst3 = 0 Then CmbList3.Items.Add(New DataTransfer.CLstItem(" All entries", 0))
+                    iNbrLst3 = iNbrLst3 + 1
                     CmbList3.Items.Add(New DataTransfer.CLstItem(CustomListText(iNbr), CustomListID(iNbr)))
                     cLs3 = True
                 End If
