@@ -345,7 +345,7 @@ Friend Class FilterITSCS
     Dim List2SRC As Short
     Dim List3SRC As Short
     Dim listwork As String = ""
-    Dim scratch2 As String = ""
+    Dim list2work As String = ""
     Dim list3work As String = ""
     List1SRC = 0
     List2SRC = 0
@@ -366,7 +366,7 @@ Friend Class FilterITSCS
         List1SRC = List1SRC + 1
       ElseIf CustomListNbr(I) = 2 And (CustomListType(I) = "C") Then
         If List2SRC = 0 Then
-          scratch2 = CustomListName(I)
+          list2work = CustomListName(I)
           CmbList2.Items.Add(New CLstItem(" All entries", 0))
         End If
         CmbList2.Items.Add(New CLstItem(CustomListText(I), CustomListID(I)))
@@ -390,10 +390,10 @@ Friend Class FilterITSCS
     End Try
 
     If listwork = "" Then listwork = "Custom List 1"
-    If scratch2 = "" Then scratch2 = "Custom List 2"
+    If list2work = "" Then list2work = "Custom List 2"
     If list3work = "" Then list3work = "Custom List 3"
     LblList1.Text = listwork
-    LblList2.Text = scratch2
+    LblList2.Text = list2work
     LblList3.Text = list3work
     ' A list with no entries has its option disabled, so it cannot be chosen as the group.
     If List1SRC = 0 Then
