@@ -10,7 +10,7 @@ Friend Class FilePath
 		
         On Error GoTo ErrorHandler
 		Dim PathTmp As String
-		Dim FileFil As Short
+		Dim SelFileLen As Short
 		Dim Pos As Short
 		Dim SelFile As String
 		Dim MyPath, MyFile As String
@@ -68,10 +68,10 @@ Friend Class FilePath
 		If CdlOpen.ShowDialog() = System.Windows.Forms.DialogResult.Cancel Then iRslt = 0
 		If iRslt = 0 Then Exit Sub
 		SelFile = CdlOpen.FileName
-		FileFil = Len(SelFile)
+		SelFileLen = Len(SelFile)
 		' Scan back from the end for the last "\" or "/". If there is none, the loop ends with Pos
 		' at 0. Example: "C:\Rpt\out.csv" gives Pos 7, path "C:\Rpt\" and file "out.csv".
-		For Pos = FileFil To 1 Step -1
+		For Pos = SelFileLen To 1 Step -1
 			sX = Mid(SelFile, Pos, 1)
 			If sX = "\" Or sX = "/" Then
 				Exit For
