@@ -90,7 +90,7 @@ Partial Module ODBCRoutines
             ' records it never opens, and both read flags are still set.
             If RecCount = 0 Then
                 Progress.PBar.Minimum = 1
-                Progress.PBar.Maximum = CInt(X2.Count)
+                Progress.PBar.Maximum = X2.Count
                 Progress.Text = "Reading Items"
                 Progress.Show()
                 ProgressShowing = True
@@ -273,7 +273,7 @@ Mnext:
         For Each X3 In X2
             If RecCount = 0 Then
                 Progress.PBar.Minimum = 1
-                Progress.PBar.Maximum = CInt(X2.Count)
+                Progress.PBar.Maximum = X2.Count
                 Progress.Text = "Reading Job details ..."
                 Progress.Show()
                 ProgressShowing = True

@@ -49,7 +49,7 @@ Partial Module ODBCRoutines
             Next
             ' Keeps following NextPageLink until it is Nothing, so every order is gathered into
             ' col before any is processed.
-            While CBool(pColl.NextPageLink IsNot Nothing)
+            While pColl.NextPageLink IsNot Nothing
                 pColl = pRange.GetRange(AllCommonStuff.APIDataFile, pColl.NextPageLink.Query, AllCommonStuff.APICredentials)
                 For Each X1 In pColl.Items
                     col.Add(X1)

@@ -182,7 +182,7 @@ Partial Module ODBCRoutines
                     Try
                         ' Row 0 of each matrix is unused: API tiers 0 to 4 are stored in rows 1 to
                         ' 5.
-                        ItemPriceQtyOver(I, ItemSub) = CDec(ItemPriceMatrixItem.SellingPrices(N).QuantityOver)
+                        ItemPriceQtyOver(I, ItemSub) = ItemPriceMatrixItem.SellingPrices(N).QuantityOver
                         ItemPriceLevelA(I, ItemSub) = ItemPriceMatrixItem.SellingPrices(N).Levels.LevelA
                         ItemPriceLevelB(I, ItemSub) = ItemPriceMatrixItem.SellingPrices(N).Levels.LevelB
                         ItemPriceLevelC(I, ItemSub) = ItemPriceMatrixItem.SellingPrices(N).Levels.LevelC
