@@ -76,7 +76,7 @@ Friend Class FilterFRGT
                     SelectedListText = "All Items"
                 Else
                     sItem = CmbList1.Items.Item(CmbList1.SelectedIndex)
-                    SelectedListID = CInt(sItem.ItemID)
+                    SelectedListID = sItem.ItemID
                     ' LTrim drops the leading space that the " All entries" item carries.
                     SelectedListText = LTrim(sItem.Text)
                 End If
@@ -91,7 +91,7 @@ Friend Class FilterFRGT
                     SelectedListText = "All Items"
                 Else
                     sItem = CmbList2.Items.Item(CmbList2.SelectedIndex)
-                    SelectedListID = CInt(sItem.ItemID)
+                    SelectedListID = sItem.ItemID
                     SelectedListText = LTrim(sItem.Text)
                 End If
                 SelectedListName = CustomerCustomList2Name
@@ -104,7 +104,7 @@ Friend Class FilterFRGT
                     SelectedListText = "All Items"
                 Else
                     sItem = CmbList3.Items.Item(CmbList3.SelectedIndex)
-                    SelectedListID = CInt(sItem.ItemID)
+                    SelectedListID = sItem.ItemID
                     SelectedListText = LTrim(sItem.Text)
                 End If
                 SelectedListName = CustomerCustomList3Name
