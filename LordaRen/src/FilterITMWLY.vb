@@ -146,7 +146,7 @@ Friend Class FilterITMWLY
         End If
         ' ID 0 covers both no list and the " All entries" choice. Answering No leaves this dialog
         ' open.
-        If CBool(SelectedListID = 0 And SortByGroup = False) And WarnNoListSelected Then
+        If (SelectedListID = 0 And SortByGroup = False) And WarnNoListSelected Then
 
             sX = "As no Custom List setting has been selected, ALL Items will be included." & Chr(13) & "" & Chr(10)
             sX = sX & "     Do you wish to continue?"
