@@ -34,7 +34,7 @@ Partial Public Class FilterITMPUR
         ' SortBySupplier is set.
         If SortBySupplier Then 'sets re Currency options
             ChkRetain.Enabled = True
-            If RetainCurrency Or (ConvertToLocal = 0) Then 'BUG 298 LEFT object 0 ALONE AS is CORRECT
+            If RetainCurrency Or (ConvertToLocal = 0) Then 'LEFT object 0 ALONE AS is CORRECT
                 ChkRetain.Checked = True
             Else
                 ChkRetain.Checked = False
