@@ -10,9 +10,9 @@ Imports System.Security.Cryptography
 Partial Module ODBCRoutines
     Public Sub ReadCustomersByID(ByRef MaxCustSub As Integer, ByRef TotCustSub As Integer, ByRef List1ID As Integer, ByRef List2ID As Integer, ByRef List3ID As Integer)
         Dim sSearchPeriod As String = ""
-        Dim d1 As Short
-        Dim e1 As Short
-        Dim o1 As Short
+        Dim Done1 As Short
+        Dim Done2 As Short
+        Dim Done3 As Short
         TimeOutError = 0
 
         ExitOkay = False
@@ -295,9 +295,9 @@ Next_I:
             Next
             sNote = Customer.Notes
 
-            ' d1, e1, o1 are never assigned in this routine, so they are passed as 0, and
+            ' Done1, Done2, Done3 are never assigned in this routine, so they are passed as 0, and
             ' sSearchPeriod as "".
-            DT_UpdateCustomer(sCardRecUID, sXCustName, sXCustDisplayID, sSearchPeriod, XList1ID, XList2ID, XList3ID, d1, e1, o1, TotCustSub, MaxCustSub)
+            DT_UpdateCustomer(sCardRecUID, sXCustName, sXCustDisplayID, sSearchPeriod, XList1ID, XList2ID, XList3ID, Done1, Done2, Done3, TotCustSub, MaxCustSub)
 
 Get_Next_Record:
             ' Every record advances the count, so the bar reaches Maximum even when customers are
