@@ -315,8 +315,7 @@ Partial Module ReportJBGT
                 sX = "?$orderby=DisplayID"
                 Dim grp = MyAccountService.GetRange(APIDataFile, sX, APICredentials)
 
-                Dim MyArray = grp.Items
-                For Each acItem As Account In MyArray
+                For Each acItem As Account In grp.Items
                     GrpCol.Add(acItem)
                 Next
 
@@ -324,8 +323,7 @@ Partial Module ReportJBGT
                 ' returns none. Any failure while reading ends the report.
                 While grp.NextPageLink IsNot Nothing
                     grp = MyAccountService.GetRange(APIDataFile, grp.NextPageLink.Query, APICredentials)
-                    Dim MyNextArray = grp.Items
-                    For Each acItem As Account In MyNextArray
+                    For Each acItem As Account In grp.Items
                         GrpCol.Add(acItem)
                     Next
                 End While
@@ -552,8 +550,7 @@ Partial Module ReportJBGT
                         If JobTrans.Items.Count = 0 Then
                             Exit Do
                         Else
-                            Dim MyArray = JobTrans.Items
-                            For Each JT As Contracts.Version2.GeneralLedger.JobRegister In MyArray
+                            For Each JT As Contracts.Version2.GeneralLedger.JobRegister In JobTrans.Items
                                 GrpCol.Add(JT)
                             Next
                         End If
@@ -704,16 +701,14 @@ Partial Module ReportJBGT
                 'Call to API
                 Try
                     GotCatBal = CategService.GetRange(APIDataFile, "", APICredentials)
-                    Dim GrpArray = GotCatBal.Items
-                    For Each grpItem As Contracts.Version2.GeneralLedger.CategoryRegister In GrpArray
+                    For Each grpItem As Contracts.Version2.GeneralLedger.CategoryRegister In GotCatBal.Items
                         GrpCol.Add(grpItem)
                     Next
 
                     'Now read from next page if required
                     While GotCatBal.NextPageLink IsNot Nothing
                         GotCatBal = CategService.GetRange(APIDataFile, GotCatBal.NextPageLink.Query, APICredentials)
-                        Dim GrpNextArray = GotCatBal.Items
-                        For Each grpItem As Contracts.Version2.GeneralLedger.CategoryRegister In GrpNextArray
+                        For Each grpItem As Contracts.Version2.GeneralLedger.CategoryRegister In GotCatBal.Items
                             GrpCol.Add(grpItem)
                         Next
                     End While
