@@ -343,8 +343,7 @@ Module ReportCFLow
             'Save all AR files
             Try
                 'added to trap invalid folders
-                Dim CompanyFileList As CompanyFile() = APICompanyFileService.GetRange()
-                For Each APIFile In CompanyFileList
+                For Each APIFile In APICompanyFileService.GetRange()
 
                     'Get the production file details
                     sX = APIFile.Id.ToString
