@@ -88,7 +88,7 @@ Partial Module ReportGLDTL
             ' Each transfer posts the same amount twice: a credit to FromAccount, then a debit to
             ' ToAccount. A 500 transfer from A to B gives a credit of 500 on A, then a debit of
             ' 500 on B, and the change of account marks a split in CommonLineUpdate.
-            TrnExclAmt = CDec(TransferMoneyTxn.Amount)          'Credit From Account
+            TrnExclAmt = TransferMoneyTxn.Amount          'Credit From Account
             TrnInclAmt = TrnExclAmt                                 'No GST on a transfer; both sides post it
             sCrtAcCode = TransferMoneyTxn.FromAccount.DisplayID
             sCrtJobCode = ""
@@ -97,7 +97,7 @@ Partial Module ReportGLDTL
             DebitEntry = FALSE
             CommonLineUpdate()
 
-            TrnExclAmt = CDec(TransferMoneyTxn.Amount)          'Debit To Account
+            TrnExclAmt = TransferMoneyTxn.Amount          'Debit To Account
             sCrtAcCode = TransferMoneyTxn.ToAccount.DisplayID
             sCrtJobCode = ""
             GotTrn = TRUE
