@@ -819,7 +819,7 @@ Module ReportCFLow
             ' months C to N with the total in O when account numbers are shown, or B to M with the
             ' total in N without them. Otherwise the letter is NbrActuals + 3 (or + 2). Example: 9
             ' months with account numbers fill C to K and put the total in L.
-            sX = CStr("ABCDEFGHIJKLMNO")
+            sX = "ABCDEFGHIJKLMNO"
             If PrintAcNbrs Then
                 AcNameCol = "B"
                 sFirstCol = "C" 'First Month Column
