@@ -293,7 +293,7 @@ Partial Module AllCommonStuff
         sX &= vbCrLf & Space(40) & "Click OK to continue"
         ' Anything but OK returns iRslt 0 without showing the dialog.
         iMsgR = MsgBox(sX, vbOKCancel, "Output File")
-        If iMsgR <> 1 Then
+        If iMsgR <> vbOK Then
             iRslt = 0
             Exit Sub
         End If
