@@ -251,7 +251,7 @@ GetDatesFlipped:
         Next ItemSub
 
         If TickBoxEntries = 0 Then
-            N = MsgBox("No Items found matching your selection", 1, "No matching Items") : Exit Sub
+            N = MsgBox("No Items found matching your selection", MsgBoxStyle.OkCancel, "No matching Items") : Exit Sub
         End If
 
         FilterTickBoxes.TotTBSub = TickBoxEntries
@@ -692,7 +692,7 @@ NextSortSub:
                     sX &= "  Do you wish to continue? "
                     iMsgR = MsgBox(sX, vbYesNo, "An Error has occured")
                     ' A reply of 7 is No, which stops the read.
-                    If iMsgR = 7 Then EscapeKeyPressed = True
+                    If iMsgR = vbNo Then EscapeKeyPressed = True
                 Else
                     MessageBox.Show(sX, "An Error has occured ")
                     EscapeKeyPressed = True
@@ -840,7 +840,7 @@ GetNext:
                     sX &= "  Do you wish to continue? "
                     iMsgR = MsgBox(sX, vbYesNo, "An Error has occured")
                     ' A reply of 7 is No, which stops the read.
-                    If iMsgR = 7 Then EscapeKeyPressed = True
+                    If iMsgR = vbNo Then EscapeKeyPressed = True
                 Else
                     MessageBox.Show(sX, "An Error has occured ")
                     EscapeKeyPressed = True
