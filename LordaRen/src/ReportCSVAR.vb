@@ -198,11 +198,11 @@ Module ReportCSVAR
 
         If RptNo = "CSVAR" Then
             ReadCustSales()
-            If RecCount = 0 Then N = MsgBox("No sales found In the Date range specified", 0, "No Sales") : Exit Sub
+            If RecCount = 0 Then N = MsgBox("No sales found In the Date range specified", vbOKOnly, "No Sales") : Exit Sub
         End If
         If RptNo = "ITMVAR" Then
             ReadItemTotals()
-            If RecCount = 0 Then N = MsgBox("No sales found In the Date range specified", 0, "No Sales") : Exit Sub
+            If RecCount = 0 Then N = MsgBox("No sales found In the Date range specified", vbOKOnly, "No Sales") : Exit Sub
         End If
 
         If BodyFont = 0 Then BodyFont = 9
