@@ -463,7 +463,7 @@ Module ReportINVCBT
         If SomethingPrinted Then
         Else
             sTxt = "No output to print for Report "
-            iMsgR = MsgBox(sTxt, 0, "No data for report")      'Checked 
+            iMsgR = MsgBox(sTxt, vbOKOnly, "No data for report")      'Checked 
         End If
         MainWrapup()
     End Sub
