@@ -337,21 +337,21 @@ Module ReportCSTLST
         Dim contactService1 As MYOB.AccountRight.SDK.Services.Contact.ContactService = New MYOB.AccountRight.SDK.Services.Contact.ContactService(APIConfig, Nothing, APITokens)
         Dim pagedCollection1 As PagedCollection(Of MYOB.AccountRight.SDK.Contracts.Version2.Contact.Contact)
         Dim collectionDetails1 As New Collection
-        Dim clef1 As MYOB.AccountRight.SDK.Contracts.Version2.Contact.Contact = Nothing
+        Dim contact1 As MYOB.AccountRight.SDK.Contracts.Version2.Contact.Contact = Nothing
 
         Try
             ' All contacts are requested, ordered by UID, one NextPageLink page at a time. Only
             ' those whose UID is found among the loaded customers are used.
             sX = "?$orderby=UID"
             pagedCollection1 = contactService1.GetRange(APIDataFile, sX, APICredentials)
-            For Each clef1 In pagedCollection1.Items
-                collectionDetails1.Add(clef1)
-            Next clef1
+            For Each contact1 In pagedCollection1.Items
+                collectionDetails1.Add(contact1)
+            Next contact1
             While pagedCollection1.NextPageLink IsNot Nothing
                 pagedCollection1 = contactService1.GetRange(APIDataFile, pagedCollection1.NextPageLink.Query, APICredentials)
-                For Each clef1 In pagedCollection1.Items
-                    collectionDetails1.Add(clef1)
-                Next clef1
+                For Each contact1 In pagedCollection1.Items
+                    collectionDetails1.Add(contact1)
+                Next contact1
             End While
         Catch ex As Exception
             sX = "No Contacts found"
@@ -359,7 +359,7 @@ Module ReportCSTLST
             Exit Sub
         End Try
 
-        For Each clef1 In collectionDetails1
+        For Each contact1 In collectionDetails1
             If RecCount = 0 Then
                 ReadingDBase.Close()
                 Progress.PBar.Minimum = 0
@@ -368,9 +368,9 @@ Module ReportCSTLST
                 Progress.Show()
                 ProgressShowing = True
             End If
-            If clef1.IsActive Then
+            If contact1.IsActive Then
 
-                sCrtUID = clef1.UID.ToString
+                sCrtUID = contact1.UID.ToString
                 ' BinarySearch over CrdRecUID depends on the order the card arrays were loaded in;
                 ' a result below 1 means the contact is not a loaded customer.
                 CardSub = BinarySearch(CrdRecUID, sCrtUID, CLstTotCardSub)
@@ -384,7 +384,7 @@ Module ReportCSTLST
                             ' Addresses(1) is the second address entry. When the contact has no
                             ' such entry the access throws and the field becomes "", and each
                             ' field has its own Try for that reason.
-                            sCrtAddress = (clef1.Addresses(1).Street)
+                            sCrtAddress = (contact1.Addresses(1).Street)
                         Catch ex As Exception
                             sCrtAddress = ""
                         End Try
@@ -402,37 +402,37 @@ Module ReportCSTLST
                         CrdSet2Addr4(CardSub) = sCrtAddr4
 
                         Try
-                            CrdSet2City(CardSub) = (clef1.Addresses(1).City)
+                            CrdSet2City(CardSub) = (contact1.Addresses(1).City)
                         Catch ex As Exception
                             CrdSet2City(CardSub) = ""
                         End Try
                         Try
-                            CrdSet2State(CardSub) = (clef1.Addresses(1).State)
+                            CrdSet2State(CardSub) = (contact1.Addresses(1).State)
                         Catch ex As Exception
                             CrdSet2State(CardSub) = ""
                         End Try
                         Try
-                            CrdSet2PostCode(CardSub) = (clef1.Addresses(1).PostCode)
+                            CrdSet2PostCode(CardSub) = (contact1.Addresses(1).PostCode)
                         Catch ex As Exception
                             CrdSet2PostCode(CardSub) = ""
                         End Try
                         Try
-                            CrdSet2Phone1(CardSub) = (clef1.Addresses(1).Phone1)
+                            CrdSet2Phone1(CardSub) = (contact1.Addresses(1).Phone1)
                         Catch ex As Exception
                             CrdSet2Phone1(CardSub) = ""
                         End Try
                         Try
-                            CrdSet2Phone2(CardSub) = (clef1.Addresses(1).Phone2)
+                            CrdSet2Phone2(CardSub) = (contact1.Addresses(1).Phone2)
                         Catch ex As Exception
                             CrdSet2Phone2(CardSub) = ""
                         End Try
                         Try
-                            CrdSet2Contact(CardSub) = (clef1.Addresses(1).ContactName)
+                            CrdSet2Contact(CardSub) = (contact1.Addresses(1).ContactName)
                         Catch ex As Exception
                             CrdSet2Contact(CardSub) = ""
                         End Try
                         Try
-                            CrdSet2Email(CardSub) = (clef1.Addresses(1).Email)
+                            CrdSet2Email(CardSub) = (contact1.Addresses(1).Email)
                         Catch ex As Exception
                             CrdSet2Email(CardSub) = ""
                         End Try
@@ -451,7 +451,7 @@ Module ReportCSTLST
                 Exit For
             End If
 
-        Next clef1
+        Next contact1
 
         If ProgressShowing Then
             Progress.Hide()
