@@ -1638,9 +1638,9 @@ Module ReportCSTLST
         ' customers in the order that search expects, matching CustLoadedByID.
         collectionDetails1.Sort(New CustomerSorter)
 
-        Dim fathom2 As MYOB.AccountRight.SDK.Contracts.Version2.Contact.Customer
+        Dim customer1 As MYOB.AccountRight.SDK.Contracts.Version2.Contact.Customer
 
-        For Each fathom2 In collectionDetails1
+        For Each customer1 In collectionDetails1
             If RecCount = 0 Then
                 ReadingDBase.Close()
                 Progress.PBar.Minimum = 0
@@ -1651,26 +1651,26 @@ Module ReportCSTLST
             End If
 
             ' Skipped inactive customers take no subscript, so they never appear in either report.
-            If Not fathom2.IsActive And Not IncludeInactiveCustomers Then Continue For
-            sCrtUID = fathom2.UID.ToString
+            If Not customer1.IsActive And Not IncludeInactiveCustomers Then Continue For
+            sCrtUID = customer1.UID.ToString
 
             'check for non Individuals, retrieve customer.firstname
-            sX = CStr(fathom2.IsIndividual)
+            sX = CStr(customer1.IsIndividual)
             ' A non-individual card has no first name and its company name is stored as the last
             ' name, so it sorts and prints by company name.
             If sX Then
-                sCrtFirstName = RTrim(fathom2.FirstName)          'this routine doesnt work for UK office which uses "Company"
-                sCrtLastName = RTrim(fathom2.LastName)
+                sCrtFirstName = RTrim(customer1.FirstName)          'this routine doesnt work for UK office which uses "Company"
+                sCrtLastName = RTrim(customer1.LastName)
             Else
                 sCrtFirstName = ""
-                sCrtLastName = RTrim(fathom2.CompanyName)           'try this latter version
+                sCrtLastName = RTrim(customer1.CompanyName)           'try this latter version
             End If
 
             sXCardIdents = ""
             For I = 0 To 25             ' Generate All the text labels for the identifiers
                 Try
-                    If Not fathom2.Identifiers(I).Value Is Nothing Then sX1 = fathom2.Identifiers(I).Value ' this is not used at present, but can be. Just need to replicate the code from DefineCFKeywords sub
-                    If Not fathom2.Identifiers(I).Label Is Nothing Then sX2 = fathom2.Identifiers(I).Label
+                    If Not customer1.Identifiers(I).Value Is Nothing Then sX1 = customer1.Identifiers(I).Value ' this is not used at present, but can be. Just need to replicate the code from DefineCFKeywords sub
+                    If Not customer1.Identifiers(I).Label Is Nothing Then sX2 = customer1.Identifiers(I).Label
                     If sX2 <> "" Then
                         ' The identifier's value letter picks the IDFDescr slot ("B" gives 2). An
                         ' empty value makes Asc fail, and the Try skips that identifier.
@@ -1690,33 +1690,33 @@ Module ReportCSTLST
             sX1 = "" : sX2 = "" : sX3 = "" : sXA1 = "" : sXA2 = "" : sXA3 = ""  'CustomLists have FK and ID, and use a Nullable conbination of values and we set just 2 by program
 
             Try
-                sX1 = fathom2.CustomList1.Value.ToString
+                sX1 = customer1.CustomList1.Value.ToString
             Catch ex As Exception
 
             End Try
             Try
-                sX2 = fathom2.CustomList2.Value.ToString
+                sX2 = customer1.CustomList2.Value.ToString
             Catch ex As Exception
 
             End Try
             Try
-                sX3 = fathom2.CustomList3.Value.ToString
+                sX3 = customer1.CustomList3.Value.ToString
             Catch ex As Exception
 
             End Try
 
             Try
-                sXA1 = fathom2.CustomList1.Value.ToString ' don't need to fint this, just need to dhow that it is availale
+                sXA1 = customer1.CustomList1.Value.ToString ' don't need to fint this, just need to dhow that it is availale
             Catch ex As Exception
 
             End Try
             Try
-                sXA2 = fathom2.CustomList2.Value.ToString  ' don't need to fint this, just need to dhow that it is availale
+                sXA2 = customer1.CustomList2.Value.ToString  ' don't need to fint this, just need to dhow that it is availale
             Catch ex As Exception
 
             End Try
             Try
-                sXA3 = fathom2.CustomList3.Value.ToString  ' don't need to fint this, just need to dhow that it is availale
+                sXA3 = customer1.CustomList3.Value.ToString  ' don't need to fint this, just need to dhow that it is availale
             Catch ex As Exception
 
             End Try
@@ -1743,7 +1743,7 @@ Module ReportCSTLST
 
             'get SPerson
             Try
-                sCrtSPersonUID = fathom2.SellingDetails.SalesPerson.UID.ToString
+                sCrtSPersonUID = customer1.SellingDetails.SalesPerson.UID.ToString
             Catch ex As Exception
                 sCrtSPersonUID = ""
             End Try
@@ -1754,54 +1754,54 @@ Module ReportCSTLST
             ' Addresses(0) is the card's first address. A card without one gets empty fields,
             ' because each access has its own Try.
             Try
-                sCrtAddress = fathom2.Addresses(0).Street
+                sCrtAddress = customer1.Addresses(0).Street
             Catch ex As Exception
                 sCrtAddress = ""
             End Try
 
             CSTLST_GetAddressLines(sCrtAddress)
             Try
-                sCrtCity = fathom2.Addresses(0).City
+                sCrtCity = customer1.Addresses(0).City
             Catch ex As Exception
                 sCrtCity = ""
             End Try
             Try
-                sCrtState = fathom2.Addresses(0).State
+                sCrtState = customer1.Addresses(0).State
             Catch ex As Exception
                 sCrtState = ""
             End Try
             Try
-                sCrtPostCode = fathom2.Addresses(0).PostCode
+                sCrtPostCode = customer1.Addresses(0).PostCode
             Catch ex As Exception
                 sCrtPostCode = ""
             End Try
             Try
-                sCrtPhone1 = fathom2.Addresses(0).Phone1
+                sCrtPhone1 = customer1.Addresses(0).Phone1
             Catch ex As Exception
                 sCrtPhone1 = ""
             End Try
             Try
-                sCrtPhone2 = fathom2.Addresses(0).Phone2
+                sCrtPhone2 = customer1.Addresses(0).Phone2
             Catch ex As Exception
                 sCrtPhone2 = ""
             End Try
             Try
-                sCrtContact = fathom2.Addresses(0).ContactName
+                sCrtContact = customer1.Addresses(0).ContactName
             Catch ex As Exception
                 sCrtContact = ""
             End Try
             Try
-                sCrtEmail = fathom2.Addresses(0).Email
+                sCrtEmail = customer1.Addresses(0).Email
             Catch ex As Exception
                 sCrtEmail = ""
             End Try
             Try
-                sCrtContact = fathom2.Addresses(0).ContactName
+                sCrtContact = customer1.Addresses(0).ContactName
             Catch ex As Exception
                 sCrtContact = ""
             End Try
             Try
-                sCrtSalutation = fathom2.Addresses(0).Salutation
+                sCrtSalutation = customer1.Addresses(0).Salutation
             Catch ex As Exception
                 sCrtSalutation = ""
             End Try
@@ -1814,7 +1814,7 @@ Module ReportCSTLST
             If EscapeKeyPressed Then
                 Exit For
             End If
-        Next fathom2
+        Next customer1
         If ProgressShowing Then
             Progress.Hide()
             Progress.Close()
