@@ -54,7 +54,7 @@ Partial Module ReportJBGT
             CrtAmt = AryAmtAlloc(ArySub)
 
             'NOTE: In JBGT reports, if CashBasis = 0 then use the Invoice Date. CashBasis never = 1 (the date paid
-            'would not be available for journal entries - TFS#946)
+            'would not be available for journal entries)
             If CashBasis <> 0 Then
                 sXDate = AryDatePaid(ArySub)
             Else
