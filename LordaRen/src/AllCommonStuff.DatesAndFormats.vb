@@ -204,10 +204,7 @@ Partial Module AllCommonStuff
     End Sub
 
     Public Sub ExtractPathAndFile(ByRef sXData As String, ByRef sXPath As String, ByRef sXFile As String)
-        Dim iii As Integer
-
-        iii = Len(sXData)
-        For I = iii To 1 Step -1
+        For I = Len(sXData) To 1 Step -1
             sChr = Mid(sXData, I, 1)
             If sChr = "\" Or sChr = "/" Then
                 ' The path keeps its trailing "\" or "/". With neither, both outputs are left
