@@ -229,12 +229,12 @@ Partial Module AllCommonStuff
         End If
 
         Dim iNbrCommas As Short
-        Dim fFx4 As Double
-        fFx4 = Val(FmtStr)
-        Roundup(fFx4, iNbrDecimals)
+        Dim fValue As Double
+        fValue = Val(FmtStr)
+        Roundup(fValue, iNbrDecimals)
         ' Str puts a leading space on positives and writes 0.5 as ".5". The next lines restore the
         ' leading zero.
-        FmtStr = LTrim(Str(fFx4))
+        FmtStr = LTrim(Str(fValue))
 
         If Left(FmtStr, 1) = "." Then FmtStr = "0" + FmtStr
         If Left(FmtStr, 2) = "-." Then FmtStr = "-0" + Mid(FmtStr, 2)
@@ -277,21 +277,21 @@ Partial Module AllCommonStuff
         FmtDecimals = 0 : FmtDlsn = 0 : FmtLen = 0
 
         ' The check uses the rounded value, so 0.004 at two decimals is also blanked.
-        If fFx4 = 0 And SpacesforZeroValues Then FmtStr = ""
+        If fValue = 0 And SpacesforZeroValues Then FmtStr = ""
 
     End Sub
 
     Public Sub PreparePercent(ByRef FmtStr As String)
-        Dim fFx4 As Double
-        fFx4 = Val(FmtStr)
-        Roundup(fFx4, DecimalsForPercent)
-        FmtStr = fFx4
+        Dim fValue As Double
+        fValue = Val(FmtStr)
+        Roundup(fValue, DecimalsForPercent)
+        FmtStr = fValue
         AddZeros(FmtStr, DecimalsForPercent)
         AddSpaces(FmtStr, 5, 0)
         FmtStr = FmtStr + "%"
         ' The Else belongs to the inner If. A zero value becomes "" or "0%", and non-zero values
         ' are unchanged.
-        If fFx4 = 0 Then If SpacesforZeroValues Then FmtStr = "" Else FmtStr = "0%"
+        If fValue = 0 Then If SpacesforZeroValues Then FmtStr = "" Else FmtStr = "0%"
     End Sub
 
     Public Sub AddZeros(ByRef FmtStr As String, ByRef iPlaces As Short)
