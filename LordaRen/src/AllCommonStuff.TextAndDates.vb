@@ -49,10 +49,7 @@ Partial Module AllCommonStuff
 
         FoundNonZero = 0
         sRslt = ""
-        Dim K As Integer = 0
-
-        K = Len(sX)
-        For I = 1 To K
+        For I = 1 To Len(sX)
             sX1 = Mid(sX, I, 1)
             ' Zeros are kept only after the first non-zero character: "00120" gives "120", and
             ' "000" or "" gives "".
@@ -69,8 +66,7 @@ Partial Module AllCommonStuff
         '            strip all non-alpha from sX and return sRslt
         '            In this context, "Alpha" means a-z and also a space
 
-        Dim K As Integer = Len(sX)
-        For I = 1 To K
+        For I = 1 To Len(sX)
             sChr = UCase(Mid(sX, I, 1))
             ' The test uses the upper-cased character but the original is kept, so case is
             ' preserved; only A-Z, a-z and space pass.
@@ -124,8 +120,7 @@ EndIt: Next
         'check that this string has only numbers
         CheckNoAlpha = True
 
-        Dim K As Integer = Len(FmtStr)
-        For I = 1 To K
+        For I = 1 To Len(FmtStr)
             ' Only characters above "9" fail, so signs, points and spaces pass, and an empty
             ' string returns True.
             If Asc(Mid(FmtStr, I, 1)) > 57 Then CheckNoAlpha = 0
