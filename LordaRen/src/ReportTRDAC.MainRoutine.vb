@@ -54,21 +54,21 @@ Partial Module ReportTRDAC
         '--------------------------------------------------------------------------------------------------
 
         MaxArySub = 0
-        ReDim AryRef(MaxArySub)                        'R2.2
+        ReDim AryRef(MaxArySub)
         ReDim ArySrc(MaxArySub)
         ReDim AryDate(MaxArySub)
         ReDim AryInvAmt(MaxArySub)
-        ReDim AryAmtAlloc(MaxArySub)        'R2.6
-        ReDim AryGSTAmt(MaxArySub)          'R2.6
-        ReDim AryGSTCode(MaxArySub)        'R2.6
+        ReDim AryAmtAlloc(MaxArySub)
+        ReDim AryGSTAmt(MaxArySub)
+        ReDim AryGSTCode(MaxArySub)
         ReDim AryIsCredit(MaxArySub)
-        ReDim AryAmtPaid(MaxArySub)         'R2.6
-        ReDim AryDatePaid(MaxArySub)       'R2.6
-        ReDim AryPrePeriod(MaxArySub)       'R2.6
-        ReDim AryMemo(MaxArySub)            'R2.6
-        ReDim AryJobCode(MaxArySub)        'R2.6
+        ReDim AryAmtPaid(MaxArySub)
+        ReDim AryDatePaid(MaxArySub)
+        ReDim AryPrePeriod(MaxArySub)
+        ReDim AryMemo(MaxArySub)
+        ReDim AryJobCode(MaxArySub)
 
-        ReDim AryTaxReportingMthd(MaxArySub)    'R2.9
+        ReDim AryTaxReportingMthd(MaxArySub)
 
         '----------------------------------------------------------------------------------------------
         'Totals for lines 1,2,3, see L23 subs
@@ -82,18 +82,18 @@ Partial Module ReportTRDAC
 
         '----------------------------------------------------------------------------------------------
 
-        Dim NbrOccupancyItems As Short = 2                                          'R2.1 number of Occupancy desc items excluding Rentals
+        Dim NbrOccupancyItems As Short = 2                                          'number of Occupancy desc items excluding Rentals
 
-        ReDim OccupancySalesAc(NbrOccupancyItems)                                   'R2.1
-        ReDim OccupancyIncAcs(2, NbrOccupancyItems)                                 'R2.1
-        ReDim OccupancyRmsAvail(12, NbrOccupancyItems)                              'R2.1
-        ReDim OccupancyBgtRmsSold(12, NbrOccupancyItems)                            'R2.1
-        ReDim OccupancyActRmsSold(12, NbrOccupancyItems)                            'R2.1
-        ReDim OccupancyLYRmsAvail(12, NbrOccupancyItems)                            'R2.1
-        ReDim OccupancyLYBgtRmsSold(12, NbrOccupancyItems)                          'R2.1
-        ReDim OccupancyLYActRmsSold(12, NbrOccupancyItems)                          'R2.1
-        ReDim OccupancyActMth(12)                                                   'R2.1
-        ReDim OccupancyBgtMth(12)                                                   'R2.1
+        ReDim OccupancySalesAc(NbrOccupancyItems)
+        ReDim OccupancyIncAcs(2, NbrOccupancyItems)
+        ReDim OccupancyRmsAvail(12, NbrOccupancyItems)
+        ReDim OccupancyBgtRmsSold(12, NbrOccupancyItems)
+        ReDim OccupancyActRmsSold(12, NbrOccupancyItems)
+        ReDim OccupancyLYRmsAvail(12, NbrOccupancyItems)
+        ReDim OccupancyLYBgtRmsSold(12, NbrOccupancyItems)
+        ReDim OccupancyLYActRmsSold(12, NbrOccupancyItems)
+        ReDim OccupancyActMth(12)
+        ReDim OccupancyBgtMth(12)
 
         '----------------------------------------------------------------------------------------------
 
@@ -158,11 +158,11 @@ Partial Module ReportTRDAC
         '----------------------------------------------------------------------------------------------
         'Initialize variables
 
-        Consolidate = 0                                                             'flag to show reseller or individual output R2.4
+        Consolidate = 0                                                             'flag to show reseller or individual output
         DebugHdgPrinted = 0
         FoundNine = 0
-        FoundOtherInc = False                                                       'R2.5
-        FoundOtherExp = False                                                       'R2.5
+        FoundOtherInc = False
+        FoundOtherExp = False
         FoundTradingAccount = 0
         GetActualsforLastYear = 0
         LastAcLevel = 0
@@ -173,7 +173,7 @@ Partial Module ReportTRDAC
         NoPageNbr = 0
         PageNbr = 0
         PrnCopies = 0
-        PrintLastYear = 0                                                           'R2.5 added this here as well as in FilterTRDAC
+        PrintLastYear = 0                                                           'added this here as well as in FilterTRDAC
         PrtCancelled = 0
         ShowPrtDialog = -1
         SomethingPrinted = 0
@@ -190,13 +190,13 @@ Partial Module ReportTRDAC
         Underline = 2
         UseBold = 0
 
-        sX = CompanySerialNumber                                                    'R2.4
+        sX = CompanySerialNumber
 
         ' Two dialogs: one chooses a single month, the other a range of months. Cancelling
         ' either ends the run through MainWrapup.
         If Not DatefromKeys Then
 
-            DateRangeMth.ShowDialog()                                                      'R2.8 - just shows start date
+            DateRangeMth.ShowDialog()                                                      'just shows start date
             If ExitOkay = False Then
                 MainWrapup()
                 Exit Sub
@@ -211,7 +211,7 @@ Partial Module ReportTRDAC
 
         Else
 
-            DateRange.ShowDialog()                                                      'R2.8 - shows range of months
+            DateRange.ShowDialog()                                                      'shows range of months
             If ExitOkay = False Then
                 MainWrapup()
                 Exit Sub
@@ -227,23 +227,23 @@ Partial Module ReportTRDAC
         End If
 
 
-        MultiPeriodReport = True                                                        'R2.8
+        MultiPeriodReport = True
 
         If EscapeKeyPressed Then Exit Sub
 
         ' Turns the chosen dates into every format the reads use. It must run before any
         ' dialog or read that uses sODBC or YMD dates.
-        SetDatesForODBC(sFromDate, sToDate, sODBCStartDate, sODBCFromDate, sODBCToDate, sFromYMD, sToYMD, sStartFY, sEndFY, sStartYMD, sEndYMD, ReportDate)                 'R2.5
+        SetDatesForODBC(sFromDate, sToDate, sODBCStartDate, sODBCFromDate, sODBCToDate, sFromYMD, sToYMD, sStartFY, sEndFY, sStartYMD, sEndYMD, ReportDate)
 
         If RptNo = "BFTRD" Then
             FilterBFTRD.ShowDialog()
             If ExitOkay = False Then Exit Sub
 
-            BgtFigsRequired = True                                                  'R2.2
-            ShowSeparateGP = ShowSeparateGP                                            'R2.2
-            Gap = 5                                                                     'R2.2
+            BgtFigsRequired = True
+            ShowSeparateGP = ShowSeparateGP
+            Gap = 5
             ' Width 9 leaves room for the brackets around negative figures.
-            NbrWdth = 9                                                                 'R2.2  - 9 instead of 8 for negative brackets text
+            NbrWdth = 9                                                                 '9 instead of 8 for negative brackets text
             sColType = FilterBFTRD.ColType
             If FilterBFTRD.TradingOnly Then
                 TradingAcsOnly = True
@@ -256,7 +256,7 @@ Partial Module ReportTRDAC
             ' Counts the months from the first reporting month to the last posted month,
             ' wrapping across the year end. For example first month 7 and last month 3 gives 3
             ' - 7 + 1 = -3, plus 12 = 9 actual months.
-            NbrActuals = CShort(LstMthPd - FirstMonthForReporting) + 1                  'R2.7
+            NbrActuals = CShort(LstMthPd - FirstMonthForReporting) + 1
             If NbrActuals < 1 Then NbrActuals = NbrActuals + 12
             ' Budget months are only counted when fewer than 12 months are actual. In the
             ' example of 9 actuals this gives 3 budget months, starting at month 4. With a
@@ -276,32 +276,32 @@ Partial Module ReportTRDAC
             If ExitOkay = False Then Exit Sub
 
             'Need to set the crt month & nbr for year to date if required
-            If YTDFormat = "YTDONLY" Then PrintLYQuarter = False                   'R2.5 - YTD can't have quarter
+            If YTDFormat = "YTDONLY" Then PrintLYQuarter = False                   'YTD can't have quarter
 
             'For a start...
             sPeriodFromYMD = ""
             sPeriodToYMD = ""
 
-            If YTDFormat = "SPYTD" Then                                             'R2.5
+            If YTDFormat = "SPYTD" Then
                 'What I'm going to do here is set the From date to ODBCStartDate 
                 'and the end date to the current date 
                 'this will create the year to date values (just like the month budget is for the current month 
                 'This is being done to make month and YTD budget figures also useable in 2014.
-                sPeriodFromYMD = sFromYMD                                           'R2.5 - keep the original range of the report
-                sPeriodToYMD = sToYMD                                               'R2.5
+                sPeriodFromYMD = sFromYMD                                           'keep the original range of the report
+                sPeriodToYMD = sToYMD
 
                 'Prepare the appropriate dates
-                YY = Val(Left(sFromYMD, 4))                                         'R2.5 - this is the year of the FROM date
-                YY -= 1                                                             'R2.5 - make that the year of the previous year 
-                sPeriodLYFromYMD = CStr(YY) & Mid(sFromYMD, 5)                      'R2.5 - make that the year of the previous year and save that as last year fromymd
+                YY = Val(Left(sFromYMD, 4))                                         'this is the year of the FROM date
+                YY -= 1                                                             'make that the year of the previous year 
+                sPeriodLYFromYMD = CStr(YY) & Mid(sFromYMD, 5)                      'make that the year of the previous year and save that as last year fromymd
 
-                YY = Val(Left(sToYMD, 4))                                           'R2.5 - this is the year of the TO date
-                YY -= 1                                                             'R2.5 - make that the year of the previous year 
-                sPeriodLYToYMD = CStr(YY) & Mid(sToYMD, 5)                          'R2.5 - make that the year of the previous year and save that as last year toymd
+                YY = Val(Left(sToYMD, 4))                                           'this is the year of the TO date
+                YY -= 1                                                             'make that the year of the previous year 
+                sPeriodLYToYMD = CStr(YY) & Mid(sToYMD, 5)                          'make that the year of the previous year and save that as last year toymd
 
                 'Set the new dates for budgets 
-                sODBCFromDate = sODBCStartDate                                      'R2.5
-                sFromYMD = sStartYMD                                                'R2.5
+                sODBCFromDate = sODBCStartDate
+                sFromYMD = sStartYMD
                 'and the number of months will go here 
                 N = FirstMonthForReporting
                 M = 1
@@ -309,7 +309,7 @@ Partial Module ReportTRDAC
                     N += 1
                     If N > 12 Then N = 1
                     M += 1
-                Loop                                                                'R2.5
+                Loop
                 NbrMthsYtd = M
             End If
 
@@ -324,48 +324,48 @@ Partial Module ReportTRDAC
                 ShowPercent = True
             ElseIf VarianceCol = "PC" Then
                 ShowPercent = True
-            ElseIf VarianceCol = "NR" Then                                          'R2.5
-                'Nothing required                                               'R2.5
+            ElseIf VarianceCol = "NR" Then
+                'Nothing required
             End If
 
-            If BudgetFigsNR Then                                                    'R2.5
-                BgtFigsRequired = False                                             'R2.5
-                BgtActText = "Actual"                                               'R2.5
-            Else                                                                    'R2.5
-                BgtFigsRequired = True                                              'R2.5
-                BgtActText = "Budget"                                               'R2.5
-            End If                                                                  'R2.5
+            If BudgetFigsNR Then
+                BgtFigsRequired = False
+                BgtActText = "Actual"
+            Else
+                BgtFigsRequired = True
+                BgtActText = "Budget"
+            End If
 
-            ShowPCGross = False                                                     'R2.5
+            ShowPCGross = False
             ' Percent of gross is offered only when dollars and percent are not both shown, so
             ' the columns still fit.
-            If ShowDollars = False Or ShowPercent = False Then                      'R2.5
-                ShowPCGross = FilterTRDAC.IncludePCGrossInc                         'R2.5
-            End If                                                                  'R2.5
+            If ShowDollars = False Or ShowPercent = False Then
+                ShowPCGross = FilterTRDAC.IncludePCGrossInc
+            End If
             If FilterTRDAC.TradingOnly Then TradingAcsOnly = True
 
             If IncludeLastYear Then
-                PrintLastYear = True                                                'R2.5 - flags to PrintHeading and Account total lines
+                PrintLastYear = True                                                'flags to PrintHeading and Account total lines
             Else
-                PrintLastYear = False                                               'R2.5
+                PrintLastYear = False
             End If
 
-            ShowSeparateGP = ShowSeparateGP                                         'R2.2
-            Consolidate = Consolidate                                               'R2.4
-            BudgetAnnual = 0                                                        'R2.5
-            If BudgetColDiff = 1 Then BudgetAnnual = 1                              'R2.5 - annual budget
-            If BudgetColDiff = 2 Then BudgetAnnual = 2                              'R2.5 - variance to annual budget
-            If BudgetColDiff = 3 Then BudgetAnnual = 3                              'R2.5 - projected annual budget
-            If BudgetColDiff = 4 Then BudgetAnnual = 4                              'R2.5 - annual cf last year actual
+            ShowSeparateGP = ShowSeparateGP
+            Consolidate = Consolidate
+            BudgetAnnual = 0
+            If BudgetColDiff = 1 Then BudgetAnnual = 1                              'annual budget
+            If BudgetColDiff = 2 Then BudgetAnnual = 2                              'variance to annual budget
+            If BudgetColDiff = 3 Then BudgetAnnual = 3                              'projected annual budget
+            If BudgetColDiff = 4 Then BudgetAnnual = 4                              'annual cf last year actual
             ' Without budgets, the annual budget options 1 and 2 fall back to none. Options 3
             ' and 4 stay.
             If BgtFigsRequired = False And BudgetAnnual < 3 Then BudgetAnnual = 0
 
-            MiniseGaps = FilterTRDAC.MinimiseGaps                                   'R2.2
+            MiniseGaps = FilterTRDAC.MinimiseGaps
             ' Minimising gaps turns off forced page breaks.
-            If MiniseGaps Then NewPageFlag = 0                                      'R2.2
+            If MiniseGaps Then NewPageFlag = 0
 
-            TradingNotRqd = TradingNotRqd                                           'Don't need a trading file (single user) 'R2.4
+            TradingNotRqd = TradingNotRqd                                           'Don't need a trading file (single user)
         End If
 
         '---------------------------------------------------------------------------------------------------
@@ -378,7 +378,7 @@ Partial Module ReportTRDAC
             TradingNotRqd = True
         Else
             ' An empty TRDACFile skips the trading accounts, so TRDGroups stays 0.
-            If TradingNotRqd = False And TRDACFile <> "" Then                           'R2.4
+            If TradingNotRqd = False And TRDACFile <> "" Then
                 'this will be blank when in single user mode
                 TradingAcs.ReadTrdAcs()                                                 'Get names to display on the trading accounts (sales, less cost of sales = gross profit) and headers
                 If ExitOkay = False Then Exit Sub
@@ -395,7 +395,7 @@ Partial Module ReportTRDAC
         Next
 
         IncludeOccupancy = FilterTRDAC.IncludeOccupancy
-        If IncludeOccupancy Then                                                        'R2.1
+        If IncludeOccupancy Then
             'This excel file will be used instead of the database values
             TargetPath = FilterTRDAC.RSPath
             TargetFile = FilterTRDAC.RSFile
@@ -408,11 +408,11 @@ Partial Module ReportTRDAC
             FilterTRDAC.RSPath = TargetPath
             FilterTRDAC.RSFile = TargetFile
 
-            XLPath = TargetPath                                                                                 'R2.1
-            XLFile = TargetFile                                                                                 'R2.1
-            XLDescr = "Room Summary"                                                                            'R2.1
-            TotRoomSub = 0                                                                                      'R2.1
-            Call TRD_ReadExcelFile(XLPath, XLFile, XLDescr, FileOkay, TotRoomSub, NbrOccupancyItems)            'R2.1
+            XLPath = TargetPath
+            XLFile = TargetFile
+            XLDescr = "Room Summary"
+            TotRoomSub = 0
+            Call TRD_ReadExcelFile(XLPath, XLFile, XLDescr, FileOkay, TotRoomSub, NbrOccupancyItems)
 
             'Gets totals of rows from excel file, by date, to array for use in printing
         End If
@@ -430,68 +430,68 @@ Partial Module ReportTRDAC
 
         ' Resized after ReadTRDAccountsByID has set MaxAcSub, so there is one slot per account
         ' read.
-        ReDim AryRef(MaxAcSub)                    'R2.6
+        ReDim AryRef(MaxAcSub)
         ReDim ArySrc(MaxAcSub)
         ReDim AryDate(MaxAcSub)
         ReDim AryInvAmt(MaxAcSub)
-        ReDim AryAmtAlloc(MaxAcSub)    'R2.6
-        ReDim AryGSTAmt(MaxAcSub)      'R2.6
-        ReDim AryGSTCode(MaxAcSub)    'R2.6
+        ReDim AryAmtAlloc(MaxAcSub)
+        ReDim AryGSTAmt(MaxAcSub)
+        ReDim AryGSTCode(MaxAcSub)
         ReDim AryIsCredit(MaxAcSub)
-        ReDim AryAmtPaid(MaxAcSub)     'R2.6
-        ReDim AryDatePaid(MaxAcSub)   'R2.6
-        ReDim AryPrePeriod(MaxAcSub)   'R2.6
-        ReDim AryMemo(MaxAcSub)        'R2.6
-        ReDim AryJobCode(MaxAcSub)    'R2.6
+        ReDim AryAmtPaid(MaxAcSub)
+        ReDim AryDatePaid(MaxAcSub)
+        ReDim AryPrePeriod(MaxAcSub)
+        ReDim AryMemo(MaxAcSub)
+        ReDim AryJobCode(MaxAcSub)
 
-        ReDim AryTaxReportingMthd(MaxAcSub)       'R2.9
+        ReDim AryTaxReportingMthd(MaxAcSub)
 
         ' One flag per account, set True as each trading account prints.
         ReDim AccountIsTrading(MaxAcSub)
 
 
-        AcNameLen = 25                                                                          'R2.8
+        AcNameLen = 25
 
-        PrintLYQuarter = False                                                                  'R2.5
+        PrintLYQuarter = False
 
         If RptNo = "PLTRD" Then
             NeedLandscape = 0
-            If PrintLastYear And BgtFigsRequired Then NeedLandscape = True                     'R2.5 landscape required only when printing last year and budget on the same line
+            If PrintLastYear And BgtFigsRequired Then NeedLandscape = True                     'landscape required only when printing last year and budget on the same line
             N = 0
             If ShowDollars Then N += 1
-            If ShowPercent Then N += 1                                              'R2.5
-            If ShowPCGross Then N += 1                                              'R2.5
+            If ShowPercent Then N += 1
+            If ShowPCGross Then N += 1
             If N > 1 Then NeedLandscape = True                                      'One extra column for this year's month
             If BudgetAnnual > 0 Then NeedLandscape = True
-            If YTDFormat = "YTDONLY" Then NeedLandscape = False                    'R2.5
-            If ShowDollars = False And BudgetAnnual = 0 Then NeedLandscape = False 'R2.5
-            If NeedLandscape Then Gap = 5 Else Gap = 4 'R2.2
-            If PrintLastYear And BudgetAnnual > 0 Then                              'R2.5 - smaller font
-                BodyFont = 8                                                        'R2.5
+            If YTDFormat = "YTDONLY" Then NeedLandscape = False
+            If ShowDollars = False And BudgetAnnual = 0 Then NeedLandscape = False
+            If NeedLandscape Then Gap = 5 Else Gap = 4
+            If PrintLastYear And BudgetAnnual > 0 Then                              'smaller font
+                BodyFont = 8
             End If
 
             ' Column letters are taken from this string by position, so a layout can use at
             ' most 16 columns.
             ColLetters = "ABCDEFGHIJKLMNOP"
-            If BudgetAnnual = 0 Then NeedLandscape = 0                             'R2.5 - landscape never if no full year totals
+            If BudgetAnnual = 0 Then NeedLandscape = 0                             'landscape never if no full year totals
             ' Last-year columns take A and B and the account name moves to C. iNbr always
             ' holds the last column used.
-            If PrintLastYear Then                                                   'R2.5
-                MthLYCol = "A"                                                      'R2.5
+            If PrintLastYear Then
+                MthLYCol = "A"
                 YtdLyCol = "B"
-                AcNameCol = "C"                                                     'R2.5
+                AcNameCol = "C"
                 iNbr = 3
-            Else                                                                    'R2.5
-                AcNameCol = "A"                                                     'R2.5
-                iNbr = 1                                                            'R2.5
+            Else
+                AcNameCol = "A"
+                iNbr = 1
             End If
 
-            TotalCol = AcNameCol                                                    'R2.5
+            TotalCol = AcNameCol
 
             ' Example with last year, dollar variance and annual budget: A and B for last
             ' year, C for the name, D to F for the month figures and G for a gap. H to J hold
             ' YTD, K a gap, and L the annual column.
-            If YTDFormat <> "YTDONLY" Then                                            'R2.5
+            If YTDFormat <> "YTDONLY" Then
                 iNbr += 1
                 MthActCol = Mid(ColLetters, iNbr, 1)
 
@@ -503,15 +503,15 @@ Partial Module ReportTRDAC
                     MthVarCol = Mid(ColLetters, iNbr, 1)
                 End If
 
-                If ShowPercent Then                                                 'R2.5
-                    iNbr += 1                                                       'R2.5
-                    MthPCCol = Mid(ColLetters, iNbr, 1)                             'R2.5
-                End If                                                              'R2.5
+                If ShowPercent Then
+                    iNbr += 1
+                    MthPCCol = Mid(ColLetters, iNbr, 1)
+                End If
 
-                If ShowPCGross Then                                                 'R2.5
-                    iNbr += 1                                                       'R2.5
-                    MthPCGrossCol = Mid(ColLetters, iNbr, 1)                        'R2.5
-                End If                                                              'R2.5
+                If ShowPCGross Then
+                    iNbr += 1
+                    MthPCGrossCol = Mid(ColLetters, iNbr, 1)
+                End If
 
                 iNbr += 1
                 MthGapCol = Mid(ColLetters, iNbr, 1)
@@ -532,42 +532,42 @@ Partial Module ReportTRDAC
                 RightHandCol = YtdVarCol
             End If
 
-            If ShowPercent Then                                                         'R2.5
-                iNbr += 1                                                               'R2.5
-                YtdPcCol = Mid(ColLetters, iNbr, 1)                                     'R2.5
+            If ShowPercent Then
+                iNbr += 1
+                YtdPcCol = Mid(ColLetters, iNbr, 1)
                 RightHandCol = YtdPcCol
-            End If                                                                      'R2.5
+            End If
 
-            If ShowPCGross Then                                                         'R2.5
-                iNbr += 1                                                               'R2.5
-                YtdPCGrossCol = Mid(ColLetters, iNbr, 1)                                'R2.5
-            End If                                                                      'R2.5
+            If ShowPCGross Then
+                iNbr += 1
+                YtdPCGrossCol = Mid(ColLetters, iNbr, 1)
+            End If
 
             If BudgetAnnual > 0 Then
                 iNbr += 1
                 YtdGapCol = Mid(ColLetters, iNbr, 1)
             End If
 
-            If YTDFormat = "SPYTD" And BudgetAnnual = 4 Then                           'R2.5
-                PrintLYQuarter = True                                                  'R2.5
+            If YTDFormat = "SPYTD" And BudgetAnnual = 4 Then
+                PrintLYQuarter = True
                 ' Skipping two leaves one blank column before the last-year quarter.
-                iNbr += 2                                                               'R2.5
-                QtrLYCol = Mid(ColLetters, iNbr, 1)                                     'R2.5
-                RightHandCol = QtrLYCol                                                 'R2.5
+                iNbr += 2
+                QtrLYCol = Mid(ColLetters, iNbr, 1)
+                RightHandCol = QtrLYCol
 
-                If ShowPCGross Then                                                     'R2.5
-                    iNbr += 1                                                           'R2.5
-                    QtrLYPCCol = Mid(ColLetters, iNbr, 1)                               'R2.5
-                    RightHandCol = QtrLYPCCol                                           'R2.5
-                End If                                                                  'R2.5
-            End If                                                                  'R2.5
+                If ShowPCGross Then
+                    iNbr += 1
+                    QtrLYPCCol = Mid(ColLetters, iNbr, 1)
+                    RightHandCol = QtrLYPCCol
+                End If
+            End If
 
             If BudgetAnnual > 0 Then
                 iNbr += 1
                 TotBgtCol = Mid(ColLetters, iNbr, 1)
                 RightHandCol = TotBgtCol
 
-                If IncludeOccupancy Then                                                ' - added thing re occupancy in TRDAC report R2.1
+                If IncludeOccupancy Then                                                ' - added thing re occupancy in TRDAC report
                     If ShowDollars Then
                         iNbr += 1
                         TotVarCol = Mid(ColLetters, iNbr, 1)
@@ -575,17 +575,17 @@ Partial Module ReportTRDAC
                     End If
                 End If
 
-                If ShowPercent Then                                                     'R2.5
-                    iNbr += 1                                                           'R2.5
-                    TotPCCol = Mid(ColLetters, iNbr, 1)                                 'R2.5
+                If ShowPercent Then
+                    iNbr += 1
+                    TotPCCol = Mid(ColLetters, iNbr, 1)
                     RightHandCol = TotPCCol
-                End If                                                                  'R2.5
+                End If
 
-                If ShowPCGross Then                                                     'R2.5
-                    iNbr += 1                                                           'R2.5
-                    TotPCGrossCol = Mid(ColLetters, iNbr, 1)                            'R2.5
+                If ShowPCGross Then
+                    iNbr += 1
+                    TotPCGrossCol = Mid(ColLetters, iNbr, 1)
                     RightHandCol = TotPCGrossCol
-                End If                                                                  'R2.5
+                End If
 
             End If
         End If
@@ -616,46 +616,46 @@ Partial Module ReportTRDAC
 
         'Change of plan!
 
-        If PTLines > 0 Then                                                     'R2.5
-            PtrtLines = PTLines                                                 'R2.5
-            LscpLines = LSLines                                                 'R3.0
+        If PTLines > 0 Then
+            PtrtLines = PTLines
+            LscpLines = LSLines
         Else
-            If BodyFont = 8 Then                                                'R3.0
-                PtrtLines = 85                                                  'R3.0
-                LscpLines = 60                                                  'R3.0
-            End If                                                              'R3.0
-            If BodyFont = 9 Then                                                'R3.0
-                PtrtLines = 78                                                  'R3.0
-                LscpLines = 56                                                  'R3.0
-            End If                                                              'R3.0
-        End If                                                                  'R2.5
-
-        If BodyFont = 8 Then BackForBold = 1                                                'R3.0
-        If BodyFont = 9 Then BackForBold = 2                                                'R3.0
-
-        If RptNo = "PLTRD" Then                                                            'R2.5
-            RptLines = PtrtLines                                                            'R2.5
-            PrnOrient = 1                                                                   'R2.5
-            If NeedLandscape Then
-                RptLines = LscpLines                                                        'R2.5
-                PrnOrient = 2                                                               'R2.5
+            If BodyFont = 8 Then
+                PtrtLines = 85
+                LscpLines = 60
+            End If
+            If BodyFont = 9 Then
+                PtrtLines = 78
+                LscpLines = 56
             End If
         End If
 
-        If RptNo = "BFTRD" Then                                                             'R2.5
-            If sColType = "A" Or sColType = "B" Then                                        'R2.5
+        If BodyFont = 8 Then BackForBold = 1
+        If BodyFont = 9 Then BackForBold = 2
+
+        If RptNo = "PLTRD" Then
+            RptLines = PtrtLines
+            PrnOrient = 1
+            If NeedLandscape Then
+                RptLines = LscpLines
+                PrnOrient = 2
+            End If
+        End If
+
+        If RptNo = "BFTRD" Then
+            If sColType = "A" Or sColType = "B" Then
                 ' A single-type twelve-month report stays portrait up to 6 month columns. More
                 ' columns, or mixed actual and budget, go landscape.
                 If NbrActuals < 7 Then
-                    RptLines = PtrtLines                                                    'R2.5
+                    RptLines = PtrtLines
                     PrnOrient = 1
                 Else
-                    RptLines = LscpLines                                                    'R2.5
-                    PrnOrient = 2                                                           'R2.5
+                    RptLines = LscpLines
+                    PrnOrient = 2
                 End If
-            Else                                                                            'R2.5
-                RptLines = LscpLines                                                        'R2.5
-                PrnOrient = 2                                                               'R2.5
+            Else
+                RptLines = LscpLines
+                PrnOrient = 2
             End If
 
         End If
@@ -664,7 +664,7 @@ Partial Module ReportTRDAC
         'Read each account from master file and discard if not found on ODBC data file
         'This generates the array of account subs (of the chosen accounts
 
-        If UCase(Left(UserName, 7)) = "TRINITY" Then                                        'R2.5
+        If UCase(Left(UserName, 7)) = "TRINITY" Then
             'don't need to check Excel file for headings
         Else
             AbortFlag = False
@@ -762,8 +762,8 @@ Partial Module ReportTRDAC
                     ReadingDBase.Close()
                     sX = "No Account Budgets found"
                     iMsgR = MsgBox(sX)
-                    Okay = False                                                            'R2.3
-                    Exit Sub                                                            'R2.3
+                    Okay = False
+                    Exit Sub
                 End Try
 
                 For Each item In transList
@@ -832,18 +832,18 @@ Partial Module ReportTRDAC
             ' Budgets come from the ledger for the budget and mixed column types.
             If sColType = "B" Or sColType = "AB" Then
                 'Read Account budgets from MYOB (not Excel!)
-                Call TRD_ReadBudgetFigs(AcCode, AcName, AcType, TotAcSub, sStartYMD, sEndYMD, sODBCFromDate, sODBCToDate, AryAcSub, TotRptSub, RptBgt12Mths)           'R2.3
+                Call TRD_ReadBudgetFigs(AcCode, AcName, AcType, TotAcSub, sStartYMD, sEndYMD, sODBCFromDate, sODBCToDate, AryAcSub, TotRptSub, RptBgt12Mths)
 
             End If
         End If
 
         If RptNo = "PLTRD" Then
 
-            GetActualsforLastYear = 0                                    'R2.5
+            GetActualsforLastYear = 0
 
-            sArrayType = "A"                                            'R2.2
-            sEntryType = ""                                             'R2.6
-            sJobCatFlag = ""                                            'R2.6
+            sArrayType = "A"
+            sEntryType = ""
+            sJobCatFlag = ""
             ReadAPIJournalTrans(RptLastMth, RptLastYtd, RptLastAnn, RptActPd, RptActYtd, RptAct12Mths)
             If EscapeKeyPressed Then Exit Sub
 
@@ -851,25 +851,25 @@ Partial Module ReportTRDAC
                 'budget set to be used is always the PL budget (only one each year)
                 'It will be set to only actuals if necessary when decisions are made to print budget or not
                 BPFlag = "P"
-                Call PLBGT_GetBudgetsFromMYOB(TotAcSub, TotRptSub, MaxRptSub, sODBCFromDate, sODBCToDate, sFromYMD, sToYMD, sStartYMD, sEndYMD, sPeriodFromYMD)           'R2.5
+                Call PLBGT_GetBudgetsFromMYOB(TotAcSub, TotRptSub, MaxRptSub, sODBCFromDate, sODBCToDate, sFromYMD, sToYMD, sStartYMD, sEndYMD, sPeriodFromYMD)
             End If
 
             ' Last year is needed to print it, for annual option 4, or to stand in for budgets
             ' when there are none.
             If PrintLastYear Or BudgetAnnual = 4 Or Not BgtFigsRequired Then
-                FullYear = 0                                                             'R2.5 This will always be false for PL type reports
-                GetActualsforLastYear = CShort(True)                                     'R2.5
+                FullYear = 0                                                             'This will always be false for PL type reports
+                GetActualsforLastYear = CShort(True)
                 If BudgetAnnual = 4 Then
-                    BgtTotisLYAct = CShort(True)                                           'R2.5
+                    BgtTotisLYAct = CShort(True)
                     ' Cleared because budget reads already filled it, and option 4 refills it
                     ' with last year's actuals.
-                    ReDim RptBgtTot(MaxRptSub)                                            'R2.6 - these values are already calculated above - so must start fresh
+                    ReDim RptBgtTot(MaxRptSub)                                            'these values are already calculated above - so must start fresh
                     'if full year actuals required then only dates changed are the last year range
-                    If YTDFormat = "SPYTD" Then sFromYMD = sStartYMD                      'R2.5
+                    If YTDFormat = "SPYTD" Then sFromYMD = sStartYMD
                 Else
-                    BgtTotisLYAct = False                                                'R2.5
+                    BgtTotisLYAct = False
                 End If
-                Call GetLastYearFromMYOB(AcCode, TotAcSub, RptLastMth, RptLastYtd, RptLastAnn, RptBgtTot, AryAcSub, TotRptSub, MaxAcSub, BgtTotisLYAct, FullYear, sODBCFromDate, sODBCToDate, sFromYMD, sToYMD, sStartYMD, sEndYMD, sPeriodLYFromYMD, sPeriodLYToYMD)                                             'R2.5
+                Call GetLastYearFromMYOB(AcCode, TotAcSub, RptLastMth, RptLastYtd, RptLastAnn, RptBgtTot, AryAcSub, TotRptSub, MaxAcSub, BgtTotisLYAct, FullYear, sODBCFromDate, sODBCToDate, sFromYMD, sToYMD, sStartYMD, sEndYMD, sPeriodLYFromYMD, sPeriodLYToYMD)
                 GetActualsforLastYear = False
             End If
 
@@ -899,21 +899,21 @@ Partial Module ReportTRDAC
                     ' A figure only counts as non-zero when it lies outside -1 to 1. This
                     ' stops rounding leftovers of a few cents from making an account print.
                     ' For example 0.75 is treated as zero and 1.5 is not.
-                    If RptAct12Mths(I, CrtSub) < -1 Or RptAct12Mths(I, CrtSub) > 1 Then ZeroValue = False          'R2.5
-                    If RptBgt12Mths(I, CrtSub) < -1 Or RptBgt12Mths(I, CrtSub) > 1 Then ZeroValue = False          'R2.5
+                    If RptAct12Mths(I, CrtSub) < -1 Or RptAct12Mths(I, CrtSub) > 1 Then ZeroValue = False
+                    If RptBgt12Mths(I, CrtSub) < -1 Or RptBgt12Mths(I, CrtSub) > 1 Then ZeroValue = False
                 Next
             End If
 
             If RptNo = "PLTRD" Then
-                If RptActPd(CrtSub) < -1 Or RptActPd(CrtSub) > 1 Then ZeroValue = False                  'R2.5
-                If RptActYtd(CrtSub) < -1 Or RptActYtd(CrtSub) > 1 Then ZeroValue = False                  'R2.5
-                If PrintLastYear Or BudgetAnnual = 4 Or BgtFigsRequired = False Then    'R2.5
-                    If RptLastMth(CrtSub) < -1 Or RptLastMth(CrtSub) > 1 Then ZeroValue = False          'R2.5
-                    If RptLastYtd(CrtSub) < -1 Or RptLastYtd(CrtSub) > 1 Then ZeroValue = False                  'R2.5
+                If RptActPd(CrtSub) < -1 Or RptActPd(CrtSub) > 1 Then ZeroValue = False
+                If RptActYtd(CrtSub) < -1 Or RptActYtd(CrtSub) > 1 Then ZeroValue = False
+                If PrintLastYear Or BudgetAnnual = 4 Or BgtFigsRequired = False Then
+                    If RptLastMth(CrtSub) < -1 Or RptLastMth(CrtSub) > 1 Then ZeroValue = False
+                    If RptLastYtd(CrtSub) < -1 Or RptLastYtd(CrtSub) > 1 Then ZeroValue = False
                 End If
-                If BgtFigsRequired Then                                           'R2.5
-                    If RptBgtYtd(CrtSub) < -1 Or RptBgtYtd(CrtSub) > 1 Then ZeroValue = False                'R2.5
-                    If RptBgtTot(CrtSub) < -1 Or RptBgtTot(CrtSub) > 1 Then ZeroValue = False                'R2.5
+                If BgtFigsRequired Then
+                    If RptBgtYtd(CrtSub) < -1 Or RptBgtYtd(CrtSub) > 1 Then ZeroValue = False
+                    If RptBgtTot(CrtSub) < -1 Or RptBgtTot(CrtSub) > 1 Then ZeroValue = False
                 End If
             End If
 
@@ -941,10 +941,10 @@ Partial Module ReportTRDAC
                             sXSub = "0" & sXSub
                         Loop
                         SortArray(SortSub) = Space(SortLen)
-                        Mid(SortArray(SortSub), 1, 13) = sXTendedCode                   'R2.7
+                        Mid(SortArray(SortSub), 1, 13) = sXTendedCode
                         Mid(SortArray(SortSub), 14, 1) = AcType(AcSub)
                         Mid(SortArray(SortSub), 15, 1) = sTrdX
-                        Mid(SortArray(SortSub), 16, 1) = HighestInGroup                 'R2.3
+                        Mid(SortArray(SortSub), 16, 1) = HighestInGroup
                         Mid(SortArray(SortSub), 17, 5) = sXSub
 
                     End If
@@ -955,14 +955,14 @@ Partial Module ReportTRDAC
             ' A trading header gets a second record flagged "9" with its own code as the
             ' group. It therefore also appears in the non-trading part of the report. For
             ' example "6-1000" becomes "96-10006-1000".
-            If AcType(AcSub) = "H" Then                                             'R2.7
-                If sTrdFlag = "1" Then                                              'R2.7 (Trading account header
-                    sXTendedCode = "9" & sXCode & sXCode                            'R2.7 - add account header on line so it prints when a inc heading found
+            If AcType(AcSub) = "H" Then
+                If sTrdFlag = "1" Then                                              '(Trading account header
+                    sXTendedCode = "9" & sXCode & sXCode                            'add account header on line so it prints when a inc heading found
                     ' A blank cross-ref on the copy stops it being treated as a trading
                     ' cross-ref header when it prints in the non-trading section.
-                    sTrdX = " "                                                     'R2.7 - so that if formattingis sorted by trading A/c on Trading report,
-                    SortSub += 1                                                    'R2.7 - Heading Non-Trading Accounts (Trading)
-                    If SortSub > MaxSortSub Then                                    'R2.7 - won't get routed to trading acs
+                    sTrdX = " "                                                     'so that if formattingis sorted by trading A/c on Trading report,
+                    SortSub += 1                                                    'Heading Non-Trading Accounts (Trading)
+                    If SortSub > MaxSortSub Then                                    'won't get routed to trading acs
                         MaxSortSub += 100
                         ReDim Preserve SortArray(MaxSortSub)
                     End If
@@ -975,10 +975,9 @@ Partial Module ReportTRDAC
                     Mid(SortArray(SortSub), 1, 13) = sXTendedCode
                     Mid(SortArray(SortSub), 14, 1) = AcType(AcSub)
                     Mid(SortArray(SortSub), 15, 1) = sTrdX
-                    'Start R2.3 - HighestInGroup etc
+                    'HighestInGroup etc
                     Mid(SortArray(SortSub), 16, 1) = HighestInGroup
-                    'End R2.3
-                    Mid(SortArray(SortSub), 17, 5) = sXSub                          'R2.7
+                    Mid(SortArray(SortSub), 17, 5) = sXSub
                 End If
 
             End If
@@ -989,7 +988,7 @@ Partial Module ReportTRDAC
 
         ' When no account has a figure outside -1 to 1, nothing is sorted or printed. The
         ' message shows and the run ends here.
-        If FoundFigures = False Then                                            'R2.5
+        If FoundFigures = False Then
             sTxt = "No transactions found within date range"
             iMsgR = MsgBox(sTxt, 0 + 0, "No data to print")
             MainWrapup()
@@ -1009,7 +1008,7 @@ Partial Module ReportTRDAC
                 sGroup = Mid(SortArray(iSub), 2, 6)
                 sXCode = Mid(SortArray(iSub), 8, 6)
 
-                HighestInGroup = Mid(SortArray(iSub), 16, 1)                 'R2.3
+                HighestInGroup = Mid(SortArray(iSub), 16, 1)
                 sX1 = Left(sLastAcCode, 1)
                 sX2 = Left(sXCode, 1)
                 ' No header is added when the record is itself a class header. Characters 3-6
@@ -1018,11 +1017,11 @@ Partial Module ReportTRDAC
                     If sX2 = "4" Then sX3 = "4-0000"
                     If sX2 = "5" Then sX3 = "5-0000"
                     If sX2 = "6" Then sX3 = "6-0000"
-                    'R2.3 just does gp etc
+                    'just does gp etc
                     If sX2 = "8" Then sX3 = "8-0000"
                     If sX2 = "9" Then sX3 = "9-0000"
 
-                    sXTendedCode = sTrdFlag & sGroup & sX3                      'R2.1
+                    sXTendedCode = sTrdFlag & sGroup & sX3
                     AcSub = 0
 
                     ' The class header record is only added when that x-0000 account was read
@@ -1046,10 +1045,10 @@ Partial Module ReportTRDAC
                             sXSub = "0" & sXSub
                         Loop
                         SortArray(NextSub) = Space(SortLen)
-                        Mid(SortArray(NextSub), 1, 13) = sXTendedCode           'R2.7
+                        Mid(SortArray(NextSub), 1, 13) = sXTendedCode
                         Mid(SortArray(NextSub), 14, 1) = AcType(AcSub)
                         Mid(SortArray(NextSub), 15, 1) = sTrdX
-                        Mid(SortArray(NextSub), 16, 1) = HighestInGroup         'R2.3
+                        Mid(SortArray(NextSub), 16, 1) = HighestInGroup
                         Mid(SortArray(NextSub), 17, 5) = sXSub
 
                     End If
@@ -1072,13 +1071,13 @@ Partial Module ReportTRDAC
             ' flagged "9". This assumes the sort puts every "1" record ahead of every "9"
             ' record. If no "9" record exists, sLastTrdAccount is left unchanged.
             For SortSub = 1 To TotSortSub
-                sCrtTrdAc = Left(SortArray(SortSub), 1)                                             'R2.7
-                sCrtAcCode = RTrim(Mid(SortArray(SortSub), 8, 6))                                   'R2.7
+                sCrtTrdAc = Left(SortArray(SortSub), 1)
+                sCrtAcCode = RTrim(Mid(SortArray(SortSub), 8, 6))
                 If sCrtTrdAc = "9" Then
-                    sLastTrdAccount = sLastAcCode                                                   'R2.7
+                    sLastTrdAccount = sLastAcCode
                     Exit For
                 End If
-                sLastAcCode = sCrtAcCode                                                            'R2.7
+                sLastAcCode = sCrtAcCode
             Next SortSub
 
             '---------------------------------------------------------------------------------------
@@ -1086,13 +1085,13 @@ Partial Module ReportTRDAC
 
             FoundTradingAccount = 0
             UpperCaseFlag = 0
-            Got9Type4 = 0                                                               'R2.5
+            Got9Type4 = 0
             Got9Type5 = 0
             Got9Type6 = 0
             Got9Type8 = 0
             Got9Type9 = 0
             GotOther = 0
-            GotTradingValues = 0                                                        'R2.5
+            GotTradingValues = 0
             HdgisPrinted = 0
             PrtCancelled = False
             SomethingPrinted = False
@@ -1106,34 +1105,34 @@ Partial Module ReportTRDAC
 
 
             If RptNo = "PLTRD" Then
-                NonTrdCOSMthLY = 0                                                      'R2.1
-                NonTrdCOSYtdLY = 0                                                      'R2.1
+                NonTrdCOSMthLY = 0
+                NonTrdCOSYtdLY = 0
                 NonTrdCOSMthAct = 0
-                NonTrdCOSMthBgt = 0                                                     'R2.1
+                NonTrdCOSMthBgt = 0
                 NonTrdCOSYtdAct = 0
-                NonTrdCOSYtdBgt = 0                                                     'R2.1
-                NonTrdCOSTotBgt = 0                                                     'R2.1
-                NonTrdExpMthLY = 0                                                      'R2.1
-                NonTrdExpYtdLY = 0                                                      'R2.1
+                NonTrdCOSYtdBgt = 0
+                NonTrdCOSTotBgt = 0
+                NonTrdExpMthLY = 0
+                NonTrdExpYtdLY = 0
                 NonTrdExpMthAct = 0
-                NonTrdExpMthBgt = 0                                                     'R2.1
+                NonTrdExpMthBgt = 0
                 NonTrdExpYtdAct = 0
-                NonTrdExpYtdBgt = 0                                                     'R2.1
-                NonTrdExpTotBgt = 0                                                     'R2.1
-                NonTrdOtherIncMthLY = 0                                                 'R2.1
-                NonTrdOtherIncYtdLY = 0                                                 'R2.1
+                NonTrdExpYtdBgt = 0
+                NonTrdExpTotBgt = 0
+                NonTrdOtherIncMthLY = 0
+                NonTrdOtherIncYtdLY = 0
                 NonTrdOtherIncMthAct = 0
-                NonTrdOtherIncMthBgt = 0                                                'R2.1
+                NonTrdOtherIncMthBgt = 0
                 NonTrdOtherIncYtdAct = 0
-                NonTrdOtherIncYtdBgt = 0                                                'R2.1
-                NonTrdOtherIncTotBgt = 0                                                'R2.1
-                NonTrdOtherExpMthLY = 0                                                 'R2.1
-                NonTrdOtherExpYtdLY = 0                                                 'R2.1
+                NonTrdOtherIncYtdBgt = 0
+                NonTrdOtherIncTotBgt = 0
+                NonTrdOtherExpMthLY = 0
+                NonTrdOtherExpYtdLY = 0
                 NonTrdOtherExpMthAct = 0
-                NonTrdOtherExpMthBgt = 0                                                'R2.1
+                NonTrdOtherExpMthBgt = 0
                 NonTrdOtherExpYtdAct = 0
-                NonTrdOtherExpYtdBgt = 0                                                'R2.1
-                NonTrdOtherExpTotBgt = 0                                                'R2.1
+                NonTrdOtherExpYtdBgt = 0
+                NonTrdOtherExpTotBgt = 0
 
                 For I = 1 To 3
                     TrdAcMthLYTot(I) = 0
@@ -1146,13 +1145,13 @@ Partial Module ReportTRDAC
 
                 Next
 
-                GrTotMthLY = 0                                                          'R2.4
+                GrTotMthLY = 0
                 GrTotYtdLY = 0
                 GrTotMthAct = 0
                 GrTotMthBgt = 0
                 GrTotYtdAct = 0
                 GrTotYtdBgt = 0
-                GrTotTotBgt = 0                                                         'R2.4
+                GrTotTotBgt = 0
                 SalesMthLY = 0
                 SalesYtdLY = 0
                 SalesMthAct = 0
@@ -1161,8 +1160,8 @@ Partial Module ReportTRDAC
                 SalesYtdBgt = 0
                 SalesTotBgt = 0
                 TotLines = 0
-                TotMthLY = 0                                                            'R2.5
-                TotYtdLY = 0                                                            'R2.5
+                TotMthLY = 0
+                TotYtdLY = 0
                 TotMthAct = 0
                 TotMthBgt = 0
                 TotYtdAct = 0
@@ -1170,24 +1169,24 @@ Partial Module ReportTRDAC
                 TotTotBgt = 0
             ElseIf RptNo = "BFTRD" Then
                 'Need to set some arrays up so things don't fall over
-                ReDim SalesMonthAct(12)                                                 'R2.4
-                ReDim SalesMonthBgt(12)                                                 'R2.4
-                ReDim TotMonthAct(12)                                                   'R2.4
-                ReDim TotMonthBgt(12)                                                   'R2.4
-                ReDim L3TotMonthAct(12)                                                 'R2.5
-                ReDim L3TotMonthBgt(12)                                                 'R2.5
-                ReDim NonTrdCOSMonthAct(12)                                             'R2.5
-                ReDim NonTrdCOSMonthBgt(12)                                             'R2.5
-                ReDim NonTrdExpMonthAct(12)                                             'R2.5
-                ReDim NonTrdExpMonthBgt(12)                                             'R2.5
-                ReDim NonTrdOtherIncMonthAct(12)                                        'R2.5
-                ReDim NonTrdOtherIncMonthBgt(12)                                        'R2.5
-                ReDim NonTrdOtherExpMonthAct(12)                                        'R2.5
-                ReDim NonTrdOtherExpMonthBgt(12)                                        'R2.5
-                ReDim TrdAcMonthTotalAct(2, 12)                                         'R2.5
-                ReDim TrdAcMonthTotalBgt(2, 12)                                         'R2.5
-                ReDim GrTotMonthAct(12)                                                 'R2.4
-                ReDim GrTotMonthBgt(12)                                                 'R2.4
+                ReDim SalesMonthAct(12)
+                ReDim SalesMonthBgt(12)
+                ReDim TotMonthAct(12)
+                ReDim TotMonthBgt(12)
+                ReDim L3TotMonthAct(12)
+                ReDim L3TotMonthBgt(12)
+                ReDim NonTrdCOSMonthAct(12)
+                ReDim NonTrdCOSMonthBgt(12)
+                ReDim NonTrdExpMonthAct(12)
+                ReDim NonTrdExpMonthBgt(12)
+                ReDim NonTrdOtherIncMonthAct(12)
+                ReDim NonTrdOtherIncMonthBgt(12)
+                ReDim NonTrdOtherExpMonthAct(12)
+                ReDim NonTrdOtherExpMonthBgt(12)
+                ReDim TrdAcMonthTotalAct(2, 12)
+                ReDim TrdAcMonthTotalBgt(2, 12)
+                ReDim GrTotMonthAct(12)
+                ReDim GrTotMonthBgt(12)
                 ReDim SumMonthAct(13)
                 ReDim SumMonthBgt(13)
             End If
@@ -1236,15 +1235,15 @@ Partial Module ReportTRDAC
                     ProgressShowing = True
                 End If
 
-                N = Progress.PBar.Maximum                                           'R2.3
+                N = Progress.PBar.Maximum
 
-                sCrtTrdAc = Left(SortArray(SortSub), 1)                             'R2.3
+                sCrtTrdAc = Left(SortArray(SortSub), 1)
                 sCrtAcCode = RTrim(Mid(SortArray(SortSub), 8, 6))
                 sCrtAcLD = Left(sCrtAcCode, 1)
 
                 sCrtHDTFlag = Mid(SortArray(SortSub), 14, 1)
                 sCrtTRDX = Mid(SortArray(SortSub), 15, 1)
-                HighestInGroup = LTrim(Mid(SortArray(SortSub), 16, 1))              'R2.3
+                HighestInGroup = LTrim(Mid(SortArray(SortSub), 16, 1))
                 ' Report subscript from characters 17-21 of the sort record.
                 CrtSub = Val(Mid(SortArray(SortSub), 17, 5))
 
@@ -1256,48 +1255,48 @@ Partial Module ReportTRDAC
                 FoundTrd4 = False
                 FoundTrd5 = False
                 FoundTrd6 = False
-                FoundTrd8 = False                                                                  'R2.5
-                FoundTrd9 = False                                                                  'R2.5
+                FoundTrd8 = False
+                FoundTrd9 = False
 
                 ' Trading flag "1" marks the account as trading and records which class it
                 ' belongs to.
                 If sCrtTrdAc = "1" Then
-                    If sCrtAcLD = "4" Then FoundTrd4 = True                                        'R2.5
-                    If sCrtAcLD = "5" Then FoundTrd5 = True                                        'R2.5
-                    If sCrtAcLD = "6" Then FoundTrd6 = True                                        'R2.5
-                    If sCrtAcLD = "8" Then                                                         'R2.5
-                        FoundOtherInc = True                                                       'R2.5
-                        FoundTrd8 = True                                                           'R2.5
-                    End If                                                                         'R2.5
-                    If sCrtAcLD = "9" Then                                                         'R2.5
-                        FoundOtherExp = True                                                       'R2.5
-                        FoundTrd9 = True                                                           'R2.5
-                    End If                                                                         'R2.5
-                    AccountIsTrading(AcSub) = True                                                 'R2.5
-                    TrdAcNbr += 1                                                                  'R2.7
+                    If sCrtAcLD = "4" Then FoundTrd4 = True
+                    If sCrtAcLD = "5" Then FoundTrd5 = True
+                    If sCrtAcLD = "6" Then FoundTrd6 = True
+                    If sCrtAcLD = "8" Then
+                        FoundOtherInc = True
+                        FoundTrd8 = True
+                    End If
+                    If sCrtAcLD = "9" Then
+                        FoundOtherExp = True
+                        FoundTrd9 = True
+                    End If
+                    AccountIsTrading(AcSub) = True
+                    TrdAcNbr += 1
                 Else
                     N = 0                                                       'Non-trading account
                 End If
 
                 'Addnl Check on account using criteria from String(s) in lstBox
-                If sCrtTRDX = "X" Then                                          'R2.6 Trading x Ref header grouping (eg wages on 2 pages, not Total Salaries & Wages)
+                If sCrtTRDX = "X" Then                                          'Trading x Ref header grouping (eg wages on 2 pages, not Total Salaries & Wages)
                     If CrtAcLevel = 2 Then                                      'Only for level 2 headers, not level 1 Group header
-                        If ShowPCGross Then                                     'R2.5 - need to get gross figures
+                        If ShowPCGross Then                                     'need to get gross figures
                             'find gross value
-                            For GroupSub = 1 To TRDGroups                                                                   'R2.5
-                                sFirstLast = Mid(AccountGroup(GroupSub), 1, 13)                                             'R2.7
-                                sIncFirst = Left(sFirstLast, 6)                                                                 'R2.7
-                                sIncLast = Mid(sFirstLast, 8, 6)                                                                'R2.7
+                            For GroupSub = 1 To TRDGroups
+                                sFirstLast = Mid(AccountGroup(GroupSub), 1, 13)
+                                sIncFirst = Left(sFirstLast, 6)
+                                sIncLast = Mid(sFirstLast, 8, 6)
                                 ' The header's own code must equal the first code of one of
                                 ' the account groups for its range to be found.
                                 If sCrtAcCode = sIncFirst Then Exit For
                             Next GroupSub
 
                             If RptNo = "PLTRD" Then
-                                TotalGrossLYInc = 0                                         'R2.5
-                                TotalGrossMthInc = 0                                        'R2.5
-                                TotalGrossYTDInc = 0                                        'R2.5
-                                TotalGrossTotInc = 0                                        'R2.5
+                                TotalGrossLYInc = 0
+                                TotalGrossMthInc = 0
+                                TotalGrossYTDInc = 0
+                                TotalGrossTotInc = 0
                                 For J = 1 To TotRptSub
                                     'pick out sales accounts which are being totalled
                                     N = RptAcSub(J)
@@ -1305,31 +1304,31 @@ Partial Module ReportTRDAC
                                     ' Only class 4 detail accounts inside the group's
                                     ' first-to-last code range, compared as text, add to the
                                     ' gross income bases.
-                                    If Left(sX, 1) = "4" And AcType(N) <> "H" Then          'R2.7
-                                        If sX >= sIncFirst And sX <= sIncLast Then          'R2.7
-                                            TotalGrossLYInc += RptLastMth(J)                'R2.5
-                                            TotalGrossMthInc += RptActPd(J)                 'R2.5
-                                            TotalGrossYTDInc += RptActYtd(J)                'R2.5
+                                    If Left(sX, 1) = "4" And AcType(N) <> "H" Then
+                                        If sX >= sIncFirst And sX <= sIncLast Then
+                                            TotalGrossLYInc += RptLastMth(J)
+                                            TotalGrossMthInc += RptActPd(J)
+                                            TotalGrossYTDInc += RptActYtd(J)
                                             ' The annual gross base follows the annual column
                                             ' choice: 1 uses the annual budget and 2 the budget
                                             ' still to come. Option 3 uses the budget less the
                                             ' actual so far, and option 4 last year's YTD.
                                             ' Option 0 adds nothing.
-                                            If BudgetAnnual = 0 Then                        'R2.5
-                                            ElseIf BudgetAnnual = 1 Then                    'R2.5
-                                                TotalGrossTotInc += RptBgtTot(J)            'R2.5
-                                            ElseIf BudgetAnnual = 2 Then                    'R2.5
-                                                TotalGrossTotInc += RptBgtTot(J) - RptBgtYtd(J)         'R2.5
-                                            ElseIf BudgetAnnual = 3 Then                    'R2.5
-                                                TotalGrossTotInc += RptBgtTot(J) - RptActYtd(J)         'R2.5
-                                            ElseIf BudgetAnnual = 4 Then                    'R2.5
-                                                TotalGrossTotInc += RptLastYtd(J)           'R2.5
-                                            End If                                          'R2.5
+                                            If BudgetAnnual = 0 Then
+                                            ElseIf BudgetAnnual = 1 Then
+                                                TotalGrossTotInc += RptBgtTot(J)
+                                            ElseIf BudgetAnnual = 2 Then
+                                                TotalGrossTotInc += RptBgtTot(J) - RptBgtYtd(J)
+                                            ElseIf BudgetAnnual = 3 Then
+                                                TotalGrossTotInc += RptBgtTot(J) - RptActYtd(J)
+                                            ElseIf BudgetAnnual = 4 Then
+                                                TotalGrossTotInc += RptLastYtd(J)
+                                            End If
                                         End If
                                     End If
-                                Next J                                              'R2.5
-                            End If                                                  'R2.5
-                        End If                                                      'R2.5
+                                Next J
+                            End If
+                        End If
                     Else
                         ' Only level-2 accounts may be cross-ref group headers. Others get
                         ' this message and no gross base, and the report carries on.
@@ -1337,20 +1336,20 @@ Partial Module ReportTRDAC
                         sX += "Please see the notes in Help"
                         N = MsgBox(sX, 0 + 0, "Header account")
 
-                    End If                                                                  'R2.3
+                    End If
                 End If
 
                 sX = AcCode(AcSub)
 
                 'Next part is: if leval of this account less than last then print total of last order status/group
-                If CrtAcLevel < LastAcLevel Or (sCrtAcType = "H" And sLastAcType = "D") Then          '(sCrtAcType = "H" and LastAcType = "D") - added R2.5
+                If CrtAcLevel < LastAcLevel Or (sCrtAcType = "H" And sLastAcType = "D") Then          '(sCrtAcType = "H" and LastAcType = "D")
                     'don't print totals here - see comments in Code 3 version
-                    If CrtAcLevel = 2 Then                  'R2.5 habituate recent changes, printing totals when moving to new header at level 2 (or 1 below)
-                        If TotalsWaiting Then PrintTotals() 'R2.5
-                    End If                                  'R2.5
-                    If CrtAcLevel = 1 Then                  'R2.5
-                        If TotalsWaiting Then PrintTotals() 'R2.5
-                    End If                                  'R2.5
+                    If CrtAcLevel = 2 Then                  'habituate recent changes, printing totals when moving to new header at level 2 (or 1 below)
+                        If TotalsWaiting Then PrintTotals()
+                    End If
+                    If CrtAcLevel = 1 Then
+                        If TotalsWaiting Then PrintTotals()
+                    End If
 
                 End If
 
@@ -1360,34 +1359,34 @@ Partial Module ReportTRDAC
                 ' pending subtotal prints first, then total income, then the new heading.
                 ' NeedtoExit keeps the header record itself from printing as a figure line.
                 If sCrtAcCode = "5-0000" Then
-                    If GotTradingValues And Not TradingProfitPrinted Then PrintTradingProfit()      'R2.5
-                    If Got9Type4 Then                                               'R2.5
-                        If TotalsWaiting Then PrintTotals()                         'R2.5
+                    If GotTradingValues And Not TradingProfitPrinted Then PrintTradingProfit()
+                    If Got9Type4 Then
+                        If TotalsWaiting Then PrintTotals()
 
-                        If RptNo = "PLTRD" Then                                                     'R2.5
-                            SumMthLY = GrTotMthLY                                                   'R2.5
-                            SumYtdLY = GrTotYtdLY                                                   'R2.5
+                        If RptNo = "PLTRD" Then
+                            SumMthLY = GrTotMthLY
+                            SumYtdLY = GrTotYtdLY
                             SumMthAct = GrTotMthAct
-                            SumMthBgt = GrTotMthBgt                                                 'R2.5
-                            SumYtdAct = GrTotYtdAct                                                 'R2.5
-                            SumYtdBgt = GrTotYtdBgt                                                 'R2.5
-                            SumTotBgt = GrTotTotBgt                                                 'R2.5
-                        ElseIf RptNo = "BFTRD" Then                                                 'R2.5
-                            For I = 1 To 12                                                         'R2.5
-                                SumMonthAct(I) = GrTotMonthAct(I)                                   'R2.5
-                                SumMonthBgt(I) = GrTotMonthBgt(I)                                   'R2.5
-                            Next                                                                    'R2.5
+                            SumMthBgt = GrTotMthBgt
+                            SumYtdAct = GrTotYtdAct
+                            SumYtdBgt = GrTotYtdBgt
+                            SumTotBgt = GrTotTotBgt
+                        ElseIf RptNo = "BFTRD" Then
+                            For I = 1 To 12
+                                SumMonthAct(I) = GrTotMonthAct(I)
+                                SumMonthBgt(I) = GrTotMonthBgt(I)
+                            Next
                         End If
 
                         sSumName = ""
                         sX = "Total " & sIncNameX
                         Call CheckUpperCase(sX, UpperCaseFlag, sSumName)
-                        sTotalType = "TINC"                                     'R2.5
-                        BoldRqd = True                                          'R2.5
+                        sTotalType = "TINC"
+                        BoldRqd = True
 
                         XLRow += 1
-                        If RptNo = "BFTRD" Then PrintBFSummary()     'R2.3
-                        If RptNo = "PLTRD" Then PrintPLSummary()     'R2.5
+                        If RptNo = "BFTRD" Then PrintBFSummary()
+                        If RptNo = "PLTRD" Then PrintPLSummary()
                         TotalsWaiting = 0
 
                     End If
@@ -1412,59 +1411,59 @@ Partial Module ReportTRDAC
                 ' is income less cost of sales.
                 If sCrtAcCode = "6-0000" Then
                     If GotTradingValues And Not TradingProfitPrinted Then PrintTradingProfit()
-                    If Got9Type5 Then                                               'R2.5
+                    If Got9Type5 Then
                         If TotalsWaiting Then PrintTotals()
                         '-------------------------------
-                        If RptNo = "PLTRD" Then                                                     'R2.5
-                            SumMthLY = NonTrdCOSMthLY                                  'R2.5
-                            SumYtdLY = NonTrdCOSYtdLY                                 'R2.5
-                            SumMthAct = NonTrdCOSMthAct                                            'R2.5
-                            SumMthBgt = NonTrdCOSMthBgt                                           'R2.5
-                            SumYtdAct = NonTrdCOSYtdAct                                            'R2.5
-                            SumYtdBgt = NonTrdCOSYtdBgt                                            'R2.5
-                            SumTotBgt = NonTrdCOSTotBgt                                            'R2.5
-                        ElseIf RptNo = "BFTRD" Then                                                 'R2.5
-                            For I = 1 To 12                                                         'R2.5
-                                SumMonthAct(I) = NonTrdCOSMonthAct(I)                               'R2.5
-                                SumMonthBgt(I) = NonTrdCOSMonthBgt(I)                               'R2.5
-                            Next                                                                    'R2.5
-                        End If                                                                      'R2.5
+                        If RptNo = "PLTRD" Then
+                            SumMthLY = NonTrdCOSMthLY
+                            SumYtdLY = NonTrdCOSYtdLY
+                            SumMthAct = NonTrdCOSMthAct
+                            SumMthBgt = NonTrdCOSMthBgt
+                            SumYtdAct = NonTrdCOSYtdAct
+                            SumYtdBgt = NonTrdCOSYtdBgt
+                            SumTotBgt = NonTrdCOSTotBgt
+                        ElseIf RptNo = "BFTRD" Then
+                            For I = 1 To 12
+                                SumMonthAct(I) = NonTrdCOSMonthAct(I)
+                                SumMonthBgt(I) = NonTrdCOSMonthBgt(I)
+                            Next
+                        End If
                         sSumName = ""
                         sX = "TOTAL " & sCosNameX
                         Call CheckUpperCase(sX, UpperCaseFlag, sSumName)
-                        sTotalType = "TCOS"                                     'R2.5
-                        BoldRqd = True                                          'R2.5
+                        sTotalType = "TCOS"
+                        BoldRqd = True
 
 
                         XLRow += 1
-                        If RptNo = "BFTRD" Then PrintBFSummary()         'R2.3
-                        If RptNo = "PLTRD" Then PrintPLSummary()         'R2.5
+                        If RptNo = "BFTRD" Then PrintBFSummary()
+                        If RptNo = "PLTRD" Then PrintPLSummary()
                         TotalsWaiting = 0
                         ' The sum fields are reloaded from GrTot between the two summary
                         ' lines. Otherwise GROSS PROFIT would repeat the cost of sales
                         ' figures.
-                        If RptNo = "PLTRD" Then                                                     'R2.5
-                            SumMthLY = GrTotMthLY                                                     'R2.5
-                            SumYtdLY = GrTotYtdLY                                                     'R2.5
-                            SumMthAct = GrTotMthAct                                                   'R2.5
-                            SumMthBgt = GrTotMthBgt                                                   'R2.5
-                            SumYtdAct = GrTotYtdAct                                                   'R2.5
-                            SumYtdBgt = GrTotYtdBgt                                                   'R2.5
-                            SumTotBgt = GrTotTotBgt                                                   'R2.5
-                        ElseIf RptNo = "BFTRD" Then                                                 'R2.5
-                            For I = 1 To 12                                                           'R2.5
-                                SumMonthAct(I) = GrTotMonthAct(I)                                     'R2.5
-                                SumMonthBgt(I) = GrTotMonthBgt(I)                                     'R2.5
-                            Next                                                                      'R2.5
-                        End If                                                                      'R2.5
+                        If RptNo = "PLTRD" Then
+                            SumMthLY = GrTotMthLY
+                            SumYtdLY = GrTotYtdLY
+                            SumMthAct = GrTotMthAct
+                            SumMthBgt = GrTotMthBgt
+                            SumYtdAct = GrTotYtdAct
+                            SumYtdBgt = GrTotYtdBgt
+                            SumTotBgt = GrTotTotBgt
+                        ElseIf RptNo = "BFTRD" Then
+                            For I = 1 To 12
+                                SumMonthAct(I) = GrTotMonthAct(I)
+                                SumMonthBgt(I) = GrTotMonthBgt(I)
+                            Next
+                        End If
 
                         sSumName = ""
                         sX = "GROSS PROFIT"
                         Call CheckUpperCase(sX, UpperCaseFlag, sSumName)
                         sTotalType = "TGP"
                         BoldRqd = True
-                        If RptNo = "BFTRD" Then PrintBFSummary()          'R2.3
-                        If RptNo = "PLTRD" Then PrintPLSummary()          'R2.5
+                        If RptNo = "BFTRD" Then PrintBFSummary()
+                        If RptNo = "PLTRD" Then PrintPLSummary()
                         XLRow += 1
                         TotalsWaiting = 0
                         TradingProfitPrinted = True
@@ -1488,7 +1487,7 @@ Partial Module ReportTRDAC
                 ' The other income and other expense headers both close the expense section.
                 ' Total expenses prints only once, guarded by TotExpensesPrinted, even though
                 ' both headers lead here.
-                If sCrtAcCode = "8-0000" Or sCrtAcCode = "9-0000" Then                      'R2.5
+                If sCrtAcCode = "8-0000" Or sCrtAcCode = "9-0000" Then
                     ' Nested single-line If: trading profit is only forced out at the other
                     ' income header, not at the other expense header.
                     If sCrtAcCode = "8-0000" Then If GotTradingValues And Not TradingProfitPrinted Then PrintTradingProfit()
@@ -1497,42 +1496,42 @@ Partial Module ReportTRDAC
 
                         If Not TotExpensesPrinted Then
                             If RptNo = "PLTRD" Then
-                                SumMthLY = NonTrdExpMthLY                  'R2.5
-                                SumYtdLY = NonTrdExpYtdLY                  'R2.5
-                                SumMthAct = NonTrdExpMthAct                'R2.5
-                                SumMthBgt = NonTrdExpMthBgt                'R2.5
-                                SumYtdAct = NonTrdExpYtdAct                'R2.5
-                                SumYtdBgt = NonTrdExpYtdBgt                'R2.5
-                                SumTotBgt = NonTrdExpTotBgt                'R2.5
-                            ElseIf RptNo = "BFTRD" Then                                             'R2.5
-                                For I = 1 To 12                                                     'R2.5
-                                    SumMonthAct(I) = NonTrdExpMonthAct(I)                           'R2.5
-                                    SumMonthBgt(I) = NonTrdExpMonthBgt(I)                           'R2.5
-                                Next                                                                'R2.5
-                            End If                                                                  'R2.5
+                                SumMthLY = NonTrdExpMthLY
+                                SumYtdLY = NonTrdExpYtdLY
+                                SumMthAct = NonTrdExpMthAct
+                                SumMthBgt = NonTrdExpMthBgt
+                                SumYtdAct = NonTrdExpYtdAct
+                                SumYtdBgt = NonTrdExpYtdBgt
+                                SumTotBgt = NonTrdExpTotBgt
+                            ElseIf RptNo = "BFTRD" Then
+                                For I = 1 To 12
+                                    SumMonthAct(I) = NonTrdExpMonthAct(I)
+                                    SumMonthBgt(I) = NonTrdExpMonthBgt(I)
+                                Next
+                            End If
                             sSumName = ""
                             sX = "TOTAL " & UCase(sExpNameX)
                             Call CheckUpperCase(sX, UpperCaseFlag, sSumName)
                             sTotalType = "TEXP"
-                            BoldRqd = True          'R2.5
+                            BoldRqd = True
 
 
-                            If RptNo = "BFTRD" Then PrintBFSummary()                 'R2.3
-                            If RptNo = "PLTRD" Then PrintPLSummary()                 'R2.5
+                            If RptNo = "BFTRD" Then PrintBFSummary()
+                            If RptNo = "PLTRD" Then PrintPLSummary()
                             TotalsWaiting = 0
                             TotExpensesPrinted = True
                         End If
                         PrintNetProfit()
-                    End If                                                                      'R2.5
+                    End If
 
-                    If Got9Type8 Then                                                           'R2.5
-                        PrintOtherInc()                                                         'R2.5
+                    If Got9Type8 Then
+                        PrintOtherInc()
                     End If
 
                     'kludge to get Net Profit printed more than once
                     HdgisPrinted = 0
                     HdgPrinted(1) = False
-                    sHeadingType(1) = sCrtAcLD                                      'R2.5
+                    sHeadingType(1) = sCrtAcLD
                     sHeadingName(1) = sCrtAcName
                     Call SetupHeading()
                     For Level = 1 To 3
@@ -1625,7 +1624,7 @@ Partial Module ReportTRDAC
                                         If JallaraSub = 3 Then Jallara_CrtAcName = "Legends and Pavilion Food Expenses"
                                     End If
                                     PrintTorvetraPLLine()
-                                    If JallaraSub < 4 Then XLRow += 1 : TotLines += 1                                                          'R2.4
+                                    If JallaraSub < 4 Then XLRow += 1 : TotLines += 1
 
 
                                     If JallaraSub = 2 Then
@@ -1705,7 +1704,7 @@ Partial Module ReportTRDAC
                                         If JallaraSub = 3 Then Jallara_CrtAcName = "Legends and Pavilion Food Expenses"
                                     End If
                                     PrintHornbyBFLine()
-                                    If JallaraSub < 4 Then XLRow += 1 : TotLines += 1                                          'R2.4
+                                    If JallaraSub < 4 Then XLRow += 1 : TotLines += 1
 
                                     If JallaraSub = 2 Then
 
@@ -1741,30 +1740,30 @@ Partial Module ReportTRDAC
 
                     If FoundTradingAccount Then PrintTradingSummary()
                     FoundNine = True
-                End If                                                                              'R2.5
+                End If
 
                 If NeedtoExit Then GoTo SkipThings
 
-                ZeroValue = True                                                            'R2.5
+                ZeroValue = True
 
-                If RptNo = "PLTRD" Then                                                     'R2.5
-                    If PrintLastYear Or BudgetAnnual = 4 Or BgtFigsRequired = False Then    'R2.5 may or may not need to print last year figures
-                        If RptLastMth(CrtSub) < -1 Or RptLastMth(CrtSub) > 1 Then ZeroValue = False          'R2.5
-                        If RptLastYtd(CrtSub) < -1 Or RptLastYtd(CrtSub) > 1 Then ZeroValue = False                  'R2.5
-                    End If                                                                  'R2.5
-                    If RptActPd(CrtSub) < -1 Or RptActPd(CrtSub) > 1 Then ZeroValue = False            'R2.5
-                    If RptBgtPd(CrtSub) < -1 Or RptBgtPd(CrtSub) > 1 Then ZeroValue = False            'R2.5
-                    If RptActYtd(CrtSub) < -1 Or RptActYtd(CrtSub) > 1 Then ZeroValue = False          'R2.5
-                    If RptBgtYtd(CrtSub) < -1 Or RptBgtYtd(CrtSub) > 1 Then ZeroValue = False          'R2.5
-                    If BudgetAnnual > 0 Then                                            'R2.5
-                        If RptBgtTot(CrtSub) < -1 Or RptBgtTot(CrtSub) > 1 Then ZeroValue = False     'R2.5
-                    End If                                                              'R2.5
-                End If                                                                  'R2.5
+                If RptNo = "PLTRD" Then
+                    If PrintLastYear Or BudgetAnnual = 4 Or BgtFigsRequired = False Then    'may or may not need to print last year figures
+                        If RptLastMth(CrtSub) < -1 Or RptLastMth(CrtSub) > 1 Then ZeroValue = False
+                        If RptLastYtd(CrtSub) < -1 Or RptLastYtd(CrtSub) > 1 Then ZeroValue = False
+                    End If
+                    If RptActPd(CrtSub) < -1 Or RptActPd(CrtSub) > 1 Then ZeroValue = False
+                    If RptBgtPd(CrtSub) < -1 Or RptBgtPd(CrtSub) > 1 Then ZeroValue = False
+                    If RptActYtd(CrtSub) < -1 Or RptActYtd(CrtSub) > 1 Then ZeroValue = False
+                    If RptBgtYtd(CrtSub) < -1 Or RptBgtYtd(CrtSub) > 1 Then ZeroValue = False
+                    If BudgetAnnual > 0 Then
+                        If RptBgtTot(CrtSub) < -1 Or RptBgtTot(CrtSub) > 1 Then ZeroValue = False
+                    End If
+                End If
 
                 If RptNo = "BFTRD" Then
-                    For I = 1 To 12                                                         'R2.5
-                        If RptAct12Mths(I, CrtSub) < -1 Or RptAct12Mths(I, CrtSub) > 1 Then ZeroValue = False                 'R2.5
-                        If RptBgt12Mths(I, CrtSub) < -1 Or RptBgt12Mths(I, CrtSub) > 1 Then ZeroValue = False                 'R2.5
+                    For I = 1 To 12
+                        If RptAct12Mths(I, CrtSub) < -1 Or RptAct12Mths(I, CrtSub) > 1 Then ZeroValue = False
+                        If RptBgt12Mths(I, CrtSub) < -1 Or RptBgt12Mths(I, CrtSub) > 1 Then ZeroValue = False
                     Next
                 End If
 
@@ -1772,18 +1771,18 @@ Partial Module ReportTRDAC
                 ' Their name and type are stored so the heading can print just before the
                 ' first detail line under it.
                 If sCrtHDTFlag = "H" Then
-                    ZeroValue = True                                                                                    'R2.5
+                    ZeroValue = True
                     sX = sCrtAcCode
                     ' Leaving the cost of sales or expense class through a header forces out
                     ' the trading profit, and for expenses the pending totals. The order
                     ' matches the class headers handled above.
-                    If sLastAcLD = "5" And sCrtAcLD <> "5" Then            'R2.6
+                    If sLastAcLD = "5" And sCrtAcLD <> "5" Then
                         If Not TradingProfitPrinted Then PrintTradingProfit()
-                    End If                                              'R2.6
-                    If sLastAcLD = "6" And sCrtAcLD <> "6" Then         'R2.6
-                        If TotalsWaiting Then PrintTotals()             'R2.6
+                    End If
+                    If sLastAcLD = "6" And sCrtAcLD <> "6" Then
+                        If TotalsWaiting Then PrintTotals()
                         If Not TradingProfitPrinted Then PrintTradingProfit()
-                    End If                                              'R2.6
+                    End If
 
                     ' A cross-ref header starts a new trading account. Any trading profit
                     ' still owed to the previous one prints first, then the trading stats are
@@ -1794,8 +1793,8 @@ Partial Module ReportTRDAC
                         sCrtTradingAcName = sCrtAcName
                         CrtTrdAcPrinted = 0
                         FoundTradingAccount = True
-                        StatsPrinted = 0                    'R2.8
-                        GotOther = 0                        'R2.8
+                        StatsPrinted = 0
+                        GotOther = 0
                     End If
 
                     If ZeroValue Then sHeadingName(CrtAcLevel) = sCrtAcName
@@ -1816,12 +1815,12 @@ Partial Module ReportTRDAC
 
                     ' The net profit line still prints at these class headers even when every
                     ' figure under them is zero.
-                    If sCrtAcCode = "8-0000" Or sCrtAcCode = "9-0000" Then PrintNetProfit()     'R2.3Zero value for NET PROFIT
+                    If sCrtAcCode = "8-0000" Or sCrtAcCode = "9-0000" Then PrintNetProfit()     'Zero value for NET PROFIT
 
-                    If ZeroValue Then                                           'R2.4
-                        sLastAcLD = sCrtAcLD                              'R2.6
+                    If ZeroValue Then
+                        sLastAcLD = sCrtAcLD
                         GoTo SkipThings
-                    End If                                                      'R2.4
+                    End If
                 End If
 
                 '------------------------------------------------------------------------------------------------------
@@ -1830,12 +1829,12 @@ Partial Module ReportTRDAC
 
 
                 sLastAcCode = sCrtAcCode
-                sLastAcLD = sCrtAcLD                                'R2.6
+                sLastAcLD = sCrtAcLD
                 sLastAcType = sCrtAcType
                 sLastTradingType = sCrtTrdAc
                 LastAcLevel = CrtAcLevel
                 LastAcSub = AcSub
-                sLastTypePrinted = sCrtAcLD                  'R2.5
+                sLastTypePrinted = sCrtAcLD
 
                 If sCrtAcType = "H" Then LastHdgLevel = CrtAcLevel
 
@@ -1863,7 +1862,7 @@ Partial Module ReportTRDAC
 
                 ' Twelve-month report: TotV first adds up only the columns that will be shown.
                 ' A row whose shown total is exactly zero is then skipped.
-                If RptNo = "BFTRD" Then                                             'R2.5
+                If RptNo = "BFTRD" Then
                     TotV = 0
                     MthNbr = FirstMonthForReporting - 1
                     iNbr = 1
@@ -1882,37 +1881,37 @@ Partial Module ReportTRDAC
                         ' used up.
                         Call GetColType(sColType, sThisCol, sThisMth, NbrBudgets, iNbr, NbrActuals)
 
-                        If sThisCol = "A" Then V = RptAct12Mths(MthNbr, CrtSub)          'R2.5
-                        If sThisCol = "B" Then V = RptBgt12Mths(MthNbr, CrtSub)          'R2.5
+                        If sThisCol = "A" Then V = RptAct12Mths(MthNbr, CrtSub)
+                        If sThisCol = "B" Then V = RptBgt12Mths(MthNbr, CrtSub)
                         TotV += V
 
                         iNbr += 1
                     Loop Until iNbr > 12
-                    If TotV <> 0 Then               'R2.5
+                    If TotV <> 0 Then
                         If Not HdgisPrinted Then
                             Call PrintHeading() ' Print Total status group heading + heading
-                        End If                                                                                                          'R2.3
+                        End If
 
                         ' When the page's line count is reached, a new page is forced without
                         ' repeating the report heading.
                         If TotLines >= RptLines Then
                             NewPage = True
                             NeedHdg = False
-                        End If                                                                                                          'R2.3
+                        End If
 
                         If NeedHdg Or NewPage Then
                             Call DoNewPage()
                             If PrtCancelled Then GoTo SkipThings
                         End If
 
-                        If PrtCancelled Then                                                                                            'R2.5
-                            GoTo SkipThings                                                                                             'R2.5
-                        ElseIf SKRunMode = "Demo" And TotLines > 30 And Not Lorlaro Then                   'R2.4 removed "quit" from condition
-                            XLRow += 1                                                                                                  'R2.5
-                            XLWS.Cells(XLRow, "A").Value = sCeasePrinting                                                               'R2.5
-                            PrtCancelled = True                                                                                         'R2.5
-                            GoTo SkipThings                                                                                             'R2.5
-                        End If                                                                                                          'R2.5
+                        If PrtCancelled Then
+                            GoTo SkipThings
+                        ElseIf SKRunMode = "Demo" And TotLines > 30 And Not Lorlaro Then                   'removed "quit" from condition
+                            XLRow += 1
+                            XLWS.Cells(XLRow, "A").Value = sCeasePrinting
+                            PrtCancelled = True
+                            GoTo SkipThings
+                        End If
 
                         ' Detail names indent by their own level and headers by the level
                         ' above. Level 3 indents 3 spaces and level 4 indents 6 spaces, while
@@ -1922,10 +1921,10 @@ Partial Module ReportTRDAC
                         Else
                             Gap = GapLevel(CrtAcLevel - 1)
                         End If
-                        XLWS.Cells(XLRow, AcNameCol).Value = Space(Gap) & sCrtAcName                                                    'R2.5
+                        XLWS.Cells(XLRow, AcNameCol).Value = Space(Gap) & sCrtAcName
 
-                        MthNbr = FirstMonthForReporting - 1                                                                             'R2.5
-                        iNbr = 1                                                                                                        'R2.5
+                        MthNbr = FirstMonthForReporting - 1
+                        iNbr = 1
                         Do
                             If sColType = "A" Or sColType = "B" Then
                                 If iNbr > NbrActuals And Print12Cols = False Then Exit Do
@@ -1949,7 +1948,7 @@ Partial Module ReportTRDAC
 
                         XLWS.Cells(XLRow, MthCol(13)).Value = FmtStr
                         XLRow += 1
-                        Call AddLines()                                                                                     'R2.5
+                        Call AddLines()
 
                     End If 'TotV
 
@@ -2593,7 +2592,7 @@ SkipThings:
                 End If
 
                 If PrintToFile Then
-                    N = Progress.PBar.Maximum                                               'R2.3
+                    N = Progress.PBar.Maximum
                     Progress.PBar.Value = SortSub
                     Application.DoEvents()
                 End If
@@ -2616,7 +2615,7 @@ SkipThings:
                         If Got9Type9 And Not Type99Printed Then
                             ' Other expenses total prints at most once, guarded by
                             ' TotOtherExpPrinted.
-                            If Not TotOtherExpPrinted Then                         'R2.5
+                            If Not TotOtherExpPrinted Then
                                 If RptNo = "PLTRD" Then
                                     SumMthLY = NonTrdOtherExpMthLY
                                     SumYtdLY = NonTrdOtherExpYtdLY
@@ -2625,65 +2624,65 @@ SkipThings:
                                     SumYtdAct = NonTrdOtherExpYtdAct
                                     SumYtdBgt = NonTrdOtherExpYtdBgt
                                     SumTotBgt = NonTrdOtherExpTotBgt
-                                ElseIf RptNo = "BFTRD" Then                          'R2.5
-                                    For I = 1 To 12                                     'R2.5
-                                        SumMonthAct(I) = NonTrdOtherExpMonthAct(I)      'R2.5
-                                        SumMonthBgt(I) = NonTrdOtherExpMonthBgt(I)      'R2.5
-                                    Next                                                'R2.5
+                                ElseIf RptNo = "BFTRD" Then
+                                    For I = 1 To 12
+                                        SumMonthAct(I) = NonTrdOtherExpMonthAct(I)
+                                        SumMonthBgt(I) = NonTrdOtherExpMonthBgt(I)
+                                    Next
                                 End If
                                 sSumName = ""
-                                sX = sOtherExpNameX                                 'R2.4
+                                sX = sOtherExpNameX
                                 Call CheckUpperCase(sX, UpperCaseFlag, sSumName)
                                 sTotalType = "TOEXP"
-                                BoldRqd = True                                      'R2.4 - 'R2.5
+                                BoldRqd = True
 
-                                If RptNo = "BFTRD" Then PrintBFSummary()             'R2.3
-                                If RptNo = "PLTRD" Then PrintPLSummary()             'R2.5
+                                If RptNo = "BFTRD" Then PrintBFSummary()
+                                If RptNo = "PLTRD" Then PrintPLSummary()
                                 TotalsWaiting = 0
-                                TotOtherExpPrinted = True                           'R2.5
+                                TotOtherExpPrinted = True
                             End If
                         End If
                     End If
                     ' The bottom line is skipped only when net profit already printed and
                     ' there were no other income or expense accounts.
                     If NetProfitPrinted And Not GotOther Then
-                    Else                                                            'R2.3
-                        If RptNo = "PLTRD" Then                          'R2.5
-                            SumMthLY = GrTotMthLY                            'R2.5
-                            SumYtdLY = GrTotYtdLY                            'R2.5
-                            SumMthAct = GrTotMthAct                          'R2.5
-                            SumMthBgt = GrTotMthBgt                          'R2.5
-                            SumYtdAct = GrTotYtdAct                          'R2.5
-                            SumYtdBgt = GrTotYtdBgt                          'R2.5
-                            SumTotBgt = GrTotTotBgt                          'R2.5
-                        ElseIf RptNo = "BFTRD" Then                          'R2.5
-                            For I = 1 To 12                                  'R2.5
-                                SumMonthAct(I) = GrTotMonthAct(I)                'R2.5
-                                SumMonthBgt(I) = GrTotMonthBgt(I)                'R2.5
+                    Else
+                        If RptNo = "PLTRD" Then
+                            SumMthLY = GrTotMthLY
+                            SumYtdLY = GrTotYtdLY
+                            SumMthAct = GrTotMthAct
+                            SumMthBgt = GrTotMthBgt
+                            SumYtdAct = GrTotYtdAct
+                            SumYtdBgt = GrTotYtdBgt
+                            SumTotBgt = GrTotTotBgt
+                        ElseIf RptNo = "BFTRD" Then
+                            For I = 1 To 12
+                                SumMonthAct(I) = GrTotMonthAct(I)
+                                SumMonthBgt(I) = GrTotMonthBgt(I)
                             Next
-                        End If                                           'R2.5
+                        End If
 
                         ' With other income or expense accounts the bottom line is labelled
                         ' Surplus/Deficit, and otherwise Net Profit/Loss.
-                        If GotOther Then                                        'R2.4
-                            sSumName = "Surplus/Deficit"                        'R2.6
+                        If GotOther Then
+                            sSumName = "Surplus/Deficit"
 
                         Else
-                            sSumName = "Net Profit/Loss"                        'R2.6 - PL presentations
+                            sSumName = "Net Profit/Loss"                        'PL presentations
                         End If
 
-                        sX = ""                                             'R2.4
+                        sX = ""
                         Call CheckUpperCase(sX, UpperCaseFlag, sSumName)
                         sTotalType = "GT"
-                        BoldRqd = True                                      'R2.4 - 'R2.5
-                        If RptNo = "BFTRD" Then PrintBFSummary()               'R2.3
-                        If RptNo = "PLTRD" Then PrintPLSummary()               'R2.5
+                        BoldRqd = True
+                        If RptNo = "BFTRD" Then PrintBFSummary()
+                        If RptNo = "PLTRD" Then PrintPLSummary()
                         TotalsWaiting = 0
                     End If
 
                     ' The trading summary prints here only if the first non-trading record
                     ' never came and so never triggered it.
-                    If FoundTradingAccount And Not TradingSummaryPrinted Then PrintTradingSummary()    'R2.2
+                    If FoundTradingAccount And Not TradingSummaryPrinted Then PrintTradingSummary()
 
                 Else
                     sTxt = "No report to print"
@@ -2696,7 +2695,7 @@ SkipThings:
             ' nothing to print.
             MainWrapup()
 
-        End If                                                                              'R2.3
+        End If
 
     End Sub
 
