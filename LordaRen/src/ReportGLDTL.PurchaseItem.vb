@@ -17,7 +17,7 @@ Partial Module ReportGLDTL
         Dim coll As New Collection()            'ReadRange command puts records into here
         Dim itemt As New ItemBill
 
-        Try             'CYVINOR_1-407
+        Try
 
             ' The range is half-open: "lt" the day after the end date includes every time on the
             ' last day without counting the next day.
@@ -51,7 +51,7 @@ Partial Module ReportGLDTL
             ' Okay is reset for each bill, so a bill excluded by a filter does not exclude the
             ' next one.
             Okay = True
-            sTrnSrce = "PJ"                         'CYVINOR_1-407
+            sTrnSrce = "PJ"
             sTrnDate = Left(IT.Date, 10)
             sTrnRef = IT.Number
             sTrnMemo = IT.JournalMemo
@@ -110,13 +110,13 @@ Partial Module ReportGLDTL
             ' pass below reads them by the same line index.
             For LineNbr = 0 To IT.Lines.Count - 1
                 TrnTotal4Digs = IT.Lines(LineNbr).Total
-                If IT.IsTaxInclusive Then TotalIsInclusive = True Else TotalIsInclusive = False 'CYVINOR_1-162
+                If IT.IsTaxInclusive Then TotalIsInclusive = True Else TotalIsInclusive = False
                 Try
                     sCrtTaxCode = IT.Lines(LineNbr).TaxCode.Code
                 Catch ex As Exception
                     sCrtTaxCode = ""
                 End Try
-                GLD_GetValuesForThisLine(LineNbr, TrnTotal4Digs, sCrtTaxCode, TotalIsInclusive) 'CYVINOR_1-162
+                GLD_GetValuesForThisLine(LineNbr, TrnTotal4Digs, sCrtTaxCode, TotalIsInclusive)
             Next LineNbr
 
             'loop number one through the Bill, posting debits and credits to linked accounts
