@@ -12,7 +12,7 @@ Partial Module ReportSPSales
     Public Sub PrintSPDTotals()
 
         '13/3/20 added the column to change subtotals format for percent columns in combined report, change 4 lines
-        '21/1/26 TD-03000 - incorrect layout of Averae Cost column in combined report (print Averave Cost fromm Cost without Freight)
+        '21/1/26 - incorrect layout of Averae Cost column in combined report (print Averave Cost fromm Cost without Freight)
 
         On Error GoTo Err_Renamed
 
@@ -44,7 +44,7 @@ Partial Module ReportSPSales
             PrepareFigs(FmtStr, 2, FmtLen, NbrWdth, -1, "", FmtBrktFound)
             ' The test is on SPCost, not on the month cost being formatted, so the month and
             ' year-to-date cost strings are padded together or not at all.
-            If Math.Abs(SPCost) < 1000 Then FmtStr &= "  " '#459 space when print cost for salesperson to have the same lenght as for combined report 18/4/25
+            If Math.Abs(SPCost) < 1000 Then FmtStr &= "  " 'space when print cost for salesperson to have the same lenght as for combined report 18/4/25
             sCrtMthCost = FmtStr
 
             FmtStr = LTrim$(Str$(MthProfitV))
@@ -106,7 +106,7 @@ Partial Module ReportSPSales
                         FmtStr = sngMthAvePrice
                     End If
                 Else
-                    'TD-02995 - locate Average Cost amount under Profit% for combined 'By Item' and 'By Salesperson' reports
+                    'locate Average Cost amount under Profit% for combined 'By Item' and 'By Salesperson' reports
                     If MthCostV = 0 Or MthQtySoldV = 0 Then
                         If SpacesforZeroValues <> 0 Then
                             FmtStr = ""
@@ -152,7 +152,7 @@ Partial Module ReportSPSales
 
         FmtStr = LTrim$(Str$(CostV))
         PrepareFigs(FmtStr, 2, FmtLen, NbrWdth, -1, "", FmtBrktFound)
-        If Math.Abs(SPCost) < 1000 Then FmtStr &= "  " '#459 space when print cost for salesperson to have the same lenght as for combined report 18/4/25
+        If Math.Abs(SPCost) < 1000 Then FmtStr &= "  " 'space when print cost for salesperson to have the same lenght as for combined report 18/4/25
         sCurrentCost = FmtStr
 
         FmtStr = LTrim$(Str$(ProfitV))
@@ -204,7 +204,7 @@ Partial Module ReportSPSales
                     FmtStr = sngSPAvePrice
                 End If
             Else
-                'TD-02995 - locate Average Cost amount under Profit% for combined 'By Item' and 'By Salesperson' reports
+                'locate Average Cost amount under Profit% for combined 'By Item' and 'By Salesperson' reports
                 If CostV = 0 Or QtySoldV = 0 Then
                     If SpacesforZeroValues <> 0 Then
                         FmtStr = ""
@@ -240,19 +240,19 @@ Partial Module ReportSPSales
 
         ' The SP-LINE, GT-LINE and GTSP-LINE types draw no borders or shading. They only put the
         ' caption in ItemCodeCol and get no blank row afterwards.
-        If ImageTextType <> "SP-LINE" And ImageTextType <> "GT-LINE" And ImageTextType <> "GTSP-LINE" Then '13/3/20 #457
+        If ImageTextType <> "SP-LINE" And ImageTextType <> "GT-LINE" And ImageTextType <> "GTSP-LINE" Then '13/3/20
             If IncludeMthCols Then
                 ' 14.01.14 Added check for 'Print Freight column' option when PrintFreight is not printed in 'Print Totals' line
                 If ReportFormat = "D" Or PrintGrTots Then
                     ' The month block border runs from MthSalesCol to MthPCentCol, or to
                     ' MthFreightCol when ITSSPC prints freight.
                     LHSCol = MthSalesCol
-                    ' TD-04588 - Print total line to MthPCentCol when no costs in Summary report. 
+                    ' Print total line to MthPCentCol when no costs in Summary report. 
                     If Not NoCostCols Then
                         RHSCol = MthPCentCol
                         If RptNo = "ITSSPC" And PrintFreight Then RHSCol = MthFreightCol
                     Else
-                        ' TD-06653 - Print border to Month percentage 
+                        ' Print border to Month percentage 
                         RHSCol = MthPCentCol
                     End If
                     ' The border goes on the bottom edge of the row above (XLRow - 1), which rules
