@@ -238,7 +238,7 @@ Continueonfrmthpc:
                 End If
                 ' In this layout the last-year percentages go to QtrLYCol and TotBgtCol. The
                 ' TotBgtCol write replaces any total budget percentage written above.
-                If YTDFormat = "SPYTD" And BudgetAnnual = 4 Then ' BCS-797 special request
+                If YTDFormat = "SPYTD" And BudgetAnnual = 4 Then ' special request
                     If sCrtMthLYPc <> "" Then XLWS.Cells(XLRow, QtrLYCol).Value = sCrtMthLYPc
                     If sCrtYtdLYPc <> "" Then XLWS.Cells(XLRow, TotBgtCol).Value = sCrtYtdLYPc
                 End If
