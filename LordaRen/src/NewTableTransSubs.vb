@@ -54,7 +54,7 @@ Partial Module NewTableTrans
 			TotalAmount = Invoice.TotalAmount
 			' PerCentPaid comes from the caller, e.g. a 440 invoice with 0.25 paid gives 110 to
 			' apply.
-			TotalToApply = CDec(TotalAmount) * (PerCentPaid)
+			TotalToApply = TotalAmount * (PerCentPaid)
 			If Invoice.InvoiceType.ToString = "Service" Then sXInvTypeID = "S"
 			If Invoice.InvoiceType.ToString = "Item" Then sXInvTypeID = "I"
 			If Invoice.InvoiceType.ToString = "Professional" Then sXInvTypeID = "P"
@@ -235,7 +235,7 @@ Partial Module NewTableTrans
 					' Share of the payment applied to this bill, e.g. 250 applied from a payment
 					' of 1000 gives 0.25. AmountPaid of zero never reaches here because of the
 					' skip above.
-					PerCentPaid = CDec(XAmtApplied) / CDec(XAmountPaid)
+					PerCentPaid = XAmtApplied / XAmountPaid
 					XAppliedOriginal = XAmtApplied
 					XAppliedSoFar = 0
 					Try
@@ -254,7 +254,7 @@ Partial Module NewTableTrans
 						' The foreign ratio replaces the local one. If AmountPaidForeign is zero,
 						' the Decimal division throws, and the catch sets PerCentPaid to 1 with
 						' all foreign amounts zero.
-						PerCentPaid = CDec(XAmtAppliedForeign) / CDec(XAmountPaidForeign)
+						PerCentPaid = XAmtAppliedForeign / XAmountPaidForeign
 					Catch ex As Exception
 						TrnTotalForeign = 0
 						TrnInclAmtForeign = 0
