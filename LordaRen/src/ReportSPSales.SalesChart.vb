@@ -35,10 +35,10 @@ Partial Module ReportSPSales
                 ' "Data Sheet" exists only after the rename above, so the renames must come first.
                 .SetSourceData(AllCommonStuff.XLWB.Worksheets("Data Sheet").Range(AllCommonStuff.sRange))
                 ' Bar is the default; any ChartType other than COLUMN, LINE or PIE keeps it.
-                .ChartType = CType(Excel.XlChartType.xlBarClustered, Excel.XlChartType)
-                If AllCommonStuff.ChartType = "COLUMN" Then .ChartType = CType(Excel.XlChartType.xlColumnClustered, Excel.XlChartType)
-                If AllCommonStuff.ChartType = "LINE" Then .ChartType = CType(Excel.XlChartType.xlLineMarkers, Excel.XlChartType)
-                If AllCommonStuff.ChartType = "PIE" Then .ChartType = CType(Excel.XlChartType.xlPie, Excel.XlChartType)
+                .ChartType = Excel.XlChartType.xlBarClustered
+                If AllCommonStuff.ChartType = "COLUMN" Then .ChartType = Excel.XlChartType.xlColumnClustered
+                If AllCommonStuff.ChartType = "LINE" Then .ChartType = Excel.XlChartType.xlLineMarkers
+                If AllCommonStuff.ChartType = "PIE" Then .ChartType = Excel.XlChartType.xlPie
                 .HasTitle = True
                 AllCommonStuff.sX = "Salesperson Sales" & vbCrLf
                 AllCommonStuff.sX = AllCommonStuff.sX & AllCommonStuff.ReportDate
@@ -50,7 +50,7 @@ Partial Module ReportSPSales
                 .Legend.Font.Size = 12
                 ' Plotting by columns makes the second column the only series and the first column
                 ' its labels.
-                .PlotBy = CType(Excel.XlRowCol.xlColumns, Excel.XlRowCol)
+                .PlotBy = Excel.XlRowCol.xlColumns
                 With .SeriesCollection(1)
                     .HasDataLabels = True
                 End With
