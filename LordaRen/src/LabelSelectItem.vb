@@ -93,7 +93,7 @@ Public Class LabelSelectItem
         If LabelPrinterType = "S" Then
 
             If LabelsToSkip < 0 Or LabelsToSkip > 20 Then
-                iMsgR = MsgBox("The number of Labels to skip is not valid", 64)
+                iMsgR = MsgBox("The number of Labels to skip is not valid", MsgBoxStyle.Information)
                 Exit Sub
             End If
         End If
@@ -101,7 +101,7 @@ Public Class LabelSelectItem
         LabelsPerItem = Val(TxtPerItem.Text)
 
         If LabelsPerItem < 1 Or LabelsPerItem > 20 Then
-            iMsgR = MsgBox("The number of Labels per Item should be lass than 21", 64)
+            iMsgR = MsgBox("The number of Labels per Item should be lass than 21", MsgBoxStyle.Information)
             Exit Sub
         End If
 
@@ -199,7 +199,7 @@ Public Class LabelSelectItem
                 N = MsgBox(sTxt, MsgBoxStyle.YesNo, "")
                 ' 7 is the No answer of a Yes/No MsgBox; Yes falls through to the failure check
                 ' below.
-                If N = 7 Then
+                If N = MsgBoxResult.No Then
                     ExitOkay = False
                     Exit Sub
                 End If
@@ -210,7 +210,7 @@ Public Class LabelSelectItem
             sTxt = "Further setup required." & vbCrLf
             sTxt = sTxt & sX & vbCrLf & vbCrLf
             sTxt &= vbCrLf & "  Please adjust your settings."
-            N = MsgBox(sTxt, 0, "Settings not complete")
+            N = MsgBox(sTxt, MsgBoxStyle.OkOnly, "Settings not complete")
             ExitOkay = False
             Return
         End If
