@@ -274,7 +274,7 @@ Public Class FilterJBTRN
 	Private Sub OptSortJobAc_CheckedChanged(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles OptSortJobAc.CheckedChanged
 		If OptSortJobAc.Checked Then
 			If ChkAcCol.Checked = False Then
-				n = MsgBox("Please select 'Include Account columns'", 0, "Include Account Columns")
+				n = MsgBox("Please select 'Include Account columns'", MsgBoxStyle.OkOnly, "Include Account Columns")
 			End If
 		End If
 	End Sub
