@@ -18,13 +18,13 @@ Imports MYOB.AccountRight.SDK.Contracts.Version2.Sale
 Partial Module ReportGLDTL
 
     Private Sub API_SaleItem() 'Apr2026
-        Dim IsPageValid As PagedCollection(Of ItemInvoice)
-        Dim IsService As ItemInvoiceService
+        Dim InvPage As PagedCollection(Of ItemInvoice)
+        Dim InvService As ItemInvoiceService
 
         Dim AllInvoices As Collection
-        Dim Invvv, ThisInvoice As ItemInvoice
+        Dim PageInvoice, ThisInvoice As ItemInvoice
 
-        IsService = New ItemInvoiceService(APIConfig, Nothing, APITokens)
+        InvService = New ItemInvoiceService(APIConfig, Nothing, APITokens)
         AllInvoices = New Collection
         ThisInvoice = New ItemInvoice
 
@@ -33,16 +33,16 @@ Partial Module ReportGLDTL
             ' the end date, so the whole last day is read.
             sX = "?$filter=Date ge datetime'" & sODBCFromDate & "'" &
                      " and Date lt datetime'" & sAPIToDatePlusOne & "'"
-            IsPageValid = IsService.GetRange(APIDataFile, sX, APICredentials)
-            For Each Invvv In IsPageValid.Items
-                AllInvoices.Add(Invvv)
+            InvPage = InvService.GetRange(APIDataFile, sX, APICredentials)
+            For Each PageInvoice In InvPage.Items
+                AllInvoices.Add(PageInvoice)
             Next
             ' Every page is gathered before anything is posted, so a read failure part way through
             ' posts nothing for the period.
-            While IsPageValid.NextPageLink IsNot Nothing
-                IsPageValid = IsService.GetRange(APIDataFile, IsPageValid.NextPageLink.Query, APICredentials)
-                For Each Invvv In IsPageValid.Items
-                    AllInvoices.Add(Invvv)
+            While InvPage.NextPageLink IsNot Nothing
+                InvPage = InvService.GetRange(APIDataFile, InvPage.NextPageLink.Query, APICredentials)
+                For Each PageInvoice In InvPage.Items
+                    AllInvoices.Add(PageInvoice)
                 Next
             End While
             Progress.Text = "Reading Item Sales"

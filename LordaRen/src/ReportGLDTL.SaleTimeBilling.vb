@@ -14,13 +14,13 @@ Partial Module ReportGLDTL
     ''' freight account, the total to receivables and the tax per linked tax code.
     ''' </summary>
     Private Sub API_SaleTimeBilling()
-        Dim IsPageValid As PagedCollection(Of TimeBillingInvoice)
-        Dim IsService As TimeBillingInvoiceService
+        Dim InvPage As PagedCollection(Of TimeBillingInvoice)
+        Dim InvService As TimeBillingInvoiceService
 
         Dim AllInvoices As Collection
-        Dim Invvv, ThisInvoice As TimeBillingInvoice
+        Dim PageInvoice, ThisInvoice As TimeBillingInvoice
 
-        IsService = New TimeBillingInvoiceService(APIConfig, Nothing, APITokens)
+        InvService = New TimeBillingInvoiceService(APIConfig, Nothing, APITokens)
         AllInvoices = New Collection
         ThisInvoice = New TimeBillingInvoice
 
@@ -29,16 +29,16 @@ Partial Module ReportGLDTL
             ' the end date, so the whole last day is read.
             sX = "?$filter=Date ge datetime'" & sODBCFromDate & "'" &
                      " and Date lt datetime'" & sAPIToDatePlusOne & "'"
-            IsPageValid = IsService.GetRange(APIDataFile, sX, APICredentials)
-            For Each Invvv In IsPageValid.Items
-                AllInvoices.Add(Invvv)
+            InvPage = InvService.GetRange(APIDataFile, sX, APICredentials)
+            For Each PageInvoice In InvPage.Items
+                AllInvoices.Add(PageInvoice)
             Next
             ' Every page is gathered before anything is posted, so a read failure part way through
             ' posts nothing for the period.
-            While IsPageValid.NextPageLink IsNot Nothing
-                IsPageValid = IsService.GetRange(APIDataFile, IsPageValid.NextPageLink.Query, APICredentials)
-                For Each Invvv In IsPageValid.Items
-                    AllInvoices.Add(Invvv)
+            While InvPage.NextPageLink IsNot Nothing
+                InvPage = InvService.GetRange(APIDataFile, InvPage.NextPageLink.Query, APICredentials)
+                For Each PageInvoice In InvPage.Items
+                    AllInvoices.Add(PageInvoice)
                 Next
             End While
             Progress.Text = "Reading Time Billing Sales"
