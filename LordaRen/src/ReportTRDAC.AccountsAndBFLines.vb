@@ -56,7 +56,7 @@ Partial Module ReportTRDAC
 
         Dim ctx As MYOB.AccountRight.SDK.Contracts.Version2.PagedCollection(Of MYOB.AccountRight.SDK.Contracts.Version2.GeneralLedger.Account)
         Dim svc As New MYOB.AccountRight.SDK.Services.GeneralLedger.AccountService(APIConfig, Nothing, APITokens)
-        Dim Fred As Collection = New Collection
+        Dim AcctRecords As Collection = New Collection
         Dim acct As MYOB.AccountRight.SDK.Contracts.Version2.GeneralLedger.Account = New MYOB.AccountRight.SDK.Contracts.Version2.GeneralLedger.Account
         Dim item As MYOB.AccountRight.SDK.Contracts.Version2.GeneralLedger.Account
         Dim collectionOfItems As MYOB.AccountRight.SDK.Contracts.Version2.GeneralLedger.Account()
@@ -71,7 +71,7 @@ Partial Module ReportTRDAC
             collectionOfItems = ctx.Items()
             For ItemCount = 0 To collectionOfItems.Length - 1
                 item = collectionOfItems(ItemCount)
-                Fred.Add(item)
+                AcctRecords.Add(item)
             Next
             ' Loop until all pages iterated
             While ctx.NextPageLink IsNot Nothing
@@ -82,7 +82,7 @@ Partial Module ReportTRDAC
                 collectionOfItems = ctx.Items()
                 For ItemCount = 0 To collectionOfItems.Length - 1
                     item = collectionOfItems(ItemCount)
-                    Fred.Add(item)
+                    AcctRecords.Add(item)
                 Next
             End While
 
@@ -95,7 +95,7 @@ Partial Module ReportTRDAC
             Exit Sub
         End Try
 
-        For Each acct In Fred
+        For Each acct In AcctRecords
 
             XAcLevel = acct.Level
             sCrtAcCode = acct.DisplayID
