@@ -516,14 +516,14 @@ NxItemSub:
     Private Sub BtnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnSave.Click
         Dim reader As New ZXing.BarcodeReader
 
-        Dim abc As System.Object 'you might want to try this object as well..
+        Dim DecodeResult As System.Object 'you might want to try this object as well..
 
         ' Decode returns Nothing when no barcode is found in the image.
-        abc = reader.Decode(PictureBox1.Image)
+        DecodeResult = reader.Decode(PictureBox1.Image)
 
-        If Not abc Is Nothing Then
+        If Not DecodeResult Is Nothing Then
 
-            TxtInput.Text = abc.text
+            TxtInput.Text = DecodeResult.text
 
         End If
     End Sub
