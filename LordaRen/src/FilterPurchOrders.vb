@@ -122,9 +122,9 @@ Public Class FilterPurchOrders
             CmbCategory.Enabled = False
         Else
             CmbCategory.Items.Clear()
-            Dim Cgx As Integer = TotCatgySub
+            Dim NbrCatgys As Integer = TotCatgySub
             CatgySub = 1
-            While CatgySub <= Cgx
+            While CatgySub <= NbrCatgys
                 If CatgySub = 1 And CategoryTracking = "NR" Then
                     ' The leading space keeps this ID-0 entry at the top of the sorted list.
                     CmbCategory.Items.Add(New CLstItem(" Category Not required", 0))
