@@ -328,10 +328,10 @@ ExitThisRoutine:
     Private Sub FilterSaleOrders_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         Dim KeyCode As Short = e.KeyCode
         ' 27 is Escape. KeyPreview lets the form see it before the focused control does.
-        If KeyCode = 27 Then
+        If KeyCode = System.Windows.Forms.Keys.Escape Then
             ExitOkay = False
             Me.Close()
         End If
-        If KeyCode = System.Windows.Forms.Keys.F1 Then HelpIDAllocate.AssignHelpID(HelpContextID) : HtmlHelp(0, HelpFileName, 15, HelpContextID)
+        If KeyCode = System.Windows.Forms.Keys.F1 Then HelpIDAllocate.AssignHelpID(HelpContextID) : HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
     End Sub
 End Class
