@@ -430,7 +430,7 @@ Friend Class FilterJBGT
 
         If e.KeyCode = Keys.F1 Then
             HelpIDAllocate.AssignHelpID(HelpContextID)
-            HtmlHelp(0, HelpFileName, 15, HelpContextID)
+            HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
         End If
     End Sub
 
