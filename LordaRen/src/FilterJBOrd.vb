@@ -46,7 +46,7 @@ Public Class FilterJBOrd
         End If
         If e.KeyCode = Keys.F1 Then
             HelpContextID = 1260
-            HtmlHelp(0, HelpFileName, 15, HelpContextID)
+            HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
         End If
     End Sub
 End Class
