@@ -336,7 +336,7 @@ Public Class FilterJBTRN
 		
 		If KeyCode = System.Windows.Forms.Keys.F1 Then 'Help
 			HelpIDAllocate.AssignHelpID(HelpContextID)
-			HtmlHelp(0, HelpFileName, 15, HelpContextID)
+			HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
 		End If
     End Sub
 End Class
