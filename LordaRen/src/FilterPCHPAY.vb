@@ -101,7 +101,7 @@ Public Class FilterPCHPAY
         If e.KeyCode = Keys.F1 Then
             ' Set the help ID before HtmlHelp reads HelpContextID.
             HelpIDAllocate.AssignHelpID(HelpContextID)
-            HtmlHelp(0, HelpFileName, 15, HelpContextID)
+            HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
         End If
     End Sub
 
