@@ -66,7 +66,7 @@ Partial Friend Class FilterPTS
         End If
         If e.KeyCode = System.Windows.Forms.Keys.F1 Then
             HelpIDAllocate.AssignHelpID(HelpContextID)
-            HtmlHelp(0, HelpFileName, 15, HelpContextID)
+            HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
         End If
 
     End Sub
