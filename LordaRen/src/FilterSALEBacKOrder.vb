@@ -64,7 +64,7 @@ Public Class FilterSALEBacKOrder
 
         If e.KeyCode = Keys.F1 Then
             My.Forms.HelpIDAllocate.AssignHelpID(HelpContextID)
-            HtmlHelp(0, HelpFileName, 15, HelpContextID)
+            HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
         End If
 
     End Sub
