@@ -173,7 +173,7 @@ Public Class FilterSALEDTL
         End If
         If e.KeyCode = Keys.F1 Then
             My.Forms.HelpIDAllocate.AssignHelpID(HelpContextID)
-            HtmlHelp(0, HelpFileName, 15, HelpContextID)
+            HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
         End If
     End Sub
 
