@@ -365,7 +365,7 @@ Public Class FilterSALEOITM
         End If
         If e.KeyCode = Keys.F1 Then
             HelpIDAllocate.AssignHelpID(HelpContextID)
-            HtmlHelp(0, HelpFileName, 15, HelpContextID)
+            HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
             Exit Sub
         End If
     End Sub
