@@ -141,7 +141,7 @@ Partial Public Class FilterSALSPL
 
         If eventArgs.KeyCode = System.Windows.Forms.Keys.F1 Then
             HelpIDAllocate.AssignHelpID(AllCommonStuff.HelpContextID)
-            AllCommonStuff.HtmlHelp(0, AllCommonStuff.HelpFileName, 15, AllCommonStuff.HelpContextID)
+            AllCommonStuff.HtmlHelp(0, AllCommonStuff.HelpFileName, AllCommonStuff.HH_HELP_CONTEXT, AllCommonStuff.HelpContextID)
         End If
 
     End Sub
