@@ -57,7 +57,7 @@ Public Class FilterSPRate
         End If
         If eventArgs.KeyCode = System.Windows.Forms.Keys.F1 Then
             HelpIDAllocate.AssignHelpID(HelpContextID)
-            HtmlHelp(0, HelpFileName, 15, HelpContextID)
+            HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
         End If
     End Sub
 End Class
