@@ -124,6 +124,6 @@ Friend Class FilterSTACS
 
 	Private Sub FilterSTACS_KeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
 		If e.KeyCode = Keys.Escape Then Close()
-		If e.KeyCode = Keys.F1 Then HelpIDAllocate.AssignHelpID(HelpContextID) : HtmlHelp(0, HelpFileName, 15, HelpContextID)
+		If e.KeyCode = Keys.F1 Then HelpIDAllocate.AssignHelpID(HelpContextID) : HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
 	End Sub
 End Class
