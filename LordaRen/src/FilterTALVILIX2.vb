@@ -84,6 +84,6 @@ Friend Class FilterTALVILIX2
     Private Sub FilterTALVILIX2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         ' KeyPreview is on, so Escape reaches this handler even when a child control has focus.
         If e.KeyCode = System.Windows.Forms.Keys.Escape Then ExitOkay = False : Me.Close()
-        If e.KeyCode = System.Windows.Forms.Keys.F1 Then HelpIDAllocate.AssignHelpID(HelpContextID) : HtmlHelp(0, HelpFileName, 15, HelpContextID)
+        If e.KeyCode = System.Windows.Forms.Keys.F1 Then HelpIDAllocate.AssignHelpID(HelpContextID) : HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
     End Sub
 End Class
