@@ -184,7 +184,7 @@ Public Class FilterTBACT
         If e.KeyCode = Keys.Escape Then Me.Close()
         If e.KeyCode = Keys.F1 Then
             Call HelpIDAllocate.AssignHelpID(HelpContextID)
-            Call HtmlHelp(0, HelpFileName, 15, HelpContextID)
+            Call HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
         End If
     End Sub
 End Class
