@@ -191,7 +191,7 @@ Friend Class FilterTBINV
         If e.KeyCode = Keys.Escape Then ExitOkay = False : Me.Close()
         If e.KeyCode = Keys.F1 Then
             HelpIDAllocate.AssignHelpID(HelpContextID)
-            HtmlHelp(0, HelpFileName, 15, HelpContextID)
+            HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
         End If
     End Sub
 End Class
