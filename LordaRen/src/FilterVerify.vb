@@ -137,7 +137,7 @@ Friend Class FilterVerify
 
 			HelpIDAllocate.AssignHelpID(HelpContextID)
 
-			HtmlHelp(0, HelpFileName, 15, HelpContextID)
+			HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
 
 		End If
 
