@@ -733,7 +733,7 @@ Friend Class LabelPrefs
     If e.KeyCode = System.Windows.Forms.Keys.Escape Then Me.Close()
     If e.KeyCode = System.Windows.Forms.Keys.F1 Then
       HelpIDAllocate.AssignHelpID(HelpContextID)
-      HtmlHelp(0, HelpFileName, 15, HelpContextID)
+      HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
     End If
   End Sub
 End Class
