@@ -230,7 +230,7 @@ Partial Module ReportSPSN
 
             For LineNbr = 0 To i1.Lines.Count - 1
                 Try
-                    XItemUID = CType(i1.Lines.ElementAtOrDefault(LineNbr), Sale.ItemInvoiceLine).Item.UID.ToString
+                    XItemUID = i1.Lines.ElementAtOrDefault(LineNbr).Item.UID.ToString
                 Catch XEx As Exception
                     ' A line whose item UID cannot be read is skipped and the scan moves on to
                     ' the next line of that invoice.
@@ -239,10 +239,10 @@ Partial Module ReportSPSN
 
                 ' Lines with a zero total are skipped and add nothing to commission or the rate
                 ' totals.
-                If CType(i1.Lines.ElementAtOrDefault(LineNbr), Sale.ItemInvoiceLine).Total <> 0 Then
+                If i1.Lines.ElementAtOrDefault(LineNbr).Total <> 0 Then
 
                     ' Line totals are converted with XExchRate before commission is worked out.
-                    ItemLineTot = CType(i1.Lines.ElementAtOrDefault(LineNbr), Sale.ItemInvoiceLine).Total * XExchRate
+                    ItemLineTot = i1.Lines.ElementAtOrDefault(LineNbr).Total * XExchRate
 
                     UpdateItemRates(XItemUID, ItemLineTot)
 
