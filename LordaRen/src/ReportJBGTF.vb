@@ -715,7 +715,7 @@ Partial Module ReportJBGTF
                 If sConsFlag = "S" Then Continue For
                 AllCommonStuff.sXJob = UCase(RptJobCode(AllCommonStuff.RptSub))
 
-                AllCommonStuff.JobSub = CShort(RptJobSub(AllCommonStuff.RptSub))
+                AllCommonStuff.JobSub = RptJobSub(AllCommonStuff.RptSub)
                 ' With job headers on, rows of header jobs and of jobs without a parent are
                 ' skipped, and child rows are folded into their parent's summary row instead.
                 If UseJobHeaders Then
@@ -734,7 +734,7 @@ Partial Module ReportJBGTF
                     End If
                 End If
 
-                OneLineSub = CShort(JobOneLineSub(AllCommonStuff.JobSub))
+                OneLineSub = JobOneLineSub(AllCommonStuff.JobSub)
                 If OneLineSub > 0 Then
                     AllCommonStuff.sCrtAcCode = RptAcCode(AllCommonStuff.RptSub)
                     AllCommonStuff.FindAccountSub_FromCodeLoop(AllCommonStuff.sCrtAcCode, AllCommonStuff.sCrtAcName)
@@ -915,7 +915,7 @@ EndOfAccount:
         Else
 
             For AllCommonStuff.RptSub = 1 To AllCommonStuff.TotRptSub
-                AllCommonStuff.JobSub = CShort(RptJobSub(AllCommonStuff.RptSub))
+                AllCommonStuff.JobSub = RptJobSub(AllCommonStuff.RptSub)
 
                 If AryTBItemSelected(AllCommonStuff.JobSub) = 0 Then Continue For 'Only include selected jobs
 
@@ -925,7 +925,7 @@ EndOfAccount:
                 If RptJobCons(AllCommonStuff.RptSub) = "S" And Not OneLinePerJob Then AllCommonStuff.Okay = False
                 If Not AllCommonStuff.Okay Then Continue For
 
-                AllCommonStuff.AcSub = CShort(RptAcSub(AllCommonStuff.RptSub))
+                AllCommonStuff.AcSub = RptAcSub(AllCommonStuff.RptSub)
                 AllCommonStuff.sCrtAcType = AcType(AllCommonStuff.AcSub)
                 AllCommonStuff.sXJob = UCase(RptJobCode(AllCommonStuff.RptSub))
                 AllCommonStuff.sCrtAcCode = RptAcCode(AllCommonStuff.RptSub)
@@ -946,7 +946,7 @@ EndOfAccount:
             JobsFound = 0
             For AllCommonStuff.SortSub = 1 To TotSortRecs
                 AllCommonStuff.RptSub = CInt(Val(Right(AllCommonStuff.SortArray(AllCommonStuff.SortSub), 4)))
-                AllCommonStuff.JobSub = CShort(RptJobSub(AllCommonStuff.RptSub))
+                AllCommonStuff.JobSub = RptJobSub(AllCommonStuff.RptSub)
                 If AllCommonStuff.NeedHdg Or AllCommonStuff.NewPage Then DoNewPage()
                 If AllCommonStuff.PrtCancelled Then Continue For
 
