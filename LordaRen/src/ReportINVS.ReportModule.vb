@@ -239,7 +239,7 @@ Partial Module ReportINVS
             AllCommonStuff.ThisMM = Val(Mid(AllCommonStuff.sTodaysDate, 4, 2))
             AllCommonStuff.MM = Val(Mid(AllCommonStuff.sToDate, 4, 2))
             If AllCommonStuff.MM <= AllCommonStuff.ThisMM Then AllCommonStuff.MM = AllCommonStuff.MM + 12
-            AllCommonStuff.NbrMths = CShort(AllCommonStuff.MM - AllCommonStuff.ThisMM) + 1
+            AllCommonStuff.NbrMths = AllCommonStuff.MM - AllCommonStuff.ThisMM + 1
             ' Any count from 1 to 12 becomes 12, so NbrMths ends as 12 or 13. Today in month 3 and
             ' a to-date in month 5 gives 3, then 12. A to-date in month 2 gives 14 - 3 + 1 = 12. A
             ' to-date in the same month gives 13.
