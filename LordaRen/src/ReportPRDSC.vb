@@ -339,7 +339,7 @@ PRDSC_FormatOK:
 
         If TotInvceSub = 0 Then
             sTxt = "No Item sale records found "
-            iMsgR = MsgBox(sTxt, 0, "No data for report")
+            iMsgR = MsgBox(sTxt, MsgBoxStyle.OkOnly, "No data for report")
             MainWrapup()
             Exit Sub
         End If
@@ -476,7 +476,7 @@ PRDSC_DoTheZerosAgain:
         ' count.
         TotSortSub = SortSub - 1
         If TotSortSub = 0 Then
-            N = MsgBox("No entries found matching the selection details", 1, "No entries found")
+            N = MsgBox("No entries found matching the selection details", MsgBoxStyle.OkCancel, "No entries found")
             Exit Sub
         End If
 
@@ -747,7 +747,7 @@ PRDSC_L0:
                 INVSummary()
             Else
                 sTxt = "No output to print for Report "
-                iMsgR = MsgBox(sTxt, 0, "No data for report")
+                iMsgR = MsgBox(sTxt, MsgBoxStyle.OkOnly, "No data for report")
             End If
         End If
 
