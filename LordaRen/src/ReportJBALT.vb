@@ -1778,7 +1778,7 @@ NextSortLine:
                             sX = "Code = " & sXBudgetAc & vbNewLine
                             sX &= "Want to keep checking?"
                             N = MsgBox(sX, MsgBoxStyle.YesNo, "Debug")
-                            If N = 7 Then DebugMode = ""
+                            If N = MsgBoxResult.No Then DebugMode = ""
                         End If
 
                         If sXBudgetAc <> "" Then
