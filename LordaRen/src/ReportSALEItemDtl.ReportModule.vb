@@ -9,7 +9,7 @@ Partial Module ReportSALEItemDtl
   ''' changed.
   ''' </summary>
   Public Sub INDSReportModule(ByRef RptNo As String)
-    Dim Cmsg As Short
+    Dim IncludeClosed As Short
     Dim NameColWidth As Short
     ReDim SortArray(MaxInvceSub)
     Dim TranSub As Short
@@ -95,7 +95,7 @@ Partial Module ReportSALEItemDtl
       If Not ExitOkay Then Exit Sub
       sFilterInvType = sInvoiceType
       sInvoiceStatus = sInvoiceStatus
-      Cmsg = IncludeClosedInvoices
+      IncludeClosed = IncludeClosedInvoices
       WithTotals = True
       PrintCustomer = True
       ' When grouped by customer, the customer name is shown in the group heading, so the name
@@ -116,7 +116,7 @@ Partial Module ReportSALEItemDtl
       If Not ExitOkay Then Exit Sub
       sFilterInvType = sInvoiceType
       sInvoiceStatus = sInvoiceStatus
-      Cmsg = IncludeClosedInvoices
+      IncludeClosed = IncludeClosedInvoices
       ShowMemo = ShowMemo
       ShowStatus = ShowStatus
       WithTotals = True
@@ -532,9 +532,9 @@ XSkipXItem:
         If Len(sCrtList2Text) < 30 Then sCrtList2Text = sCrtList2Text & Space(30 - Len(sCrtList2Text))
       End If
 
-      ' With IncludeClosedInvoices off (Cmsg 0), zero-balance lines are dropped here and tested
+      ' With IncludeClosedInvoices off (IncludeClosed 0), zero-balance lines are dropped here and tested
       ' again before printing.
-      If InvceBalance(CrtSub) = 0 And Cmsg = 0 Then Continue For
+      If InvceBalance(CrtSub) = 0 And IncludeClosed = 0 Then Continue For
       If SortbyName Then
         CustSub = InvceCustSub(CrtSub)
         ' Lines with no customer (CustSub 0) are never filtered out by the customer ticks.
@@ -903,7 +903,7 @@ XSkipXItem:
       CrtSub = Val(Right(SortArray(SortSub), 5))
 
       ' Don't include if balance is zero
-      If InvceBalance(CrtSub) = 0 And Cmsg = 0 Then GoTo xNext
+      If InvceBalance(CrtSub) = 0 And IncludeClosed = 0 Then GoTo xNext
       ' For this serial number, quantity layouts never start new pages or headings here.
       If CompanySerialNumber = "649366505900" And QtyFormat > 0 Then GoTo XSkipHdr
 
