@@ -20,14 +20,14 @@ Partial Module ReportSPSN
     ''' </summary>
     Private Sub GetSaleInvoice(ByRef XSaleID As Integer, ByRef XSaleUID As String, ByRef sCrtPmtDate As String, ByRef XApplied As Decimal)
         Dim InvDataResponse As Contracts.Version2.PagedCollection(Of Contracts.Version2.Sale.Invoice)
-        Dim BookingData As New Services.Sale.InvoiceService(APIConfig, Nothing, APITokens)
+        Dim APIInvSvc As New Services.Sale.InvoiceService(APIConfig, Nothing, APITokens)
 
         Dim myCollection As New Collection
 
         Dim Inv As New Contracts.Version2.Sale.Invoice
         Try
             sX = "?$filter=UID eq guid'" & XSaleUID & "'"
-            InvDataResponse = BookingData.GetRange(APIDataFile, sX, APICredentials)
+            InvDataResponse = APIInvSvc.GetRange(APIDataFile, sX, APICredentials)
         Catch ex As Exception
             sX = "No Invoice found"
             iMsgR = MsgBox(sX, vbOKOnly)
@@ -277,14 +277,14 @@ Partial Module ReportSPSN
     Private Sub GetInvoiceCredited(ByRef sCrtPmtDate As String, ByRef XCreditNoteID As Integer, ByRef XApplied As Decimal)
 
         Dim InvDataResponse As Contracts.Version2.PagedCollection(Of Contracts.Version2.Sale.Invoice)
-        Dim BookingData As New Services.Sale.InvoiceService(APIConfig, Nothing, APITokens)
+        Dim APIInvSvc As New Services.Sale.InvoiceService(APIConfig, Nothing, APITokens)
 
         Dim myCollection As New Collection
 
         Dim Inv As New Contracts.Version2.Sale.Invoice
         Try
             sX = "?$filter=UID eq guid'" & XSaleUID & "'"
-            InvDataResponse = BookingData.GetRange(APIDataFile, sX, APICredentials)
+            InvDataResponse = APIInvSvc.GetRange(APIDataFile, sX, APICredentials)
         Catch ex As Exception
             sX = "No General Journals found"
             iMsgR = MsgBox(sX, vbOKOnly)
