@@ -203,7 +203,7 @@ Public Class FilterEmail
                 sX = "As no Customer List setting has been selected, ALL Customer Groups will be included." & vbCrLf
                 sX = sX & "     Do you wish to continue?"
                 N = MsgBox(sX, MsgBoxStyle.YesNo, "Custom List required")
-                ' 7 is the No answer of a Yes/No message box. On No the dialog stays open.
+                ' On No the dialog stays open.
                 If N = vbNo Then
                     Exit Sub
                 End If

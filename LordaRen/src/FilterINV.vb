@@ -208,7 +208,7 @@ Partial Friend Class FilterINV
             sTxt = "You have not selected a Custom List" + Chr(13) + Chr(10)
             sTxt = sTxt + "   Do you want to continue with no List selected"
             N = MsgBox(sTxt, MsgBoxStyle.YesNo, "Custom List selection")
-            ' A result of 7 is No. The shared settings above are already written, but the form
+            ' On No, the shared settings above are already written, but the form
             ' stays open and nothing is printed.
             If N = vbNo Then Exit Sub
         End If

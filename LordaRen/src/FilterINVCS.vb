@@ -172,7 +172,7 @@ Friend Class FilterINVCS
 			sX = "As no Custom List setting has been selected, ALL Items will be included." & vbCrLf
 			sX = sX & "     Do you wish to continue?"
 			N = MsgBox(sX, vbYesNo, "Custom List required")
-			' 7 is vbNo: the user declined, so the dialog stays open.
+			' On No the dialog stays open.
 			If N = vbNo Then Exit Sub
 		End If
         ' ExitOkay is read after the print options close. When it is False, this dialog stays open

@@ -171,13 +171,12 @@ Friend Class FilterITST
 			End If
 		End If
 
-		' No specific list entry (ID 0) means the report covers all items. 7 is the No result of a
-		' Yes/No box.
+		' No specific list entry (ID 0) means the report covers all items.
 		If SelectedListID = 0 And SortByGroup = False And WarnNoListSelected Then
 			sX = "As no Custom List setting has been selected, ALL Items will be included." & vbNewLine
 			sX = sX & "     Do you wish to continue?"
 			N = MsgBox(sX, MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton1 + MsgBoxStyle.ApplicationModal, "Custom List required")
-			If N = 7 Then Exit Sub
+			If N = MsgBoxResult.No Then Exit Sub
 		End If
 
 		PrintOptions.ShowDialog()

@@ -102,7 +102,7 @@ Public Class FilterJBPROF
 		End If
 		If eventArgs.KeyCode = System.Windows.Forms.Keys.F1 Then
 			HelpIDAllocate.AssignHelpID(AllCommonStuff.HelpContextID)
-			AllCommonStuff.HtmlHelp(0, AllCommonStuff.HelpFileName, &HF, AllCommonStuff.HelpContextID)
+			AllCommonStuff.HtmlHelp(0, AllCommonStuff.HelpFileName, AllCommonStuff.HH_HELP_CONTEXT, AllCommonStuff.HelpContextID)
 		End If
 	End Sub
 End Class

@@ -112,7 +112,7 @@ Friend Class FilterTALVILIXList
         If e.KeyCode = Keys.Escape Then ExitOkay = False : Me.Close()
         If e.KeyCode = Keys.F1 Then
             HelpIDAllocate.AssignHelpID(HelpContextID)
-            HtmlHelp(0, HelpFileName, &HF, HelpContextID)
+            HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
         End If
     End Sub
 End Class

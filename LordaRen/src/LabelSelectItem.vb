@@ -197,7 +197,7 @@ Public Class LabelSelectItem
                 sX = "Normally the Barcode should have Height and Width (unless the label doesbn't have a Barcode)" & vbCrLf
                 sTxt = sX & vbCrLf & "    Do you want to continue?"
                 N = MsgBox(sTxt, MsgBoxStyle.YesNo, "")
-                ' 7 is the No answer of a Yes/No MsgBox; Yes falls through to the failure check
+                ' Yes falls through to the failure check
                 ' below.
                 If N = MsgBoxResult.No Then
                     ExitOkay = False

@@ -266,7 +266,7 @@ Partial Public Class Main_Form
             Case Keys.F1
                 ' HelpContextId is set to 1100 before the call, so F1 opens that help context.
                 HelpContextId = 1100
-                HtmlHelp(0, HelpFileName, 15, HelpContextId)
+                HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextId)
 
         End Select
     End Sub
@@ -331,7 +331,7 @@ Partial Public Class Main_Form
     End Sub
 
     Private Sub MnuHelp_Click(sender As Object, e As EventArgs) Handles MnuHelp.Click
-        HtmlHelp(0, HelpFileName, 15, 1100)
+        HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, 1100)
     End Sub
 
     Private Sub MnuDiag_Click(sender As Object, e As EventArgs) Handles MnuDiag.Click

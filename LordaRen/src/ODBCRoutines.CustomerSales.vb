@@ -61,7 +61,7 @@ Getmore2:
             sX = "Error while reading Invoices: " & vbNewLine
             sX = sX & InterpretMYOBException(ex)
             If TimeOutError Then
-                ' A reply of 7 is No, which ends the read.
+                ' No ends the read.
                 sX = sX & "  Do you wish to continue? " : iMsgR = MsgBox(sX, vbYesNo, "An Error has occured")
                 If iMsgR = vbNo Then EscapeKeyPressed = True
             Else

@@ -54,7 +54,7 @@ Partial Module ODBCRoutines
                 If TimeOutError <> 0 Then
                     sX += "  Do you wish to continue? "
                     iMsgR = MsgBox(sX, MsgBoxStyle.YesNo, "An Error has occured")
-                    ' An answer of 7 is No, which stops the read.
+                    ' No stops the read.
                     If iMsgR = vbNo Then EscapeKeyPressed = True
                 Else
                     MessageBox.Show(sX, "An Error has occured ")

@@ -210,7 +210,7 @@ Partial Module ODBCRoutines
             Catch exc As Exception
                 sX = "Error when reading Jobs - " & vbNewLine
                 sX = sX & InterpretMYOBException(exc)
-                ' A timeout asks whether to continue. 7 is the No result and aborts. Any other
+                ' A timeout asks whether to continue. No aborts. Any other
                 ' error always aborts.
                 If TimeOutError <> 0 Then
                     sX = sX & "  Do you wish to continue? "

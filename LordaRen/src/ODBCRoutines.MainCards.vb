@@ -104,7 +104,7 @@ Partial Module ODBCRoutines
                 If AllCommonStuff.TimeOutError <> 0 Then
                     AllCommonStuff.sX = AllCommonStuff.sX & "  Do you wish to continue? "
                     AllCommonStuff.iMsgR = MsgBox(AllCommonStuff.sX, MsgBoxStyle.YesNo, "An Error has occured")
-                    ' 7 is the No answer, which stops the read. Yes retries.
+                    ' No stops the read. Yes retries.
                     If AllCommonStuff.iMsgR = vbNo Then
                         AllCommonStuff.EscapeKeyPressed = True
                     End If

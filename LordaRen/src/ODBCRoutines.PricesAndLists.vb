@@ -255,7 +255,7 @@ Partial Module ODBCRoutines
                 If TimeOutError Then
                     sX = sX & "  Do you wish to continue? "
                     iMsgR = MsgBox(sX, MsgBoxStyle.YesNo, "An Error has occured")
-                    ' 7 is the No button of the Yes/No box.
+                    ' No stops the read.
                     If iMsgR = vbNo Then EscapeKeyPressed = True
                 Else
                     MessageBox.Show(sX, "An Error has occured ")

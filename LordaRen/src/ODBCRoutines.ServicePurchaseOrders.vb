@@ -51,7 +51,7 @@ Partial Module ODBCRoutines
                 If TimeOutError <> 0 Then
                     sX += "  Do you wish to continue? "
                     iMsgR = MsgBox(sX, vbYesNo, "An Error has occured")
-                    ' 7 is the No answer, which cancels the whole read.
+                    ' No cancels the whole read.
                     If iMsgR = vbNo Then EscapeKeyPressed = True
                 Else
                     MessageBox.Show(sX, "An Error has occured ")

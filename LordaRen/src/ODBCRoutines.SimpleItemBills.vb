@@ -47,7 +47,7 @@ Partial Module ODBCRoutines
                 If TimeOutError Then
                     sX = sX & "  Do you wish to continue? "
                     iMsgR = MsgBox(sX, vbYesNo, "An Error has occured")
-                    ' A reply of 7 is No, which stops the read.
+                    ' No stops the read.
                     If iMsgR = vbNo Then EscapeKeyPressed = True
                 Else
                     MessageBox.Show(sX, "An Error has occured ")

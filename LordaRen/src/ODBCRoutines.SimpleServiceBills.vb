@@ -50,7 +50,7 @@ READAGAIN:
             If TimeOutError <> 0 Then
                 sX += "  Do you wish to continue? "
                 iMsgR = MsgBox(sX, MsgBoxStyle.YesNo, "An Error has occured")
-                ' A result of 7 is No, which stops the read.
+                ' No stops the read.
                 If iMsgR = vbNo Then
                     EscapeKeyPressed = True
                 End If

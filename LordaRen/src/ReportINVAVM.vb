@@ -691,7 +691,7 @@ NextSortSub:
                 If TimeOutError <> 0 Then
                     sX &= "  Do you wish to continue? "
                     iMsgR = MsgBox(sX, vbYesNo, "An Error has occured")
-                    ' A reply of 7 is No, which stops the read.
+                    ' No stops the read.
                     If iMsgR = vbNo Then EscapeKeyPressed = True
                 Else
                     MessageBox.Show(sX, "An Error has occured ")
@@ -839,7 +839,7 @@ GetNext:
                 If TimeOutError <> 0 Then
                     sX &= "  Do you wish to continue? "
                     iMsgR = MsgBox(sX, vbYesNo, "An Error has occured")
-                    ' A reply of 7 is No, which stops the read.
+                    ' No stops the read.
                     If iMsgR = vbNo Then EscapeKeyPressed = True
                 Else
                     MessageBox.Show(sX, "An Error has occured ")

@@ -381,8 +381,8 @@ RestartItems2:
             sTxt = sTxt & "        " & sCrtName & vbCrLf
             sTxt = sTxt & "Do you want to proceed with the report?"
             N = MsgBox(sTxt, MsgBoxStyle.YesNo, "Sales Total")
-            ' 7 is the No answer from MsgBox, and choosing it cancels the report.
-            If N = 7 Then Exit Sub
+            ' Choosing No cancels the report.
+            If N = MsgBoxResult.No Then Exit Sub
         End If
         If IncludeItemOnly = False Then
             TargetTable = "INV"
@@ -430,7 +430,7 @@ RestartItems2:
             sTxt = sTxt & "        " & sCrtName & vbCrLf
             sTxt = sTxt & "Do you want to proceed with the report?"
             N = MsgBox(sTxt, MsgBoxStyle.YesNo, "Sales Total")
-            If N = 7 Then Exit Sub
+            If N = MsgBoxResult.No Then Exit Sub
         End If
         ' Nothing was read in the date range, so the report ends.
         If TotInvceSub = 0 Then
