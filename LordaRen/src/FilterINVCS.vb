@@ -469,7 +469,7 @@ Friend Class FilterINVCS
 
 
     Private Sub FilterINVCS_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
-        ' 27 is the Escape key. KeyPreview lets the form see it before any control does.
+        ' KeyPreview lets the form see it before any control does.
         If e.KeyCode = System.Windows.Forms.Keys.Escape Then
             ExitOkay = False
             Me.Close()

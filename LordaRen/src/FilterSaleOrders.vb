@@ -327,7 +327,7 @@ ExitThisRoutine:
 
     Private Sub FilterSaleOrders_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         Dim KeyCode As Short = e.KeyCode
-        ' 27 is Escape. KeyPreview lets the form see it before the focused control does.
+        ' KeyPreview lets the form see it before the focused control does.
         If KeyCode = System.Windows.Forms.Keys.Escape Then
             ExitOkay = False
             Me.Close()

@@ -539,7 +539,7 @@ Partial Friend Class Reports
                    vbInformation, Me.Text)
         Else
             On Error Resume Next
-            ' Command 15 is HH_HELP_CONTEXT, so the last argument is a help context ID.
+            ' With HH_HELP_CONTEXT the last argument is a help context ID.
             HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, 4100)
             ' On Error Resume Next lets a failure in the HtmlHelp call, such as hhctrl.ocx not
             ' loading, be reported through Err instead of being thrown.

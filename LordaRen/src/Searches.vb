@@ -120,7 +120,7 @@ Friend Class Searches
             iMsgR = MsgBox("Help is not available for this report")
         Else
             RptFileName = FixPath(My.Application.Info.DirectoryPath) & "SK2Help.CHM"
-            ' &HF is HH_HELP_CONTEXT, which opens the topic whose context ID is passed in dwData.
+            ' HH_HELP_CONTEXT opens the topic whose context ID is passed in dwData.
             HtmlHelp(0, RptFileName, HH_HELP_CONTEXT, HelpContextID)
         End If
     End Sub
