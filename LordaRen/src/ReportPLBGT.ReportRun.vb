@@ -1002,7 +1002,7 @@ Partial Module ReportPLBGT
                 PrintAccount = 0
                 ' The last five characters of the key are the report subscript written at position
                 ' 8 when the key was built.
-                NextAc = Val(Right$(SortArray(SortSub), 5))     'Fixed Bug # 129
+                NextAc = Val(Right$(SortArray(SortSub), 5))
                 'now transfer the array values back into the original account array
                 AcSub = RptAcSub(NextAc)
                 sCrtAcNbr = AcCode(AcSub)
