@@ -77,7 +77,7 @@ Friend Class DateRange
             ' April to 1 April a year later is 13 and is rejected.
             N = DateDiff(DateInterval.Month, CDate(sFromDate), CDate(sToDate)) + 1
             If N > 12 Then
-                iMsgR = MsgBox("You have more than 12 months in the date range", 16, "Error in dates")
+                iMsgR = MsgBox("You have more than 12 months in the date range", vbCritical, "Error in dates")
                 ExitOkay = False
             End If
         End If
@@ -321,7 +321,7 @@ Friend Class DateRange
         End If
         If e.KeyCode = System.Windows.Forms.Keys.F1 Then
 			HelpIDAllocate.AssignHelpID(HelpContextID)
-			HtmlHelp(0, HelpFileName, 15, HelpContextID)
+			HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
         End If
     End Sub
 

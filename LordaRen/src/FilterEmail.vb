@@ -203,8 +203,8 @@ Public Class FilterEmail
                 sX = "As no Customer List setting has been selected, ALL Customer Groups will be included." & vbCrLf
                 sX = sX & "     Do you wish to continue?"
                 N = MsgBox(sX, MsgBoxStyle.YesNo, "Custom List required")
-                ' 7 is the No answer of a Yes/No message box. On No the dialog stays open.
-                If N = 7 Then
+                ' On No the dialog stays open.
+                If N = vbNo Then
                     Exit Sub
                 End If
             End If
@@ -356,7 +356,7 @@ Public Class FilterEmail
 
         ElseIf e.KeyCode = Keys.F1 Then
             HelpIDAllocate.AssignHelpID(HelpContextID)
-            HtmlHelp(0, HelpFileName, 15, HelpContextID)
+            HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
         End If
 
     End Sub

@@ -208,9 +208,9 @@ Partial Friend Class FilterINV
             sTxt = "You have not selected a Custom List" + Chr(13) + Chr(10)
             sTxt = sTxt + "   Do you want to continue with no List selected"
             N = MsgBox(sTxt, MsgBoxStyle.YesNo, "Custom List selection")
-            ' A result of 7 is No. The shared settings above are already written, but the form
+            ' On No, the shared settings above are already written, but the form
             ' stays open and nothing is printed.
-            If N = 7 Then Exit Sub
+            If N = vbNo Then Exit Sub
         End If
         ' The form closes only if ExitOkay is True once the print dialog returns. Otherwise the
         ' user can change options and press OK again.
@@ -561,7 +561,7 @@ Partial Friend Class FilterINV
         End If
         If e.KeyCode = Keys.F1 Then
             HelpIDAllocate.AssignHelpID(HelpContextID)
-            Call HtmlHelp(0, HelpFileName, 15, HelpContextID)
+            Call HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
         End If
     End Sub
 End Class

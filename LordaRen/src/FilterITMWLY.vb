@@ -146,7 +146,7 @@ Friend Class FilterITMWLY
         End If
         ' ID 0 covers both no list and the " All entries" choice. Answering No leaves this dialog
         ' open.
-        If CBool(SelectedListID = 0 And SortByGroup = False) And WarnNoListSelected Then
+        If (SelectedListID = 0 And SortByGroup = False) And WarnNoListSelected Then
 
             sX = "As no Custom List setting has been selected, ALL Items will be included." & Chr(13) & "" & Chr(10)
             sX = sX & "     Do you wish to continue?"
@@ -440,7 +440,7 @@ Friend Class FilterITMWLY
 
         If e.KeyCode = System.Windows.Forms.Keys.F1 Then
             Call HelpIDAllocate.AssignHelpID(HelpContextID)
-            HtmlHelp(0, HelpFileName, 15, HelpContextID)
+            HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
         End If
 
     End Sub

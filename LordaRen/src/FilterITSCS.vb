@@ -4,11 +4,11 @@ Friend Class FilterITSCS
   Private Sub ChkSalesOnly_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ChkSalesOnly.CheckStateChanged
     ' A CheckState of 1 means Checked. The percent column is only offered with sales-and-GST only,
     ' and unchecking that option also clears the percent column.
-    If ChkSalesOnly.CheckState = 1 Then
+    If ChkSalesOnly.CheckState = System.Windows.Forms.CheckState.Checked Then
       ChkPCent.Enabled = True
     Else
       ChkPCent.Enabled = False
-      ChkPCent.CheckState = 0
+      ChkPCent.CheckState = System.Windows.Forms.CheckState.Unchecked
     End If
   End Sub
 
@@ -117,7 +117,7 @@ Friend Class FilterITSCS
         N = MsgBox("Please select a Group", MsgBoxStyle.Critical, "")
         Exit Sub
       Else
-        If ChkNewPage.CheckState = 1 Then
+        If ChkNewPage.CheckState = System.Windows.Forms.CheckState.Checked Then
           NewPageFlag = -1
         Else
           NewPageFlag = 0
@@ -263,9 +263,9 @@ Friend Class FilterITSCS
       ChkRetain.Checked = False
     End If
     If NewPageFlag = 0 Then
-      ChkNewPage.CheckState = 0
+      ChkNewPage.CheckState = System.Windows.Forms.CheckState.Unchecked
     Else
-      ChkNewPage.CheckState = 1
+      ChkNewPage.CheckState = System.Windows.Forms.CheckState.Checked
     End If
     ExitOkay = 0
     HelpIDAllocate.AssignHelpID(1700)
@@ -345,7 +345,7 @@ Friend Class FilterITSCS
     Dim List2SRC As Short
     Dim List3SRC As Short
     Dim listwork As String = ""
-    Dim scratch2 As String = ""
+    Dim list2work As String = ""
     Dim list3work As String = ""
     List1SRC = 0
     List2SRC = 0
@@ -366,7 +366,7 @@ Friend Class FilterITSCS
         List1SRC = List1SRC + 1
       ElseIf CustomListNbr(I) = 2 And (CustomListType(I) = "C") Then
         If List2SRC = 0 Then
-          scratch2 = CustomListName(I)
+          list2work = CustomListName(I)
           CmbList2.Items.Add(New CLstItem(" All entries", 0))
         End If
         CmbList2.Items.Add(New CLstItem(CustomListText(I), CustomListID(I)))
@@ -390,10 +390,10 @@ Friend Class FilterITSCS
     End Try
 
     If listwork = "" Then listwork = "Custom List 1"
-    If scratch2 = "" Then scratch2 = "Custom List 2"
+    If list2work = "" Then list2work = "Custom List 2"
     If list3work = "" Then list3work = "Custom List 3"
     LblList1.Text = listwork
-    LblList2.Text = scratch2
+    LblList2.Text = list2work
     LblList3.Text = list3work
     ' A list with no entries has its option disabled, so it cannot be chosen as the group.
     If List1SRC = 0 Then
@@ -417,7 +417,7 @@ Friend Class FilterITSCS
     If e.KeyCode = Keys.Escape Then Me.Close()
     If e.KeyCode = Keys.F1 Then
       HelpIDAllocate.AssignHelpID(HelpContextID)
-      HtmlHelp(0, HelpFileName, 15, HelpContextID)
+      HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
     End If
   End Sub
 End Class

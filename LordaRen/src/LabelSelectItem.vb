@@ -93,7 +93,7 @@ Public Class LabelSelectItem
         If LabelPrinterType = "S" Then
 
             If LabelsToSkip < 0 Or LabelsToSkip > 20 Then
-                iMsgR = MsgBox("The number of Labels to skip is not valid", 64)
+                iMsgR = MsgBox("The number of Labels to skip is not valid", MsgBoxStyle.Information)
                 Exit Sub
             End If
         End If
@@ -101,7 +101,7 @@ Public Class LabelSelectItem
         LabelsPerItem = Val(TxtPerItem.Text)
 
         If LabelsPerItem < 1 Or LabelsPerItem > 20 Then
-            iMsgR = MsgBox("The number of Labels per Item should be lass than 21", 64)
+            iMsgR = MsgBox("The number of Labels per Item should be lass than 21", MsgBoxStyle.Information)
             Exit Sub
         End If
 
@@ -197,9 +197,9 @@ Public Class LabelSelectItem
                 sX = "Normally the Barcode should have Height and Width (unless the label doesbn't have a Barcode)" & vbCrLf
                 sTxt = sX & vbCrLf & "    Do you want to continue?"
                 N = MsgBox(sTxt, MsgBoxStyle.YesNo, "")
-                ' 7 is the No answer of a Yes/No MsgBox; Yes falls through to the failure check
+                ' Yes falls through to the failure check
                 ' below.
-                If N = 7 Then
+                If N = MsgBoxResult.No Then
                     ExitOkay = False
                     Exit Sub
                 End If
@@ -210,7 +210,7 @@ Public Class LabelSelectItem
             sTxt = "Further setup required." & vbCrLf
             sTxt = sTxt & sX & vbCrLf & vbCrLf
             sTxt &= vbCrLf & "  Please adjust your settings."
-            N = MsgBox(sTxt, 0, "Settings not complete")
+            N = MsgBox(sTxt, MsgBoxStyle.OkOnly, "Settings not complete")
             ExitOkay = False
             Return
         End If
@@ -239,7 +239,7 @@ Public Class LabelSelectItem
 
         If e.KeyCode = Keys.F1 Then
             HelpIDAllocate.AssignHelpID(HelpContextID)
-            HtmlHelp(0, HelpFileName, 15, HelpContextID)
+            HtmlHelp(0, HelpFileName, HH_HELP_CONTEXT, HelpContextID)
         End If
 
     End Sub
