@@ -1375,7 +1375,7 @@ Module DataTransfer
     ''' Stores the display name for one price level. PriceLevelName is never resized here, so it
     ''' must already have an upper bound of at least 10.
     ''' </summary>
-    Public Sub Dt_UpdatePriceLevels(ByRef sPriceLevelID As Integer, ByRef sLevelName As String)
+    Public Sub Dt_UpdatePriceLevels(ByRef sPriceLevelID As String, ByRef sLevelName As String)
 
         ' Levels A to F map to slots 1 to 6, and the four measures below map to slots 7 to 10.
         ' PriceLevel is module-level and is not cleared on entry, so an unknown code reuses the
