@@ -212,8 +212,8 @@ Partial Module ODBCRoutines
     End Sub
 
     ''' <summary>
-    ''' Every contact is fetched (the query is empty) and paged through to the end. Only notes that
-    ''' GetShare accepts add an entry.
+    ''' Every employee card is fetched (the query is empty) and paged through to the end. Only notes
+    ''' that GetShare accepts add an entry.
     ''' </summary>
     Public Sub ReadContactLogs(ByRef CLCardUID() As String, ByRef CLJobCode() As String, ByRef CLShare() As Object, ByRef TotCLSub As Integer, ByRef MaxCLSub As Integer)
 
@@ -234,9 +234,9 @@ Partial Module ODBCRoutines
         'MaxCLSub is not reset to 0 as it messes up with the Product Category lists
 
         Dim IsVLShare As Boolean
-        Dim ConTRange As PagedCollection(Of Contracts.Version2.Contact.Contact)
-        Dim ConTService As ContactService
-        ConTService = New ContactService(AllCommonStuff.APIConfig, Nothing, AllCommonStuff.APITokens)
+        Dim ConTRange As PagedCollection(Of Contracts.Version2.Contact.Employee)
+        Dim ConTService As EmployeeService
+        ConTService = New EmployeeService(AllCommonStuff.APIConfig, Nothing, AllCommonStuff.APITokens)
         Dim ConTCollection As New VB.Collection
         Dim iConT As Contracts.Version2.Contact.Employee
         Try
