@@ -213,7 +213,7 @@ Partial Module ODBCRoutines
 
     ''' <summary>
     ''' Every employee card is fetched (the query is empty) and paged through to the end. Only notes
-    ''' that GetShare accepts add an entry.
+    ''' that GetShare accepts add an entry, with the job code GetShare found in them.
     ''' </summary>
     Public Sub ReadContactLogs(ByRef CLCardUID() As String, ByRef CLJobCode() As String, ByRef CLShare() As Object, ByRef TotCLSub As Integer, ByRef MaxCLSub As Integer)
 
@@ -267,6 +267,7 @@ Partial Module ODBCRoutines
             'Check if it is Notes for Jobs
 
             GetShare(sCLNotes, IsVLShare, VLShare, VLSubScPos, VLJobPos)
+            sJobCode = AllCommonStuff.sTxt
 
             If IsVLShare = True Then
                 TotCLSub = TotCLSub + 1
