@@ -103,7 +103,7 @@ Partial Module ODBCRoutines
     ''' TotPCSub restarts at 0 but MaxPCSub keeps its value, so arrays already grown are reused.
     ''' Slot 0 is never filled.
     ''' </summary>
-    Public Sub ReadPersonalCards(ByRef PCCardID() As Integer, ByRef PCCardUID() As Integer, ByRef PCName() As Object, ByRef TotPCSub As Short, ByRef MaxPCSub As Short)
+    Public Sub ReadPersonalCards(ByRef PCCardID() As Integer, ByRef PCCardUID() As String, ByRef PCName() As Object, ByRef TotPCSub As Short, ByRef MaxPCSub As Short)
 
         TotPCSub = 0
 
