@@ -154,7 +154,7 @@ Partial Module ODBCRoutines
                 BaseCurrency = ECurrency.NZD
                 sCrtBaseCode = "NZD"
             End If
-            If UserCountry = "AUS" Then
+            If UserCountry = "AU" Then
                 If sCrtForeignCode = "AUD" Then
                     CurrencyIsLocal = True
                     XExchRate = 1
@@ -202,7 +202,7 @@ Partial Module ODBCRoutines
                 End If
                 RequestedCurrency = ECurrency.NZD
             End If
-            If UserCountry = "AUS" Then
+            If UserCountry = "AU" Then
                 If sCrtForeignCode = "AUD" Then
                     CurrencyIsLocal = True
                     XExchRate = 1

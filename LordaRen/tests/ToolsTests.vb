@@ -344,6 +344,35 @@ Public Class ToolsTests
     End Sub
 
     <Fact>
+    Public Sub ConvertForeignValuesUsesTodaysRateInAnAustralianFile()
+        ' The sample file with an Australian serial number (61...): its home currency is AUD.
+        Dim shown As New List(Of Decimal) ' each converted 100 and its rate
+        OnACopy(Sub()
+                    Harness.RunDialogJob(Sub() Harness.Forms.ToolCurrencyRate.ShowDialog(),
+                                         New Dictionary(Of String, Action(Of Form)) From {
+                                             {"ToolCurrencyRate", Sub(f)
+                                                                      Dim t = CType(f, ToolCurrencyRate)
+                                                                      t.TxtAmount.Text = "100"
+                                                                      For Each c In {"USD", "AUD"}
+                                                                          t.CmbCodes.SelectedIndex = t.CmbCodes.Items.Cast(Of Object).ToList().FindIndex(Function(x) x.ToString().StartsWith(c))
+                                                                          For Each direction In {t.OptLocalToOther, t.OptOtherToLocal}
+                                                                              direction.Checked = True
+                                                                              t.CmdConvert.PerformClick()
+                                                                              shown.AddRange({CDec(t.LblAmount.Text.Replace("$", "")), CDec(t.LblRate.Text)})
+                                                                          Next
+                                                                      Next
+                                                                      t.Exit_Renamed.PerformClick()
+                                                                  End Sub}})
+                End Sub, Sub(folder)
+                             Dim file = Path.Combine(folder, "Company.json")
+                             IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("""SerialNumber"":""64", """SerialNumber"":""61"))
+                         End Sub)
+        ' Today 1 AUD = 0.694 USD (to three places) and 1 USD = 1.44 AUD; the home currency
+        ' converts at 1.
+        Assert.Equal({69.4D, 0.694D, 144D, 1.44D, 100D, 1D, 100D, 1D}, shown)
+    End Sub
+
+    <Fact>
     Public Sub AccUploadFileListsTheTimeBillingLines()
         Harness.RunDialogJob(Sub()
                                  Refused("ACCUPL")
