@@ -16,6 +16,16 @@ Partial Module ReportJBGT
                 RowFields = RowFields + 1
             End If
 
+            If InStr(UCase(sX), "NUMBER") > 0 Then
+                BgtAcNbrFld = ColNbr
+                RowFields = RowFields + 1
+            End If
+
+            If InStr(UCase(sX), "NAME") > 0 Then
+                BgtAcNameFld = ColNbr
+                RowFields = RowFields + 1
+            End If
+
             ' Matching is by substring and every block is tested. A header naming two months, e.g.
             ' "JUN-JUL", is counted twice in RowFields and ends up marked JUL, the later block.
             If UCase(sX).Contains("APR") Or UCase(sX) = "APRIL" Then

@@ -86,6 +86,32 @@ Public Class BudgetLedgerGstTests
         AssertServices(Run(Menu.MnuRptBgtCompPT), 320D, 4520D, 3600D, 920D, 3600D)
     End Sub
 
+    ' A budget workbook with the headings its message asks for: Number, Name, Apr .. Mar; Sales -
+    ' Services 100 a month, its December cell as given.
+    Private Shared Function BudgetWorkbook(filter As String, december As String) As Tuple(Of String, Action(Of Form))
+        IO.File.WriteAllText(IO.Path.Combine(Harness.OutputFolder, "glbudget.xlsx"), String.Join(vbLf, "[Budget]", "Number,Name,Apr,May,Jun,Jul,Aug,Sep,Oct,Nov,Dec,Jan,Feb,Mar",
+                             "4-2000,Sales - Services,100,100,100,100,100,100,100,100," & december & ",100,100,100"))
+        Return Tuple.Create(Of String, Action(Of Form))(filter, Sub(f)
+                                                                    GLBGTPath = Harness.OutputFolder & "/" : GLBGTFile = "glbudget.xlsx"
+                                                                    CType(f.Controls.Find("OptAccrual", True)(0), RadioButton).Checked = True
+                                                                    CType(f.Controls.Find("OptBgtExcel", True)(0), RadioButton).Checked = True
+                                                                    Dim o = f.Controls.Find("OptBgt", True)
+                                                                    If o.Length > 0 Then CType(o(0), RadioButton).Checked = True
+                                                                    Harness.Click(f, "Exit_Renamed")
+                                                                End Sub)
+    End Function
+
+    ' The budget workbook's headings were never recognised ("Invalid format for Budget file").
+    <Fact>
+    Public Sub BudgetComparisonPortraitReadsTheBudgetWorkbook()
+        Try
+            AssertServices(Run(Menu.MnuRptBgtCompPT, BudgetWorkbook("FilterPLWLY", "100")), 320D, 4520D, 1200D, 3320D, 1200D)
+        Finally
+            ' The annual budget column the report chose would carry over to the Trading Accounts.
+            GLBudgetFileRqd = 0 : BudgetColDiff = 0
+        End Try
+    End Sub
+
     <Fact>
     Public Sub BudgetComparisonLandscapeShowsPeriodAndYearToDate()
         AssertServices(Run(Menu.MnuRptBudgetCompLScape), 320D, 300D, 20D, 4520D, 3600D, 920D)
