@@ -2365,14 +2365,14 @@ LoopEng:
                                                     ' error is caught and that month is skipped.
                                                     XAmount = CDec(ExcelField(ColNbr))
                                                     If XAmount <> 0 Then UpdateTRDAC_Budgets(XMth, XYear, XAmount, AryAcSub, RptBgt12Mths)
-                                                    ' After the December column the year rises by one,
-                                                    ' so a year starting in July puts January to June
-                                                    ' into the following year.
-                                                    If XMth = 12 Then XYear = XYear + 1
 
                                                 Catch ex As Exception
                                                     'target index error - no figures set
                                                 End Try
+                                                ' After the December column the year rises by one,
+                                                ' so a year starting in July puts January to June
+                                                ' into the following year.
+                                                If XMth = 12 Then XYear = XYear + 1
 
                                             Next
                                         End If

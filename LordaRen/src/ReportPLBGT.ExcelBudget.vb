@@ -144,13 +144,12 @@ Partial Module ReportPLBGT
 
                                                     If XAmt <> 0 Then Call UpdateGLBudget(sCrtAcUID, XYear, XMth, XAmt, RptAcSub, RptBgtPd, RptBgtYtd, RptBgtTot)
 
-                                                    If MM = 12 Then XYear = XYear + 1
-
                                                 Catch er As Exception
                                                     ' A failing cell skips only that month. The rest of
                                                     ' the row continues.
                                                     Exit Try
                                                 End Try
+                                                If MM = 12 Then XYear = XYear + 1
                                             Next iMth
                                         End If
                                         ' Set for any matching detail account, even one whose

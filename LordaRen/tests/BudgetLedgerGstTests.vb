@@ -112,6 +112,16 @@ Public Class BudgetLedgerGstTests
         End Try
     End Sub
 
+    ' The blank December cell skipped the step to the next year: January to March went to 2025.
+    <Fact>
+    Public Sub BudgetComparisonPortraitTakesJanuaryToMarchAfterABlankDecember()
+        Try
+            AssertServices(Run(Menu.MnuRptBgtCompPT, BudgetWorkbook("FilterPLWLY", "")), 320D, 4520D, 1100D, 3420D, 1100D)
+        Finally
+            GLBudgetFileRqd = 0 : BudgetColDiff = 0
+        End Try
+    End Sub
+
     <Fact>
     Public Sub BudgetComparisonLandscapeShowsPeriodAndYearToDate()
         AssertServices(Run(Menu.MnuRptBudgetCompLScape), 320D, 300D, 20D, 4520D, 3600D, 920D)
@@ -220,6 +230,17 @@ Public Class BudgetLedgerGstTests
         ' Printing stopped at the trial limit and the workbook was never saved (MainWrapup skipped).
         ' The Total column is a =SUM formula.
         AssertServices(Run(Menu.MnuRptBudgetForeCast), 450D, 2500D, 400D, 600D, 250D, 320D)
+    End Sub
+
+    ' Budgets only, from the budget workbook: the blank December cell skipped the step to the next
+    ' year, and January to March were lost.
+    <Fact>
+    Public Sub BudgetForecastProfitAndLossTakesJanuaryToMarchAfterABlankDecember()
+        Try
+            AssertServices(Run(Menu.MnuRptBudgetForeCast, BudgetWorkbook("FilterBGTFC", "")), 100D, 100D, 100D, 100D, 100D, 100D, 100D, 100D, 100D, 100D, 100D)
+        Finally
+            GLBudgetFileRqd = 0 : ColumnType = ""
+        End Try
     End Sub
 
     <Fact>
