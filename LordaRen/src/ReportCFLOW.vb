@@ -1459,9 +1459,9 @@ LoopEng:
                 ReDim Preserve AcLevel(MaxAcSub)
                 ReDim Preserve AcClassType(MaxAcSub)
                 ReDim Preserve AcParentCode(MaxAcSub)
+                ReDim Preserve AcSubClassification(MaxAcSub)
                 ' Unlike the arrays above, these are resized without Preserve and start empty. All
                 ' accounts must therefore be read before any figures are loaded.
-                ReDim AcSubClassification(MaxAcSub)
                 ReDim RptAcSub(MaxAcSub)
                 ReDim AryAcSrcID(MaxAcSub)
                 ReDim RptAct12Mths(12, MaxAcSub)
