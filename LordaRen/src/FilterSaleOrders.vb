@@ -226,14 +226,16 @@ Public Class FilterSaleOrders
             CatgySub = 0
             If (CategoryTracking <> "OFF") And (TotCatgySub > 0) Then
                 iListIndex = CmbCategory.SelectedIndex
-                If iListIndex < 1 Then
+                ' Index 0 is the "Category Not required" entry (ID 0) only with "NR"; with "RQ" it
+                ' is the first category.
+                If iListIndex < 0 Then
                     CatgySub = 0
                 Else
                     sItem = CmbCategory.Items(CmbCategory.SelectedIndex)
                     CatgySub = sItem.ItemID
                 End If
             End If
-            ' With "RQ", choosing the "not required" entry or nothing at all is rejected.
+            ' With "RQ", choosing no category at all is rejected.
             If (CategoryTracking = "RQ") And (CatgySub = 0) Then
                 sTxt = "Categories are Required" & vbCrLf
                 sTxt = sTxt & "  - Please select a Category"

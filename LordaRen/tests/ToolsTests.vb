@@ -543,6 +543,35 @@ Public Class ToolsTests
     End Sub
 
     <Fact>
+    Public Sub CreateSaleOrdersTakesTheFirstCategoryWhenCategoriesAreRequired()
+        ' With categories required the list has no "Category Not required" entry: the first
+        ' category shown, NTH North Region, is posted with the order.
+        Try
+            Harness.RunJob(Sub()
+                               Refused("SORDEXL")
+                               CategoryTracking = "RQ"
+                               CreateSaleOrders("SORDEXL")
+                           End Sub, New Dictionary(Of String, Action(Of Form)) From {
+                               {"FilterSaleOrders", Sub(f)
+                                                        Dim m = CType(f, FilterSaleOrders)
+                                                        If StepFlag = 1 Then
+                                                            CUSTORDERPath = DataFolder : CUSTORDERFile = "sale-order.csv"
+                                                        Else
+                                                            Pick(m.CmbCust, "Smith, Jane")
+                                                            m.TxtDate.Text = "30/06/2027" : m.TxtOrderNo.Text = "SO-TEST-2"
+                                                            m.OptUpdateReport.Checked = True
+                                                        End If
+                                                        m.Exit_Renamed.PerformClick()
+                                                        If m.Visible Then m.Close()
+                                                    End Sub}})
+        Finally
+            CategoryTracking = "NR" ' the sample file's setting
+        End Try
+        Dim so = New MYOB.AccountRight.SDK.Services.Sale.ItemOrderService(APIConfig, Nothing, APITokens).GetRange(APIDataFile, "?$filter=CustomerPurchaseOrderNumber eq 'SO-TEST-2'", APICredentials).Items.Single()
+        Assert.Equal("de47fa32-b7f2-548c-9701-024f08b15b38", so.Category.UID.ToString())
+    End Sub
+
+    <Fact>
     Public Sub CreateSaleInvoicesPostsTheInvoice()
         Dim wb = Harness.RunJob(Sub()
                                     Refused("SALETXT")
