@@ -172,6 +172,7 @@ TryAgain:
                 ExcelField(ColNbr) = XLWS.Cells(RowNbr, ColNbr).Value
                 ExcelField(ColNbr) = RTrim(ExcelField(ColNbr))
             Next ColNbr
+            If UCase(LTrim(ExcelField(1))) = "LAST ROW" Then Exit For
 
             If Not RowData = 0 Then
                 If ExcelField(1) = "" And ExcelField(2) = "" Then Continue For
@@ -208,8 +209,6 @@ TryAgain:
                     RowData = -1
                 End If
             End If
-
-            If UCase(LTrim(ExcelField(1))) = "LAST ROW" Then Exit For
 
         Next RowNbr
 

@@ -282,6 +282,19 @@ Public Class ToolsTests
         Assert.Equal({"Record 2", "", "Customer not in MYOB", "NOBODY", ""}, wb.RowOf("NOBODY"))
     End Sub
 
+    <Fact>
+    Public Sub EmailCustomersStopsAtTheLastRowMarker()
+        ' A list file whose addresses end at a "LAST ROW" row: the marker is no recipient.
+        Directory.CreateDirectory(Harness.OutputFolder)
+        File.WriteAllText(Path.Combine(Harness.OutputFolder, "emails3.csv"), "[Sheet1]" & vbLf & "Email Name,Email Address" & vbLf &
+                          "Harbour Cafe Ltd,accounts@harbourcafe.co.nz" & vbLf & "LAST ROW," & vbLf)
+        Dim mails = EmailCustomers("outbox-lastrow", Sub(m)
+                                                         m.OptExcel.Checked = True : m.OptCustNone.Checked = True
+                                                         EmailListPath = Harness.OutputFolder & "/" : EmailListFile = "emails3.csv"
+                                                     End Sub)
+        Assert.StartsWith("To: accounts@harbourcafe.co.nz", mails.Single())
+    End Sub
+
     Private Shared Function Verify(lines As String) As Dictionary(Of String, Action(Of Form))
         Directory.CreateDirectory(Harness.OutputFolder)
         File.WriteAllText(Path.Combine(Harness.OutputFolder, "import.txt"), "Last Name,Date,Account No." & vbCrLf & lines)
