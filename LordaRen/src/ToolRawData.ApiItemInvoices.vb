@@ -22,8 +22,8 @@ Partial Module ToolRawData
                 sCrtDescr = x.Lines(LineNbr).Description
                 TotV = x.Lines(LineNbr).Total
                 Try
-                    ' Any exception from here on goes to the catch, which empties the tax code and
-                    ' sets the rate to zero.
+                    ' Any exception from here on goes to the catch, which empties the tax code, sets
+                    ' the rate to zero and takes the line total as both amounts.
                     sCrtTaxCode = x.Lines(LineNbr).TaxCode.Code
                     TrnTotal = x.Lines(LineNbr).Total
                     GetTaxRate(sCrtTaxCode, XTaxRate, TrnTaxCode)
@@ -43,6 +43,8 @@ Partial Module ToolRawData
                 Catch ex As Exception
                     sCrtTaxCode = ""
                     XTaxRate = 0
+                    TrnInclAmt = TotV
+                    TrnExclAmt = TotV
                 End Try
                 Roundup(TrnInclAmt, 2)
                 Roundup(TrnExclAmt, 2)
