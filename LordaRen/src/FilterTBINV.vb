@@ -141,8 +141,8 @@ Friend Class FilterTBINV
             SSDate.Enabled = False
         Else
             SrtDate.Enabled = True
-            ' Switching to detail format preselects Date as the secondary sort.
-            SSDate.Checked = True
+            ' No sort code takes Date as the secondary, so the secondary sort is left as it was.
+            SSDate.Checked = False
             SSDate.Enabled = True
         End If
     End Sub

@@ -376,6 +376,15 @@ Public Class CustomerPurchaseJobTests
         Assert.Equal({8D, 720D}, Figures(wb, "Grand totals"))
     End Sub
 
+    ' Switched from summary to detail format, then Job picked as the primary sort: the secondary
+    ' (Customer) is kept, and the report is sorted by Job / Customer.
+    <Fact>
+    Public Sub TimeBillingInvoiceDetailSwitchedFromSummaryKeepsTheChosenSort()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptOtherTBInvSum, "FilterTBINV", Sub(f) Tick(f, "OptSummary", "SrtAct", "SSCust", "OptDetail", "SrtJob"))
+        Assert.Equal("JC", SortTBOption)
+        Assert.Contains("Sorted by Job / Customer", wb.Text)
+    End Sub
+
     <Fact>
     Public Sub FreightManifestListsTheUnitsOnEachInvoice()
         Dim wb = Run(Harness.Forms.Main_Form.MnuRptOtherFrt, "FilterFRGT", Sub(f) Tick(f, "OptList", "Opt1"))
