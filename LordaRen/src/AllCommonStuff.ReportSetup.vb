@@ -213,7 +213,7 @@ Partial Module AllCommonStuff
 									sX = "This Search option is not ready for use with AccountRight Live" & vbCrLf
 									iMsgR = MsgBox(sX, vbInformation, "API requirements")
 									ReportIsValid = False
-								ElseIf CompanyFileType = "ESS" And Mid(RptNames(I), RptEssPos, 1) <> "E" Then
+								ElseIf CompanyFileType = "ESS" And Mid(SearchNames(I), SearchRptEssPos, 1) <> "E" Then
 									sX = "This report is not ready for use with MYOB Essentials" & vbCrLf
 									iMsgR = MsgBox(sX, vbInformation, "API requirements")
 									ReportIsValid = False
@@ -241,7 +241,7 @@ Partial Module AllCommonStuff
 									sX = "This Tool option is not ready for use with AccountRight Live" & vbCrLf
 									iMsgR = MsgBox(sX, vbInformation, "API requirements")
 									ReportIsValid = False
-								ElseIf CompanyFileType = "ESS" And Mid(RptNames(I), RptEssPos, 1) <> "E" Then
+								ElseIf CompanyFileType = "ESS" And Mid(ToolNames(I), ToolRptEssPos, 1) <> "E" Then
 									sX = "This report is not ready for use with MYOB Essentials" & vbCrLf
 									iMsgR = MsgBox(sX, vbInformation, "API requirements")
 									ReportIsValid = False
@@ -266,7 +266,7 @@ Partial Module AllCommonStuff
                             If APIDriver And Mid(ToolNames(I), ToolRptARPos, 1) <> "H" Then
                                 sX = "This feature is not ready for use with AccountRight software" & vbCrLf
                                 iMsgR = MsgBox(sX, vbInformation, "API requirements")
-                            ElseIf CompanyFileType = "ESS" And Mid(RptNames(I), RptEssPos, 1) <> "E" Then
+                            ElseIf CompanyFileType = "ESS" And Mid(ToolNames(I), ToolRptEssPos, 1) <> "E" Then
                                 sX = "This feature is not ready for use with MYOB Essentials" & vbCrLf
                                 iMsgR = MsgBox(sX, vbInformation, "API requirements")
                                 ReportIsValid = False
