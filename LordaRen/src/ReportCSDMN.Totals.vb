@@ -107,7 +107,7 @@ Partial Module ReportCSDMN
         ' Reordering the blocks above changes how available stock is formatted.
         FmtDecimals = -1 : FmtLen = 0 : PrepareFigs(FmtStr, FmtDecimals, FmtLen, NbrWdth, FmtDlsn, Currsn, FmtBrktFound)
         sCrtAvailable = FmtStr
-        If AryItemAvailable(LastSub) = 0 And SpacesforZeroValues Then sCrtAvailable = ""
+        If TotAvailableV = 0 And SpacesforZeroValues Then sCrtAvailable = ""
         ' Cover is stock divided by the average monthly units. Example: 60 available, 120 units
         ' over 6 months gives 20 a month, so 3 months cover.
         If TotAvailableV <> 0 And TotUnitsV <> 0 Then TotV = TotAvailableV / (TotUnitsV / NbrMthsYtd) : Roundup(TotV, 0) Else TotV = 0

@@ -188,6 +188,27 @@ Public Class SalesReportTests
         Assert.Equal({590D, 360D, 3800D, 4750D, 396D}, Figures(wb, "Monthly Totals"))
     End Sub
 
+    ' Sorted by item group (Colour): on a copy WIDGET-A, last of the Red group, has nothing
+    ' available (4 on hand, 4 committed), while KIT-1 has 3; the group row still shows its 3.
+    <Fact>
+    Public Sub SalesByItemMonthlyByItemGroupShowsTheGroupsStockWhenItsLastItemHasNone()
+        OnACopy(Sub()
+                    Dim a = Answers("OptQty,SortNbr,OptSortItemGroupCust", "ChkSummary,ChkSummGrp,ChkExclCust,ChkInclOrders")
+                    a("DefineGroupODBC") = Sub(f)
+                                               Dim g = CType(f, DefineGroupODBC)
+                                               g.CmbList.SelectedIndex = g.CmbList.Items.Cast(Of Object).ToList().FindIndex(Function(x) x.ToString() = "Colour")
+                                               Harness.Click(f, "Exit_Renamed")
+                                           End Sub
+                    Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptSalesSBItemMonthly2.PerformClick(), a)
+                    ' Units 10 (May) and 6 (Aug), 16 in all, 1 a month; 3 available, 2 months' cover.
+                    Assert.Equal({10D, 6D, 16D, 1D, 3D, 2D}, Figures(wb, "Total Red"))
+                End Sub,
+                Sub(d)
+                    Dim file = IO.Path.Combine(d, "Inventory", "Item.json")
+                    IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("""QuantityOnHand"":158,""QuantityCommitted"":4,""QuantityOnOrder"":30", """QuantityOnHand"":4,""QuantityCommitted"":4,""QuantityOnOrder"":0"))
+                End Sub)
+    End Sub
+
     <Fact>
     Public Sub SalesByItemShippingListsEachInvoiceLine()
         Dim wb = Run(Function(m) m.MnuRptItemShip2)
