@@ -124,7 +124,8 @@ Public Class FilterTBACT
         Else
             SrtDate.Checked = True
             SrtDate.Enabled = True
-            SSDate.Checked = True
+            ' No sort code takes Date as the secondary, so the secondary sort is left as it was.
+            SSDate.Checked = False
             SSDate.Enabled = True
             GroupBox3.Enabled = True
         End If

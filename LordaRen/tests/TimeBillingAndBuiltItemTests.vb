@@ -74,6 +74,24 @@ Public Class TimeBillingAndBuiltItemTests
         Assert.Equal({5D, 80D, 400D, 400D, 0D}, wb.NumbersIn(wb.RowOf("AS000001")))
     End Sub
 
+    ' Switched from summary to detail format, then Employee picked as the primary sort: the
+    ' secondary (Customer) is kept, and the report is sorted by Employee / Customer.
+    <Fact>
+    Public Sub TimeBillingActivityDetailSwitchedFromSummaryKeepsTheChosenSort()
+        Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptOtherTBActSum.PerformClick(),
+                                Answers("FilterTBACT", Sub(f)
+                                                           Dim t = CType(f, FilterTBACT)
+                                                           t.OptSummary.Checked = True
+                                                           t.SrtAct.Checked = True
+                                                           t.SSCust.Checked = True
+                                                           t.OptDetail.Checked = True
+                                                           t.SrtEmpl.Checked = True
+                                                           t.OptValBilled.Checked = True
+                                                       End Sub))
+        Assert.Equal("EC", SortTBOption)
+        Assert.Contains("Sorted by Employee / Customer", wb.Text)
+    End Sub
+
     ' A slip of an activity that is not hourly counts its units as hours in the summary.
     ' On a copy Consulting is made not hourly under a new UID (its 3 units on 3 March 2026), so the
     ' slip is not hourly whether or not an earlier job has read the activities.
