@@ -142,7 +142,7 @@ Module ReportCSTLST
             PrintLists = FilterTALVILIX2.PrintLists
             PrintPhone1 = FilterTALVILIX2.PrintPhone1
             PrintPhone2 = FilterTALVILIX2.PrintPhone2
-            UseColumns = UseColumns
+            UseColumns = AllCommonStuff.UseColumns
             PrintNewPage = FilterTALVILIX2.PrintNewPage
             SuppressHeadings = FilterTALVILIX2.SuppressHdgs
             UseAddress2 = FilterTALVILIX2.UseAddress2
@@ -240,7 +240,7 @@ Module ReportCSTLST
             PrintLists = FilterTALVILIX2.PrintLists
             PrintPhone1 = FilterTALVILIX2.PrintPhone1
             PrintPhone2 = FilterTALVILIX2.PrintPhone2
-            UseColumns = UseColumns
+            UseColumns = AllCommonStuff.UseColumns
             PrintNewPage = FilterTALVILIX2.PrintNewPage
             SuppressHeadings = FilterTALVILIX2.SuppressHdgs
             UseAddress2 = FilterTALVILIX2.UseAddress2
@@ -286,7 +286,7 @@ Module ReportCSTLST
             PrintPhone1 = FilterTALVILIX2.PrintPhone1
             PrintPhone2 = FilterTALVILIX2.PrintPhone2
             PrintIdents = FilterTALVILIX2.PrintIdents
-            UseColumns = UseColumns
+            UseColumns = AllCommonStuff.UseColumns
             PrintNewPage = FilterTALVILIX2.PrintNewPage
             SuppressHeadings = FilterTALVILIX2.SuppressHdgs
             UseAddress2 = FilterTALVILIX2.UseAddress2

@@ -44,6 +44,18 @@ Public Class CustomerPurchaseJobTests
     End Sub
 
     <Fact>
+    Public Sub CustomerDetailsPutsTheAddressInColumnsWhenAsked()
+        Try
+            Dim wb = Run(Harness.Forms.Main_Form.MnuRptCustDetail, "FilterTALVILIX2", Sub(f) Tick(f, "ChkColumns"))
+            ' Street, city and postcode each in a column of their own, not "200 George Street, Sydney, 2000".
+            Dim row = wb.RowOf("Sydney Imports Pty Ltd")
+            Assert.Equal({"200 George Street", "Sydney", "2000"}, row.Where(Function(c) c = "200 George Street" OrElse c = "Sydney" OrElse c = "2000"))
+        Finally
+            UseColumns = 0
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CustomerPaymentsListsEachPaymentAgainstItsInvoices()
         Dim wb = Run(Harness.Forms.Main_Form.MnuRptCustPmts, "FilterCPTHL", Sub(f) Tick(f, "OptSortCust"))
         ' CR000002 of 632.50 paid invoices 00000004 (517.50) and 00000010 (115).
@@ -216,6 +228,28 @@ Public Class CustomerPurchaseJobTests
         ' Identifier A is "Trade" (CUS001, CUS003) and B "Retail" (CUS002).
         Dim firstCells = wb.Sheets.Values.First().Select(Function(r) r(0).Split(","c)(0)).Where(Function(c) c <> "")
         Assert.Equal({"TRADE", "HARBOUR CAFE LTD", "SYDNEY IMPORTS PTY LTD", "RETAIL", "SMITH"}, firstCells.SkipWhile(Function(c) c <> "Name").Skip(1))
+    End Sub
+
+    <Fact>
+    Public Sub CustomerCardListPutsTheAddressInColumnsWhenAsked()
+        Dim answers = CustomerPurchaseJobTests.Answers("FilterTALVILIX1", Sub(f) Tick(f, "OptIdent"))
+        answers.Add("FilterTALVILIXIdent", Sub(f)
+                                              CType(f, FilterTALVILIXIdent).TxtIdents.Text = "AB"
+                                              Harness.Click(f, "CmdOpt")
+                                              Harness.Click(f, "Exit_Renamed")
+                                          End Sub)
+        answers.Add("FilterTALVILIX2", Sub(f)
+                                          Tick(f, "ChkColumns")
+                                          f.BeginInvoke(New Action(Sub() Harness.Click(f, "Exit_Renamed")))
+                                      End Sub)
+        Try
+            Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptOtherCDList.PerformClick(), answers)
+            ' Street, city and postcode each in a column of their own, not "12 Queens Wharf, Wellington, 6011".
+            Dim row = wb.RowOf("12 Queens Wharf")
+            Assert.Equal({"12 Queens Wharf", "Wellington", "6011"}, row.Where(Function(c) c = "12 Queens Wharf" OrElse c = "Wellington" OrElse c = "6011"))
+        Finally
+            UseColumns = 0
+        End Try
     End Sub
 
     <Fact>
