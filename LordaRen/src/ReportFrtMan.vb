@@ -581,6 +581,7 @@ Module ReportFrtMan
             ' far.
             If W1 > TotalFormLines Then
                 FinishForm()
+                TopRow = XLRow
                 DoNewPage()
                 W1 = 1
             End If
@@ -681,7 +682,7 @@ OldErrorHandler:
 
         XLRow = XLRow + 1
 
-        ' The footer goes at a fixed offset from the run's first row, not after the last line
+        ' The footer goes at a fixed offset from the page's first row, not after the last line
         ' printed. With TotalFormLines 12 and HdgLines 5 it starts 20 rows below TopRow.
         XLRow = TopRow + TotalFormLines + HdgLines
         XLRow = XLRow + 3
