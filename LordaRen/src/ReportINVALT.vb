@@ -140,7 +140,7 @@ Module ReportINVALT
             Select Case StockAlertFormat
                 Case "L", "P" 'Do nothing, they are the only two allowed
                 Case Else
-                    StockAlertReport = "L"
+                    StockAlertFormat = "L"
             End Select
             'default Landscape
 
