@@ -732,15 +732,15 @@ PrtCancel1:
                         XLWS.Cells(XLRow, ItemCodeCol).value = InvItemCode(ItemSub)
                         XLWS.Cells(XLRow, ItemNameCol).value = InvItemName(ItemSub)
                         For J = 1 To TotItemSubInAry
-                            If AryItemCode(J) = AryItemCode(I) Then
+                            If AryItemCode(J) = CompItemCode(I) Then
                                 ArySub = J
                                 Exit For
                             End If
                         Next J
 
                         For K = 1 To TotCompUsedSub
-                            If AryCompUsedCode(K) = AryItemCode(I) Then
-                                CompSub = K
+                            If AryCompUsedCode(K) = CompItemCode(I) Then
+                                CompUsedSub = K
                                 Exit For
                             End If
                         Next K

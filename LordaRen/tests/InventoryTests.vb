@@ -101,6 +101,33 @@ Public Class InventoryTests
     End Sub
 
     <Fact>
+    Public Sub BuiltItemCostListsTheComponentsOfAShortBuiltComponentOnce()
+        ' On a copy, WIDGET-B is built from 1 WIDGET-A and 1 SVC-INSTALL, with none on hand or on
+        ' order, and KIT-1 takes an SVC-INSTALL too: WIDGET-B is 3 short (2 committed + 1 for
+        ' KIT-1), so 3 WIDGET-A (184 available) and 3 SVC-INSTALL (none, 3 short) are required.
+        OnACopy(Sub()
+                    Dim wb = Run(Harness.Forms.Main_Form.MnuRptInvBTC, "FilterINVBTCOST", Sub(f) CType(f, FilterINVBTCOST).OptMYOB.Checked = True)
+                    Dim rows = wb.Sheets.Values.First()
+                    Dim at = rows.FindIndex(Function(r) r.Any(Function(c) c.Trim() = "Widget Deluxe  (3)"))
+                    Assert.True(at > 0, wb.Text)
+                    Assert.Single(rows, Function(r) r.Any(Function(c) c.Trim() = "Widget Deluxe  (3)"))
+                    Assert.Equal({"WIDGET-A", "SVC-INSTALL"}, {rows(at + 1)(0), rows(at + 2)(0)})
+                    Assert.Equal({158D, 30D, 4D, 184D, 3D}, wb.NumbersIn(rows(at + 1)))
+                    Assert.Equal({0D, 0D, 0D, 0D, 3D, -3D}, wb.NumbersIn(rows(at + 2)))
+                End Sub, Sub(folder)
+                             Dim file = IO.Path.Combine(folder, "Inventory", "Item.json")
+                             Dim items = Newtonsoft.Json.Linq.JArray.Parse(IO.File.ReadAllText(file))
+                             Dim item = Function(number As String) items.Children(Of Newtonsoft.Json.Linq.JObject)().First(Function(i) CStr(i("Number")) = number)
+                             Dim line = Function(number As String) New Newtonsoft.Json.Linq.JObject From {{"Item", New Newtonsoft.Json.Linq.JObject From {{"UID", item(number)("UID")}, {"Number", number}, {"Name", item(number)("Name")}}}, {"Quantity", 1}}
+                             CType(item("KIT-1")("BillOfMaterials")("Items"), Newtonsoft.Json.Linq.JArray).Add(line("SVC-INSTALL"))
+                             item("WIDGET-B")("BillOfMaterials") = New Newtonsoft.Json.Linq.JObject From {{"Quantity", 1}, {"Items", New Newtonsoft.Json.Linq.JArray From {line("WIDGET-A"), line("SVC-INSTALL")}}}
+                             item("WIDGET-B")("QuantityOnHand") = 0
+                             item("WIDGET-B")("QuantityOnOrder") = 0
+                             IO.File.WriteAllText(file, items.ToString())
+                         End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ComponentsForBuiltItemsListsTheKitsComponents()
         Dim wb = Run(Harness.Forms.Main_Form.MnuRptINVCBT, "FilterINVBM2")
         Assert.Contains("KIT-1 - Widget Kit (2 Standard + 1 Deluxe)", wb.Text)
