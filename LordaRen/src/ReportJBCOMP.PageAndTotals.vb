@@ -12,7 +12,7 @@ Partial Module ReportJBCOMP
             XLWS.Cells(XLRow, ValueCol(TotSortedJobs + 1)).Value = sCrtAcBal
 
             If IncludePercentCols Then
-                TotV = JobTotSales(TotSortedJobs + 1)
+                TotV = JobTotSales(TotJobSub + 1)
                 ' The TotV check avoids dividing by zero when overall sales are zero.
                 If TotalLineV <> 0 And TotV <> 0 Then
 

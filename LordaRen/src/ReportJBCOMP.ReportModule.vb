@@ -174,7 +174,7 @@ Partial Module ReportJBCOMP
 
             ReDim JobFiguresFound(TotJobSub)
             ' One more slot than the other job arrays. The grand sales total is accumulated in
-            ' slot TotSortedJobs + 1, which never goes past TotJobSub + 1.
+            ' slot TotJobSub + 1, past every job's own slot.
             ReDim JobTotSales(TotJobSub + 1)
             ReDim JobTotInc(TotJobSub)
             ReDim JobTotCos(TotJobSub)
@@ -457,7 +457,7 @@ Partial Module ReportJBCOMP
                     'Ouch - forgot the FY r totals Aug 30
                     'Accumulate the Gr Total figure
                     'Used in For Excel (Write Sub Tots)
-                    JobTotSales(TotSortedJobs + 1) = JobTotSales(TotSortedJobs + 1) + JobTotSales(I)
+                    JobTotSales(TotJobSub + 1) = JobTotSales(TotJobSub + 1) + JobTotSales(RptJobSub(I))
                     'one extra accumulator since Jobs are the columns
                 Next I
 

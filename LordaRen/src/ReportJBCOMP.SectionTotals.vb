@@ -129,8 +129,8 @@ Partial Module ReportJBCOMP
             sCrtAcBal = AllCommonStuff.FmtStr
             AllCommonStuff.XLWS.Cells(AllCommonStuff.XLRow, ValueCol(TotSortedJobs + 1)).Value = sCrtAcBal
             If AllCommonStuff.IncludePercentCols = True Then
-                ' The all-jobs sales figure is read from JobTotSales at TotSortedJobs + 1.
-                AllCommonStuff.TotV = JobTotSales(TotSortedJobs + 1)
+                ' The all-jobs sales figure is read from JobTotSales at TotJobSub + 1.
+                AllCommonStuff.TotV = JobTotSales(TotJobSub + 1)
                 If AllCommonStuff.TempTot <> 0 And AllCommonStuff.TotV <> 0 Then
                     Pcnt = AllCommonStuff.TempTot / AllCommonStuff.TotV * 100
                     AllCommonStuff.FmtStr = LTrim(Str(Pcnt))
@@ -208,7 +208,7 @@ Partial Module ReportJBCOMP
             sCrtAcBal = AllCommonStuff.FmtStr
             AllCommonStuff.XLWS.Cells(AllCommonStuff.XLRow, ValueCol(TotSortedJobs + 1)).Value = sCrtAcBal
             If AllCommonStuff.IncludePercentCols = True Then
-                AllCommonStuff.TotV = JobTotSales(TotSortedJobs + 1)
+                AllCommonStuff.TotV = JobTotSales(TotJobSub + 1)
                 If AllCommonStuff.TempTot <> 0 And AllCommonStuff.TotV <> 0 Then
                     Pcnt = AllCommonStuff.TempTot / AllCommonStuff.TotV * 100
                     AllCommonStuff.FmtStr = LTrim(Str(Pcnt))
@@ -314,7 +314,7 @@ Partial Module ReportJBCOMP
             sCrtAcBal = AllCommonStuff.FmtStr
             AllCommonStuff.XLWS.Cells(AllCommonStuff.XLRow, ValueCol(TotSortedJobs + 1)).Value = sCrtAcBal
             If AllCommonStuff.IncludePercentCols = True Then
-                AllCommonStuff.TotV = JobTotSales(TotSortedJobs + 1)
+                AllCommonStuff.TotV = JobTotSales(TotJobSub + 1)
                 If AllCommonStuff.TempTot <> 0 And AllCommonStuff.TotV <> 0 Then
                     Pcnt = AllCommonStuff.TempTot / AllCommonStuff.TotV * 100
                     AllCommonStuff.FmtStr = LTrim(Str(Pcnt))
@@ -413,7 +413,7 @@ Partial Module ReportJBCOMP
             sCrtAcBal = AllCommonStuff.FmtStr
             AllCommonStuff.XLWS.Cells(AllCommonStuff.XLRow, ValueCol(TotSortedJobs + 1)).Value = sCrtAcBal
             If AllCommonStuff.IncludePercentCols = True Then
-                AllCommonStuff.TotV = JobTotSales(TotSortedJobs + 1)
+                AllCommonStuff.TotV = JobTotSales(TotJobSub + 1)
                 If AllCommonStuff.TempTot <> 0 And AllCommonStuff.TotV <> 0 Then
                     Pcnt = AllCommonStuff.TempTot / AllCommonStuff.TotV * 100
                     AllCommonStuff.FmtStr = LTrim(Str(Pcnt))
