@@ -839,7 +839,7 @@ Partial Module ReportJBCOMP
                                     'When including Subgroup Accounts again sCrtAcBal will be used for %% calcs
                                     XLWS.Cells(XLRow, ValueCol(CrtJobCol)).Value = sCrtAcBal
                                     If IncludePercentCols Then
-                                        TotV = JobTotSales(JobSub)
+                                        TotV = JobTotSales(AryJobSub(ArySub))
                                         If TotV Then
                                             ' For example, an amount of 2500 against job sales of
                                             ' 10000 gives 25.

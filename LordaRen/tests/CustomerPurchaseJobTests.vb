@@ -318,6 +318,19 @@ Public Class CustomerPurchaseJobTests
         Assert.Equal({2395D, 1165D, 3560D}, Figures(wb, "Net Surplus"))
     End Sub
 
+    <Fact>
+    Public Sub JobComparisonGivesEachJobsPercentOfItsOwnSales()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptJobComp, "FilterJBCOL", Sub(f)
+                                                                         CType(f, FilterJBCOL).CmbLevel.SelectedIndex = 3
+                                                                         CType(f, FilterJBCOL).ChkPercent.Checked = True
+                                                                         Tick(f, "SrtJBNbr")
+                                                                     End Sub)
+        ' Each job's figures are shares of its own sales (J100 3,940, J200 1,780), the total
+        ' column's of all sales (5,720); cost of sales starts the second section.
+        Assert.Equal({"590", "15%", "360", "20%", "950", "17%"}, wb.RowOf("Sales - Goods").Skip(2).Select(Function(c) c.Trim()))
+        Assert.Equal({"340", "9%", "190", "11%", "530", "9%"}, wb.RowOf("Cost of Goods Sold").Skip(2).Select(Function(c) c.Trim()))
+    End Sub
+
     ' The job list's layout and every figure category, jobs in order of their numbers.
     Private Shared Sub AllJobFigures(f As Form)
         Tick(f, "OptTotals", "SrtJBNbr", "ChkCode", "ChkName", "ChkInc", "ChkCos", "ChkGP", "ChkExp", "ChkNP", "ChkOInc", "ChkOExp", "ChkSurplus")
