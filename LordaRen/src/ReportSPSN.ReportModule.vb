@@ -70,6 +70,9 @@ Partial Module ReportSPSN
         FCTax = 0
         FCFreight = 0
         FCNetAmt = 0
+        FCComm = 0
+        FCRate1 = 0
+        FCRate2 = 0
         GrInvAmt = 0
         GrPaidAmt = 0
         GrApplied = 0

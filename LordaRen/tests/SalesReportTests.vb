@@ -285,6 +285,23 @@ Public Class SalesReportTests
     End Sub
 
     <Fact>
+    Public Sub SalespersonCommissionInACurrencyIsTheSameOnTheNextRun()
+        ' On a copy where Mary Jones earns 10%: 10% of her 4,120 of local sales, on each run.
+        OnACopy(Sub()
+                    For pass As Integer = 1 To 2
+                        Dim wb = Run(Function(m) m.MnuRptSPCommission, "OptInvoice", "ChkLocal,ChkIncludeNoSP")
+                        Assert.Equal({6428.5D, 838.5D, 20D, 5570D, 412D}, Figures(wb, "Totals for Local Currency"))
+                    Next
+                End Sub,
+                Sub(folder)
+                    Dim file = IO.Path.Combine(folder, "Contact", "Employee.json")
+                    Dim employees = Newtonsoft.Json.Linq.JArray.Parse(IO.File.ReadAllText(file))
+                    employees.Children(Of Newtonsoft.Json.Linq.JObject)().First(Function(e) CStr(e("FirstName")) = "Mary")("Notes") = "Commission Rate 10%"
+                    IO.File.WriteAllText(file, employees.ToString())
+                End Sub)
+    End Sub
+
+    <Fact>
     Public Sub SalespersonCustomerDetailsGivesEachCustomersSales()
         Dim wb = Run(Function(m) m.MnuRptSPCust)
         Assert.Equal(3800D, Figures(wb, "Sydney Imports Pty Ltd").First())
