@@ -700,6 +700,7 @@ PrtCancel1:
         ' Print all components that are built that are short  ie. their OH + O = C
         Do
             Level = Level + 1
+            ReportITP.Found = False
             For CompSub = 1 To CompTotSub
                 If CompItemShort(CompSub) >= 0 Then GoTo NextBuiltComp
                 If CompLevel(CompSub) <> Level Then GoTo NextBuiltComp
@@ -772,7 +773,7 @@ NextBuiltComp:
             Next CompSub
             XLWS.Range(XLWS.Cells(XLRow - 1, "A"), XLWS.Cells(XLRow - 1, "H")).Borders(XlBordersIndex.xlEdgeBottom).LineStyle = XlLineStyle.xlContinuous
             XLRow = XLRow + 1
-        Loop While ReportITP.Found > 0
+        Loop While ReportITP.Found
         If Not PrtCancelled Then
             If SomethingPrinted = False Then
                 sTxt = "No output to print for Report "

@@ -128,6 +128,35 @@ Public Class InventoryTests
     End Sub
 
     <Fact>
+    Public Sub BuiltItemCostListsAShortBuiltComponentOfABuiltComponent()
+        ' On a copy, KIT-1 is built from WIDGET-B, WIDGET-B from WIDGET-A and WIDGET-A from
+        ' SVC-INSTALL, with none on hand or on order: WIDGET-A (level 3) is 5 short (4 committed + 1
+        ' for WIDGET-B), so 5 SVC-INSTALL (none, 5 short) are required.
+        OnACopy(Sub()
+                    Dim wb = Run(Harness.Forms.Main_Form.MnuRptInvBTC, "FilterINVBTCOST", Sub(f) CType(f, FilterINVBTCOST).OptMYOB.Checked = True)
+                    Dim rows = wb.Sheets.Values.First()
+                    Dim at = rows.FindIndex(Function(r) r.Any(Function(c) c.Trim() = "Widget Standard  (5)"))
+                    Assert.True(at > 0, wb.Text)
+                    Assert.Equal("SVC-INSTALL", rows(at + 1)(0))
+                    Assert.Equal({0D, 0D, 0D, 0D, 5D, -5D}, wb.NumbersIn(rows(at + 1)))
+                End Sub, Sub(folder)
+                             Dim file = IO.Path.Combine(folder, "Inventory", "Item.json")
+                             Dim items = Newtonsoft.Json.Linq.JArray.Parse(IO.File.ReadAllText(file))
+                             Dim item = Function(number As String) items.Children(Of Newtonsoft.Json.Linq.JObject)().First(Function(i) CStr(i("Number")) = number)
+                             Dim line = Function(number As String) New Newtonsoft.Json.Linq.JObject From {{"Item", New Newtonsoft.Json.Linq.JObject From {{"UID", item(number)("UID")}, {"Number", number}, {"Name", item(number)("Name")}}}, {"Quantity", 1}}
+                             Dim bom = Function(number As String) New Newtonsoft.Json.Linq.JObject From {{"Quantity", 1}, {"Items", New Newtonsoft.Json.Linq.JArray From {line(number)}}}
+                             item("KIT-1")("BillOfMaterials") = bom("WIDGET-B")
+                             item("WIDGET-B")("BillOfMaterials") = bom("WIDGET-A")
+                             item("WIDGET-A")("BillOfMaterials") = bom("SVC-INSTALL")
+                             For Each number In {"WIDGET-A", "WIDGET-B"}
+                                 item(number)("QuantityOnHand") = 0
+                                 item(number)("QuantityOnOrder") = 0
+                             Next
+                             IO.File.WriteAllText(file, items.ToString())
+                         End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ComponentsForBuiltItemsListsTheKitsComponents()
         Dim wb = Run(Harness.Forms.Main_Form.MnuRptINVCBT, "FilterINVBM2")
         Assert.Contains("KIT-1 - Widget Kit (2 Standard + 1 Deluxe)", wb.Text)
