@@ -100,31 +100,39 @@ Public Class InventoryTests
         Assert.Equal({2D, 158D, 20D, 40D}, wb.NumbersIn(wb.RowOf("'WIDGET-A")))
     End Sub
 
+    ' Runs Built Item Cost on a copy whose items the change edits, given each item by its number
+    ' and a bill-of-materials line of one of an item; returns the report.
+    Private Shared Function BuiltItemCostOnACopy(change As Action(Of Func(Of String, Newtonsoft.Json.Linq.JObject), Func(Of String, Newtonsoft.Json.Linq.JObject))) As Workbook
+        Dim wb As Workbook = Nothing
+        OnACopy(Sub() wb = Run(Harness.Forms.Main_Form.MnuRptInvBTC, "FilterINVBTCOST", Sub(f) CType(f, FilterINVBTCOST).OptMYOB.Checked = True),
+                Sub(folder)
+                    Dim file = IO.Path.Combine(folder, "Inventory", "Item.json")
+                    Dim items = Newtonsoft.Json.Linq.JArray.Parse(IO.File.ReadAllText(file))
+                    Dim item = Function(number As String) items.Children(Of Newtonsoft.Json.Linq.JObject)().First(Function(i) CStr(i("Number")) = number)
+                    change(item, Function(number As String) New Newtonsoft.Json.Linq.JObject From {{"Item", New Newtonsoft.Json.Linq.JObject From {{"UID", item(number)("UID")}, {"Number", number}, {"Name", item(number)("Name")}}}, {"Quantity", 1}})
+                    IO.File.WriteAllText(file, items.ToString())
+                End Sub)
+        Return wb
+    End Function
+
     <Fact>
     Public Sub BuiltItemCostListsTheComponentsOfAShortBuiltComponentOnce()
         ' On a copy, WIDGET-B is built from 1 WIDGET-A and 1 SVC-INSTALL, with none on hand or on
         ' order, and KIT-1 takes an SVC-INSTALL too: WIDGET-B is 3 short (2 committed + 1 for
         ' KIT-1), so 3 WIDGET-A (184 available) and 3 SVC-INSTALL (none, 3 short) are required.
-        OnACopy(Sub()
-                    Dim wb = Run(Harness.Forms.Main_Form.MnuRptInvBTC, "FilterINVBTCOST", Sub(f) CType(f, FilterINVBTCOST).OptMYOB.Checked = True)
-                    Dim rows = wb.Sheets.Values.First()
-                    Dim at = rows.FindIndex(Function(r) r.Any(Function(c) c.Trim() = "Widget Deluxe  (3)"))
-                    Assert.True(at > 0, wb.Text)
-                    Assert.Single(rows, Function(r) r.Any(Function(c) c.Trim() = "Widget Deluxe  (3)"))
-                    Assert.Equal({"WIDGET-A", "SVC-INSTALL"}, {rows(at + 1)(0), rows(at + 2)(0)})
-                    Assert.Equal({158D, 30D, 4D, 184D, 3D}, wb.NumbersIn(rows(at + 1)))
-                    Assert.Equal({0D, 0D, 0D, 0D, 3D, -3D}, wb.NumbersIn(rows(at + 2)))
-                End Sub, Sub(folder)
-                             Dim file = IO.Path.Combine(folder, "Inventory", "Item.json")
-                             Dim items = Newtonsoft.Json.Linq.JArray.Parse(IO.File.ReadAllText(file))
-                             Dim item = Function(number As String) items.Children(Of Newtonsoft.Json.Linq.JObject)().First(Function(i) CStr(i("Number")) = number)
-                             Dim line = Function(number As String) New Newtonsoft.Json.Linq.JObject From {{"Item", New Newtonsoft.Json.Linq.JObject From {{"UID", item(number)("UID")}, {"Number", number}, {"Name", item(number)("Name")}}}, {"Quantity", 1}}
-                             CType(item("KIT-1")("BillOfMaterials")("Items"), Newtonsoft.Json.Linq.JArray).Add(line("SVC-INSTALL"))
-                             item("WIDGET-B")("BillOfMaterials") = New Newtonsoft.Json.Linq.JObject From {{"Quantity", 1}, {"Items", New Newtonsoft.Json.Linq.JArray From {line("WIDGET-A"), line("SVC-INSTALL")}}}
-                             item("WIDGET-B")("QuantityOnHand") = 0
-                             item("WIDGET-B")("QuantityOnOrder") = 0
-                             IO.File.WriteAllText(file, items.ToString())
-                         End Sub)
+        Dim wb = BuiltItemCostOnACopy(Sub(item, line)
+                                          CType(item("KIT-1")("BillOfMaterials")("Items"), Newtonsoft.Json.Linq.JArray).Add(line("SVC-INSTALL"))
+                                          item("WIDGET-B")("BillOfMaterials") = New Newtonsoft.Json.Linq.JObject From {{"Quantity", 1}, {"Items", New Newtonsoft.Json.Linq.JArray From {line("WIDGET-A"), line("SVC-INSTALL")}}}
+                                          item("WIDGET-B")("QuantityOnHand") = 0
+                                          item("WIDGET-B")("QuantityOnOrder") = 0
+                                      End Sub)
+        Dim rows = wb.Sheets.Values.First()
+        Dim at = rows.FindIndex(Function(r) r.Any(Function(c) c.Trim() = "Widget Deluxe  (3)"))
+        Assert.True(at > 0, wb.Text)
+        Assert.Single(rows, Function(r) r.Any(Function(c) c.Trim() = "Widget Deluxe  (3)"))
+        Assert.Equal({"WIDGET-A", "SVC-INSTALL"}, {rows(at + 1)(0), rows(at + 2)(0)})
+        Assert.Equal({158D, 30D, 4D, 184D, 3D}, wb.NumbersIn(rows(at + 1)))
+        Assert.Equal({0D, 0D, 0D, 0D, 3D, -3D}, wb.NumbersIn(rows(at + 2)))
     End Sub
 
     <Fact>
@@ -132,28 +140,20 @@ Public Class InventoryTests
         ' On a copy, KIT-1 is built from WIDGET-B, WIDGET-B from WIDGET-A and WIDGET-A from
         ' SVC-INSTALL, with none on hand or on order: WIDGET-A (level 3) is 5 short (4 committed + 1
         ' for WIDGET-B), so 5 SVC-INSTALL (none, 5 short) are required.
-        OnACopy(Sub()
-                    Dim wb = Run(Harness.Forms.Main_Form.MnuRptInvBTC, "FilterINVBTCOST", Sub(f) CType(f, FilterINVBTCOST).OptMYOB.Checked = True)
-                    Dim rows = wb.Sheets.Values.First()
-                    Dim at = rows.FindIndex(Function(r) r.Any(Function(c) c.Trim() = "Widget Standard  (5)"))
-                    Assert.True(at > 0, wb.Text)
-                    Assert.Equal("SVC-INSTALL", rows(at + 1)(0))
-                    Assert.Equal({0D, 0D, 0D, 0D, 5D, -5D}, wb.NumbersIn(rows(at + 1)))
-                End Sub, Sub(folder)
-                             Dim file = IO.Path.Combine(folder, "Inventory", "Item.json")
-                             Dim items = Newtonsoft.Json.Linq.JArray.Parse(IO.File.ReadAllText(file))
-                             Dim item = Function(number As String) items.Children(Of Newtonsoft.Json.Linq.JObject)().First(Function(i) CStr(i("Number")) = number)
-                             Dim line = Function(number As String) New Newtonsoft.Json.Linq.JObject From {{"Item", New Newtonsoft.Json.Linq.JObject From {{"UID", item(number)("UID")}, {"Number", number}, {"Name", item(number)("Name")}}}, {"Quantity", 1}}
-                             Dim bom = Function(number As String) New Newtonsoft.Json.Linq.JObject From {{"Quantity", 1}, {"Items", New Newtonsoft.Json.Linq.JArray From {line(number)}}}
-                             item("KIT-1")("BillOfMaterials") = bom("WIDGET-B")
-                             item("WIDGET-B")("BillOfMaterials") = bom("WIDGET-A")
-                             item("WIDGET-A")("BillOfMaterials") = bom("SVC-INSTALL")
-                             For Each number In {"WIDGET-A", "WIDGET-B"}
-                                 item(number)("QuantityOnHand") = 0
-                                 item(number)("QuantityOnOrder") = 0
-                             Next
-                             IO.File.WriteAllText(file, items.ToString())
-                         End Sub)
+        Dim wb = BuiltItemCostOnACopy(Sub(item, line)
+                                          item("KIT-1")("BillOfMaterials") = New Newtonsoft.Json.Linq.JObject From {{"Quantity", 1}, {"Items", New Newtonsoft.Json.Linq.JArray From {line("WIDGET-B")}}}
+                                          item("WIDGET-B")("BillOfMaterials") = New Newtonsoft.Json.Linq.JObject From {{"Quantity", 1}, {"Items", New Newtonsoft.Json.Linq.JArray From {line("WIDGET-A")}}}
+                                          item("WIDGET-A")("BillOfMaterials") = New Newtonsoft.Json.Linq.JObject From {{"Quantity", 1}, {"Items", New Newtonsoft.Json.Linq.JArray From {line("SVC-INSTALL")}}}
+                                          For Each number In {"WIDGET-A", "WIDGET-B"}
+                                              item(number)("QuantityOnHand") = 0
+                                              item(number)("QuantityOnOrder") = 0
+                                          Next
+                                      End Sub)
+        Dim rows = wb.Sheets.Values.First()
+        Dim at = rows.FindIndex(Function(r) r.Any(Function(c) c.Trim() = "Widget Standard  (5)"))
+        Assert.True(at > 0, wb.Text)
+        Assert.Equal("SVC-INSTALL", rows(at + 1)(0))
+        Assert.Equal({0D, 0D, 0D, 0D, 5D, -5D}, wb.NumbersIn(rows(at + 1)))
     End Sub
 
     <Fact>

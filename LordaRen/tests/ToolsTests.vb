@@ -332,9 +332,9 @@ Public Class ToolsTests
         Assert.Equal(files, Directory.GetFiles(Harness.OutputFolder))
     End Sub
 
-    <Fact>
-    Public Sub ConvertForeignValuesUsesTodaysRate()
-        Dim shown As New List(Of Decimal) ' each converted 100 and its rate
+    ' Converts 100 with the currency tool, to and from each currency; returns each amount and rate.
+    Private Shared Function Converted(ParamArray currencies As String()) As List(Of Decimal)
+        Dim shown As New List(Of Decimal)
         Harness.RunDialogJob(Sub()
                                  Refused("CYRATE")
                                  Harness.Forms.ToolCurrencyRate.ShowDialog()
@@ -342,7 +342,7 @@ Public Class ToolsTests
                                  {"ToolCurrencyRate", Sub(f)
                                                           Dim t = CType(f, ToolCurrencyRate)
                                                           t.TxtAmount.Text = "100"
-                                                          For Each c In {"USD", "NZD"}
+                                                          For Each c In currencies
                                                               t.CmbCodes.SelectedIndex = t.CmbCodes.Items.Cast(Of Object).ToList().FindIndex(Function(x) x.ToString().StartsWith(c))
                                                               For Each direction In {t.OptLocalToOther, t.OptOtherToLocal}
                                                                   direction.Checked = True
@@ -352,34 +352,24 @@ Public Class ToolsTests
                                                           Next
                                                           t.Exit_Renamed.PerformClick()
                                                       End Sub}})
+        Return shown
+    End Function
+
+    <Fact>
+    Public Sub ConvertForeignValuesUsesTodaysRate()
         ' Today 1 NZD = 0.625 USD and 1 USD = 1.60 NZD; the home currency converts at 1.
-        Assert.Equal({62.5D, 0.625D, 160D, 1.6D, 100D, 1D, 100D, 1D}, shown)
+        Assert.Equal({62.5D, 0.625D, 160D, 1.6D, 100D, 1D, 100D, 1D}, Converted("USD", "NZD"))
     End Sub
 
     <Fact>
     Public Sub ConvertForeignValuesUsesTodaysRateInAnAustralianFile()
         ' The sample file with an Australian serial number (61...): its home currency is AUD.
-        Dim shown As New List(Of Decimal) ' each converted 100 and its rate
-        OnACopy(Sub()
-                    Harness.RunDialogJob(Sub() Harness.Forms.ToolCurrencyRate.ShowDialog(),
-                                         New Dictionary(Of String, Action(Of Form)) From {
-                                             {"ToolCurrencyRate", Sub(f)
-                                                                      Dim t = CType(f, ToolCurrencyRate)
-                                                                      t.TxtAmount.Text = "100"
-                                                                      For Each c In {"USD", "AUD"}
-                                                                          t.CmbCodes.SelectedIndex = t.CmbCodes.Items.Cast(Of Object).ToList().FindIndex(Function(x) x.ToString().StartsWith(c))
-                                                                          For Each direction In {t.OptLocalToOther, t.OptOtherToLocal}
-                                                                              direction.Checked = True
-                                                                              t.CmdConvert.PerformClick()
-                                                                              shown.AddRange({CDec(t.LblAmount.Text.Replace("$", "")), CDec(t.LblRate.Text)})
-                                                                          Next
-                                                                      Next
-                                                                      t.Exit_Renamed.PerformClick()
-                                                                  End Sub}})
-                End Sub, Sub(folder)
-                             Dim file = Path.Combine(folder, "Company.json")
-                             IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("""SerialNumber"":""64", """SerialNumber"":""61"))
-                         End Sub)
+        Dim shown As List(Of Decimal) = Nothing
+        OnACopy(Sub() shown = Converted("USD", "AUD"),
+                Sub(folder)
+                    Dim file = Path.Combine(folder, "Company.json")
+                    IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("""SerialNumber"":""64", """SerialNumber"":""61"))
+                End Sub)
         ' Today 1 AUD = 0.694 USD (to three places) and 1 USD = 1.44 AUD; the home currency
         ' converts at 1.
         Assert.Equal({69.4D, 0.694D, 144D, 1.44D, 100D, 1D, 100D, 1D}, shown)
