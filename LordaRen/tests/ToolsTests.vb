@@ -518,11 +518,12 @@ Public Class ToolsTests
         Assert.Equal({"WIDGET-A", "Widget Standard", "10", "20", "200"}, wb.RowOf("WIDGET-A").Skip(1).Take(5))
     End Sub
 
-    <Fact>
-    Public Sub CreateSaleOrdersPostsTheOrder()
+    ' Uploads the sale order form for Jane Smith as the given order number, after the setup;
+    ' returns the report and the order posted.
+    Private Shared Function CreateSaleOrder(orderNo As String, setup As Action) As Tuple(Of Workbook, MYOB.AccountRight.SDK.Contracts.Version2.Sale.ItemOrder)
         Dim wb = Harness.RunJob(Sub()
                                     Refused("SORDEXL")
-                                    ReadCustomersByID(MaxCustSub, TotCustSub, List1ID, List2ID, List3ID) ' as a customer report run before would
+                                    setup()
                                     CreateSaleOrders("SORDEXL")
                                 End Sub, New Dictionary(Of String, Action(Of Form)) From {
                                     {"FilterSaleOrders", Sub(f)
@@ -531,14 +532,22 @@ Public Class ToolsTests
                                                                  CUSTORDERPath = DataFolder : CUSTORDERFile = "sale-order.csv"
                                                              Else
                                                                  Pick(m.CmbCust, "Smith, Jane")
-                                                                 m.TxtDate.Text = "30/06/2027" : m.TxtOrderNo.Text = "SO-TEST-1"
+                                                                 m.TxtDate.Text = "30/06/2027" : m.TxtOrderNo.Text = orderNo
                                                                  m.OptUpdateReport.Checked = True
                                                              End If
                                                              m.Exit_Renamed.PerformClick()
+                                                             If m.Visible Then m.Close()
                                                          End Sub}})
+        Return Tuple.Create(wb, New MYOB.AccountRight.SDK.Services.Sale.ItemOrderService(APIConfig, Nothing, APITokens).GetRange(APIDataFile, "?$filter=CustomerPurchaseOrderNumber eq '" & orderNo & "'", APICredentials).Items.Single())
+    End Function
+
+    <Fact>
+    Public Sub CreateSaleOrdersPostsTheOrder()
+        ' As a customer report run before would, the customers are read first.
+        Dim posted = CreateSaleOrder("SO-TEST-1", Sub() ReadCustomersByID(MaxCustSub, TotCustSub, List1ID, List2ID, List3ID))
+        Dim wb = posted.Item1, so = posted.Item2
         ' Jane Smith buys at price level B: 12 is over the second break (10), so 37 each.
         Assert.Equal({"WIDGET-A", "Widget Standard", "12", "37", "444"}, wb.RowOf("WIDGET-A").Skip(1).Take(5))
-        Dim so = New MYOB.AccountRight.SDK.Services.Sale.ItemOrderService(APIConfig, Nothing, APITokens).GetRange(APIDataFile, "?$filter=CustomerPurchaseOrderNumber eq 'SO-TEST-1'", APICredentials).Items.Single()
         Assert.Equal({"CUS002", "2027-06-30"}, {so.Customer.DisplayID, so.Date.ToString("yyyy-MM-dd")})
         Dim line = so.Lines.Single()
         Assert.Equal({"WIDGET-A", "12", "37", "444"}, {line.Item.Number, line.ShipQuantity.ToString("0.##"), line.UnitPrice.ToString("0.##"), line.Total.ToString("0.##")})
@@ -550,28 +559,11 @@ Public Class ToolsTests
         ' With categories required the list has no "Category Not required" entry: the first
         ' category shown, NTH North Region, is posted with the order.
         Try
-            Harness.RunJob(Sub()
-                               Refused("SORDEXL")
-                               CategoryTracking = "RQ"
-                               CreateSaleOrders("SORDEXL")
-                           End Sub, New Dictionary(Of String, Action(Of Form)) From {
-                               {"FilterSaleOrders", Sub(f)
-                                                        Dim m = CType(f, FilterSaleOrders)
-                                                        If StepFlag = 1 Then
-                                                            CUSTORDERPath = DataFolder : CUSTORDERFile = "sale-order.csv"
-                                                        Else
-                                                            Pick(m.CmbCust, "Smith, Jane")
-                                                            m.TxtDate.Text = "30/06/2027" : m.TxtOrderNo.Text = "SO-TEST-2"
-                                                            m.OptUpdateReport.Checked = True
-                                                        End If
-                                                        m.Exit_Renamed.PerformClick()
-                                                        If m.Visible Then m.Close()
-                                                    End Sub}})
+            Dim so = CreateSaleOrder("SO-TEST-2", Sub() CategoryTracking = "RQ").Item2
+            Assert.Equal("de47fa32-b7f2-548c-9701-024f08b15b38", so.Category.UID.ToString())
         Finally
             CategoryTracking = "NR" ' the sample file's setting
         End Try
-        Dim so = New MYOB.AccountRight.SDK.Services.Sale.ItemOrderService(APIConfig, Nothing, APITokens).GetRange(APIDataFile, "?$filter=CustomerPurchaseOrderNumber eq 'SO-TEST-2'", APICredentials).Items.Single()
-        Assert.Equal("de47fa32-b7f2-548c-9701-024f08b15b38", so.Category.UID.ToString())
     End Sub
 
     <Fact>
