@@ -86,6 +86,42 @@ Public Class BudgetLedgerGstTests
         AssertServices(Run(Menu.MnuRptBgtCompPT), 320D, 4520D, 3600D, 920D, 3600D)
     End Sub
 
+    ' A budget workbook with the headings its message asks for: Number, Name, Apr .. Mar; Sales -
+    ' Services 100 a month, its December cell as given.
+    Private Shared Function BudgetWorkbook(filter As String, december As String) As Tuple(Of String, Action(Of Form))
+        IO.File.WriteAllText(IO.Path.Combine(Harness.OutputFolder, "glbudget.xlsx"), String.Join(vbLf, "[Budget]", "Number,Name,Apr,May,Jun,Jul,Aug,Sep,Oct,Nov,Dec,Jan,Feb,Mar",
+                             "4-2000,Sales - Services,100,100,100,100,100,100,100,100," & december & ",100,100,100"))
+        Return Tuple.Create(Of String, Action(Of Form))(filter, Sub(f)
+                                                                    GLBGTPath = Harness.OutputFolder & "/" : GLBGTFile = "glbudget.xlsx"
+                                                                    CType(f.Controls.Find("OptAccrual", True)(0), RadioButton).Checked = True
+                                                                    CType(f.Controls.Find("OptBgtExcel", True)(0), RadioButton).Checked = True
+                                                                    Dim o = f.Controls.Find("OptBgt", True)
+                                                                    If o.Length > 0 Then CType(o(0), RadioButton).Checked = True
+                                                                    Harness.Click(f, "Exit_Renamed")
+                                                                End Sub)
+    End Function
+
+    ' The budget workbook's headings were never recognised ("Invalid format for Budget file").
+    <Fact>
+    Public Sub BudgetComparisonPortraitReadsTheBudgetWorkbook()
+        Try
+            AssertServices(Run(Menu.MnuRptBgtCompPT, BudgetWorkbook("FilterPLWLY", "100")), 320D, 4520D, 1200D, 3320D, 1200D)
+        Finally
+            ' The annual budget column the report chose would carry over to the Trading Accounts.
+            GLBudgetFileRqd = 0 : BudgetColDiff = 0
+        End Try
+    End Sub
+
+    ' The blank December cell skipped the step to the next year: January to March went to 2025.
+    <Fact>
+    Public Sub BudgetComparisonPortraitTakesJanuaryToMarchAfterABlankDecember()
+        Try
+            AssertServices(Run(Menu.MnuRptBgtCompPT, BudgetWorkbook("FilterPLWLY", "")), 320D, 4520D, 1100D, 3420D, 1100D)
+        Finally
+            GLBudgetFileRqd = 0 : BudgetColDiff = 0
+        End Try
+    End Sub
+
     <Fact>
     Public Sub BudgetComparisonLandscapeShowsPeriodAndYearToDate()
         AssertServices(Run(Menu.MnuRptBudgetCompLScape), 320D, 300D, 20D, 4520D, 3600D, 920D)
@@ -194,6 +230,17 @@ Public Class BudgetLedgerGstTests
         ' Printing stopped at the trial limit and the workbook was never saved (MainWrapup skipped).
         ' The Total column is a =SUM formula.
         AssertServices(Run(Menu.MnuRptBudgetForeCast), 450D, 2500D, 400D, 600D, 250D, 320D)
+    End Sub
+
+    ' Budgets only, from the budget workbook: the blank December cell skipped the step to the next
+    ' year, and January to March were lost.
+    <Fact>
+    Public Sub BudgetForecastProfitAndLossTakesJanuaryToMarchAfterABlankDecember()
+        Try
+            AssertServices(Run(Menu.MnuRptBudgetForeCast, BudgetWorkbook("FilterBGTFC", "")), 100D, 100D, 100D, 100D, 100D, 100D, 100D, 100D, 100D, 100D, 100D)
+        Finally
+            GLBudgetFileRqd = 0 : ColumnType = ""
+        End Try
     End Sub
 
     <Fact>

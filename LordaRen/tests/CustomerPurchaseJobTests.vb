@@ -44,6 +44,18 @@ Public Class CustomerPurchaseJobTests
     End Sub
 
     <Fact>
+    Public Sub CustomerDetailsPutsTheAddressInColumnsWhenAsked()
+        Try
+            Dim wb = Run(Harness.Forms.Main_Form.MnuRptCustDetail, "FilterTALVILIX2", Sub(f) Tick(f, "ChkColumns"))
+            ' Street, city and postcode each in a column of their own, not "200 George Street, Sydney, 2000".
+            Dim row = wb.RowOf("Sydney Imports Pty Ltd")
+            Assert.Equal({"200 George Street", "Sydney", "2000"}, row.Where(Function(c) c = "200 George Street" OrElse c = "Sydney" OrElse c = "2000"))
+        Finally
+            UseColumns = 0
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CustomerPaymentsListsEachPaymentAgainstItsInvoices()
         Dim wb = Run(Harness.Forms.Main_Form.MnuRptCustPmts, "FilterCPTHL", Sub(f) Tick(f, "OptSortCust"))
         ' CR000002 of 632.50 paid invoices 00000004 (517.50) and 00000010 (115).
@@ -219,6 +231,28 @@ Public Class CustomerPurchaseJobTests
     End Sub
 
     <Fact>
+    Public Sub CustomerCardListPutsTheAddressInColumnsWhenAsked()
+        Dim answers = CustomerPurchaseJobTests.Answers("FilterTALVILIX1", Sub(f) Tick(f, "OptIdent"))
+        answers.Add("FilterTALVILIXIdent", Sub(f)
+                                              CType(f, FilterTALVILIXIdent).TxtIdents.Text = "AB"
+                                              Harness.Click(f, "CmdOpt")
+                                              Harness.Click(f, "Exit_Renamed")
+                                          End Sub)
+        answers.Add("FilterTALVILIX2", Sub(f)
+                                          Tick(f, "ChkColumns")
+                                          f.BeginInvoke(New Action(Sub() Harness.Click(f, "Exit_Renamed")))
+                                      End Sub)
+        Try
+            Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptOtherCDList.PerformClick(), answers)
+            ' Street, city and postcode each in a column of their own, not "12 Queens Wharf, Wellington, 6011".
+            Dim row = wb.RowOf("12 Queens Wharf")
+            Assert.Equal({"12 Queens Wharf", "Wellington", "6011"}, row.Where(Function(c) c = "12 Queens Wharf" OrElse c = "Wellington" OrElse c = "6011"))
+        Finally
+            UseColumns = 0
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub JobProfitAndLossGivesEachJobsAccounts()
         Dim wb = Run(Harness.Forms.Main_Form.MnuRptJobPLJob, "FilterJBPLS", Sub(f)
                                                                            CType(f, FilterJBPLS).ChkCons.Checked = False
@@ -282,6 +316,19 @@ Public Class CustomerPurchaseJobTests
         Assert.Equal({"J100", "J200", "Total"}, wb.RowOf("J100").Skip(2))
         Assert.Equal({250D, 250D}, Figures(wb, "4-4000"))
         Assert.Equal({2395D, 1165D, 3560D}, Figures(wb, "Net Surplus"))
+    End Sub
+
+    <Fact>
+    Public Sub JobComparisonGivesEachJobsPercentOfItsOwnSales()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptJobComp, "FilterJBCOL", Sub(f)
+                                                                         CType(f, FilterJBCOL).CmbLevel.SelectedIndex = 3
+                                                                         CType(f, FilterJBCOL).ChkPercent.Checked = True
+                                                                         Tick(f, "SrtJBNbr")
+                                                                     End Sub)
+        ' Each job's figures are shares of its own sales (J100 3,940, J200 1,780), the total
+        ' column's of all sales (5,720); cost of sales starts the second section.
+        Assert.Equal({"590", "15%", "360", "20%", "950", "17%"}, wb.RowOf("Sales - Goods").Skip(2).Select(Function(c) c.Trim()))
+        Assert.Equal({"340", "9%", "190", "11%", "530", "9%"}, wb.RowOf("Cost of Goods Sold").Skip(2).Select(Function(c) c.Trim()))
     End Sub
 
     ' The job list's layout and every figure category, jobs in order of their numbers.
@@ -374,6 +421,15 @@ Public Class CustomerPurchaseJobTests
         ' Invoice 00000008 bills 5 hours of INSTALL at 80; 00000009 bills 240 + 80.
         Assert.Equal({8D, 5D, 80D, 400D}, Figures(wb, "00000008"))
         Assert.Equal({8D, 720D}, Figures(wb, "Grand totals"))
+    End Sub
+
+    ' Switched from summary to detail format, then Job picked as the primary sort: the secondary
+    ' (Customer) is kept, and the report is sorted by Job / Customer.
+    <Fact>
+    Public Sub TimeBillingInvoiceDetailSwitchedFromSummaryKeepsTheChosenSort()
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptOtherTBInvSum, "FilterTBINV", Sub(f) Tick(f, "OptSummary", "SrtAct", "SSCust", "OptDetail", "SrtJob"))
+        Assert.Equal("JC", SortTBOption)
+        Assert.Contains("Sorted by Job / Customer", wb.Text)
     End Sub
 
     <Fact>

@@ -282,6 +282,19 @@ Public Class ToolsTests
         Assert.Equal({"Record 2", "", "Customer not in MYOB", "NOBODY", ""}, wb.RowOf("NOBODY"))
     End Sub
 
+    <Fact>
+    Public Sub EmailCustomersStopsAtTheLastRowMarker()
+        ' A list file whose addresses end at a "LAST ROW" row: the marker is no recipient.
+        Directory.CreateDirectory(Harness.OutputFolder)
+        File.WriteAllText(Path.Combine(Harness.OutputFolder, "emails3.csv"), "[Sheet1]" & vbLf & "Email Name,Email Address" & vbLf &
+                          "Harbour Cafe Ltd,accounts@harbourcafe.co.nz" & vbLf & "LAST ROW," & vbLf)
+        Dim mails = EmailCustomers("outbox-lastrow", Sub(m)
+                                                         m.OptExcel.Checked = True : m.OptCustNone.Checked = True
+                                                         EmailListPath = Harness.OutputFolder & "/" : EmailListFile = "emails3.csv"
+                                                     End Sub)
+        Assert.StartsWith("To: accounts@harbourcafe.co.nz", mails.Single())
+    End Sub
+
     Private Shared Function Verify(lines As String) As Dictionary(Of String, Action(Of Form))
         Directory.CreateDirectory(Harness.OutputFolder)
         File.WriteAllText(Path.Combine(Harness.OutputFolder, "import.txt"), "Last Name,Date,Account No." & vbCrLf & lines)
@@ -319,9 +332,9 @@ Public Class ToolsTests
         Assert.Equal(files, Directory.GetFiles(Harness.OutputFolder))
     End Sub
 
-    <Fact>
-    Public Sub ConvertForeignValuesUsesTodaysRate()
-        Dim shown As New List(Of Decimal) ' each converted 100 and its rate
+    ' Converts 100 with the currency tool, to and from each currency; returns each amount and rate.
+    Private Shared Function Converted(ParamArray currencies As String()) As List(Of Decimal)
+        Dim shown As New List(Of Decimal)
         Harness.RunDialogJob(Sub()
                                  Refused("CYRATE")
                                  Harness.Forms.ToolCurrencyRate.ShowDialog()
@@ -329,7 +342,7 @@ Public Class ToolsTests
                                  {"ToolCurrencyRate", Sub(f)
                                                           Dim t = CType(f, ToolCurrencyRate)
                                                           t.TxtAmount.Text = "100"
-                                                          For Each c In {"USD", "NZD"}
+                                                          For Each c In currencies
                                                               t.CmbCodes.SelectedIndex = t.CmbCodes.Items.Cast(Of Object).ToList().FindIndex(Function(x) x.ToString().StartsWith(c))
                                                               For Each direction In {t.OptLocalToOther, t.OptOtherToLocal}
                                                                   direction.Checked = True
@@ -339,8 +352,27 @@ Public Class ToolsTests
                                                           Next
                                                           t.Exit_Renamed.PerformClick()
                                                       End Sub}})
+        Return shown
+    End Function
+
+    <Fact>
+    Public Sub ConvertForeignValuesUsesTodaysRate()
         ' Today 1 NZD = 0.625 USD and 1 USD = 1.60 NZD; the home currency converts at 1.
-        Assert.Equal({62.5D, 0.625D, 160D, 1.6D, 100D, 1D, 100D, 1D}, shown)
+        Assert.Equal({62.5D, 0.625D, 160D, 1.6D, 100D, 1D, 100D, 1D}, Converted("USD", "NZD"))
+    End Sub
+
+    <Fact>
+    Public Sub ConvertForeignValuesUsesTodaysRateInAnAustralianFile()
+        ' The sample file with an Australian serial number (61...): its home currency is AUD.
+        Dim shown As List(Of Decimal) = Nothing
+        OnACopy(Sub() shown = Converted("USD", "AUD"),
+                Sub(folder)
+                    Dim file = Path.Combine(folder, "Company.json")
+                    IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("""SerialNumber"":""64", """SerialNumber"":""61"))
+                End Sub)
+        ' Today 1 AUD = 0.694 USD (to three places) and 1 USD = 1.44 AUD; the home currency
+        ' converts at 1.
+        Assert.Equal({69.4D, 0.694D, 144D, 1.44D, 100D, 1D, 100D, 1D}, shown)
     End Sub
 
     <Fact>
@@ -486,11 +518,12 @@ Public Class ToolsTests
         Assert.Equal({"WIDGET-A", "Widget Standard", "10", "20", "200"}, wb.RowOf("WIDGET-A").Skip(1).Take(5))
     End Sub
 
-    <Fact>
-    Public Sub CreateSaleOrdersPostsTheOrder()
+    ' Uploads the sale order form for Jane Smith as the given order number, after the setup;
+    ' returns the report and the order posted.
+    Private Shared Function CreateSaleOrder(orderNo As String, setup As Action) As Tuple(Of Workbook, MYOB.AccountRight.SDK.Contracts.Version2.Sale.ItemOrder)
         Dim wb = Harness.RunJob(Sub()
                                     Refused("SORDEXL")
-                                    ReadCustomersByID(MaxCustSub, TotCustSub, List1ID, List2ID, List3ID) ' as a customer report run before would
+                                    setup()
                                     CreateSaleOrders("SORDEXL")
                                 End Sub, New Dictionary(Of String, Action(Of Form)) From {
                                     {"FilterSaleOrders", Sub(f)
@@ -499,18 +532,38 @@ Public Class ToolsTests
                                                                  CUSTORDERPath = DataFolder : CUSTORDERFile = "sale-order.csv"
                                                              Else
                                                                  Pick(m.CmbCust, "Smith, Jane")
-                                                                 m.TxtDate.Text = "30/06/2027" : m.TxtOrderNo.Text = "SO-TEST-1"
+                                                                 m.TxtDate.Text = "30/06/2027" : m.TxtOrderNo.Text = orderNo
                                                                  m.OptUpdateReport.Checked = True
                                                              End If
                                                              m.Exit_Renamed.PerformClick()
+                                                             If m.Visible Then m.Close()
                                                          End Sub}})
+        Return Tuple.Create(wb, New MYOB.AccountRight.SDK.Services.Sale.ItemOrderService(APIConfig, Nothing, APITokens).GetRange(APIDataFile, "?$filter=CustomerPurchaseOrderNumber eq '" & orderNo & "'", APICredentials).Items.Single())
+    End Function
+
+    <Fact>
+    Public Sub CreateSaleOrdersPostsTheOrder()
+        ' As a customer report run before would, the customers are read first.
+        Dim posted = CreateSaleOrder("SO-TEST-1", Sub() ReadCustomersByID(MaxCustSub, TotCustSub, List1ID, List2ID, List3ID))
+        Dim wb = posted.Item1, so = posted.Item2
         ' Jane Smith buys at price level B: 12 is over the second break (10), so 37 each.
         Assert.Equal({"WIDGET-A", "Widget Standard", "12", "37", "444"}, wb.RowOf("WIDGET-A").Skip(1).Take(5))
-        Dim so = New MYOB.AccountRight.SDK.Services.Sale.ItemOrderService(APIConfig, Nothing, APITokens).GetRange(APIDataFile, "?$filter=CustomerPurchaseOrderNumber eq 'SO-TEST-1'", APICredentials).Items.Single()
         Assert.Equal({"CUS002", "2027-06-30"}, {so.Customer.DisplayID, so.Date.ToString("yyyy-MM-dd")})
         Dim line = so.Lines.Single()
         Assert.Equal({"WIDGET-A", "12", "37", "444"}, {line.Item.Number, line.ShipQuantity.ToString("0.##"), line.UnitPrice.ToString("0.##"), line.Total.ToString("0.##")})
         Assert.Equal(MainWarehouse, line.Location.UID.ToString())
+    End Sub
+
+    <Fact>
+    Public Sub CreateSaleOrdersTakesTheFirstCategoryWhenCategoriesAreRequired()
+        ' With categories required the list has no "Category Not required" entry: the first
+        ' category shown, NTH North Region, is posted with the order.
+        Try
+            Dim so = CreateSaleOrder("SO-TEST-2", Sub() CategoryTracking = "RQ").Item2
+            Assert.Equal("de47fa32-b7f2-548c-9701-024f08b15b38", so.Category.UID.ToString())
+        Finally
+            CategoryTracking = "NR" ' the sample file's setting
+        End Try
     End Sub
 
     <Fact>
