@@ -155,6 +155,8 @@ Partial Module ReportGLDTL
                     ' BlankJob set.
                     If Not BlankJob Then
                         Okay = False
+                    Else
+                        Okay = True
                     End If
                 End If
 

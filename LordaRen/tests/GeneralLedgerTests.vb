@@ -71,10 +71,14 @@ Public Class GeneralLedgerTests
 
     ' Edits service invoice 00000004 of the copy.
     Private Shared Sub EditInvoice(folder As String, change As Action(Of JObject))
-        Dim file = IO.Path.Combine(folder, "Sale", "Invoice", "Service.json")
-        Dim invoices = JArray.Parse(IO.File.ReadAllText(file))
-        change(CType(invoices.Single(Function(i) CStr(i("Number")) = "00000004"), JObject))
-        IO.File.WriteAllText(file, invoices.ToString())
+        EditRecord(IO.Path.Combine(folder, "Sale", "Invoice", "Service.json"), "Number", "00000004", change)
+    End Sub
+
+    ' Edits the record of the file whose field key holds the number.
+    Private Shared Sub EditRecord(file As String, key As String, number As String, change As Action(Of JObject))
+        Dim records = JArray.Parse(IO.File.ReadAllText(file))
+        change(CType(records.Single(Function(i) CStr(i(key)) = number), JObject))
+        IO.File.WriteAllText(file, records.ToString())
     End Sub
 
     <Fact>
@@ -183,6 +187,22 @@ Public Class GeneralLedgerTests
         ' left out.
         Dim wb = Search("GLJOB", given:=ChosenAccounts(Sub(b) b.OptGST.Checked = True, "6-5000"))
         Assert.Equal({15D, 15D}, wb.NumbersIn(wb.RowOf("SM000003")))
+    End Sub
+
+    <Fact>
+    Public Sub FindJobExceptionsListsAReceiveMoneyLineWithoutAJob()
+        ' Receive money RM000001 given a second Sundry Sales line of 50 without a job, after its
+        ' line with J200: it was left out.
+        OnACopy(Sub()
+                    Dim wb = Search("GLJOB", Sub(b) b.OptGST.Checked = True)
+                    Assert.Equal({57.5D, 50D, 7.5D}, wb.NumbersIn(wb.RowOf("RM000001")))
+                End Sub, Sub(folder) EditRecord(IO.Path.Combine(folder, "Banking", "ReceiveMoneyTxn.json"), "ReceiptNumber", "RM000001",
+                                                 Sub(t)
+                                                     Dim line = CType(t("Lines")(0).DeepClone(), JObject)
+                                                     line.Remove("Job")
+                                                     line("Amount") = 50
+                                                     CType(t("Lines"), JArray).Add(line)
+                                                 End Sub))
     End Sub
 
     <Fact>
