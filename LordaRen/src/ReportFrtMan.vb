@@ -254,6 +254,7 @@ Module ReportFrtMan
                             FilterTickBoxes.LstGroup.Items.Add(New DataTransfer.CLstItem("No Run Allocated", 0))
                             IdentActive(0) = -1
                         End If
+                        AryCustRunName(CustSub) = IDFDescr(0)
                     End If
                 End If
                 If GroupByList <> 0 Then
@@ -349,6 +350,8 @@ Module ReportFrtMan
                                 End If
                             End If
                         Next I
+                    ElseIf AryTBIdentsSelected(0) <> 0 Then
+                        FilterTickBoxes.LstGroup.Items.Add(New DataTransfer.CLstItem(AryCustName(CustSub), CustSub))
                     End If
                 End If
                 If GroupByList <> 0 Then

@@ -441,6 +441,28 @@ Public Class CustomerPurchaseJobTests
         Assert.Contains("Delivery Run:  North", wb.Text)
     End Sub
 
+    ' The freight manifest, grouped as ticked, on a copy whose file (under the company folder)
+    ' has its first record (Harbour Cafe's card, invoice 00000001) changed.
+    Private Shared Function FreightManifestOnACopy(file As String, change As Action(Of JObject), ParamArray ticks As String()) As Workbook
+        Dim wb As Workbook = Nothing
+        OnACopy(Sub() wb = Run(Harness.Forms.Main_Form.MnuRptOtherFrt, "FilterFRGT", Sub(f) Tick(f, ticks)),
+                Sub(folder)
+                    Dim records = JArray.Parse(IO.File.ReadAllText(IO.Path.Combine(folder, file)))
+                    change(CType(records(0), JObject))
+                    IO.File.WriteAllText(IO.Path.Combine(folder, file), records.ToString())
+                End Sub)
+        Return wb
+    End Function
+
+    <Fact>
+    Public Sub FreightManifestByIdentifierListsTheCustomersWithoutOne()
+        ' Harbour Cafe's identifier A taken off: with No Run Allocated ticked, its invoice
+        ' 00000001 (12 units) was not offered among the customers, so not listed.
+        Dim wb = FreightManifestOnACopy(IO.Path.Combine("Contact", "Customer.json"), Sub(c) c.Remove("Identifiers"), "OptIdent")
+        Assert.Contains("Delivery Run:   No Identifier specified", wb.Text)
+        Assert.Equal({1D, 12D}, Figures(wb, "Harbour Cafe Ltd, 12 Queens Wharf").Take(2).ToList())
+    End Sub
+
     <Fact>
     Public Sub ProductionScheduleListsOrderedItemsByPromisedDate()
         Dim wb = Run(Harness.Forms.Main_Form.MnuRptProdSch, "FilterPRDSCH", Sub(f) Tick(f, "SrtItem"))
