@@ -949,16 +949,16 @@ OldErrorHandler:
 
             If IncludeInvoices = True Then
                 For LineNbr = 0 To Invoice1.Lines.Count - 1
-                    ' The first line without an item, or with a zero total, ends the scan of this
-                    ' invoice. Any later lines on the same invoice are not read.
+                    ' A line without an item, or with a zero total, is skipped; the later lines of
+                    ' the same invoice are still read.
                     Try
                         sCrtItemUID = Invoice1.Lines(LineNbr).Item.UID.ToString
                     Catch ex As Exception
-                        Exit For
+                        Continue For
                     End Try
 
                     If Invoice1.Lines(LineNbr).Total = 0 Then
-                        Exit For
+                        Continue For
                     End If
                     sCrtItemCode = Invoice1.Lines(LineNbr).Item.Number
                     sCrtItemName = Invoice1.Lines(LineNbr).Item.Name

@@ -455,6 +455,14 @@ Public Class CustomerPurchaseJobTests
     End Function
 
     <Fact>
+    Public Sub FreightManifestReadsTheItemLinesAfterAHeaderLine()
+        ' Invoice 00000001 given a header line (no item) before its 10 WIDGET-A and 2 WIDGET-B: the
+        ' header ended the invoice's lines, so Harbour Cafe was not listed.
+        Dim wb = FreightManifestOnACopy(IO.Path.Combine("Sale", "Invoice", "Item.json"), Sub(i) i("Lines").First.AddBeforeSelf(JObject.Parse("{""Type"":""Header"",""Description"":""Fitout goods""}")), "OptList", "Opt1")
+        Assert.Equal({1D, 12D}, Figures(wb, "Wellington").Take(2).ToList())
+    End Sub
+
+    <Fact>
     Public Sub FreightManifestByIdentifierListsTheCustomersWithoutOne()
         ' Harbour Cafe's identifier A taken off: with No Run Allocated ticked, its invoice
         ' 00000001 (12 units) was not offered among the customers, so not listed.
