@@ -392,7 +392,7 @@ TryAgain:
                     ReDim Preserve GroupAdded$(0 To MaxGroupSub)
                     ReDim Preserve GroupName$(0 To MaxGroupSub)
                 End If
-                GroupName$(TotGroupSub) = " No Group Allocated"
+                GroupName$(TotGroupSub) = "No Group allocated"
 
                 'Now allow user to select Groups to be printed
                 FilterTickBoxes.CurrentArray = "INVALT"
@@ -402,7 +402,7 @@ TryAgain:
 
                 For CrtSub% = 1 To TotGroupSub 'Populate the Tick Box List with the Groups
                     sXGroup$ = GroupName$(CrtSub%)
-                    GroupAdded$(S4) = sXGroup$
+                    S4 += 1 : GroupAdded$(S4) = sXGroup$
                     FilterTickBoxes.LstGroup.Items.Add(New CLstItem(sXGroup$, CrtSub%))
                     TickBoxUID$(S4) = 0                     'Initialise the TickBox array
                 Next CrtSub%

@@ -308,6 +308,29 @@ Public Class InventoryTests
     End Sub
 
     <Fact>
+    Public Sub StockAlertByGroupLeavesOutTheUntickedGroups()
+        ' On a copy, KIT-1 has no Colour. Sorted by Colour with only Red ticked: WIDGET-A is listed;
+        ' Blue's WIDGET-B and KIT-1 under No Group allocated are not.
+        Dim a = Answers("FilterINVALT", Sub(f)
+                                            CType(f, FilterINVALT).OptSortGroup.Checked = True
+                                            CType(f, FilterINVALT).OptSortCat1.Checked = True
+                                            CType(f, FilterINVALT).OptAll.Checked = True
+                                        End Sub)
+        a("FilterTickBoxes") = Sub(f)
+                                   Harness.Click(f, "CmdAll")
+                                   TickOnly(CType(f, FilterTickBoxes).LstGroup, "Red")
+                                   Harness.Click(f, "Exit_Renamed")
+                               End Sub
+        Dim wb As Workbook = Nothing
+        OnACopy(Sub() wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptInvStkAlert.PerformClick(), a),
+                Sub(folder)
+                    Dim file = IO.Path.Combine(folder, "Inventory", "Item.json")
+                    IO.File.WriteAllLines(file, IO.File.ReadAllLines(file).Select(Function(l) If(l.Contains("""Number"":""KIT-1"""), l.Replace("""CustomList1"":{""Label"":""Colour"",""Value"":""Red""},", ""), l)))
+                End Sub)
+        Assert.Equal({"WIDGET-A"}, wb.Sheets.Values.First().Select(Function(r) r(0)).Where(Function(c) c = "KIT-1" Or c.StartsWith("WIDGET")))
+    End Sub
+
+    <Fact>
     Public Sub StockAlertByLocationListsEachLocationsStock()
         ' Sorted by location: each location's figures as Inventory Locations shows them; WIDGET-A
         ' at Main Warehouse 58 on hand, 4 committed, 30 on order, 84 available; Shop Floor holds
