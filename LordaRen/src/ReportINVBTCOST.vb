@@ -703,6 +703,8 @@ PrtCancel1:
             ReportITP.Found = False
             For CompSub = 1 To CompTotSub
                 If CompItemShort(CompSub) >= 0 Then GoTo NextBuiltComp
+                ' A short one deeper down keeps the levels going, even when none at this level is.
+                If CompLevel(CompSub) > Level Then ReportITP.Found = True
                 If CompLevel(CompSub) <> Level Then GoTo NextBuiltComp
                 If CompItemTypeB(CompSub) <> "B" Then GoTo NextBuiltComp
                 If CompItemShort(CompSub) >= 0 Then GoTo NextBuiltComp

@@ -135,25 +135,36 @@ Public Class InventoryTests
         Assert.Equal({0D, 0D, 0D, 0D, 3D, -3D}, wb.NumbersIn(rows(at + 2)))
     End Sub
 
+    ' Runs Built Item Cost on a copy where KIT-1 is built from WIDGET-B, WIDGET-B from WIDGET-A and
+    ' WIDGET-A from SVC-INSTALL, and the named items have none on hand or on order.
+    Private Shared Function BuiltItemCostOfThreeLevels(ParamArray none As String()) As Workbook
+        Return BuiltItemCostOnACopy(Sub(item, line)
+                                        item("KIT-1")("BillOfMaterials") = New Newtonsoft.Json.Linq.JObject From {{"Quantity", 1}, {"Items", New Newtonsoft.Json.Linq.JArray From {line("WIDGET-B")}}}
+                                        item("WIDGET-B")("BillOfMaterials") = New Newtonsoft.Json.Linq.JObject From {{"Quantity", 1}, {"Items", New Newtonsoft.Json.Linq.JArray From {line("WIDGET-A")}}}
+                                        item("WIDGET-A")("BillOfMaterials") = New Newtonsoft.Json.Linq.JObject From {{"Quantity", 1}, {"Items", New Newtonsoft.Json.Linq.JArray From {line("SVC-INSTALL")}}}
+                                        For Each number In none
+                                            item(number)("QuantityOnHand") = 0
+                                            item(number)("QuantityOnOrder") = 0
+                                        Next
+                                    End Sub)
+    End Function
+
     <Fact>
     Public Sub BuiltItemCostListsAShortBuiltComponentOfABuiltComponent()
-        ' On a copy, KIT-1 is built from WIDGET-B, WIDGET-B from WIDGET-A and WIDGET-A from
-        ' SVC-INSTALL, with none on hand or on order: WIDGET-A (level 3) is 5 short (4 committed + 1
-        ' for WIDGET-B), so 5 SVC-INSTALL (none, 5 short) are required.
-        Dim wb = BuiltItemCostOnACopy(Sub(item, line)
-                                          item("KIT-1")("BillOfMaterials") = New Newtonsoft.Json.Linq.JObject From {{"Quantity", 1}, {"Items", New Newtonsoft.Json.Linq.JArray From {line("WIDGET-B")}}}
-                                          item("WIDGET-B")("BillOfMaterials") = New Newtonsoft.Json.Linq.JObject From {{"Quantity", 1}, {"Items", New Newtonsoft.Json.Linq.JArray From {line("WIDGET-A")}}}
-                                          item("WIDGET-A")("BillOfMaterials") = New Newtonsoft.Json.Linq.JObject From {{"Quantity", 1}, {"Items", New Newtonsoft.Json.Linq.JArray From {line("SVC-INSTALL")}}}
-                                          For Each number In {"WIDGET-A", "WIDGET-B"}
-                                              item(number)("QuantityOnHand") = 0
-                                              item(number)("QuantityOnOrder") = 0
-                                          Next
-                                      End Sub)
+        ' With no WIDGET-A or WIDGET-B: WIDGET-A (level 3) is 5 short (4 committed + 1 for
+        ' WIDGET-B), so 5 SVC-INSTALL (none, 5 short) are required.
+        Dim wb = BuiltItemCostOfThreeLevels("WIDGET-A", "WIDGET-B")
         Dim rows = wb.Sheets.Values.First()
         Dim at = rows.FindIndex(Function(r) r.Any(Function(c) c.Trim() = "Widget Standard  (5)"))
         Assert.True(at > 0, wb.Text)
         Assert.Equal("SVC-INSTALL", rows(at + 1)(0))
         Assert.Equal({0D, 0D, 0D, 0D, 5D, -5D}, wb.NumbersIn(rows(at + 1)))
+    End Sub
+
+    <Fact>
+    Public Sub BuiltItemCostListsAShortBuiltComponentBelowOneThatIsNotShort()
+        ' With no WIDGET-A: WIDGET-B (level 2) has enough, WIDGET-A (level 3) is still 5 short.
+        Assert.Contains("Widget Standard  (5)", BuiltItemCostOfThreeLevels("WIDGET-A").Text)
     End Sub
 
     <Fact>
