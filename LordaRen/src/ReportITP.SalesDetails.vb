@@ -37,7 +37,9 @@ Partial Module ReportITP
                         If N > 0 Then sX = LTrim(Mid(DT_CustName(I), N + 1)) & " " & Left(DT_CustName(I), N - 1)
                         If DT_CustName(I) = sXCustName Then ShipCustSub = I
                         If sX = sXCustName Then ShipCustSub = I
-                        If ShipCustSub > 0 Then
+                        ' The entries made so far are searched at the matching card, or at the last card
+                        ' when no card matches the name.
+                        If ShipCustSub > 0 Or I = TotCardSub Then
                             For N = 1 To TotShipSub
                                 ' With InclDebtor, one ship-to name under two sale customers gets
                                 ' two separate entries.

@@ -50,6 +50,22 @@ Public Class SalesItemAndSalespersonTests
     End Sub
 
     <Fact>
+    Public Sub SalesByCustomerItemByShippingAddressJoinsTheSalesToANameWithNoCard()
+        ' On a copy, invoices 00000001 (2 WIDGET-B for 190) and 00000003 (40 for 3,800) ship to
+        ' Wellington Depot, which no card is named: one WIDGET-B line, 42 for 3,990 at a cost of
+        ' 2,100.
+        OnACopy(Sub()
+                    Dim wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptSalesSBCItem2.PerformClick(),
+                                            Answers("FilterITSC", Choose("ChkInvoices,ChkShipAddr,SrtName", "ChkOrders,ChkOther,ChkRetain,ChkInvNo,ChkNoCost,ChkInvoiceOnly,ChkMergeCust,ChkDeduction,ChkPeriod,ChkFilterGrp,ChkCustGroup,ChkItemGroup")))
+                    Assert.Equal({3990D, 2100D, 1890D, 42D}, Figures(wb, "Widget Deluxe").Take(4))
+                End Sub,
+                Sub(folder)
+                    Dim file = IO.Path.Combine(folder, "Sale", "Invoice", "Item.json")
+                    IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("Harbour Cafe Ltd\r\n", "Wellington Depot\r\n").Replace("Sydney Imports Pty Ltd\r\n", "Wellington Depot\r\n"))
+                End Sub)
+    End Sub
+
+    <Fact>
     Public Sub SalesByCustomerItemOrdersCostNothingForAnItemWithNoneOnHand()
         ' Orders only, with their cost of sales set from the value on hand: KIT-1, with none on
         ' hand, costs nothing on order 00000021 (1 at 160), not its price.
