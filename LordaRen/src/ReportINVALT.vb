@@ -959,7 +959,7 @@ GotThisSupplier:
                     TotAvailableV = CrtAvailableQty
                     CrtDefaultReOrderV% = InvItemDefaultReOrder@(ItemSub&)
                     sCrtSupplItem$ = InvItemSupplierItem$(ItemSub&)
-                    If ShowSaleCols <> 0 Then CrtSaleQtyV = ArySalesQty(ItemSub&) : CrtSaleValV = ArySalesVal(ItemSub&)
+                    If ShowSaleCols <> 0 And SortByLocation = False Then CrtSaleQtyV = ArySalesQty(ItemSub&) : CrtSaleValV = ArySalesVal(ItemSub&)
                     If ShowPurchaseCols <> 0 Then
                         If UseLastCost <> 0 Then CrtPurchCostV@ = InvItemLastCost@(ItemSub&)
                         If UseAverageCost <> 0 Then
@@ -1398,7 +1398,7 @@ GotThisSupplier:
 
                     If SortByLocation = True Then       'Setup the Total Sales Qty and Amt for this Item and Location}
                         sX$ = ItemInvoice.Lines.ElementAtOrDefault(LineNbr%).Location.Identifier
-                        For I% = 1 To TotLocnSub
+                        For I% = 1 To TotLocnItemSub
                             If LocnLocnIDent$(I%) = sX$ And LocnItemSub(I%) = ItemSub& Then
                                 LocnSalesQty!(I%) += XQty# : LocnSalesAmt@(I%) += TrnExclAmt@
                             End If

@@ -356,6 +356,24 @@ Public Class InventoryTests
         Assert.Equal(5D, wb.NumbersIn(rows.Skip(shop).First(Function(r) r(0) = "WIDGET-B"))(0))
     End Sub
 
+    <Fact>
+    Public Sub StockAlertByLocationShowsEachLocationsOwnSales()
+        ' On a copy, the item invoices are dated a month ago, inside the 12 months of sales: Main
+        ' Warehouse sold 15 WIDGET-A for 600 and 42 WIDGET-B for 3,990, Shop Floor 1 KIT-1 for 160.
+        Dim wb As Workbook = Nothing
+        OnACopy(Sub() wb = Run(Harness.Forms.Main_Form.MnuRptInvStkAlert, "FilterINVALT", Sub(f)
+                                                                                             CType(f, FilterINVALT).OptSortLocn.Checked = True
+                                                                                             CType(f, FilterINVALT).OptAll.Checked = True
+                                                                                             CType(f, FilterINVALT).ChkSales.Checked = True
+                                                                                         End Sub),
+                Sub(folder)
+                    Dim file = IO.Path.Combine(folder, "Sale", "Invoice", "Item.json")
+                    IO.File.WriteAllText(file, Text.RegularExpressions.Regex.Replace(IO.File.ReadAllText(file), """Date"":""2025-\d\d-\d\d", """Date"":""" & Date.Today.AddMonths(-1).ToString("yyyy-MM-dd")))
+                End Sub)
+        Dim sales = Function(l As String) wb.NumbersIn(wb.RowOf("Totals for " & l).Skip(8).ToArray())
+        Assert.Equal({57D, 4590D, 1D, 160D}, sales("Main Warehouse  (MAIN)").Concat(sales("Shop Floor  (SHOP)")))
+    End Sub
+
     ' Ticks the broker bill, and of the import bills all but 00000001.
     Private Shared ReadOnly LandedCostBills As Action(Of Form) =
         Sub(f)
