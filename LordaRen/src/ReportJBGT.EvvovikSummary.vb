@@ -261,7 +261,6 @@ Partial Module ReportJBGT
         End If
 
         TotalLine = 6 : FormatTotals()
-        sActPdAmt = "" : sBgtPdAmt = "" : sVarPdAmt = "" : sActYtdAmt = "" : sBgtYtdAmt = "" : sVarYtdAmt = "" : sBgtAnnAmt = ""
 
         PrintDollarValues()
         sCrtJobName = "Operating Cost per oz Gold"
@@ -292,7 +291,6 @@ Partial Module ReportJBGT
         If WKLyAnnV <> 0 And RptLyAnn(iTempL) <> 0 Then LyAnnV = WKLyAnnV / RptLyAnn(iTempL)
 
         TotalLine = 6 : FormatTotals()
-        sActPdAmt = "" : sBgtPdAmt = "" : sVarPdAmt = "" : sActYtdAmt = "" : sBgtYtdAmt = "" : sVarYtdAmt = "" : sBgtAnnAmt = ""
 
         PrintDollarValues()
         sCrtJobName = "Total Cost per oz Gold"
@@ -364,7 +362,6 @@ Partial Module ReportJBGT
 
 
         TotalLine = 6 : FormatTotals()
-        sActPdAmt = "" : sBgtPdAmt = "" : sVarPdAmt = "" : sActYtdAmt = "" : sBgtYtdAmt = "" : sVarYtdAmt = "" : sBgtAnnAmt = ""
 
         PrintDollarValues()
 
@@ -438,9 +435,6 @@ Partial Module ReportJBGT
             sLyAnnAmt = Space(9) & FmtStr
         Else : sLyAnnAmt = ""
         End If
-        ' Clears the current-year and budget columns so this line prints them blank; the last-year
-        ' strings set above are kept.
-        sActPdAmt = "" : sBgtPdAmt = "" : sVarPdAmt = "" : sActYtdAmt = "" : sBgtYtdAmt = "" : sVarYtdAmt = "" : sBgtAnnAmt = ""
 
         PrintDollarValues()
         XLRow = XLRow + 1 : DrawExcelLine()
