@@ -483,7 +483,7 @@ NextAcc:
                                 If GTLine = 5 Then TempTotCOS = TempTot
                             Else
                                 If Not AllAccounts Then
-                                    sCrtAcName = "Surplus/Deficit"
+                                    GroupName(10) = "Surplus/Deficit" : sCrtAcName = GroupName(10)
                                     GrActPd(10) = GrActPd(4) - GrActPd(5) - GrActPd(6) + GrActPd(8) - GrActPd(9) : _
                                         GrActYtd(10) = GrActYtd(4) - GrActYtd(5) - GrActYtd(6) + GrActYtd(8) - _
                                         GrActYtd(9) : GrBgtYtd(10) = GrBgtYtd(4) - GrBgtYtd(5) - GrBgtYtd(6) + _

@@ -122,6 +122,28 @@ Public Class BudgetLedgerGstTests
         End Try
     End Sub
 
+    ' Budget Comparison (Portrait) of April 2025 alone, short enough for its grand totals: the rows
+    ' from "Grand Totals" on, their cells trimmed.
+    Private Shared Function PortraitGrandTotalsOfApril() As List(Of String())
+        Try
+            Dim wb = Run(Menu.MnuRptBgtCompPT, Months(0, 0), Tuple.Create(Of String, Action(Of Form))("FilterPLWLY", Sub(f)
+                                                                                                                        Dim p = CType(f, FilterPLWLY)
+                                                                                                                        p.OptAccrual.Checked = True : p.ChkGrandTots.Checked = True
+                                                                                                                        Harness.Click(f, "Exit_Renamed")
+                                                                                                                    End Sub))
+            Dim rows = wb.Sheets.Values.First()
+            Return rows.Skip(rows.FindIndex(Function(r) r(0) = "Grand Totals")).Select(Function(r) r.Select(Function(c) c.Trim()).ToArray()).ToList()
+        Finally
+            IncludeGrandTots = 0
+        End Try
+    End Function
+
+    ' The Operating Profit line before the surplus gave the surplus row the empty name of slot 10.
+    <Fact>
+    Public Sub BudgetComparisonPortraitGrandTotalsNameTheSurplus()
+        Assert.Equal("Surplus/Deficit", PortraitGrandTotalsOfApril().Last()(0))
+    End Sub
+
     <Fact>
     Public Sub BudgetComparisonLandscapeShowsPeriodAndYearToDate()
         AssertServices(Run(Menu.MnuRptBudgetCompLScape), 320D, 300D, 20D, 4520D, 3600D, 920D)
