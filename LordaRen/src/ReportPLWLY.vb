@@ -473,7 +473,7 @@ NextAcc:
                             PrintLine(9, "") : PrintLine(9, "Grand Totals") : PrintLine(9, "")
                         End If
                         TotLines = TotLines + 3
-                        GTLine = 1
+                        GTLine = 1 : OPDone = False
                         ' GTLine runs from 1 to 10. Slots 1-9 are the account groups and slot 10
                         ' holds the surplus computed below.
                         Do Until GTLine >= 11
@@ -504,9 +504,9 @@ NextAcc:
                                 FormatFigures() : DrawSingleLine() : PrintSummaryFigures()
                                 sCrtAcName = GroupName(GTLine)
                             End If
-                            ' This block runs ahead of every grand-total line beyond group 6 that
-                            ' is not skipped.
-                            If GTLine > 6 Then
+                            ' This block runs once, ahead of the first grand-total line beyond
+                            ' group 6 that is not skipped.
+                            If GTLine > 6 And Not OPDone Then
                                 sCrtAcName = "Operating Profit"
                                 RptActPdV = GrActPd(4) - GrActPd(5) - GrActPd(6) : RptBgtPdV = GrBgtPd(4) - _
                                     GrBgtPd(5) - GrBgtPd(6) : AryDiffPdV = RptActPdV - RptBgtPdV : _
@@ -515,7 +515,7 @@ NextAcc:
                                     RptBgtTotV = GrBgtTot(4) - GrBgtTot(5) - GrBgtTot(6) : RptLastYtdV = GrLastYtd(4) - _
                                     GrLastYtd(5) - GrLastYtd(6)
                                 FormatFigures() : DrawSingleLine() : PrintSummaryFigures()
-                                sCrtAcName = GroupName(GTLine)
+                                sCrtAcName = GroupName(GTLine) : OPDone = True
                             End If
                             RptActPdV = GrActPd(GTLine) : RptBgtPdV = GrBgtPd(GTLine) : _
                                 AryDiffPdV = GrDiffPd(GTLine) : RptActYtdV = GrActYtd(GTLine) : _

@@ -144,6 +144,20 @@ Public Class BudgetLedgerGstTests
         Assert.Equal("Surplus/Deficit", PortraitGrandTotalsOfApril().Last()(0))
     End Sub
 
+    ' April's freight inwards (30) booked to Depreciation: Other Expenses follows Operating Profit,
+    ' which was printed again before it and before the surplus.
+    <Fact>
+    Public Sub BudgetComparisonPortraitGrandTotalsGiveOperatingProfitOnce()
+        Dim rows As List(Of String()) = Nothing
+        OnACopy(Sub() rows = PortraitGrandTotalsOfApril(),
+                Sub(folder)
+                    Dim file = IO.Path.Combine(folder, "GeneralLedger", "JournalTransaction.json")
+                    IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("""UID"":""55268266-d65b-5ba2-874a-415988056267"",""Name"":""Freight Inwards"",""DisplayID"":""5-2000""",
+                                                                                 """UID"":""004128da-befa-5a7a-920b-4c6b41422aef"",""Name"":""Depreciation"",""DisplayID"":""9-1000"""))
+                End Sub)
+        Assert.Equal({"Grand Totals", "Income", "Expenses", "Operating Profit", "Other Expenses", "Surplus/Deficit"}, rows.Select(Function(r) r(0)))
+    End Sub
+
     <Fact>
     Public Sub BudgetComparisonLandscapeShowsPeriodAndYearToDate()
         AssertServices(Run(Menu.MnuRptBudgetCompLScape), 320D, 300D, 20D, 4520D, 3600D, 920D)
