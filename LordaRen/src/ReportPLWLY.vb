@@ -487,8 +487,9 @@ NextAcc:
                                     GrActPd(10) = GrActPd(4) - GrActPd(5) - GrActPd(6) + GrActPd(8) - GrActPd(9) : _
                                         GrActYtd(10) = GrActYtd(4) - GrActYtd(5) - GrActYtd(6) + GrActYtd(8) - _
                                         GrActYtd(9) : GrBgtYtd(10) = GrBgtYtd(4) - GrBgtYtd(5) - GrBgtYtd(6) + _
-                                        GrBgtYtd(8) - GrBgtYtd(9) : GrDiffYtd(10) = GrActYtd(10) - GrBgtYtd(10) - _
-                                        GrBgtTot(10) + GrBgtTot(10) - GrBgtTot(10)
+                                        GrBgtYtd(8) - GrBgtYtd(9) : GrDiffYtd(10) = GrActYtd(10) - GrBgtYtd(10) : _
+                                        GrBgtTot(10) = GrBgtTot(4) - GrBgtTot(5) - GrBgtTot(6) + GrBgtTot(8) - GrBgtTot(9) : _
+                                        GrLastYtd(10) = GrLastYtd(4) - GrLastYtd(5) - GrLastYtd(6) + GrLastYtd(8) - GrLastYtd(9)
                                 End If
                             End If
                             ' A group line is skipped when its actual-period, actual-YTD and

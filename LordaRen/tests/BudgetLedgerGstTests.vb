@@ -122,19 +122,20 @@ Public Class BudgetLedgerGstTests
         End Try
     End Sub
 
-    ' Budget Comparison (Portrait) of April 2025 alone, short enough for its grand totals: the rows
-    ' from "Grand Totals" on, their cells trimmed.
-    Private Shared Function PortraitGrandTotalsOfApril() As List(Of String())
+    ' Budget Comparison (Portrait) of April 2025 alone, short enough for its grand totals, with the
+    ' options given: the rows from "Grand Totals" on, their cells trimmed.
+    Private Shared Function PortraitGrandTotalsOfApril(Optional fill As Action(Of FilterPLWLY) = Nothing) As List(Of String())
         Try
             Dim wb = Run(Menu.MnuRptBgtCompPT, Months(0, 0), Tuple.Create(Of String, Action(Of Form))("FilterPLWLY", Sub(f)
                                                                                                                         Dim p = CType(f, FilterPLWLY)
                                                                                                                         p.OptAccrual.Checked = True : p.ChkGrandTots.Checked = True
+                                                                                                                        If fill IsNot Nothing Then fill(p)
                                                                                                                         Harness.Click(f, "Exit_Renamed")
                                                                                                                     End Sub))
             Dim rows = wb.Sheets.Values.First()
             Return rows.Skip(rows.FindIndex(Function(r) r(0) = "Grand Totals")).Select(Function(r) r.Select(Function(c) c.Trim()).ToArray()).ToList()
         Finally
-            IncludeGrandTots = 0
+            IncludeGrandTots = 0 : BudgetColDiff = 0
         End Try
     End Function
 
@@ -142,6 +143,13 @@ Public Class BudgetLedgerGstTests
     <Fact>
     Public Sub BudgetComparisonPortraitGrandTotalsNameTheSurplus()
         Assert.Equal("Surplus/Deficit", PortraitGrandTotalsOfApril().Last()(0))
+    End Sub
+
+    ' The last column as the annual budget less actual to date: the surplus's (4,800) less (2,230)
+    ' is (2,570). Its annual budget was never totalled, so it gave 0 less (2,230).
+    <Fact>
+    Public Sub BudgetComparisonPortraitGrandTotalsGiveTheSurplussRemainingBudget()
+        Assert.Equal("($2,570)", PortraitGrandTotalsOfApril(Sub(p) p.OptRemainingAct.Checked = True).Last().Last())
     End Sub
 
     ' April's freight inwards (30) booked to Depreciation: Other Expenses follows Operating Profit,
