@@ -113,9 +113,9 @@ Partial Module ReportSPSN
         ' upper-cased copy, but characters are read from the original text at the same positions.
         N = InStr(UCase(sNotesText), "SION RATE")
         If N > 0 Then
-            ' Skips the 9 matched characters. The loop adds one before each read, so reading
-            ' starts right after the label.
-            N = N + 9
+            ' Moves to the last of the 9 matched characters. The loop adds one before each read,
+            ' so reading starts right after the label.
+            N = N + 8
             Do
                 N = N + 1
                 If N > Len(sNotesText) Then Exit Do
@@ -133,8 +133,8 @@ Partial Module ReportSPSN
         sX = ""
         N = InStr(UCase(sNotesText), "GST RATE")
         If N > 0 Then
-            ' This is the same scan as above, skipping the 8 characters of "GST RATE".
-            N = N + 8
+            ' This is the same scan as above, from the last of the 8 characters of "GST RATE".
+            N = N + 7
             Do
                 N = N + 1
                 If N > Len(sNotesText) Then Exit Do

@@ -292,14 +292,28 @@ Public Class SalesReportTests
                         Dim wb = Run(Function(m) m.MnuRptSPCommission, "OptInvoice", "ChkLocal,ChkIncludeNoSP")
                         Assert.Equal({6428.5D, 838.5D, 20D, 5570D, 412D}, Figures(wb, "Totals for Local Currency"))
                     Next
-                End Sub,
-                Sub(folder)
-                    Dim file = IO.Path.Combine(folder, "Contact", "Employee.json")
-                    Dim employees = Newtonsoft.Json.Linq.JArray.Parse(IO.File.ReadAllText(file))
-                    employees.Children(Of Newtonsoft.Json.Linq.JObject)().First(Function(e) CStr(e("FirstName")) = "Mary")("Notes") = "Commission Rate 10%"
-                    IO.File.WriteAllText(file, employees.ToString())
-                End Sub)
+                End Sub, MarysNotes("Commission Rate 10%"))
     End Sub
+
+    <Fact>
+    Public Sub SalespersonCommissionReadsTheRatesRightAfterTheirLabels()
+        ' Notes with no space after the labels: 10% of Mary Jones's 4,120 is 412, plus 15% GST
+        ' (the first digit of each rate was skipped: 0% and 5%).
+        OnACopy(Sub()
+                    Dim wb = Run(Function(m) m.MnuRptSPCommission, "OptInvoice", "ChkLocal,ChkIncludeNoSP")
+                    Assert.Equal({412D, 61.8D}, {Figures(wb, "Totals for Jones, Mary").Last(), Figures(wb, "Plus GST").Single()})
+                End Sub, MarysNotes("Commission Rate10% GST Rate15%"))
+    End Sub
+
+    ' Edits the copy's employee card of Mary Jones to hold the notes.
+    Private Shared Function MarysNotes(notes As String) As Action(Of String)
+        Return Sub(folder)
+                   Dim file = IO.Path.Combine(folder, "Contact", "Employee.json")
+                   Dim employees = Newtonsoft.Json.Linq.JArray.Parse(IO.File.ReadAllText(file))
+                   employees.Children(Of Newtonsoft.Json.Linq.JObject)().First(Function(e) CStr(e("FirstName")) = "Mary")("Notes") = notes
+                   IO.File.WriteAllText(file, employees.ToString())
+               End Sub
+    End Function
 
     <Fact>
     Public Sub SalespersonCustomerDetailsGivesEachCustomersSales()
