@@ -1546,7 +1546,7 @@ xNext:
             XLWS.Cells(XLRow, "A").Value = Str(NbrItems) & " items sorted by " & sX
           End If
 
-          If RptNo = "INVOS" And LinesOrder Then XLWS.Cells(XLRow, JobCol).Value = "* Multiple Jobs "
+          If RptNo = "INVOS" And LinesOrder Then XLWS.Cells(XLRow, CustPOCol).Value = "* Multiple Jobs "
           If QtyFormat = 0 Then
             FmtStr = GTAmount
             PrepareFigs(FmtStr, 2, FmtLen, NbrWdth, FmtDlsn, "", FmtBrktFound)

@@ -385,6 +385,21 @@ Public Class SalesReportTests
     End Sub
 
     <Fact>
+    Public Sub SalesSummaryAfterTheDetailsNotesAJobCodeWithAnAsterisk()
+        ' On a copy invoice 00000001's job is J*100. The details (job in column E) run first: the
+        ' summary's note went to that column, its amount column, and was written over by the total.
+        OnACopy(Sub()
+                    Run(Function(m) m.MnuRptSalesDetails, "OptItem,OptInv,SrtDate,ChkClosed")
+                    Dim wb = Run(Function(m) m.MnuRptSalesSummary, "OptItem,OptInv,SrtDate,ChkClosed")
+                    Assert.Equal("* Multiple Jobs", wb.RowOf("3 items sorted by Date")(3).Trim())
+                End Sub,
+                Sub(folder)
+                    Dim file = IO.Path.Combine(folder, "Sale", "Invoice", "Item.json")
+                    IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("""Number"":""J100""", """Number"":""J*100"""))
+                End Sub)
+    End Sub
+
+    <Fact>
     Public Sub SalesDetailsNotReadAgainKeepsItsTotals()
         Const ticks = "OptAll,OptInv,SrtDate,ChkClosed"
         Dim first = Run(Function(m) m.MnuRptSalesDetails, ticks)
