@@ -947,6 +947,7 @@ XSkipHdr:
       If SortbyItem Or QtyFormat > 0 Then
         sCrtList1Text = RTrim(InvItemList1Text(ItemSub))
         sCrtList2Text = RTrim(InvItemList2Text(ItemSub))
+        sCrtList3Text = RTrim(InvItemList3Text(ItemSub))
       End If
       If QtyFormat > 0 Then
         If ItemSub > 0 Then

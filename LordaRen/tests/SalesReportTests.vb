@@ -400,6 +400,30 @@ Public Class SalesReportTests
     End Sub
 
     <Fact>
+    Public Sub SalesDetailsQuantitiesByItemListThreeHeadTheItemsWithTheirListValue()
+        ' On a copy the Red items, KIT-1 and WIDGET-A, are on the "Top Shelf" of item list 3: the
+        ' report for that shelf has its heading over them (it was left out).
+        OnACopy(Sub()
+                    Dim a = Answers("OptItem,OptInv,SrtItem,ChkClosed,ChkQty,Opt3", "ChkQty2,ChkNewPage")
+                    Dim ok = a("FilterINV")
+                    a("FilterINV") = Sub(f)
+                                         CType(f, FilterINV).CmbList3.SelectedIndex = 1
+                                         ok(f)
+                                     End Sub
+                    Dim rows = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptSalesDetails.PerformClick(), a).Sheets.Values.First()
+                    QtyFormat = 0 : SelectedList = 0 : SelectedListID = 0 : SortbyItem = False ' the choices stay for later reports
+                    Dim k = rows.FindIndex(Function(r) r(1) = "Name")
+                    Assert.Equal({"Top Shelf", "Widget Kit (2 Standard + 1 Deluxe)", "Widget Standard"}, rows.Skip(k + 1).Select(Function(r) r(0) & r(1)))
+                End Sub,
+                Sub(folder)
+                    Dim file = IO.Path.Combine(folder, "Inventory", "Item.json")
+                    IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("""Value"":""Red""}", """Value"":""Red""},""CustomList3"":{""Label"":""Shelf"",""Value"":""Top Shelf""}"))
+                    file = IO.Path.Combine(folder, "Company", "CustomList.json")
+                    IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("[" & vbLf, "[" & vbLf & "{""UID"":""5d0e7c1a-9b3f-4e2a-8c61-0f2b3a4d5e6f"",""ListType"":""Item"",""ListIndex"":2,""ListName"":""Shelf"",""Values"":[{""Value"":""Top Shelf""}]}," & vbLf))
+                End Sub)
+    End Sub
+
+    <Fact>
     Public Sub SalesDetailsNotReadAgainKeepsItsTotals()
         Const ticks = "OptAll,OptInv,SrtDate,ChkClosed"
         Dim first = Run(Function(m) m.MnuRptSalesDetails, ticks)
