@@ -284,7 +284,7 @@ WarnReadig:
 
             If IncludeSubTotals Then
                 If SortbyCustomer Then
-                    If sCrtCustName <> sLastCustName Then
+                    If sCrtCustName <> sLastCustName Or sCrtSupplName <> sLastSupplName Then
                         If sLastCustName <> "" Then
                             ' A subtotal is printed only when the group had more than one line; a
                             ' single-line group's total would just repeat that line.

@@ -512,6 +512,23 @@ Public Class SalesReportTests
     End Sub
 
     <Fact>
+    Public Sub SalesBySupplierSubtotalsACustomerOfTwoSuppliersUnderEach()
+        ' On a copy Jane Smith also has invoice 00000003 (40 WIDGET-B, 3,800): she is Acme's last
+        ' customer and Shenzhen's first. Her Acme subtotal (200 + 3,800) comes before Acme's total;
+        ' it was left out, and Shenzhen's KIT-1 (160) got a subtotal of both (4,160).
+        OnACopy(Sub()
+                    Dim wb = Run(Function(m) m.MnuRptSaleSuppl, "OptSortCust,ChkSubTots", "ChkAddress")
+                    IncludeSubTotals = False ' the choice stays for later runs of the form
+                    Dim totals = wb.Sheets.Values.First().Where(Function(r) r(0) = "" AndAlso r(2) = "" AndAlso r.Last() <> "")
+                    Assert.Equal({"590", "4000", "4590", "160", "4750"}, totals.Select(Function(r) r.Last()))
+                End Sub,
+                Sub(folder)
+                    Dim file = IO.Path.Combine(folder, "Sale", "Invoice", "Item.json")
+                    IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("""UID"":""cd6eed5e-9d47-5c43-81db-43aaa5c0d619"",""Name"":""Sydney Imports Pty Ltd"",""DisplayID"":""CUS003""", """UID"":""5041cb0a-d8ef-563a-8692-98515094bb8b"",""Name"":""Smith, Jane"",""DisplayID"":""CUS002"""))
+                End Sub)
+    End Sub
+
+    <Fact>
     Public Sub SalesByJobLeavesOutLinesWithNoJob()
         Dim wb = Run(Function(m) m.MnuRptSalesJob, "OptSummary,Open")
         ' Open invoices incl GST: J100 2,875 and J200 414 + 690; Sydney Imports' 00000003 has no job.
