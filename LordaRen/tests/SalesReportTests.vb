@@ -40,6 +40,15 @@ Public Class SalesReportTests
         Return d
     End Function
 
+    ' Edits a copy of the company file: in its file (a path under the company's folder) the text
+    ' is replaced.
+    Private Shared Function Replacing(file As String, text As String, replacement As String) As Action(Of String)
+        Return Sub(folder)
+                   Dim f = IO.Path.Combine(folder, file)
+                   IO.File.WriteAllText(f, IO.File.ReadAllText(f).Replace(text, replacement))
+               End Sub
+    End Function
+
     ' The figures of the first row (of the sheet) holding the text; "$" signs are dropped.
     Private Shared Function Figures(wb As Workbook, text As String, Optional sheet As String = Nothing) As List(Of Decimal)
         Dim rows = If(sheet Is Nothing, wb.Sheets.Values.First(), wb.Sheets(sheet))
@@ -203,10 +212,7 @@ Public Class SalesReportTests
                     ' Units 10 (May) and 6 (Aug), 16 in all, 1 a month; 3 available, 2 months' cover.
                     Assert.Equal({10D, 6D, 16D, 1D, 3D, 2D}, Figures(wb, "Total Red"))
                 End Sub,
-                Sub(d)
-                    Dim file = IO.Path.Combine(d, "Inventory", "Item.json")
-                    IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("""QuantityOnHand"":158,""QuantityCommitted"":4,""QuantityOnOrder"":30", """QuantityOnHand"":4,""QuantityCommitted"":4,""QuantityOnOrder"":0"))
-                End Sub)
+                Replacing("Inventory/Item.json", """QuantityOnHand"":158,""QuantityCommitted"":4,""QuantityOnOrder"":30", """QuantityOnHand"":4,""QuantityCommitted"":4,""QuantityOnOrder"":0"))
     End Sub
 
     <Fact>
@@ -393,10 +399,7 @@ Public Class SalesReportTests
                     Dim wb = Run(Function(m) m.MnuRptSalesSummary, "OptItem,OptInv,SrtDate,ChkClosed")
                     Assert.Equal("* Multiple Jobs", wb.RowOf("3 items sorted by Date")(3).Trim())
                 End Sub,
-                Sub(folder)
-                    Dim file = IO.Path.Combine(folder, "Sale", "Invoice", "Item.json")
-                    IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("""Number"":""J100""", """Number"":""J*100"""))
-                End Sub)
+                Replacing("Sale/Invoice/Item.json", """Number"":""J100""", """Number"":""J*100"""))
     End Sub
 
     <Fact>
@@ -416,10 +419,8 @@ Public Class SalesReportTests
                     Assert.Equal({"Top Shelf", "Widget Kit (2 Standard + 1 Deluxe)", "Widget Standard"}, rows.Skip(k + 1).Select(Function(r) r(0) & r(1)))
                 End Sub,
                 Sub(folder)
-                    Dim file = IO.Path.Combine(folder, "Inventory", "Item.json")
-                    IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("""Value"":""Red""}", """Value"":""Red""},""CustomList3"":{""Label"":""Shelf"",""Value"":""Top Shelf""}"))
-                    file = IO.Path.Combine(folder, "Company", "CustomList.json")
-                    IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("[" & vbLf, "[" & vbLf & "{""UID"":""5d0e7c1a-9b3f-4e2a-8c61-0f2b3a4d5e6f"",""ListType"":""Item"",""ListIndex"":2,""ListName"":""Shelf"",""Values"":[{""Value"":""Top Shelf""}]}," & vbLf))
+                    Replacing("Inventory/Item.json", """Value"":""Red""}", """Value"":""Red""},""CustomList3"":{""Label"":""Shelf"",""Value"":""Top Shelf""}")(folder)
+                    Replacing("Company/CustomList.json", "[" & vbLf, "[" & vbLf & "{""UID"":""5d0e7c1a-9b3f-4e2a-8c61-0f2b3a4d5e6f"",""ListType"":""Item"",""ListIndex"":2,""ListName"":""Shelf"",""Values"":[{""Value"":""Top Shelf""}]}," & vbLf)(folder)
                 End Sub)
     End Sub
 
@@ -522,10 +523,7 @@ Public Class SalesReportTests
                     Dim totals = wb.Sheets.Values.First().Where(Function(r) r(0) = "" AndAlso r(2) = "" AndAlso r.Last() <> "")
                     Assert.Equal({"590", "4000", "4590", "160", "4750"}, totals.Select(Function(r) r.Last()))
                 End Sub,
-                Sub(folder)
-                    Dim file = IO.Path.Combine(folder, "Sale", "Invoice", "Item.json")
-                    IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("""UID"":""cd6eed5e-9d47-5c43-81db-43aaa5c0d619"",""Name"":""Sydney Imports Pty Ltd"",""DisplayID"":""CUS003""", """UID"":""5041cb0a-d8ef-563a-8692-98515094bb8b"",""Name"":""Smith, Jane"",""DisplayID"":""CUS002"""))
-                End Sub)
+                Replacing("Sale/Invoice/Item.json", """UID"":""cd6eed5e-9d47-5c43-81db-43aaa5c0d619"",""Name"":""Sydney Imports Pty Ltd"",""DisplayID"":""CUS003""", """UID"":""5041cb0a-d8ef-563a-8692-98515094bb8b"",""Name"":""Smith, Jane"",""DisplayID"":""CUS002"""))
     End Sub
 
     <Fact>
