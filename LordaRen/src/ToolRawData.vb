@@ -1013,9 +1013,10 @@ Stop11:
             'Load GST Rate
             If ReportFormat = "STD" Or ReportFormat = "WPR" Then
                 If sCrtTaxCode <> "" Then
+                    sGSTRate = ""
                     For I = 1 To TotLinkedTaxSub
                         If LinkedGSTCode(I) = sCrtTaxCode Then
-                            sGSTRate = LinkedGSTCode(I)
+                            sGSTRate = LinkedGSTRate(I)
                             Exit For
                         End If
                     Next

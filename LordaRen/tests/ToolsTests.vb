@@ -205,6 +205,16 @@ Public Class ToolsTests
     End Sub
 
     <Fact>
+    Public Sub RawDataGivesTheRateOfEachLinesTaxCode()
+        ' Item Sales by Standard Business: the lines and freight of invoices 00000001 and 00000002
+        ' carry tax code GST (15%), invoice 00000003's line Z (0%); the GST Rate column gives the
+        ' rates, not the codes.
+        Dim rows = RawDataWorkbook(format:=1).Sheets.First().Value
+        Dim rate = Array.IndexOf(rows(0), "GST Rate")
+        Assert.Equal({"15", "15", "15", "15", "15", "0"}, rows.Skip(1).Select(Function(r) r(rate)))
+    End Sub
+
+    <Fact>
     Public Sub RawDataKeepsEveryLedgerRowAfterInvoiceTotals()
         ' Invoice totals only, April to August: the last line read, of invoice 00000002, is left
         ' out. The ledger run after it still writes each row on its own line.
