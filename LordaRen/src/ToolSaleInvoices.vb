@@ -281,12 +281,13 @@ Module ToolSaleInvoices
         RptLines = PtrtLines
         PrnOrient = 1
 
-        ' Each sort key is 45 characters: the customer ID in 1-20, the item code in 21-40 and the
-        ' source row number in 41-45. Row 7, for example, becomes "7" at position 41, and
-        ' Val(Right(key, 5)) at the top of the next loop reads it back. IDs and codes longer than
-        ' 20 characters are cut to 20 in the key only, and row numbers stay within 5 digits.
+        ' Each sort key is 65 characters: the customer ID in 1-20, the invoice number in 21-40,
+        ' the item code in 41-60 and the source row number in 61-65. Row 7, for example, becomes
+        ' "7" at position 61, and Val(Right(key, 5)) at the top of the next loop reads it back.
+        ' IDs, numbers and codes longer than 20 characters are cut to 20 in the key only, and row
+        ' numbers stay within 5 digits.
         ReDim SortArray(TotArySub)
-        SortLen = 45
+        SortLen = 65
         SortSub = 0
         TotSortSub = 0
         For ArySub = 1 To TotArySub
@@ -304,8 +305,9 @@ Module ToolSaleInvoices
             SortSub += 1
             SortArray(SortSub) = Space(SortLen)
             Mid(SortArray(SortSub), 1, 20) = sCrtDisplayID
-            Mid(SortArray(SortSub), 21, 20) = sCrtItemCode
-            Mid(SortArray(SortSub), 41, 5) = sXSub
+            Mid(SortArray(SortSub), 21, 20) = AryInv(ArySub)
+            Mid(SortArray(SortSub), 41, 20) = sCrtItemCode
+            Mid(SortArray(SortSub), 61, 5) = sXSub
         Next
         TotSortSub = SortSub
         If TotSortSub = 0 Then
@@ -380,9 +382,8 @@ Module ToolSaleInvoices
             End If
 
             ' An invoice is cut every time the customer name, invoice number or date changes
-            ' between consecutive rows in sorted order. Rows are sorted by customer and item, not
-            ' by invoice number, so rows of one invoice must sit next to each other after sorting
-            ' to stay on one invoice.
+            ' between consecutive rows in sorted order. Rows are sorted by customer, invoice
+            ' number and item, so the rows of one invoice sit next to each other.
             If sCrtCustName <> sLastCustName Or sCrtInvNo <> sLastInvNo Or sCrtInvDate <> sLastInvDate Then
 
                 If sLastCustName <> "" Then

@@ -603,28 +603,47 @@ Public Class ToolsTests
         Assert.Equal("d8fc10a6-48ca-5eef-8d48-6af1dfc1513e", line.Item.UID.ToString()) ' WIDGET-B
     End Sub
 
+    ' Previews Create Sale Invoices for a CSV file of the given lines under the file's headings.
+    Private Shared Function PreviewSaleInvoices(fileName As String, ParamArray lines As String()) As Workbook
+        File.WriteAllText(Path.Combine(Harness.OutputFolder, fileName), "Invoice No.,Date,Customer PO,Card ID,Item Number,Job,Rep,Category,Quantity,Price,GST Amount,Total" & vbCrLf &
+                          String.Join(vbCrLf, lines) & vbCrLf)
+        Return Harness.RunJob(Sub()
+                                  Refused("SALETXT")
+                                  CreateSaleInvoices("SALETXT")
+                              End Sub, New Dictionary(Of String, Action(Of Form)) From {
+                                  {"FilterSALECreate", Sub(f)
+                                                           Dim m = CType(f, FilterSALECreate)
+                                                           If StepFlag = 1 Then
+                                                               m.OptCSV.Checked = True
+                                                               CustSalesPath = Harness.OutputFolder & "/" : CustSalesFile = fileName
+                                                           Else
+                                                               m.OptPreview.Checked = True
+                                                           End If
+                                                           m.Exit_Renamed.PerformClick()
+                                                       End Sub}})
+    End Function
+
     <Fact>
     Public Sub CreateSaleInvoicesGivesEachCustomerItsOwnGst()
         ' Two customers in one file, previewed: Harbour Cafe's line has 12.00 GST, Jane Smith's
         ' 42.75; each customer's "Plus GST" is its own, the grand total's 54.75.
-        File.WriteAllText(Path.Combine(Harness.OutputFolder, "two-invoices.txt"), "Invoice No.,Date,Customer PO,Card ID,Item Number,Job,Rep,Category,Quantity,Price,GST Amount,Total" & vbCrLf &
-                          "00000093,30/06/2027,PO-78,CUS001,WIDGET-A,J100,EMP001,Widgets,2,40.00,12.00,92.00" & vbCrLf &
-                          "00000094,30/06/2027,PO-79,CUS002,WIDGET-B,J200,EMP001,Deluxe widgets,3,95.00,42.75,327.75" & vbCrLf)
-        Dim wb = Harness.RunJob(Sub()
-                                    Refused("SALETXT")
-                                    CreateSaleInvoices("SALETXT")
-                                End Sub, New Dictionary(Of String, Action(Of Form)) From {
-                                    {"FilterSALECreate", Sub(f)
-                                                             Dim m = CType(f, FilterSALECreate)
-                                                             If StepFlag = 1 Then
-                                                                 m.OptCSV.Checked = True
-                                                                 CustSalesPath = Harness.OutputFolder & "/" : CustSalesFile = "two-invoices.txt"
-                                                             Else
-                                                                 m.OptPreview.Checked = True
-                                                             End If
-                                                             m.Exit_Renamed.PerformClick()
-                                                         End Sub}})
+        Dim wb = PreviewSaleInvoices("two-invoices.txt",
+                                     "00000093,30/06/2027,PO-78,CUS001,WIDGET-A,J100,EMP001,Widgets,2,40.00,12.00,92.00",
+                                     "00000094,30/06/2027,PO-79,CUS002,WIDGET-B,J200,EMP001,Deluxe widgets,3,95.00,42.75,327.75")
         Dim gst = wb.Sheets.First().Value.Where(Function(r) r(0) = "Plus GST").Select(Function(r) wb.NumbersIn(r).Single())
         Assert.Equal({12D, 42.75D, 54.75D}, gst)
+    End Sub
+
+    <Fact>
+    Public Sub CreateSaleInvoicesKeepsTheItemsOfEachInvoiceTogether()
+        ' Jane Smith's two invoices, each of two items: invoice 00000095's lines come first, then
+        ' 00000096's, and each invoice is started (its number written) once.
+        Dim wb = PreviewSaleInvoices("one-customer.txt",
+                                     "00000095,30/06/2027,PO-80,CUS002,WIDGET-A,J200,EMP001,Widgets,1,40.00,6.00,46.00",
+                                     "00000095,30/06/2027,PO-80,CUS002,WIDGET-B,J200,EMP001,Deluxe widgets,1,95.00,14.25,109.25",
+                                     "00000096,30/06/2027,PO-81,CUS002,WIDGET-A,J200,EMP001,Widgets,2,40.00,12.00,92.00",
+                                     "00000096,30/06/2027,PO-81,CUS002,WIDGET-B,J200,EMP001,Deluxe widgets,2,95.00,28.50,218.50")
+        Dim lines = wb.Sheets.First().Value.Where(Function(r) r.Contains("J200"))
+        Assert.Equal({"00000095|Widgets", "|Deluxe widgets", "00000096|Widgets", "|Deluxe widgets"}, lines.Select(Function(r) r(1) & "|" & r(4)))
     End Sub
 End Class
