@@ -360,6 +360,7 @@ Public Class FilterPurchOrders
         Next
 
         sX = sDateIn
+        BadDate = 0
         If WinDateFormat = "DMY" Then
             ' Could be DMY or MDY -though most likely DMY
             FixdateNZ(sX, BadDate)

@@ -308,6 +308,7 @@ Public Class FilterSaleOrders
             If (Mid(S1, I, 1) = ".") Or (Mid(S1, I, 1) = "/") Or (Mid(S1, I, 1) = "-") Then Count = Count + 1
         Next I
         sX = S1
+        BadDate = 0
         ' Dates are only rearranged by FixdateNZ when Windows uses day-month-year order.
         If WinDateFormat = "DMY" Then
             FixdateNZ(sX, BadDate)

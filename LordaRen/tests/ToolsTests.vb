@@ -483,26 +483,35 @@ Public Class ToolsTests
         c.SelectedIndex = c.Items.Cast(Of Object).ToList().FindIndex(Function(i) i.ToString() = text)
     End Sub
 
+    ' The Create Purchase Orders dialog: the sample order form at its first step, then the given
+    ' answer at its second.
+    Private Shared Function PurchaseOrderDialog(secondStep As Action(Of FilterPurchOrders)) As Dictionary(Of String, Action(Of Form))
+        Return New Dictionary(Of String, Action(Of Form)) From {
+            {"FilterPurchOrders", Sub(f)
+                                      Dim m = CType(f, FilterPurchOrders)
+                                      If StepFlag = 1 Then
+                                          SupplOrderPath = DataFolder : SupplOrderFile = "purchase-order.csv"
+                                          m.Exit_Renamed.PerformClick()
+                                      Else
+                                          secondStep(m)
+                                      End If
+                                  End Sub}}
+    End Function
+
     ' Create Purchase Orders from the sample order form for Acme, previewed; the price from the
     ' form or the last purchase price; with upload, "Upload - With Report", which a trial refuses.
     Private Shared Function CreatePurchaseOrder(orderNo As String, supplNo As String, lastPrice As Boolean, Optional upload As Boolean = False) As Workbook
         Return Harness.RunJob(Sub()
                                   Refused("PORDEXL")
                                   CreatePurchaseOrders("PORDEXL")
-                              End Sub, New Dictionary(Of String, Action(Of Form)) From {
-                                  {"FilterPurchOrders", Sub(f)
-                                                            Dim m = CType(f, FilterPurchOrders)
-                                                            If StepFlag = 1 Then
-                                                                SupplOrderPath = DataFolder : SupplOrderFile = "purchase-order.csv"
-                                                            Else
-                                                                Pick(m.CmbSuppl, "Acme Wholesale Ltd")
-                                                                m.TxtDate.Text = "30/06/2027" : m.TxtOrderNo.Text = orderNo : m.TxtSupplNo.Text = supplNo
-                                                                If lastPrice Then m.OptLastPrice.Checked = True Else m.OptFormPrice.Checked = True
-                                                                m.OptPreview.Checked = True
-                                                            End If
-                                                            m.Exit_Renamed.PerformClick()
-                                                            If StepFlag = 2 And upload Then UpdateMYOB = True
-                                                        End Sub}})
+                              End Sub, PurchaseOrderDialog(Sub(m)
+                                                               Pick(m.CmbSuppl, "Acme Wholesale Ltd")
+                                                               m.TxtDate.Text = "30/06/2027" : m.TxtOrderNo.Text = orderNo : m.TxtSupplNo.Text = supplNo
+                                                               If lastPrice Then m.OptLastPrice.Checked = True Else m.OptFormPrice.Checked = True
+                                                               m.OptPreview.Checked = True
+                                                               m.Exit_Renamed.PerformClick()
+                                                               If upload Then UpdateMYOB = True
+                                                           End Sub))
     End Function
 
     <Fact>
@@ -526,6 +535,33 @@ Public Class ToolsTests
         ' so the 10 on the order form cost 200.
         Dim wb = CreatePurchaseOrder("00000092", "ACME-78", True)
         Assert.Equal({"WIDGET-A", "Widget Standard", "10", "20", "200"}, wb.RowOf("WIDGET-A").Skip(1).Take(5))
+    End Sub
+
+    <Fact>
+    Public Sub CreatePurchaseOrdersTakesAGoodDateAfterABadOne()
+        ' With month-day-year Windows dates, a bad order date (month 13) is asked for again; a good
+        ' date typed after it was asked for again too, and never taken.
+        Dim prompts = 0
+        Dim answers = PurchaseOrderDialog(Sub(m)
+                                              m.TxtDate.Text = "13/30/2027" : m.ValidateChildren()
+                                              prompts = 0
+                                              m.TxtDate.Text = "07/01/2027" : m.ValidateChildren()
+                                              m.Command1.PerformClick()
+                                          End Sub)
+        answers.Add("Form", Sub(f) ' the "Date error" input box
+                                prompts += 1
+                                f.Controls.OfType(Of TextBox).Single().Text = "06/30/2027"
+                                f.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                            End Sub)
+        Dim format = WinDateFormat
+        Try
+            WinDateFormat = "MDY"
+            Harness.RunDialogJob(Sub() CreatePurchaseOrders("PORDEXL"), answers)
+        Finally
+            WinDateFormat = format
+        End Try
+        Assert.Equal(0, prompts)
+        Assert.Equal("07/01/2027", FromDateX)
     End Sub
 
     ' Uploads the sale order form for Jane Smith as the given order number, after the setup;
