@@ -86,6 +86,7 @@ Partial Module ODBCRoutines
                     End If
                 End If
             Else
+                AllCommonStuff.sCrtCardID = iEmpl.DisplayID
                 AllCommonStuff.sCrtName = iEmpl.CompanyName
             End If
             ' Cards that end up with no name are not passed on.

@@ -639,8 +639,9 @@ Public Class ToolsTests
         Assert.Equal("d8fc10a6-48ca-5eef-8d48-6af1dfc1513e", line.Item.UID.ToString()) ' WIDGET-B
     End Sub
 
-    ' Previews Create Sale Invoices for a CSV file of the given lines under the file's headings.
-    Private Shared Function PreviewSaleInvoices(fileName As String, ParamArray lines As String()) As Workbook
+    ' Runs Create Sale Invoices on a CSV file of the given lines under the file's headings,
+    ' previewed; with upload, "Upload - With Report", which a trial refuses.
+    Private Shared Function RunSaleInvoiceLines(fileName As String, upload As Boolean, ParamArray lines As String()) As Workbook
         File.WriteAllText(Path.Combine(Harness.OutputFolder, fileName), "Invoice No.,Date,Customer PO,Card ID,Item Number,Job,Rep,Category,Quantity,Price,GST Amount,Total" & vbCrLf &
                           String.Join(vbCrLf, lines) & vbCrLf)
         Return Harness.RunJob(Sub()
@@ -656,6 +657,7 @@ Public Class ToolsTests
                                                                m.OptPreview.Checked = True
                                                            End If
                                                            m.Exit_Renamed.PerformClick()
+                                                           If StepFlag = 2 And upload Then UpdateMYOB = True
                                                        End Sub}})
     End Function
 
@@ -663,7 +665,7 @@ Public Class ToolsTests
     Public Sub CreateSaleInvoicesGivesEachCustomerItsOwnGst()
         ' Two customers in one file, previewed: Harbour Cafe's line has 12.00 GST, Jane Smith's
         ' 42.75; each customer's "Plus GST" is its own, the grand total's 54.75.
-        Dim wb = PreviewSaleInvoices("two-invoices.txt",
+        Dim wb = RunSaleInvoiceLines("two-invoices.txt", False,
                                      "00000093,30/06/2027,PO-78,CUS001,WIDGET-A,J100,EMP001,Widgets,2,40.00,12.00,92.00",
                                      "00000094,30/06/2027,PO-79,CUS002,WIDGET-B,J200,EMP001,Deluxe widgets,3,95.00,42.75,327.75")
         Dim gst = wb.Sheets.First().Value.Where(Function(r) r(0) = "Plus GST").Select(Function(r) wb.NumbersIn(r).Single())
@@ -674,12 +676,33 @@ Public Class ToolsTests
     Public Sub CreateSaleInvoicesKeepsTheItemsOfEachInvoiceTogether()
         ' Jane Smith's two invoices, each of two items: invoice 00000095's lines come first, then
         ' 00000096's, and each invoice is started (its number written) once.
-        Dim wb = PreviewSaleInvoices("one-customer.txt",
+        Dim wb = RunSaleInvoiceLines("one-customer.txt", False,
                                      "00000095,30/06/2027,PO-80,CUS002,WIDGET-A,J200,EMP001,Widgets,1,40.00,6.00,46.00",
                                      "00000095,30/06/2027,PO-80,CUS002,WIDGET-B,J200,EMP001,Deluxe widgets,1,95.00,14.25,109.25",
                                      "00000096,30/06/2027,PO-81,CUS002,WIDGET-A,J200,EMP001,Widgets,2,40.00,12.00,92.00",
                                      "00000096,30/06/2027,PO-81,CUS002,WIDGET-B,J200,EMP001,Deluxe widgets,2,95.00,28.50,218.50")
         Dim lines = wb.Sheets.First().Value.Where(Function(r) r.Contains("J200"))
         Assert.Equal({"00000095|Widgets", "|Deluxe widgets", "00000096|Widgets", "|Deluxe widgets"}, lines.Select(Function(r) r(1) & "|" & r(4)))
+    End Sub
+
+    <Fact>
+    Public Sub CreateSaleInvoicesFindsARepWhoseEmployeeCardIsACompany()
+        ' Mary Jones' card EMP002 made a company card: it took the card ID of the individual
+        ' read before it (EMP001), so Rep EMP002 "can not be found in MYOB" and nothing was posted.
+        Dim inv As MYOB.AccountRight.SDK.Contracts.Version2.Sale.ItemInvoice = Nothing
+        OnACopy(Sub()
+                    EmployeeCardsRead = False ' the copy's cards are read afresh
+                    Try
+                        RunSaleInvoiceLines("sale-invoices.txt", True, "00000095,30/06/2027,PO-80,CUS002,WIDGET-B,J200,EMP002,Deluxe widgets,3,95.00,42.75,327.75")
+                        inv = New MYOB.AccountRight.SDK.Services.Sale.ItemInvoiceService(APIConfig, Nothing, APITokens).GetRange(APIDataFile, "?$filter=Number eq '00000095'", APICredentials).Items.Single()
+                    Finally
+                        EmployeeCardsRead = False
+                    End Try
+                End Sub,
+                Sub(folder)
+                    Dim file = Path.Combine(folder, "Contact", "Employee.json")
+                    IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("""FirstName"":""Mary"",""LastName"":""Jones"",""IsIndividual"":true", """CompanyName"":""Jones Agency Ltd"",""IsIndividual"":false"))
+                End Sub)
+        Assert.Equal("e873270d-c258-5bc6-aa7a-e83cdcc5e6ce", inv.Salesperson.UID.ToString()) ' EMP002
     End Sub
 End Class
