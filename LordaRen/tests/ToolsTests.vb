@@ -614,22 +614,8 @@ Public Class ToolsTests
 
     <Fact>
     Public Sub CreateSaleInvoicesPostsTheInvoice()
-        Dim wb = Harness.RunJob(Sub()
-                                    Refused("SALETXT")
-                                    CatgySub = 1 ' a category chosen in an earlier job
-                                    CreateSaleInvoices("SALETXT")
-                                End Sub, New Dictionary(Of String, Action(Of Form)) From {
-                                    {"FilterSALECreate", Sub(f)
-                                                             Dim m = CType(f, FilterSALECreate)
-                                                             If StepFlag = 1 Then
-                                                                 m.OptCSV.Checked = True
-                                                                 CustSalesPath = DataFolder : CustSalesFile = "sale-invoices.txt"
-                                                             Else
-                                                                 m.OptPreview.Checked = True
-                                                             End If
-                                                             m.Exit_Renamed.PerformClick()
-                                                             If StepFlag = 2 Then UpdateMYOB = True ' "Upload - With Report", which a trial refuses
-                                                         End Sub}})
+        CatgySub = 1 ' a category chosen in an earlier job
+        Dim wb = RunSaleInvoiceLines("sale-invoices.txt", True, File.ReadAllLines(DataFolder & "sale-invoices.txt").Skip(1).ToArray())
         Assert.Equal({"Deluxe widgets", "J200", "3", "95", "285", "327.75"}, wb.RowOf("00000091").Skip(4).Take(6))
         Dim inv = New MYOB.AccountRight.SDK.Services.Sale.ItemInvoiceService(APIConfig, Nothing, APITokens).GetRange(APIDataFile, "?$filter=Number eq '00000091'", APICredentials).Items.Single()
         Assert.Equal({"CUS002", "PO-77", "2027-06-30"}, {inv.Customer.DisplayID, inv.CustomerPurchaseOrderNumber, inv.Date.ToString("yyyy-MM-dd")})
