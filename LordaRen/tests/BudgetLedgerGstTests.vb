@@ -148,7 +148,7 @@ Public Class BudgetLedgerGstTests
     ' The last column as the annual budget less actual to date: the surplus's (4,800) less (2,230)
     ' is (2,570). Its annual budget was never totalled, so it gave 0 less (2,230).
     <Fact>
-    Public Sub BudgetComparisonPortraitGrandTotalsGiveTheSurplussRemainingBudget()
+    Public Sub BudgetComparisonPortraitGrandTotalsGiveTheSurplusItsRemainingBudget()
         Assert.Equal("($2,570)", PortraitGrandTotalsOfApril(Sub(p) p.OptRemainingAct.Checked = True).Last().Last())
     End Sub
 
