@@ -254,6 +254,7 @@ Module ReportFrtMan
                             FilterTickBoxes.LstGroup.Items.Add(New DataTransfer.CLstItem("No Run Allocated", 0))
                             IdentActive(0) = -1
                         End If
+                        AryCustRunName(CustSub) = IDFDescr(0)
                     End If
                 End If
                 If GroupByList <> 0 Then
@@ -349,6 +350,8 @@ Module ReportFrtMan
                                 End If
                             End If
                         Next I
+                    ElseIf AryTBIdentsSelected(0) <> 0 Then
+                        FilterTickBoxes.LstGroup.Items.Add(New DataTransfer.CLstItem(AryCustName(CustSub), CustSub))
                     End If
                 End If
                 If GroupByList <> 0 Then
@@ -946,16 +949,16 @@ OldErrorHandler:
 
             If IncludeInvoices = True Then
                 For LineNbr = 0 To Invoice1.Lines.Count - 1
-                    ' The first line without an item, or with a zero total, ends the scan of this
-                    ' invoice. Any later lines on the same invoice are not read.
+                    ' A line without an item, or with a zero total, is skipped; the later lines of
+                    ' the same invoice are still read.
                     Try
                         sCrtItemUID = Invoice1.Lines(LineNbr).Item.UID.ToString
                     Catch ex As Exception
-                        Exit For
+                        Continue For
                     End Try
 
                     If Invoice1.Lines(LineNbr).Total = 0 Then
-                        Exit For
+                        Continue For
                     End If
                     sCrtItemCode = Invoice1.Lines(LineNbr).Item.Number
                     sCrtItemName = Invoice1.Lines(LineNbr).Item.Name

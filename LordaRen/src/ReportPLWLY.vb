@@ -473,7 +473,7 @@ NextAcc:
                             PrintLine(9, "") : PrintLine(9, "Grand Totals") : PrintLine(9, "")
                         End If
                         TotLines = TotLines + 3
-                        GTLine = 1
+                        GTLine = 1 : OPDone = False
                         ' GTLine runs from 1 to 10. Slots 1-9 are the account groups and slot 10
                         ' holds the surplus computed below.
                         Do Until GTLine >= 11
@@ -483,12 +483,13 @@ NextAcc:
                                 If GTLine = 5 Then TempTotCOS = TempTot
                             Else
                                 If Not AllAccounts Then
-                                    sCrtAcName = "Surplus/Deficit"
+                                    GroupName(10) = "Surplus/Deficit" : sCrtAcName = GroupName(10)
                                     GrActPd(10) = GrActPd(4) - GrActPd(5) - GrActPd(6) + GrActPd(8) - GrActPd(9) : _
                                         GrActYtd(10) = GrActYtd(4) - GrActYtd(5) - GrActYtd(6) + GrActYtd(8) - _
                                         GrActYtd(9) : GrBgtYtd(10) = GrBgtYtd(4) - GrBgtYtd(5) - GrBgtYtd(6) + _
-                                        GrBgtYtd(8) - GrBgtYtd(9) : GrDiffYtd(10) = GrActYtd(10) - GrBgtYtd(10) - _
-                                        GrBgtTot(10) + GrBgtTot(10) - GrBgtTot(10)
+                                        GrBgtYtd(8) - GrBgtYtd(9) : GrDiffYtd(10) = GrActYtd(10) - GrBgtYtd(10) : _
+                                        GrBgtTot(10) = GrBgtTot(4) - GrBgtTot(5) - GrBgtTot(6) + GrBgtTot(8) - GrBgtTot(9) : _
+                                        GrLastYtd(10) = GrLastYtd(4) - GrLastYtd(5) - GrLastYtd(6) + GrLastYtd(8) - GrLastYtd(9)
                                 End If
                             End If
                             ' A group line is skipped when its actual-period, actual-YTD and
@@ -504,9 +505,9 @@ NextAcc:
                                 FormatFigures() : DrawSingleLine() : PrintSummaryFigures()
                                 sCrtAcName = GroupName(GTLine)
                             End If
-                            ' This block runs ahead of every grand-total line beyond group 6 that
-                            ' is not skipped.
-                            If GTLine > 6 Then
+                            ' This block runs once, ahead of the first grand-total line beyond
+                            ' group 6 that is not skipped.
+                            If GTLine > 6 And Not OPDone Then
                                 sCrtAcName = "Operating Profit"
                                 RptActPdV = GrActPd(4) - GrActPd(5) - GrActPd(6) : RptBgtPdV = GrBgtPd(4) - _
                                     GrBgtPd(5) - GrBgtPd(6) : AryDiffPdV = RptActPdV - RptBgtPdV : _
@@ -515,7 +516,7 @@ NextAcc:
                                     RptBgtTotV = GrBgtTot(4) - GrBgtTot(5) - GrBgtTot(6) : RptLastYtdV = GrLastYtd(4) - _
                                     GrLastYtd(5) - GrLastYtd(6)
                                 FormatFigures() : DrawSingleLine() : PrintSummaryFigures()
-                                sCrtAcName = GroupName(GTLine)
+                                sCrtAcName = GroupName(GTLine) : OPDone = True
                             End If
                             RptActPdV = GrActPd(GTLine) : RptBgtPdV = GrBgtPd(GTLine) : _
                                 AryDiffPdV = GrDiffPd(GTLine) : RptActYtdV = GrActYtd(GTLine) : _

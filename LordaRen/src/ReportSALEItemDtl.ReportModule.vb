@@ -947,6 +947,7 @@ XSkipHdr:
       If SortbyItem Or QtyFormat > 0 Then
         sCrtList1Text = RTrim(InvItemList1Text(ItemSub))
         sCrtList2Text = RTrim(InvItemList2Text(ItemSub))
+        sCrtList3Text = RTrim(InvItemList3Text(ItemSub))
       End If
       If QtyFormat > 0 Then
         If ItemSub > 0 Then
@@ -1546,7 +1547,7 @@ xNext:
             XLWS.Cells(XLRow, "A").Value = Str(NbrItems) & " items sorted by " & sX
           End If
 
-          If RptNo = "INVOS" And LinesOrder Then XLWS.Cells(XLRow, JobCol).Value = "* Multiple Jobs "
+          If RptNo = "INVOS" And LinesOrder Then XLWS.Cells(XLRow, CustPOCol).Value = "* Multiple Jobs "
           If QtyFormat = 0 Then
             FmtStr = GTAmount
             PrepareFigs(FmtStr, 2, FmtLen, NbrWdth, FmtDlsn, "", FmtBrktFound)

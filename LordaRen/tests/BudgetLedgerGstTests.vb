@@ -122,6 +122,50 @@ Public Class BudgetLedgerGstTests
         End Try
     End Sub
 
+    ' Budget Comparison (Portrait) of April 2025 alone, short enough for its grand totals, with the
+    ' options given: the rows from "Grand Totals" on, their cells trimmed.
+    Private Shared Function PortraitGrandTotalsOfApril(Optional fill As Action(Of FilterPLWLY) = Nothing) As List(Of String())
+        Try
+            Dim wb = Run(Menu.MnuRptBgtCompPT, Months(0, 0), Tuple.Create(Of String, Action(Of Form))("FilterPLWLY", Sub(f)
+                                                                                                                        Dim p = CType(f, FilterPLWLY)
+                                                                                                                        p.OptAccrual.Checked = True : p.ChkGrandTots.Checked = True
+                                                                                                                        If fill IsNot Nothing Then fill(p)
+                                                                                                                        Harness.Click(f, "Exit_Renamed")
+                                                                                                                    End Sub))
+            Dim rows = wb.Sheets.Values.First()
+            Return rows.Skip(rows.FindIndex(Function(r) r(0) = "Grand Totals")).Select(Function(r) r.Select(Function(c) c.Trim()).ToArray()).ToList()
+        Finally
+            IncludeGrandTots = 0 : BudgetColDiff = 0
+        End Try
+    End Function
+
+    ' The Operating Profit line before the surplus gave the surplus row the empty name of slot 10.
+    <Fact>
+    Public Sub BudgetComparisonPortraitGrandTotalsNameTheSurplus()
+        Assert.Equal("Surplus/Deficit", PortraitGrandTotalsOfApril().Last()(0))
+    End Sub
+
+    ' The last column as the annual budget less actual to date: the surplus's (4,800) less (2,230)
+    ' is (2,570). Its annual budget was never totalled, so it gave 0 less (2,230).
+    <Fact>
+    Public Sub BudgetComparisonPortraitGrandTotalsGiveTheSurplusItsRemainingBudget()
+        Assert.Equal("($2,570)", PortraitGrandTotalsOfApril(Sub(p) p.OptRemainingAct.Checked = True).Last().Last())
+    End Sub
+
+    ' April's freight inwards (30) booked to Depreciation: Other Expenses follows Operating Profit,
+    ' which was printed again before it and before the surplus.
+    <Fact>
+    Public Sub BudgetComparisonPortraitGrandTotalsGiveOperatingProfitOnce()
+        Dim rows As List(Of String()) = Nothing
+        OnACopy(Sub() rows = PortraitGrandTotalsOfApril(),
+                Sub(folder)
+                    Dim file = IO.Path.Combine(folder, "GeneralLedger", "JournalTransaction.json")
+                    IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("""UID"":""55268266-d65b-5ba2-874a-415988056267"",""Name"":""Freight Inwards"",""DisplayID"":""5-2000""",
+                                                                                 """UID"":""004128da-befa-5a7a-920b-4c6b41422aef"",""Name"":""Depreciation"",""DisplayID"":""9-1000"""))
+                End Sub)
+        Assert.Equal({"Grand Totals", "Income", "Expenses", "Operating Profit", "Other Expenses", "Surplus/Deficit"}, rows.Select(Function(r) r(0)))
+    End Sub
+
     <Fact>
     Public Sub BudgetComparisonLandscapeShowsPeriodAndYearToDate()
         AssertServices(Run(Menu.MnuRptBudgetCompLScape), 320D, 300D, 20D, 4520D, 3600D, 920D)

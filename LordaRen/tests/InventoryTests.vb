@@ -135,25 +135,36 @@ Public Class InventoryTests
         Assert.Equal({0D, 0D, 0D, 0D, 3D, -3D}, wb.NumbersIn(rows(at + 2)))
     End Sub
 
+    ' Runs Built Item Cost on a copy where KIT-1 is built from WIDGET-B, WIDGET-B from WIDGET-A and
+    ' WIDGET-A from SVC-INSTALL, and the named items have none on hand or on order.
+    Private Shared Function BuiltItemCostOfThreeLevels(ParamArray none As String()) As Workbook
+        Return BuiltItemCostOnACopy(Sub(item, line)
+                                        item("KIT-1")("BillOfMaterials") = New Newtonsoft.Json.Linq.JObject From {{"Quantity", 1}, {"Items", New Newtonsoft.Json.Linq.JArray From {line("WIDGET-B")}}}
+                                        item("WIDGET-B")("BillOfMaterials") = New Newtonsoft.Json.Linq.JObject From {{"Quantity", 1}, {"Items", New Newtonsoft.Json.Linq.JArray From {line("WIDGET-A")}}}
+                                        item("WIDGET-A")("BillOfMaterials") = New Newtonsoft.Json.Linq.JObject From {{"Quantity", 1}, {"Items", New Newtonsoft.Json.Linq.JArray From {line("SVC-INSTALL")}}}
+                                        For Each number In none
+                                            item(number)("QuantityOnHand") = 0
+                                            item(number)("QuantityOnOrder") = 0
+                                        Next
+                                    End Sub)
+    End Function
+
     <Fact>
     Public Sub BuiltItemCostListsAShortBuiltComponentOfABuiltComponent()
-        ' On a copy, KIT-1 is built from WIDGET-B, WIDGET-B from WIDGET-A and WIDGET-A from
-        ' SVC-INSTALL, with none on hand or on order: WIDGET-A (level 3) is 5 short (4 committed + 1
-        ' for WIDGET-B), so 5 SVC-INSTALL (none, 5 short) are required.
-        Dim wb = BuiltItemCostOnACopy(Sub(item, line)
-                                          item("KIT-1")("BillOfMaterials") = New Newtonsoft.Json.Linq.JObject From {{"Quantity", 1}, {"Items", New Newtonsoft.Json.Linq.JArray From {line("WIDGET-B")}}}
-                                          item("WIDGET-B")("BillOfMaterials") = New Newtonsoft.Json.Linq.JObject From {{"Quantity", 1}, {"Items", New Newtonsoft.Json.Linq.JArray From {line("WIDGET-A")}}}
-                                          item("WIDGET-A")("BillOfMaterials") = New Newtonsoft.Json.Linq.JObject From {{"Quantity", 1}, {"Items", New Newtonsoft.Json.Linq.JArray From {line("SVC-INSTALL")}}}
-                                          For Each number In {"WIDGET-A", "WIDGET-B"}
-                                              item(number)("QuantityOnHand") = 0
-                                              item(number)("QuantityOnOrder") = 0
-                                          Next
-                                      End Sub)
+        ' With no WIDGET-A or WIDGET-B: WIDGET-A (level 3) is 5 short (4 committed + 1 for
+        ' WIDGET-B), so 5 SVC-INSTALL (none, 5 short) are required.
+        Dim wb = BuiltItemCostOfThreeLevels("WIDGET-A", "WIDGET-B")
         Dim rows = wb.Sheets.Values.First()
         Dim at = rows.FindIndex(Function(r) r.Any(Function(c) c.Trim() = "Widget Standard  (5)"))
         Assert.True(at > 0, wb.Text)
         Assert.Equal("SVC-INSTALL", rows(at + 1)(0))
         Assert.Equal({0D, 0D, 0D, 0D, 5D, -5D}, wb.NumbersIn(rows(at + 1)))
+    End Sub
+
+    <Fact>
+    Public Sub BuiltItemCostListsAShortBuiltComponentBelowOneThatIsNotShort()
+        ' With no WIDGET-A: WIDGET-B (level 2) has enough, WIDGET-A (level 3) is still 5 short.
+        Assert.Contains("Widget Standard  (5)", BuiltItemCostOfThreeLevels("WIDGET-A").Text)
     End Sub
 
     <Fact>
@@ -308,6 +319,29 @@ Public Class InventoryTests
     End Sub
 
     <Fact>
+    Public Sub StockAlertByGroupLeavesOutTheUntickedGroups()
+        ' On a copy, KIT-1 has no Colour. Sorted by Colour with only Red ticked: WIDGET-A is listed;
+        ' Blue's WIDGET-B and KIT-1 under No Group allocated are not.
+        Dim a = Answers("FilterINVALT", Sub(f)
+                                            CType(f, FilterINVALT).OptSortGroup.Checked = True
+                                            CType(f, FilterINVALT).OptSortCat1.Checked = True
+                                            CType(f, FilterINVALT).OptAll.Checked = True
+                                        End Sub)
+        a("FilterTickBoxes") = Sub(f)
+                                   Harness.Click(f, "CmdAll")
+                                   TickOnly(CType(f, FilterTickBoxes).LstGroup, "Red")
+                                   Harness.Click(f, "Exit_Renamed")
+                               End Sub
+        Dim wb As Workbook = Nothing
+        OnACopy(Sub() wb = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptInvStkAlert.PerformClick(), a),
+                Sub(folder)
+                    Dim file = IO.Path.Combine(folder, "Inventory", "Item.json")
+                    IO.File.WriteAllLines(file, IO.File.ReadAllLines(file).Select(Function(l) If(l.Contains("""Number"":""KIT-1"""), l.Replace("""CustomList1"":{""Label"":""Colour"",""Value"":""Red""},", ""), l)))
+                End Sub)
+        Assert.Equal({"WIDGET-A"}, wb.Sheets.Values.First().Select(Function(r) r(0)).Where(Function(c) c = "KIT-1" Or c.StartsWith("WIDGET")))
+    End Sub
+
+    <Fact>
     Public Sub StockAlertByLocationListsEachLocationsStock()
         ' Sorted by location: each location's figures as Inventory Locations shows them; WIDGET-A
         ' at Main Warehouse 58 on hand, 4 committed, 30 on order, 84 available; Shop Floor holds
@@ -320,6 +354,24 @@ Public Class InventoryTests
         Dim rows = wb.Sheets.Values.First()
         Dim shop = rows.FindIndex(Function(r) r(0) = "Location:  Shop Floor  (SHOP)")
         Assert.Equal(5D, wb.NumbersIn(rows.Skip(shop).First(Function(r) r(0) = "WIDGET-B"))(0))
+    End Sub
+
+    <Fact>
+    Public Sub StockAlertByLocationShowsEachLocationsOwnSales()
+        ' On a copy, the item invoices are dated a month ago, inside the 12 months of sales: Main
+        ' Warehouse sold 15 WIDGET-A for 600 and 42 WIDGET-B for 3,990, Shop Floor 1 KIT-1 for 160.
+        Dim wb As Workbook = Nothing
+        OnACopy(Sub() wb = Run(Harness.Forms.Main_Form.MnuRptInvStkAlert, "FilterINVALT", Sub(f)
+                                                                                             CType(f, FilterINVALT).OptSortLocn.Checked = True
+                                                                                             CType(f, FilterINVALT).OptAll.Checked = True
+                                                                                             CType(f, FilterINVALT).ChkSales.Checked = True
+                                                                                         End Sub),
+                Sub(folder)
+                    Dim file = IO.Path.Combine(folder, "Sale", "Invoice", "Item.json")
+                    IO.File.WriteAllText(file, Text.RegularExpressions.Regex.Replace(IO.File.ReadAllText(file), """Date"":""2025-\d\d-\d\d", """Date"":""" & Date.Today.AddMonths(-1).ToString("yyyy-MM-dd")))
+                End Sub)
+        Dim sales = Function(l As String) wb.NumbersIn(wb.RowOf("Totals for " & l).Skip(8).ToArray())
+        Assert.Equal({57D, 4590D, 1D, 160D}, sales("Main Warehouse  (MAIN)").Concat(sales("Shop Floor  (SHOP)")))
     End Sub
 
     ' Ticks the broker bill, and of the import bills all but 00000001.

@@ -40,6 +40,15 @@ Public Class SalesReportTests
         Return d
     End Function
 
+    ' Edits a copy of the company file: in its file (a path under the company's folder) the text
+    ' is replaced.
+    Private Shared Function Replacing(file As String, text As String, replacement As String) As Action(Of String)
+        Return Sub(folder)
+                   Dim f = IO.Path.Combine(folder, file)
+                   IO.File.WriteAllText(f, IO.File.ReadAllText(f).Replace(text, replacement))
+               End Sub
+    End Function
+
     ' The figures of the first row (of the sheet) holding the text; "$" signs are dropped.
     Private Shared Function Figures(wb As Workbook, text As String, Optional sheet As String = Nothing) As List(Of Decimal)
         Dim rows = If(sheet Is Nothing, wb.Sheets.Values.First(), wb.Sheets(sheet))
@@ -203,10 +212,7 @@ Public Class SalesReportTests
                     ' Units 10 (May) and 6 (Aug), 16 in all, 1 a month; 3 available, 2 months' cover.
                     Assert.Equal({10D, 6D, 16D, 1D, 3D, 2D}, Figures(wb, "Total Red"))
                 End Sub,
-                Sub(d)
-                    Dim file = IO.Path.Combine(d, "Inventory", "Item.json")
-                    IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("""QuantityOnHand"":158,""QuantityCommitted"":4,""QuantityOnOrder"":30", """QuantityOnHand"":4,""QuantityCommitted"":4,""QuantityOnOrder"":0"))
-                End Sub)
+                Replacing("Inventory/Item.json", """QuantityOnHand"":158,""QuantityCommitted"":4,""QuantityOnOrder"":30", """QuantityOnHand"":4,""QuantityCommitted"":4,""QuantityOnOrder"":0"))
     End Sub
 
     <Fact>
@@ -292,14 +298,28 @@ Public Class SalesReportTests
                         Dim wb = Run(Function(m) m.MnuRptSPCommission, "OptInvoice", "ChkLocal,ChkIncludeNoSP")
                         Assert.Equal({6428.5D, 838.5D, 20D, 5570D, 412D}, Figures(wb, "Totals for Local Currency"))
                     Next
-                End Sub,
-                Sub(folder)
-                    Dim file = IO.Path.Combine(folder, "Contact", "Employee.json")
-                    Dim employees = Newtonsoft.Json.Linq.JArray.Parse(IO.File.ReadAllText(file))
-                    employees.Children(Of Newtonsoft.Json.Linq.JObject)().First(Function(e) CStr(e("FirstName")) = "Mary")("Notes") = "Commission Rate 10%"
-                    IO.File.WriteAllText(file, employees.ToString())
-                End Sub)
+                End Sub, MarysNotes("Commission Rate 10%"))
     End Sub
+
+    <Fact>
+    Public Sub SalespersonCommissionReadsTheRatesRightAfterTheirLabels()
+        ' Notes with no space after the labels: 10% of Mary Jones's 4,120 is 412, plus 15% GST
+        ' (the first digit of each rate was skipped: 0% and 5%).
+        OnACopy(Sub()
+                    Dim wb = Run(Function(m) m.MnuRptSPCommission, "OptInvoice", "ChkLocal,ChkIncludeNoSP")
+                    Assert.Equal({412D, 61.8D}, {Figures(wb, "Totals for Jones, Mary").Last(), Figures(wb, "Plus GST").Single()})
+                End Sub, MarysNotes("Commission Rate10% GST Rate15%"))
+    End Sub
+
+    ' Edits the copy's employee card of Mary Jones to hold the notes.
+    Private Shared Function MarysNotes(notes As String) As Action(Of String)
+        Return Sub(folder)
+                   Dim file = IO.Path.Combine(folder, "Contact", "Employee.json")
+                   Dim employees = Newtonsoft.Json.Linq.JArray.Parse(IO.File.ReadAllText(file))
+                   employees.Children(Of Newtonsoft.Json.Linq.JObject)().First(Function(e) CStr(e("FirstName")) = "Mary")("Notes") = notes
+                   IO.File.WriteAllText(file, employees.ToString())
+               End Sub
+    End Function
 
     <Fact>
     Public Sub SalespersonCustomerDetailsGivesEachCustomersSales()
@@ -368,6 +388,40 @@ Public Class SalesReportTests
         Dim wb = Run(Function(m) m.MnuRptSalesSummary, "OptItem,OptInv,SrtDate,ChkClosed")
         ' Item invoices 1-3 as their rows show them: 610 (590 of lines and 20 freight), 360 (two locations), 3,800.
         Assert.Equal({4770D, 145.5D, 4915.5D}, Figures(wb, "3 items sorted by Date").Take(3))
+    End Sub
+
+    <Fact>
+    Public Sub SalesSummaryAfterTheDetailsNotesAJobCodeWithAnAsterisk()
+        ' On a copy invoice 00000001's job is J*100. The details (job in column E) run first: the
+        ' summary's note went to that column, its amount column, and was written over by the total.
+        OnACopy(Sub()
+                    Run(Function(m) m.MnuRptSalesDetails, "OptItem,OptInv,SrtDate,ChkClosed")
+                    Dim wb = Run(Function(m) m.MnuRptSalesSummary, "OptItem,OptInv,SrtDate,ChkClosed")
+                    Assert.Equal("* Multiple Jobs", wb.RowOf("3 items sorted by Date")(3).Trim())
+                End Sub,
+                Replacing("Sale/Invoice/Item.json", """Number"":""J100""", """Number"":""J*100"""))
+    End Sub
+
+    <Fact>
+    Public Sub SalesDetailsQuantitiesByItemListThreeHeadTheItemsWithTheirListValue()
+        ' On a copy the Red items, KIT-1 and WIDGET-A, are on the "Top Shelf" of item list 3: the
+        ' report for that shelf has its heading over them (it was left out).
+        OnACopy(Sub()
+                    Dim a = Answers("OptItem,OptInv,SrtItem,ChkClosed,ChkQty,Opt3", "ChkQty2,ChkNewPage")
+                    Dim ok = a("FilterINV")
+                    a("FilterINV") = Sub(f)
+                                         CType(f, FilterINV).CmbList3.SelectedIndex = 1
+                                         ok(f)
+                                     End Sub
+                    Dim rows = Harness.RunJob(Sub() Harness.Forms.Main_Form.MnuRptSalesDetails.PerformClick(), a).Sheets.Values.First()
+                    QtyFormat = 0 : SelectedList = 0 : SelectedListID = 0 : SortbyItem = False ' the choices stay for later reports
+                    Dim k = rows.FindIndex(Function(r) r(1) = "Name")
+                    Assert.Equal({"Top Shelf", "Widget Kit (2 Standard + 1 Deluxe)", "Widget Standard"}, rows.Skip(k + 1).Select(Function(r) r(0) & r(1)))
+                End Sub,
+                Sub(folder)
+                    Replacing("Inventory/Item.json", """Value"":""Red""}", """Value"":""Red""},""CustomList3"":{""Label"":""Shelf"",""Value"":""Top Shelf""}")(folder)
+                    Replacing("Company/CustomList.json", "[" & vbLf, "[" & vbLf & "{""UID"":""5d0e7c1a-9b3f-4e2a-8c61-0f2b3a4d5e6f"",""ListType"":""Item"",""ListIndex"":2,""ListName"":""Shelf"",""Values"":[{""Value"":""Top Shelf""}]}," & vbLf)(folder)
+                End Sub)
     End Sub
 
     <Fact>
@@ -456,6 +510,20 @@ Public Class SalesReportTests
             Assert.True(rows.FindIndex(Function(r) r.Last() = "3990") < rows.FindIndex(Function(r) r.Last() = "4590"), wb.Text)
             Assert.Single(rows, Function(r) r.Contains("Grand Total"))
         Next
+    End Sub
+
+    <Fact>
+    Public Sub SalesBySupplierSubtotalsACustomerOfTwoSuppliersUnderEach()
+        ' On a copy Jane Smith also has invoice 00000003 (40 WIDGET-B, 3,800): she is Acme's last
+        ' customer and Shenzhen's first. Her Acme subtotal (200 + 3,800) comes before Acme's total;
+        ' it was left out, and Shenzhen's KIT-1 (160) got a subtotal of both (4,160).
+        OnACopy(Sub()
+                    Dim wb = Run(Function(m) m.MnuRptSaleSuppl, "OptSortCust,ChkSubTots", "ChkAddress")
+                    IncludeSubTotals = False ' the choice stays for later runs of the form
+                    Dim totals = wb.Sheets.Values.First().Where(Function(r) r(0) = "" AndAlso r(2) = "" AndAlso r.Last() <> "")
+                    Assert.Equal({"590", "4000", "4590", "160", "4750"}, totals.Select(Function(r) r.Last()))
+                End Sub,
+                Replacing("Sale/Invoice/Item.json", """UID"":""cd6eed5e-9d47-5c43-81db-43aaa5c0d619"",""Name"":""Sydney Imports Pty Ltd"",""DisplayID"":""CUS003""", """UID"":""5041cb0a-d8ef-563a-8692-98515094bb8b"",""Name"":""Smith, Jane"",""DisplayID"":""CUS002"""))
     End Sub
 
     <Fact>

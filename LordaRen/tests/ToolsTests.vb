@@ -205,6 +205,16 @@ Public Class ToolsTests
     End Sub
 
     <Fact>
+    Public Sub RawDataGivesTheRateOfEachLinesTaxCode()
+        ' Item Sales by Standard Business: the lines and freight of invoices 00000001 and 00000002
+        ' carry tax code GST (15%), invoice 00000003's line Z (0%); the GST Rate column gives the
+        ' rates, not the codes.
+        Dim rows = RawDataWorkbook(format:=1).Sheets.First().Value
+        Dim rate = Array.IndexOf(rows(0), "GST Rate")
+        Assert.Equal({"15", "15", "15", "15", "15", "0"}, rows.Skip(1).Select(Function(r) r(rate)))
+    End Sub
+
+    <Fact>
     Public Sub RawDataKeepsEveryLedgerRowAfterInvoiceTotals()
         ' Invoice totals only, April to August: the last line read, of invoice 00000002, is left
         ' out. The ledger run after it still writes each row on its own line.
@@ -473,26 +483,35 @@ Public Class ToolsTests
         c.SelectedIndex = c.Items.Cast(Of Object).ToList().FindIndex(Function(i) i.ToString() = text)
     End Sub
 
+    ' The Create Purchase Orders dialog: the sample order form at its first step, then the given
+    ' answer at its second.
+    Private Shared Function PurchaseOrderDialog(secondStep As Action(Of FilterPurchOrders)) As Dictionary(Of String, Action(Of Form))
+        Return New Dictionary(Of String, Action(Of Form)) From {
+            {"FilterPurchOrders", Sub(f)
+                                      Dim m = CType(f, FilterPurchOrders)
+                                      If StepFlag = 1 Then
+                                          SupplOrderPath = DataFolder : SupplOrderFile = "purchase-order.csv"
+                                          m.Exit_Renamed.PerformClick()
+                                      Else
+                                          secondStep(m)
+                                      End If
+                                  End Sub}}
+    End Function
+
     ' Create Purchase Orders from the sample order form for Acme, previewed; the price from the
     ' form or the last purchase price; with upload, "Upload - With Report", which a trial refuses.
     Private Shared Function CreatePurchaseOrder(orderNo As String, supplNo As String, lastPrice As Boolean, Optional upload As Boolean = False) As Workbook
         Return Harness.RunJob(Sub()
                                   Refused("PORDEXL")
                                   CreatePurchaseOrders("PORDEXL")
-                              End Sub, New Dictionary(Of String, Action(Of Form)) From {
-                                  {"FilterPurchOrders", Sub(f)
-                                                            Dim m = CType(f, FilterPurchOrders)
-                                                            If StepFlag = 1 Then
-                                                                SupplOrderPath = DataFolder : SupplOrderFile = "purchase-order.csv"
-                                                            Else
-                                                                Pick(m.CmbSuppl, "Acme Wholesale Ltd")
-                                                                m.TxtDate.Text = "30/06/2027" : m.TxtOrderNo.Text = orderNo : m.TxtSupplNo.Text = supplNo
-                                                                If lastPrice Then m.OptLastPrice.Checked = True Else m.OptFormPrice.Checked = True
-                                                                m.OptPreview.Checked = True
-                                                            End If
-                                                            m.Exit_Renamed.PerformClick()
-                                                            If StepFlag = 2 And upload Then UpdateMYOB = True
-                                                        End Sub}})
+                              End Sub, PurchaseOrderDialog(Sub(m)
+                                                               Pick(m.CmbSuppl, "Acme Wholesale Ltd")
+                                                               m.TxtDate.Text = "30/06/2027" : m.TxtOrderNo.Text = orderNo : m.TxtSupplNo.Text = supplNo
+                                                               If lastPrice Then m.OptLastPrice.Checked = True Else m.OptFormPrice.Checked = True
+                                                               m.OptPreview.Checked = True
+                                                               m.Exit_Renamed.PerformClick()
+                                                               If upload Then UpdateMYOB = True
+                                                           End Sub))
     End Function
 
     <Fact>
@@ -516,6 +535,33 @@ Public Class ToolsTests
         ' so the 10 on the order form cost 200.
         Dim wb = CreatePurchaseOrder("00000092", "ACME-78", True)
         Assert.Equal({"WIDGET-A", "Widget Standard", "10", "20", "200"}, wb.RowOf("WIDGET-A").Skip(1).Take(5))
+    End Sub
+
+    <Fact>
+    Public Sub CreatePurchaseOrdersTakesAGoodDateAfterABadOne()
+        ' With month-day-year Windows dates, a bad order date (month 13) is asked for again; a good
+        ' date typed after it was asked for again too, and never taken.
+        Dim prompts = 0
+        Dim answers = PurchaseOrderDialog(Sub(m)
+                                              m.TxtDate.Text = "13/30/2027" : m.ValidateChildren()
+                                              prompts = 0
+                                              m.TxtDate.Text = "07/01/2027" : m.ValidateChildren()
+                                              m.Command1.PerformClick()
+                                          End Sub)
+        answers.Add("Form", Sub(f) ' the "Date error" input box
+                                prompts += 1
+                                f.Controls.OfType(Of TextBox).Single().Text = "06/30/2027"
+                                f.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                            End Sub)
+        Dim format = WinDateFormat
+        Try
+            WinDateFormat = "MDY"
+            Harness.RunDialogJob(Sub() CreatePurchaseOrders("PORDEXL"), answers)
+        Finally
+            WinDateFormat = format
+        End Try
+        Assert.Equal(0, prompts)
+        Assert.Equal("07/01/2027", FromDateX)
     End Sub
 
     ' Uploads the sale order form for Jane Smith as the given order number, after the setup;
@@ -568,22 +614,8 @@ Public Class ToolsTests
 
     <Fact>
     Public Sub CreateSaleInvoicesPostsTheInvoice()
-        Dim wb = Harness.RunJob(Sub()
-                                    Refused("SALETXT")
-                                    CatgySub = 1 ' a category chosen in an earlier job
-                                    CreateSaleInvoices("SALETXT")
-                                End Sub, New Dictionary(Of String, Action(Of Form)) From {
-                                    {"FilterSALECreate", Sub(f)
-                                                             Dim m = CType(f, FilterSALECreate)
-                                                             If StepFlag = 1 Then
-                                                                 m.OptCSV.Checked = True
-                                                                 CustSalesPath = DataFolder : CustSalesFile = "sale-invoices.txt"
-                                                             Else
-                                                                 m.OptPreview.Checked = True
-                                                             End If
-                                                             m.Exit_Renamed.PerformClick()
-                                                             If StepFlag = 2 Then UpdateMYOB = True ' "Upload - With Report", which a trial refuses
-                                                         End Sub}})
+        CatgySub = 1 ' a category chosen in an earlier job
+        Dim wb = RunSaleInvoiceLines("sale-invoices.txt", True, File.ReadAllLines(DataFolder & "sale-invoices.txt").Skip(1).ToArray())
         Assert.Equal({"Deluxe widgets", "J200", "3", "95", "285", "327.75"}, wb.RowOf("00000091").Skip(4).Take(6))
         Dim inv = New MYOB.AccountRight.SDK.Services.Sale.ItemInvoiceService(APIConfig, Nothing, APITokens).GetRange(APIDataFile, "?$filter=Number eq '00000091'", APICredentials).Items.Single()
         Assert.Equal({"CUS002", "PO-77", "2027-06-30"}, {inv.Customer.DisplayID, inv.CustomerPurchaseOrderNumber, inv.Date.ToString("yyyy-MM-dd")})
@@ -593,28 +625,70 @@ Public Class ToolsTests
         Assert.Equal("d8fc10a6-48ca-5eef-8d48-6af1dfc1513e", line.Item.UID.ToString()) ' WIDGET-B
     End Sub
 
+    ' Runs Create Sale Invoices on a CSV file of the given lines under the file's headings,
+    ' previewed; with upload, "Upload - With Report", which a trial refuses.
+    Private Shared Function RunSaleInvoiceLines(fileName As String, upload As Boolean, ParamArray lines As String()) As Workbook
+        File.WriteAllText(Path.Combine(Harness.OutputFolder, fileName), "Invoice No.,Date,Customer PO,Card ID,Item Number,Job,Rep,Category,Quantity,Price,GST Amount,Total" & vbCrLf &
+                          String.Join(vbCrLf, lines) & vbCrLf)
+        Return Harness.RunJob(Sub()
+                                  Refused("SALETXT")
+                                  CreateSaleInvoices("SALETXT")
+                              End Sub, New Dictionary(Of String, Action(Of Form)) From {
+                                  {"FilterSALECreate", Sub(f)
+                                                           Dim m = CType(f, FilterSALECreate)
+                                                           If StepFlag = 1 Then
+                                                               m.OptCSV.Checked = True
+                                                               CustSalesPath = Harness.OutputFolder & "/" : CustSalesFile = fileName
+                                                           Else
+                                                               m.OptPreview.Checked = True
+                                                           End If
+                                                           m.Exit_Renamed.PerformClick()
+                                                           If StepFlag = 2 And upload Then UpdateMYOB = True
+                                                       End Sub}})
+    End Function
+
     <Fact>
     Public Sub CreateSaleInvoicesGivesEachCustomerItsOwnGst()
         ' Two customers in one file, previewed: Harbour Cafe's line has 12.00 GST, Jane Smith's
         ' 42.75; each customer's "Plus GST" is its own, the grand total's 54.75.
-        File.WriteAllText(Path.Combine(Harness.OutputFolder, "two-invoices.txt"), "Invoice No.,Date,Customer PO,Card ID,Item Number,Job,Rep,Category,Quantity,Price,GST Amount,Total" & vbCrLf &
-                          "00000093,30/06/2027,PO-78,CUS001,WIDGET-A,J100,EMP001,Widgets,2,40.00,12.00,92.00" & vbCrLf &
-                          "00000094,30/06/2027,PO-79,CUS002,WIDGET-B,J200,EMP001,Deluxe widgets,3,95.00,42.75,327.75" & vbCrLf)
-        Dim wb = Harness.RunJob(Sub()
-                                    Refused("SALETXT")
-                                    CreateSaleInvoices("SALETXT")
-                                End Sub, New Dictionary(Of String, Action(Of Form)) From {
-                                    {"FilterSALECreate", Sub(f)
-                                                             Dim m = CType(f, FilterSALECreate)
-                                                             If StepFlag = 1 Then
-                                                                 m.OptCSV.Checked = True
-                                                                 CustSalesPath = Harness.OutputFolder & "/" : CustSalesFile = "two-invoices.txt"
-                                                             Else
-                                                                 m.OptPreview.Checked = True
-                                                             End If
-                                                             m.Exit_Renamed.PerformClick()
-                                                         End Sub}})
+        Dim wb = RunSaleInvoiceLines("two-invoices.txt", False,
+                                     "00000093,30/06/2027,PO-78,CUS001,WIDGET-A,J100,EMP001,Widgets,2,40.00,12.00,92.00",
+                                     "00000094,30/06/2027,PO-79,CUS002,WIDGET-B,J200,EMP001,Deluxe widgets,3,95.00,42.75,327.75")
         Dim gst = wb.Sheets.First().Value.Where(Function(r) r(0) = "Plus GST").Select(Function(r) wb.NumbersIn(r).Single())
         Assert.Equal({12D, 42.75D, 54.75D}, gst)
+    End Sub
+
+    <Fact>
+    Public Sub CreateSaleInvoicesKeepsTheItemsOfEachInvoiceTogether()
+        ' Jane Smith's two invoices, each of two items: invoice 00000095's lines come first, then
+        ' 00000096's, and each invoice is started (its number written) once.
+        Dim wb = RunSaleInvoiceLines("one-customer.txt", False,
+                                     "00000095,30/06/2027,PO-80,CUS002,WIDGET-A,J200,EMP001,Widgets,1,40.00,6.00,46.00",
+                                     "00000095,30/06/2027,PO-80,CUS002,WIDGET-B,J200,EMP001,Deluxe widgets,1,95.00,14.25,109.25",
+                                     "00000096,30/06/2027,PO-81,CUS002,WIDGET-A,J200,EMP001,Widgets,2,40.00,12.00,92.00",
+                                     "00000096,30/06/2027,PO-81,CUS002,WIDGET-B,J200,EMP001,Deluxe widgets,2,95.00,28.50,218.50")
+        Dim lines = wb.Sheets.First().Value.Where(Function(r) r.Contains("J200"))
+        Assert.Equal({"00000095|Widgets", "|Deluxe widgets", "00000096|Widgets", "|Deluxe widgets"}, lines.Select(Function(r) r(1) & "|" & r(4)))
+    End Sub
+
+    <Fact>
+    Public Sub CreateSaleInvoicesFindsARepWhoseEmployeeCardIsACompany()
+        ' Mary Jones' card EMP002 made a company card: it took the card ID of the individual
+        ' read before it (EMP001), so Rep EMP002 "can not be found in MYOB" and nothing was posted.
+        Dim inv As MYOB.AccountRight.SDK.Contracts.Version2.Sale.ItemInvoice = Nothing
+        OnACopy(Sub()
+                    EmployeeCardsRead = False ' the copy's cards are read afresh
+                    Try
+                        RunSaleInvoiceLines("sale-invoices.txt", True, "00000095,30/06/2027,PO-80,CUS002,WIDGET-B,J200,EMP002,Deluxe widgets,3,95.00,42.75,327.75")
+                        inv = New MYOB.AccountRight.SDK.Services.Sale.ItemInvoiceService(APIConfig, Nothing, APITokens).GetRange(APIDataFile, "?$filter=Number eq '00000095'", APICredentials).Items.Single()
+                    Finally
+                        EmployeeCardsRead = False
+                    End Try
+                End Sub,
+                Sub(folder)
+                    Dim file = Path.Combine(folder, "Contact", "Employee.json")
+                    IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("""FirstName"":""Mary"",""LastName"":""Jones"",""IsIndividual"":true", """CompanyName"":""Jones Agency Ltd"",""IsIndividual"":false"))
+                End Sub)
+        Assert.Equal("e873270d-c258-5bc6-aa7a-e83cdcc5e6ce", inv.Salesperson.UID.ToString()) ' EMP002
     End Sub
 End Class
