@@ -158,11 +158,8 @@ Public Class BudgetLedgerGstTests
     Public Sub BudgetComparisonPortraitGrandTotalsGiveOperatingProfitOnce()
         Dim rows As List(Of String()) = Nothing
         OnACopy(Sub() rows = PortraitGrandTotalsOfApril(),
-                Sub(folder)
-                    Dim file = IO.Path.Combine(folder, "GeneralLedger", "JournalTransaction.json")
-                    IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("""UID"":""55268266-d65b-5ba2-874a-415988056267"",""Name"":""Freight Inwards"",""DisplayID"":""5-2000""",
-                                                                                 """UID"":""004128da-befa-5a7a-920b-4c6b41422aef"",""Name"":""Depreciation"",""DisplayID"":""9-1000"""))
-                End Sub)
+                Replacing("GeneralLedger/JournalTransaction.json", """UID"":""55268266-d65b-5ba2-874a-415988056267"",""Name"":""Freight Inwards"",""DisplayID"":""5-2000""",
+                          """UID"":""004128da-befa-5a7a-920b-4c6b41422aef"",""Name"":""Depreciation"",""DisplayID"":""9-1000"""))
         Assert.Equal({"Grand Totals", "Income", "Expenses", "Operating Profit", "Other Expenses", "Surplus/Deficit"}, rows.Select(Function(r) r(0)))
     End Sub
 

@@ -253,6 +253,15 @@ Public Module Harness
         Next
     End Sub
 
+    ' Edits a copy of the company file: in its file (a path under the company's folder) the text
+    ' is replaced.
+    Public Function Replacing(file As String, text As String, replacement As String) As Action(Of String)
+        Return Sub(folder)
+                   Dim f = Path.Combine(folder, file)
+                   IO.File.WriteAllText(f, IO.File.ReadAllText(f).Replace(text, replacement))
+               End Sub
+    End Function
+
     ' Runs the jobs against a copy of the sample company file on its own port, so that what they
     ' write reaches no other test; change, if given, edits the copy's folder first.
     Public Sub OnACopy(jobs As Action, Optional change As Action(Of String) = Nothing)

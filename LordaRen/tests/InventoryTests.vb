@@ -282,10 +282,7 @@ Public Class InventoryTests
         OnACopy(Sub()
                     Dim wb = Run(Harness.Forms.Main_Form.MnuRptInventoryVal, "FilterINVVAL", Sub(f) CType(f, FilterINVVAL).OptAvCost.Checked = True)
                     Assert.Equal({158D, 20.03D, 3163.95D}, wb.NumbersIn(wb.RowOf("WIDGET-A")))
-                End Sub, Sub(folder)
-                             Dim file = IO.Path.Combine(folder, "Inventory", "Item.json")
-                             IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("""CurrentValue"":3160,", """CurrentValue"":3163.95,"))
-                         End Sub)
+                End Sub, Replacing("Inventory/Item.json", """CurrentValue"":3160,", """CurrentValue"":3163.95,"))
     End Sub
 
     <Fact>

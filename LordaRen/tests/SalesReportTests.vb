@@ -40,15 +40,6 @@ Public Class SalesReportTests
         Return d
     End Function
 
-    ' Edits a copy of the company file: in its file (a path under the company's folder) the text
-    ' is replaced.
-    Private Shared Function Replacing(file As String, text As String, replacement As String) As Action(Of String)
-        Return Sub(folder)
-                   Dim f = IO.Path.Combine(folder, file)
-                   IO.File.WriteAllText(f, IO.File.ReadAllText(f).Replace(text, replacement))
-               End Sub
-    End Function
-
     ' The figures of the first row (of the sheet) holding the text; "$" signs are dropped.
     Private Shared Function Figures(wb As Workbook, text As String, Optional sheet As String = Nothing) As List(Of Decimal)
         Dim rows = If(sheet Is Nothing, wb.Sheets.Values.First(), wb.Sheets(sheet))

@@ -127,10 +127,7 @@ Public Class ToolsTests
                                                             End Sub}})
                     lines = File.ReadAllLines(OutputFilePath & OutputFileName)
                 End Sub,
-                Sub(folder)
-                    Dim cards = Path.Combine(folder, "Contact", "Customer.json")
-                    File.WriteAllText(cards, File.ReadAllText(cards).Replace("Harbour Cafe Ltd", "Harbour Cafe, Wharf Branch"))
-                End Sub)
+                Replacing("Contact/Customer.json", "Harbour Cafe Ltd", "Harbour Cafe, Wharf Branch"))
         Using row As New FileIO.TextFieldParser(New StringReader(lines.First(Function(l) l.StartsWith("CUS001")))) With {.Delimiters = {","}, .HasFieldsEnclosedInQuotes = True}
             Dim values = row.ReadFields()
             Assert.Equal("Harbour Cafe, Wharf Branch", values(3))
@@ -376,10 +373,7 @@ Public Class ToolsTests
         ' The sample file with an Australian serial number (61...): its home currency is AUD.
         Dim shown As List(Of Decimal) = Nothing
         OnACopy(Sub() shown = Converted("USD", "AUD"),
-                Sub(folder)
-                    Dim file = Path.Combine(folder, "Company.json")
-                    IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("""SerialNumber"":""64", """SerialNumber"":""61"))
-                End Sub)
+                Replacing("Company.json", """SerialNumber"":""64", """SerialNumber"":""61"))
         ' Today 1 AUD = 0.694 USD (to three places) and 1 USD = 1.44 AUD; the home currency
         ' converts at 1.
         Assert.Equal({69.4D, 0.694D, 144D, 1.44D, 100D, 1D, 100D, 1D}, shown)
@@ -685,10 +679,7 @@ Public Class ToolsTests
                         EmployeeCardsRead = False
                     End Try
                 End Sub,
-                Sub(folder)
-                    Dim file = Path.Combine(folder, "Contact", "Employee.json")
-                    IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace("""FirstName"":""Mary"",""LastName"":""Jones"",""IsIndividual"":true", """CompanyName"":""Jones Agency Ltd"",""IsIndividual"":false"))
-                End Sub)
+                Replacing("Contact/Employee.json", """FirstName"":""Mary"",""LastName"":""Jones"",""IsIndividual"":true", """CompanyName"":""Jones Agency Ltd"",""IsIndividual"":false"))
         Assert.Equal("e873270d-c258-5bc6-aa7a-e83cdcc5e6ce", inv.Salesperson.UID.ToString()) ' EMP002
     End Sub
 End Class
