@@ -71,7 +71,7 @@ Module ReportCSTLST
     ''' <summary>
     ''' RptNo selects the report: "CRDLST" groups customers by identifier letters or by a custom
     ''' list, and "CRDTLS" lists customer details sorted by name or state. Every early exit after
-    ''' the card read goes through MainWrapup, except the address-read failure and Escape.
+    ''' the card read goes through MainWrapup, except Escape.
     ''' </summary>
     Public Sub CUSTLSTReport(ByRef RptNo As String)
 
@@ -354,8 +354,12 @@ Module ReportCSTLST
                 Next contact1
             End While
         Catch ex As Exception
-            sX = "No Contacts found"
+            ReadingDBase.Close()
+            sX = "Error when reading Contacts: " & vbCrLf
+            sX = sX & InterpretMYOBException(ex)
+            MessageBox.Show(sX, "An Error has occured ")
             Okay = False
+            MainWrapup()
             Exit Sub
         End Try
 

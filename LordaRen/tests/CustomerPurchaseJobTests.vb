@@ -56,6 +56,23 @@ Public Class CustomerPurchaseJobTests
     End Sub
 
     <Fact>
+    Public Sub CustomerDetailsSaysSoWhenTheAddressesCannotBeRead()
+        Dim signIn = APICredentials
+        Dim waiting As Boolean ' the "Requesting Address details" form still open
+        Try
+            ' The customers are read; then the company file refuses the sign-in, so the address request fails.
+            Dim shown = Harness.RunDialogJob(Sub()
+                                                 Harness.Forms.Main_Form.MnuRptCustDetail.PerformClick()
+                                                 waiting = Harness.Forms.ReadingDBase.Visible
+                                             End Sub, Answers("FilterTALVILIX2", Sub(f) APICredentials = New MYOB.AccountRight.SDK.CompanyFileCredentials("Administrator", "changed")))
+            Assert.False(waiting)
+            Assert.Contains(shown, Function(m) m.StartsWith("Error when reading Contacts"))
+        Finally
+            APICredentials = signIn
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CustomerPaymentsListsEachPaymentAgainstItsInvoices()
         Dim wb = Run(Harness.Forms.Main_Form.MnuRptCustPmts, "FilterCPTHL", Sub(f) Tick(f, "OptSortCust"))
         ' CR000002 of 632.50 paid invoices 00000004 (517.50) and 00000010 (115).
