@@ -686,9 +686,10 @@ OldErrorHandler:
         XLRow = XLRow + 1
 
         ' The footer goes at a fixed offset from the page's first row, not after the last line
-        ' printed. With TotalFormLines 12 and HdgLines 5 it starts 20 rows below TopRow.
+        ' printed. With TotalFormLines 12 and HdgLines 5 it starts 21 rows below TopRow, the row
+        ' after the totals row of a full form.
         XLRow = TopRow + TotalFormLines + HdgLines
-        XLRow = XLRow + 3
+        XLRow = XLRow + 4
         MergeCells(XLWS, "AF", sMergeLeftCol, sMergeRightCol)
         XLWS.Cells(XLRow, "A").Font.size = 12
         XLWS.Range(XLWS.Cells(XLRow, "A"), XLWS.Cells(XLRow, "A")).Font.Bold = True
