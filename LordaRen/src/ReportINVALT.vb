@@ -1106,7 +1106,7 @@ GotThisSupplier:
         XLWS.Cells(XLRow%, "D").Value = sCrtSaleOrderQty$
         XLWS.Cells(XLRow%, "E").Value = sCrtPurchOrderQty$
         XLWS.Cells(XLRow%, "F").Value = sCrtAvailableQty$
-        If sTotHeading <> "Grand Totals" Then       'Add the available, minimums and reorder amounts for this item
+        If sPrintType = "" Then       'Add the available, minimums and reorder amounts for this item
             ' Item rows below their minimum get a red fill in the Available column. Total rows
             ' skip this block.
             If TotAvailableV < CrtMinLevelV% Then XLAPP.Range(XLWS.Cells(XLRow%, "F"), XLWS.Cells(XLRow%, "F")).Interior.Color = RGB(255, 204, 204)

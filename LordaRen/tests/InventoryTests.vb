@@ -339,6 +339,18 @@ Public Class InventoryTests
     End Sub
 
     <Fact>
+    Public Sub StockAlertGroupTotalsLeaveTheItemOnlyColumnsEmpty()
+        ' Sorted by Colour: the Red totals row showed its last item's minimum level, re-order
+        ' quantity, required quantity and supplier item.
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptInvStkAlert, "FilterINVALT", Sub(f)
+                                                                                 CType(f, FilterINVALT).OptSortGroup.Checked = True
+                                                                                 CType(f, FilterINVALT).OptSortCat1.Checked = True
+                                                                                 CType(f, FilterINVALT).OptAll.Checked = True
+                                                                             End Sub)
+        Assert.Equal({"", "", "", ""}, wb.RowOf("Totals for Red").Skip(6).Take(4))
+    End Sub
+
+    <Fact>
     Public Sub StockAlertByLocationListsEachLocationsStock()
         ' Sorted by location: each location's figures as Inventory Locations shows them; WIDGET-A
         ' at Main Warehouse 58 on hand, 4 committed, 30 on order, 84 available; Shop Floor holds
