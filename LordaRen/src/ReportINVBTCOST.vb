@@ -33,6 +33,7 @@ Module ReportINVBTCOST
         ' These defaults are reset on every run because module and shared fields are not cleared
         ' between reports.
         GroupNameLen = 25
+        HeadingSet2Printed = 0
         LastBuiltItemNbr = 0
         LongestItemCode = 0
         LongestItemName = 0

@@ -100,6 +100,13 @@ Public Class InventoryTests
         Assert.Equal({2D, 158D, 20D, 40D}, wb.NumbersIn(wb.RowOf("'WIDGET-A")))
     End Sub
 
+    <Fact>
+    Public Sub BuiltItemCostRunAgainHeadsItsComponentSummary()
+        Run(Harness.Forms.Main_Form.MnuRptInvBTC, "FilterINVBTCOST", Sub(f) CType(f, FilterINVBTCOST).OptMYOB.Checked = True)
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptInvBTC, "FilterINVBTCOST", Sub(f) CType(f, FilterINVBTCOST).OptMYOB.Checked = True)
+        Assert.Equal({"Component Summary", "", "On Hand", "Orders", "Orders", "Available", "Required", "Short"}, wb.RowOf("Component Summary").Take(8))
+    End Sub
+
     ' Runs Built Item Cost on a copy whose items the change edits, given each item by its number
     ' and a bill-of-materials line of one of an item; returns the report.
     Private Shared Function BuiltItemCostOnACopy(change As Action(Of Func(Of String, Newtonsoft.Json.Linq.JObject), Func(Of String, Newtonsoft.Json.Linq.JObject))) As Workbook
