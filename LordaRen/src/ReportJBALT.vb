@@ -736,7 +736,8 @@ Module ReportJBALT
                         If RptJobTotAct(JobSub) = 0 And RptJobTotBgt(JobSub) = 0 Then
                             Okay = False
                         End If
-                        sCrtLD = Left(AcCode(AcSub), 1)
+                        ' A job line has no account of its own, so ExpensesOnly drops no job here.
+                        sCrtLD = ""
                         If sCrtLD = "4" Or sCrtLD = "8" Then
                             If FilterJBALT.ExpensesOnly Then
                                 Okay = False
@@ -821,7 +822,8 @@ Module ReportJBALT
                         If RptJobTotAct(JobSub) = 0 And RptJobTotBgt(JobSub) = 0 Then
                             Okay = False
                         End If
-                        sCrtLD = Left(AcCode(AcSub), 1)
+                        ' A job line has no account of its own, so ExpensesOnly drops no job here.
+                        sCrtLD = ""
                         If sCrtLD = "4" Or sCrtLD = "8" Then
                             If FilterJBALT.ExpensesOnly Then
                                 Okay = False

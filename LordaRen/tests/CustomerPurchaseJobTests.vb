@@ -399,6 +399,34 @@ Public Class CustomerPurchaseJobTests
         Assert.Equal({1165D, 1500D, 335D}, Figures(wb, "J200").Take(3).ToList())
     End Sub
 
+    ' Over budget, expenses only, on a copy where J200's budget ends with an income account
+    ' (Sales - Services): neither job is an income account, so both are still listed.
+    <Theory>
+    <InlineData("OptJob")>
+    <InlineData("OptGroup")>
+    Public Sub JobBudgetAlertForExpensesOnlyKeepsEveryJob(byWhat As String)
+        Dim wb As Workbook = Nothing
+        Try
+            OnACopy(Sub() wb = Run(Harness.Forms.Main_Form.MnuRptJobAlert, "FilterJBALT", Sub(f) Tick(f, byWhat, "OptOver", "ChkExpenses")),
+                    Sub(folder)
+                        Dim file = IO.Path.Combine(folder, "GeneralLedger", "JobBudget.json")
+                        Dim budgets = JArray.Parse(IO.File.ReadAllText(file))
+                        Dim lines = CType(budgets.Last()("Budgets"), JArray)
+                        Dim fees = lines.Last()
+                        fees.Remove()
+                        lines.AddFirst(fees)
+                        IO.File.WriteAllText(file, budgets.ToString())
+                    End Sub)
+        Finally
+            Harness.Forms.FilterJBALT.ExpensesOnly = False : ReportByCategory = False
+        End Try
+        Dim codes = wb.Sheets.Values.First().Select(Function(r) r(0))
+        Assert.Contains("J100", codes)
+        Assert.Contains("J200", codes)
+        ' The budget total is both jobs' net budgets, 3,400 + 1,500.
+        Assert.Equal(4900D, Figures(wb, "Totals")(1))
+    End Sub
+
     ' A budget workbook whose months run July to June with no year, over April 2025 to March 2026,
     ' and whose unticked job J200 comes before the ticked J100.
     <Fact>
