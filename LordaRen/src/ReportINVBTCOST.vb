@@ -822,13 +822,14 @@ NextBuiltComp:
         Roundup(ItemBuiltCost, 2)
         XLWS.Cells(PrimaryItemRow, "F").value = CStr(ItemBuiltCost)
         ' Margin = sale value − built cost. For example, 50.00 − 30.00 = 20.00, which is 40
-        ' percent of sales with CalculatePCSales set, or 66.67 percent of cost without it.
+        ' percent of sales with CalculatePCSales set, or 66.67 percent of cost without it (none on
+        ' a zero cost).
         SalesV = PrimaryItemsRequired * ItemSalePrice
 
         AmtV = SalesV - ItemBuiltCost
         Roundup(AmtV, 2)
         XLWS.Cells(PrimaryItemRow, "H").value = CStr(AmtV)
-        If AmtV > 0 And SalesV > 0 Then
+        If AmtV > 0 And SalesV > 0 And (CalculatePCSales Or ItemBuiltCost > 0) Then
             If CalculatePCSales Then
                 TotV = (AmtV / SalesV) * 100
             Else

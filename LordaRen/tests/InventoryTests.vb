@@ -175,6 +175,20 @@ Public Class InventoryTests
     End Sub
 
     <Fact>
+    Public Sub BuiltItemCostOfAKitWithoutCostGivesNoMarginOnCost()
+        ' On a copy, KIT-1 is built from SVC-INSTALL only, which has no cost; margins are on cost.
+        CalculatePCSales = 0
+        Try
+            Dim wb = BuiltItemCostOnACopy(Sub(item, line) item("KIT-1")("BillOfMaterials")("Items") = New Newtonsoft.Json.Linq.JArray From {line("SVC-INSTALL")})
+            ' Required, on hand, built cost, sale value and margin; no margin percent.
+            Assert.Equal({1D, 4D, 0D, 160D, 160D}, wb.NumbersIn(wb.RowOf("KIT-1")))
+            Assert.Equal("", wb.RowOf("KIT-1").Last().Trim())
+        Finally
+            CalculatePCSales = -1
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ComponentsForBuiltItemsListsTheKitsComponents()
         Dim wb = Run(Harness.Forms.Main_Form.MnuRptINVCBT, "FilterINVBM2")
         Assert.Contains("KIT-1 - Widget Kit (2 Standard + 1 Deluxe)", wb.Text)
