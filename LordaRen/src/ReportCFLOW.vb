@@ -299,9 +299,9 @@ Module ReportCFLow
             MainWrapup() : Exit Sub
         End If
 
-        ' Takes characters 4 and 5 of sFromDate as the month, so the value must be in dd/mm/yyyy
-        ' form. A date written dd/07/yyyy gives 7.
-        StartMonth = Val(Mid(sFromDate, 4, 2))
+        ' Takes the month of sFromDate by WinDateFormat: characters 4 and 5 of dd/mm/yyyy, or 1
+        ' and 2 of mm/dd/yyyy. A date written dd/07/yyyy or 07/dd/yyyy gives 7.
+        StartMonth = Val(If(WinDateFormat = "DMY", Mid(sFromDate, 4, 2), Left(sFromDate, 2)))
 
         Dim StartMonthYear As Boolean
         StartMonthYear = False

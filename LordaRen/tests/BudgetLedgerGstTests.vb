@@ -273,6 +273,34 @@ Public Class BudgetLedgerGstTests
         AssertServices(Run(Menu.MnuRptBudgetForeCast), 450D, 2500D, 400D, 600D, 250D, 320D)
     End Sub
 
+    ' The job run with month-day-year Windows dates (mm/dd/yyyy), as a user in the US has them.
+    Private Shared Function RunWithMonthDayYearDates(item As ToolStripMenuItem) As Workbook
+        Dim format = WinDateFormat
+        Dim culture As Globalization.CultureInfo = Nothing
+        Harness.OnUi(Sub()
+                         culture = Threading.Thread.CurrentThread.CurrentCulture
+                         Dim us = New Globalization.CultureInfo("en-US")
+                         us.DateTimeFormat.ShortDatePattern = "MM/dd/yyyy"
+                         Threading.Thread.CurrentThread.CurrentCulture = us
+                     End Sub)
+        Try
+            WinDateFormat = "MDY"
+            Return Run(item)
+        Finally
+            WinDateFormat = format
+            Harness.OnUi(Sub() Threading.Thread.CurrentThread.CurrentCulture = culture)
+        End Try
+    End Function
+
+    ' The start month was read from the day of 04/01/2025: the columns ran January to December,
+    ' with only January to March as actuals.
+    <Fact>
+    Public Sub BudgetForecastProfitAndLossWithMonthDayYearDatesStartsInApril()
+        Dim wb = RunWithMonthDayYearDates(Menu.MnuRptBudgetForeCast)
+        Assert.Equal({"Apr", "May", "Jun", "Jul", "Aug", "Sep", "Oct", "Nov", "Dec", "Jan", "Feb", "Mar"}, wb.RowOf("Apr").Skip(1).Take(12))
+        Assert.Equal(12, wb.RowOf("(Act)").Count(Function(c) c = "(Act)"))
+    End Sub
+
     ' Budgets only, from the budget workbook: the blank December cell skipped the step to the next
     ' year, and January to March were lost.
     <Fact>
