@@ -2177,10 +2177,10 @@ LoopEng:
                 Progress.Show() : ProgressShowing = True
             End If
 
-            ' The date text is taken as dd/mm/yyyy and rebuilt as yyyy-mm-dd for the string
-            ' comparison with sAPIToDatePlusOne.
+            ' The date text is taken as dd/mm/yyyy or mm/dd/yyyy by WinDateFormat and rebuilt as
+            ' yyyy-mm-dd for the string comparison with sAPIToDatePlusOne.
             sXDate = Left(jv.DateOccurred.Value, 10)
-            sX = Mid$(sXDate, 7, 4) & "-" & Mid$(sXDate, 4, 2) & "-" & Left$(sXDate, 2)
+            sX = Mid$(sXDate, 7, 4) & "-" & If(WinDateFormat = "DMY", Mid$(sXDate, 4, 2) & "-" & Left$(sXDate, 2), Left$(sXDate, 2) & "-" & Mid$(sXDate, 4, 2))
 
             If sX >= sAPIToDatePlusOne Then
             Else

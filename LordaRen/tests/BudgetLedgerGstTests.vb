@@ -301,6 +301,13 @@ Public Class BudgetLedgerGstTests
         Assert.Equal(12, wb.RowOf("(Act)").Count(Function(c) c = "(Act)"))
     End Sub
 
+    ' The journals' dates were rebuilt as day-month: those of January to March 2026 after the 3rd
+    ' fell after the end date and were left out (600, 250 and 320).
+    <Fact>
+    Public Sub BudgetForecastProfitAndLossWithMonthDayYearDatesTakesJanuaryToMarch()
+        AssertServices(RunWithMonthDayYearDates(Menu.MnuRptBudgetForeCast), 450D, 2500D, 400D, 600D, 250D, 320D)
+    End Sub
+
     ' Budgets only, from the budget workbook: the blank December cell skipped the step to the next
     ' year, and January to March were lost.
     <Fact>
