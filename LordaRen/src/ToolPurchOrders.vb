@@ -236,8 +236,8 @@ NextPass:
         SortSub = 0
         TotSortSub = 0
         ' Each sort key is 20 characters: "AA" plus the item code for matched rows, "ZZ" plus the
-        ' spreadsheet code for the rest, with the order row number written from position 16, so
-        ' matched rows sort first and by item code.
+        ' spreadsheet code for the rest, with the order row number written right-aligned in
+        ' positions 16 to 20 over the code's end, so matched rows sort first and by item code.
         For OrderSub = 1 To TotOrderSub
             If XLItemSub(OrderSub) > 0 And XLQuantity(OrderSub) > 0 Then
                 ItemSub = XLItemSub(OrderSub)
@@ -251,7 +251,7 @@ NextPass:
             SortSub = SortSub + 1
             SortArray(SortSub) = Space(SortLen)
             Mid$(SortArray(SortSub), 1, 20) = sX
-            Mid$(SortArray(SortSub), 16, 5) = sXSub
+            Mid$(SortArray(SortSub), 16, 5) = Right(Space(5) & sXSub, 5)
         Next
         TotSortSub = SortSub
         If TotSortSub = 0 Then

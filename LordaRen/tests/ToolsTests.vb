@@ -477,14 +477,18 @@ Public Class ToolsTests
         c.SelectedIndex = c.Items.Cast(Of Object).ToList().FindIndex(Function(i) i.ToString() = text)
     End Sub
 
-    ' The Create Purchase Orders dialog: the sample order form at its first step, then the given
-    ' answer at its second.
-    Private Shared Function PurchaseOrderDialog(secondStep As Action(Of FilterPurchOrders)) As Dictionary(Of String, Action(Of Form))
+    ' The Create Purchase Orders dialog: the order form (the sample one unless another in the
+    ' output folder is named) at its first step, then the given answer at its second.
+    Private Shared Function PurchaseOrderDialog(secondStep As Action(Of FilterPurchOrders), Optional orderForm As String = Nothing) As Dictionary(Of String, Action(Of Form))
         Return New Dictionary(Of String, Action(Of Form)) From {
             {"FilterPurchOrders", Sub(f)
                                       Dim m = CType(f, FilterPurchOrders)
                                       If StepFlag = 1 Then
-                                          SupplOrderPath = DataFolder : SupplOrderFile = "purchase-order.csv"
+                                          If orderForm Is Nothing Then
+                                              SupplOrderPath = DataFolder : SupplOrderFile = "purchase-order.csv"
+                                          Else
+                                              SupplOrderPath = Harness.OutputFolder & "/" : SupplOrderFile = orderForm
+                                          End If
                                           m.Exit_Renamed.PerformClick()
                                       Else
                                           secondStep(m)
@@ -492,9 +496,10 @@ Public Class ToolsTests
                                   End Sub}}
     End Function
 
-    ' Create Purchase Orders from the sample order form for Acme, previewed; the price from the
-    ' form or the last purchase price; with upload, "Upload - With Report", which a trial refuses.
-    Private Shared Function CreatePurchaseOrder(orderNo As String, supplNo As String, lastPrice As Boolean, Optional upload As Boolean = False) As Workbook
+    ' Create Purchase Orders from the order form (the sample one unless named) for Acme, previewed;
+    ' the price from the form or the last purchase price; with upload, "Upload - With Report",
+    ' which a trial refuses.
+    Private Shared Function CreatePurchaseOrder(orderNo As String, supplNo As String, lastPrice As Boolean, Optional upload As Boolean = False, Optional orderForm As String = Nothing) As Workbook
         Return Harness.RunJob(Sub()
                                   Refused("PORDEXL")
                                   CreatePurchaseOrders("PORDEXL")
@@ -505,7 +510,7 @@ Public Class ToolsTests
                                                                m.OptPreview.Checked = True
                                                                m.Exit_Renamed.PerformClick()
                                                                If upload Then UpdateMYOB = True
-                                                           End Sub))
+                                                           End Sub, orderForm))
     End Function
 
     <Fact>
@@ -529,6 +534,19 @@ Public Class ToolsTests
         ' so the 10 on the order form cost 200.
         Dim wb = CreatePurchaseOrder("00000092", "ACME-78", True)
         Assert.Equal({"WIDGET-A", "Widget Standard", "10", "20", "200"}, wb.RowOf("WIDGET-A").Skip(1).Take(5))
+    End Sub
+
+    <Fact>
+    Public Sub CreatePurchaseOrdersReportsTheRowOfALongItemCode()
+        ' WIDGET-B renamed WIDGET-DELUXE-0042: its code reaches the row number's place in the sort
+        ' key, and its last digits stayed after the row's 2, so row 20042 was read back.
+        File.WriteAllText(Path.Combine(Harness.OutputFolder, "long-code-order.csv"), "[Sheet1]" & vbLf & "Item Code,Description,Qty,Price" & vbLf &
+                          "WIDGET-A,Widget Standard,10,19.50" & vbLf & "WIDGET-DELUXE-0042,Widget Deluxe,5,50.00" & vbLf)
+        Dim wb As Workbook = Nothing
+        OnACopy(Sub() wb = CreatePurchaseOrder("00000093", "ACME-79", False, orderForm:="long-code-order.csv"),
+                Replacing("Inventory/Item.json", """Number"":""WIDGET-B""", """Number"":""WIDGET-DELUXE-0042"""))
+        Assert.Equal({"WIDGET-A", "Widget Standard", "10", "19.5", "195"}, wb.RowOf("WIDGET-A").Skip(1).Take(5))
+        Assert.Equal({"WIDGET-DELUXE-0042", "Widget Deluxe", "5", "50", "250"}, wb.RowOf("WIDGET-DELUXE-0042").Skip(1).Take(5))
     End Sub
 
     <Fact>
