@@ -1167,10 +1167,10 @@ Module ToolSaleInvoices
                         sCrtItemNbr = InvItemCode(I)
                         sCrtItemName = InvItemName(I)
                         sX = InvItemSellTaxCode(I)
+                        ' An item whose selling tax code is not in the linked list has no GST.
+                        GSTRate = 0
                         For J = 1 To TotLinkedTaxSub
                             If LinkedGSTCode(J) = sX Then
-                                ' GSTRate is only assigned when the item's selling tax code is in
-                                ' the linked list.
                                 GSTRate = LinkedGSTRate(J)
                             End If
                         Next

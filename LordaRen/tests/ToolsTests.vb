@@ -642,6 +642,12 @@ Public Class ToolsTests
     Private Shared Function RunSaleInvoiceLines(fileName As String, upload As Boolean, ParamArray lines As String()) As Workbook
         File.WriteAllText(Path.Combine(Harness.OutputFolder, fileName), "Invoice No.,Date,Customer PO,Card ID,Item Number,Job,Rep,Category,Quantity,Price,GST Amount,Total" & vbCrLf &
                           String.Join(vbCrLf, lines) & vbCrLf)
+        Return RunSaleInvoices(fileName, False, upload)
+    End Function
+
+    ' Runs Create Sale Invoices on the file in the output folder, an order form workbook or a CSV
+    ' file, as RunSaleInvoiceLines says.
+    Private Shared Function RunSaleInvoices(fileName As String, orderForm As Boolean, upload As Boolean) As Workbook
         Return Harness.RunJob(Sub()
                                   Refused("SALETXT")
                                   CreateSaleInvoices("SALETXT")
@@ -649,7 +655,7 @@ Public Class ToolsTests
                                   {"FilterSALECreate", Sub(f)
                                                            Dim m = CType(f, FilterSALECreate)
                                                            If StepFlag = 1 Then
-                                                               m.OptCSV.Checked = True
+                                                               If orderForm Then m.OptExcel.Checked = True Else m.OptCSV.Checked = True
                                                                CustSalesPath = Harness.OutputFolder & "/" : CustSalesFile = fileName
                                                            Else
                                                                m.OptPreview.Checked = True
@@ -668,6 +674,19 @@ Public Class ToolsTests
                                      "00000094,30/06/2027,PO-79,CUS002,WIDGET-B,J200,EMP001,Deluxe widgets,3,95.00,42.75,327.75")
         Dim gst = wb.Sheets.First().Value.Where(Function(r) r(0) = "Plus GST").Select(Function(r) wb.NumbersIn(r).Single())
         Assert.Equal({12D, 42.75D, 54.75D}, gst)
+    End Sub
+
+    <Fact>
+    Public Sub CreateSaleInvoicesGivesNoGstToAnItemWithoutASellingTaxCode()
+        ' An order form for Harbour Cafe: 2 WIDGET-A (80 + 12.00 GST), then 3 WIDGET-B (285),
+        ' whose selling tax code is removed; it took WIDGET-A's 15% GST, 42.75.
+        File.WriteAllText(Path.Combine(Harness.OutputFolder, "order-form.csv"), "[Sheet1]" & vbLf & "Store Name: Harbour Cafe Ltd,,,,30/06/2027" & vbLf &
+                          "Product Code,Description,Quantity" & vbLf & "WIDGET-A,Widget Standard,2" & vbLf & "WIDGET-B,Widget Deluxe,3" & vbLf)
+        Dim wb As Workbook = Nothing
+        OnACopy(Sub() wb = RunSaleInvoices("order-form.csv", True, False),
+                Replacing("Inventory/Item.json", """BaseSellingPrice"":95,""SellingUnitOfMeasure"":""ea"",""ItemsPerSellingUnit"":1,""TaxCode"":{""UID"":""71bd391e-50f9-5432-91c7-4cdc7a3f26e2"",""Code"":""GST""},",
+                          """BaseSellingPrice"":95,""SellingUnitOfMeasure"":""ea"",""ItemsPerSellingUnit"":1,"))
+        Assert.Equal(12D, wb.NumbersIn(wb.RowOf("Plus GST")).Single())
     End Sub
 
     <Fact>
