@@ -377,6 +377,7 @@ Module ToolSaleInvoices
 
             If TextFileFormat = "EXCEL" Then
                 N = CustSub
+                sCrtCustName = DT_CustName(CustSub)
                 sCrtDisplayID = DT_CustDisplayID(CustSub)
                 XCrtCustGuid = DT_CardGUID(CustSub)
             End If

@@ -676,14 +676,28 @@ Public Class ToolsTests
         Assert.Equal({12D, 42.75D, 54.75D}, gst)
     End Sub
 
-    <Fact>
-    Public Sub CreateSaleInvoicesGivesNoGstToAnItemWithoutASellingTaxCode()
-        ' An order form for Harbour Cafe: 2 WIDGET-A (80 + 12.00 GST), then 3 WIDGET-B (285),
-        ' whose selling tax code is removed; it took WIDGET-A's 15% GST, 42.75.
+    ' Runs Create Sale Invoices, previewed, on an order form for Harbour Cafe of 2 WIDGET-A (80
+    ' + 12.00 GST), then 3 WIDGET-B (285 + 42.75 GST).
+    Private Shared Function RunOrderForm() As Workbook
         File.WriteAllText(Path.Combine(Harness.OutputFolder, "order-form.csv"), "[Sheet1]" & vbLf & "Store Name: Harbour Cafe Ltd,,,,30/06/2027" & vbLf &
                           "Product Code,Description,Quantity" & vbLf & "WIDGET-A,Widget Standard,2" & vbLf & "WIDGET-B,Widget Deluxe,3" & vbLf)
+        Return RunSaleInvoices("order-form.csv", True, False)
+    End Function
+
+    <Fact>
+    Public Sub CreateSaleInvoicesNamesTheCustomerOfAnOrderForm()
+        ' The customer's name was never taken from its card: the preview showed the last
+        ' customer of an earlier job, Smith, Jane (or no name at all).
+        Dim wb = RunOrderForm()
+        Assert.Equal({"30/06/2027", "CUS001", "Harbour Cafe Ltd", "Widget Standard"}, wb.RowOf("CUS001").Take(4))
+        Assert.Contains("Harbour Cafe Ltd - Sale Invoice Preview", wb.Text)
+    End Sub
+
+    <Fact>
+    Public Sub CreateSaleInvoicesGivesNoGstToAnItemWithoutASellingTaxCode()
+        ' WIDGET-B's selling tax code removed: it took WIDGET-A's 15% GST, 42.75.
         Dim wb As Workbook = Nothing
-        OnACopy(Sub() wb = RunSaleInvoices("order-form.csv", True, False),
+        OnACopy(Sub() wb = RunOrderForm(),
                 Replacing("Inventory/Item.json", """BaseSellingPrice"":95,""SellingUnitOfMeasure"":""ea"",""ItemsPerSellingUnit"":1,""TaxCode"":{""UID"":""71bd391e-50f9-5432-91c7-4cdc7a3f26e2"",""Code"":""GST""},",
                           """BaseSellingPrice"":95,""SellingUnitOfMeasure"":""ea"",""ItemsPerSellingUnit"":1,"))
         Assert.Equal(12D, wb.NumbersIn(wb.RowOf("Plus GST")).Single())
