@@ -258,9 +258,20 @@ START_READING_NEXT_INVENTORY_ITEM:
                 Dim API2_EmployeesResult As MYOB.AccountRight.SDK.Contracts.Version2.PagedCollection(Of MYOB.AccountRight.SDK.Contracts.Version2.Contact.Employee)
                 Dim APIEmployeeSvc As New MYOB.AccountRight.SDK.Services.Contact.EmployeeService(APIConfig, Nothing, APITokens)
                 Dim API2_Employees As MYOB.AccountRight.SDK.Contracts.Version2.Contact.Employee
+                Dim EmployeeCollection As New VB.Collection
                 Try
+                    ' Cards are read page by page until NextPageLink is Nothing.
                     sX = "?$orderby=UID"
                     API2_EmployeesResult = APIEmployeeSvc.GetRange(APIDataFile, sX, APICredentials)
+                    For Each API2_Employees In API2_EmployeesResult.Items
+                        EmployeeCollection.Add(API2_Employees)
+                    Next
+                    Do Until API2_EmployeesResult.NextPageLink Is Nothing
+                        API2_EmployeesResult = APIEmployeeSvc.GetRange(APIDataFile, API2_EmployeesResult.NextPageLink.Query, APICredentials)
+                        For Each API2_Employees In API2_EmployeesResult.Items
+                            EmployeeCollection.Add(API2_Employees)
+                        Next
+                    Loop
                 Catch ex As Exception
                     sX = "No Employee Cards found"
                     iMsgR = MsgBox(sX)
@@ -268,7 +279,7 @@ START_READING_NEXT_INVENTORY_ITEM:
                     Exit Sub
                 End Try
 
-                For Each API2_Employees In API2_EmployeesResult.Items
+                For Each API2_Employees In EmployeeCollection
                     XItemUID = API2_Employees.UID.ToString
                     sCrtSPName = ""
                     ' Individuals are named "Last, First", or by the one name given when the other

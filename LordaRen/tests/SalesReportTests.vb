@@ -302,6 +302,27 @@ Public Class SalesReportTests
                 End Sub, MarysNotes("Commission Rate10% GST Rate15%"))
     End Sub
 
+    <Fact>
+    Public Sub SalespersonCommissionReadsTheEmployeeCardsPastTheFirstPage()
+        ' A page's worth (400) more employee cards come before the sample's two in UID order; only
+        ' the first page of cards was read, so no transactions were found for Commission.
+        OnACopy(Sub()
+                    Dim wb = Run(Function(m) m.MnuRptSPCommission)
+                    Assert.Equal({8561D, 621D, 20D, 7920D}, Figures(wb, "Totals for Jones, Mary"))
+                End Sub,
+                Sub(folder)
+                    Dim file = IO.Path.Combine(folder, "Contact", "Employee.json")
+                    Dim employees = Newtonsoft.Json.Linq.JArray.Parse(IO.File.ReadAllText(file))
+                    For n = 1 To 400
+                        Dim card = employees(0).DeepClone()
+                        card("UID") = "00000000-0000-0000-0000-" & n.ToString("D12")
+                        card("LastName") = "Card " & n
+                        employees.Add(card)
+                    Next
+                    IO.File.WriteAllText(file, employees.ToString())
+                End Sub)
+    End Sub
+
     ' Edits the copy's employee card of Mary Jones to hold the notes.
     Private Shared Function MarysNotes(notes As String) As Action(Of String)
         Return Sub(folder)
