@@ -205,7 +205,8 @@ Partial Module ReportSPSN
                                 ' 7.5, and text with no leading digits gives 0.
                                 CommRate = Val(sX)
                             Catch ex As Exception
-                                sX = ""
+                                ' A list with no value gives no rate, not the previous item's.
+                                sX = "" : CommRate = 0
                             End Try
                             UpdateItemArray()
                         End If

@@ -277,7 +277,7 @@ Public Class SalesReportTests
 
     <Fact>
     Public Sub SalespersonCommissionTotalsEachSalesperson()
-        Dim wb = Run(Function(m) m.MnuRptSPCommission)
+        Dim wb = Run(Function(m) m.MnuRptSPCommission, "OptSalesperson")
         Assert.Equal({8561D, 621D, 20D, 7920D}, Figures(wb, "Totals for Jones, Mary"))
     End Sub
 
@@ -286,7 +286,7 @@ Public Class SalesReportTests
         ' On a copy where Mary Jones earns 10%: 10% of her 4,120 of local sales, on each run.
         OnACopy(Sub()
                     For pass As Integer = 1 To 2
-                        Dim wb = Run(Function(m) m.MnuRptSPCommission, "OptInvoice", "ChkLocal,ChkIncludeNoSP")
+                        Dim wb = Run(Function(m) m.MnuRptSPCommission, "OptSalesperson,OptInvoice", "ChkLocal,ChkIncludeNoSP")
                         Assert.Equal({6428.5D, 838.5D, 20D, 5570D, 412D}, Figures(wb, "Totals for Local Currency"))
                     Next
                 End Sub, MarysNotes("Commission Rate 10%"))
@@ -297,7 +297,7 @@ Public Class SalesReportTests
         ' Notes with no space after the labels: 10% of Mary Jones's 4,120 is 412, plus 15% GST
         ' (the first digit of each rate was skipped: 0% and 5%).
         OnACopy(Sub()
-                    Dim wb = Run(Function(m) m.MnuRptSPCommission, "OptInvoice", "ChkLocal,ChkIncludeNoSP")
+                    Dim wb = Run(Function(m) m.MnuRptSPCommission, "OptSalesperson,OptInvoice", "ChkLocal,ChkIncludeNoSP")
                     Assert.Equal({412D, 61.8D}, {Figures(wb, "Totals for Jones, Mary").Last(), Figures(wb, "Plus GST").Single()})
                 End Sub, MarysNotes("Commission Rate10% GST Rate15%"))
     End Sub
@@ -307,7 +307,7 @@ Public Class SalesReportTests
         ' A page's worth (400) more employee cards come before the sample's two in UID order; only
         ' the first page of cards was read, so no transactions were found for Commission.
         OnACopy(Sub()
-                    Dim wb = Run(Function(m) m.MnuRptSPCommission)
+                    Dim wb = Run(Function(m) m.MnuRptSPCommission, "OptSalesperson")
                     Assert.Equal({8561D, 621D, 20D, 7920D}, Figures(wb, "Totals for Jones, Mary"))
                 End Sub,
                 Sub(folder)
@@ -322,6 +322,19 @@ Public Class SalesReportTests
                     IO.File.WriteAllText(file, employees.ToString())
                 End Sub)
     End Sub
+
+    <Fact>
+    Public Sub SalespersonCommissionByItemRateGivesNoRateToAnItemWithoutOne()
+        ' Mary Jones earns 10% of Widget Standard's 400 and 200 (the items read after it, with no
+        ' rate, took its 10%: 475).
+        OnACopy(Sub()
+                    Dim wb = Run(Function(m) m.MnuRptSPCommission, "OptItem,OptInvoice,ChkLocal", "ChkIncludeNoSP")
+                    Assert.Equal(60D, Figures(wb, "Totals for Jones, Mary").Last())
+                End Sub, WidgetStandardAtTenPercent)
+    End Sub
+
+    ' Edits the copy's items: only Widget Standard has a value in list 2, Commission Rate, of 10.
+    Private Shared ReadOnly WidgetStandardAtTenPercent As Action(Of String) = Replacing(IO.Path.Combine("Inventory", "Item.json"), """Name"":""Widget Standard"",""IsActive""", """Name"":""Widget Standard"",""CustomList2"":{""Label"":""Commission Rate"",""Value"":""10""},""IsActive""")
 
     ' Edits the copy's employee card of Mary Jones to hold the notes.
     Private Shared Function MarysNotes(notes As String) As Action(Of String)
