@@ -25,7 +25,9 @@ Partial Module ReportSPSN
         MaxTBItems = 0
         ReDim AryTBItemUID(MaxTBItems), AryTBArySub(MaxTBItems), AryTBoxName(MaxTBItems), AryTBItemSelected(MaxTBItems)
 
-        ReDim ItemRate(20)
+        ' The item rates are listed only as the items are read, so they are kept while the items
+        ' read are kept.
+        If Not SPSN_ItemsRead Then ReDim ItemRate(20)
 
         CreditLineRecsRead = 0
         CurrencyPrinted = 0
@@ -33,7 +35,7 @@ Partial Module ReportSPSN
         XItemListNbr = 0
         LongestCustName = 0
         NbrNoCode = 0
-        NbrRates = 0
+        If Not SPSN_ItemsRead Then NbrRates = 0
         NbrSPrinted = 0
         NewPage = 0
         ' Flags in this report use -1 for True. Not on an Integer is bitwise, so Not -1 is 0,

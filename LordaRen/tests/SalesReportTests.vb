@@ -327,11 +327,25 @@ Public Class SalesReportTests
     Public Sub SalespersonCommissionByItemRateGivesNoRateToAnItemWithoutOne()
         ' Mary Jones earns 10% of Widget Standard's 400 and 200 (the items read after it, with no
         ' rate, took its 10%: 475).
+        OnACopy(Sub() Assert.Equal(60D, Figures(RunByItemRate(), "Totals for Jones, Mary").Last()), WidgetStandardAtTenPercent)
+    End Sub
+
+    <Fact>
+    Public Sub SalespersonCommissionByItemRateTotalsTheItemsOnTheNextRun()
+        ' The items are read on the first run only; the next run still gives the total of the
+        ' item lines of all rates, 4,750 (it lost the rates listed, leaving out the 10% lines:
+        ' 4,150).
         OnACopy(Sub()
-                    Dim wb = Run(Function(m) m.MnuRptSPCommission, "OptItem,OptInvoice,ChkLocal", "ChkIncludeNoSP")
-                    Assert.Equal(60D, Figures(wb, "Totals for Jones, Mary").Last())
+                    For pass As Integer = 1 To 2
+                        Assert.Equal({4915.5D, 4750D, 145.5D, 20D, 4750D, 60D}, Figures(RunByItemRate(), "Totals for Jones, Mary"))
+                    Next
                 End Sub, WidgetStandardAtTenPercent)
     End Sub
+
+    ' Salesperson commission on invoices at the items' rates, in local currency.
+    Private Shared Function RunByItemRate() As Workbook
+        Return Run(Function(m) m.MnuRptSPCommission, "OptItem,OptInvoice,ChkLocal", "ChkIncludeNoSP")
+    End Function
 
     ' Edits the copy's items: only Widget Standard has a value in list 2, Commission Rate, of 10.
     Private Shared ReadOnly WidgetStandardAtTenPercent As Action(Of String) = Replacing(IO.Path.Combine("Inventory", "Item.json"), """Name"":""Widget Standard"",""IsActive""", """Name"":""Widget Standard"",""CustomList2"":{""Label"":""Commission Rate"",""Value"":""10""},""IsActive""")
