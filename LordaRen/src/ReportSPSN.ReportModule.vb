@@ -138,6 +138,7 @@ Partial Module ReportSPSN
                 If Not SPSN_ItemsRead Then
                     XItemListNbr = 0
                     MaxSPNItemSub = 0
+                    TotSPNItemSub = 0
                     ReDim SpcItemUID(MaxSPNItemSub), SpcItemCode(MaxSPNItemSub), SpcItemName(MaxSPNItemSub)
                     ReDim SpcItemList1ID(MaxSPNItemSub), SpcItemList2ID(MaxSPNItemSub), SpcItemList3ID(MaxSPNItemSub), SpcItemCommRate(MaxSPNItemSub)
                     '          Get MYOB Inventory Item details

@@ -309,19 +309,36 @@ Public Class SalesReportTests
         OnACopy(Sub()
                     Dim wb = Run(Function(m) m.MnuRptSPCommission, "OptSalesperson")
                     Assert.Equal({8561D, 621D, 20D, 7920D}, Figures(wb, "Totals for Jones, Mary"))
-                End Sub,
-                Sub(folder)
-                    Dim file = IO.Path.Combine(folder, "Contact", "Employee.json")
-                    Dim employees = Newtonsoft.Json.Linq.JArray.Parse(IO.File.ReadAllText(file))
-                    For n = 1 To 400
-                        Dim card = employees(0).DeepClone()
-                        card("UID") = "00000000-0000-0000-0000-" & n.ToString("D12")
-                        card("LastName") = "Card " & n
-                        employees.Add(card)
-                    Next
-                    IO.File.WriteAllText(file, employees.ToString())
-                End Sub)
+                End Sub, MoreRecords(IO.Path.Combine("Contact", "Employee.json"), 400, "LastName"))
     End Sub
+
+    <Fact>
+    Public Sub SalespersonCommissionByItemRateReadsMoreThan500ItemsAgain()
+        ' No item has a commission rate list, so each run reads the 504 items again and says so
+        ' (the second run wrote past the item arrays, read afresh, after the first run's 504).
+        OnACopy(Sub()
+                    For pass As Integer = 1 To 2
+                        Dim said = RunDialogJob(Sub() Forms.Main_Form.MnuRptSPCommission.PerformClick(), Answers("OptItem,OptInvoice,ChkLocal", "ChkIncludeNoSP"))
+                        Assert.Contains("There is no Custom List set up in Items for Commission Rate ", said)
+                    Next
+                End Sub, MoreRecords(IO.Path.Combine("Inventory", "Item.json"), 500, "Number"))
+    End Sub
+
+    ' Edits the copy's file (a list of records): adds copies of its first record, with UIDs before
+    ' the others' and the field numbered.
+    Private Shared Function MoreRecords(file As String, count As Integer, field As String) As Action(Of String)
+        Return Sub(folder)
+                   Dim f = IO.Path.Combine(folder, file)
+                   Dim records = Newtonsoft.Json.Linq.JArray.Parse(IO.File.ReadAllText(f))
+                   For n = 1 To count
+                       Dim record = records(0).DeepClone()
+                       record("UID") = "00000000-0000-0000-0000-" & n.ToString("D12")
+                       record(field) = "Copy " & n
+                       records.Add(record)
+                   Next
+                   IO.File.WriteAllText(f, records.ToString())
+               End Sub
+    End Function
 
     <Fact>
     Public Sub SalespersonCommissionByItemRateGivesNoRateToAnItemWithoutOne()
