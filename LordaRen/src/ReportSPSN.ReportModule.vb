@@ -648,9 +648,11 @@ ANALYSE_APPLIED_AMOUNTS:
                     For CrtSub = 1 To TotInvSub
                         ' Currency filter: "ALL" keeps every sale, an empty selection keeps local
                         ' sales, and otherwise the code must match. Local sales are labelled "
-                        ' LOC". When converting, every code is blanked to five spaces.
+                        ' LOC". When converting, every sale is kept and every code is blanked to
+                        ' five spaces.
                         sCrtForeignCode = AryInvForeignCode(CrtSub)
                         If ForeignSalesFound Then
+                            Okay = True
                             If Not ConvertToLocal Then
                                 Okay = False
                                 If SelectedCurrCode = "ALL" Then

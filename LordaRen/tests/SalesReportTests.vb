@@ -277,7 +277,7 @@ Public Class SalesReportTests
 
     <Fact>
     Public Sub SalespersonCommissionTotalsEachSalesperson()
-        Dim wb = Run(Function(m) m.MnuRptSPCommission, "OptSalesperson")
+        Dim wb = Run(Function(m) m.MnuRptSPCommission, "OptSalesperson,OptInvoice")
         Assert.Equal({8561D, 621D, 20D, 7920D}, Figures(wb, "Totals for Jones, Mary"))
     End Sub
 
@@ -307,7 +307,7 @@ Public Class SalesReportTests
         ' A page's worth (400) more employee cards come before the sample's two in UID order; only
         ' the first page of cards was read, so no transactions were found for Commission.
         OnACopy(Sub()
-                    Dim wb = Run(Function(m) m.MnuRptSPCommission, "OptSalesperson")
+                    Dim wb = Run(Function(m) m.MnuRptSPCommission, "OptSalesperson,OptInvoice")
                     Assert.Equal({8561D, 621D, 20D, 7920D}, Figures(wb, "Totals for Jones, Mary"))
                 End Sub, MoreRecords(IO.Path.Combine("Contact", "Employee.json"), 400, "LastName"))
     End Sub
@@ -366,6 +366,18 @@ Public Class SalesReportTests
 
     ' Edits the copy's items: only Widget Standard has a value in list 2, Commission Rate, of 10.
     Private Shared ReadOnly WidgetStandardAtTenPercent As Action(Of String) = Replacing(IO.Path.Combine("Inventory", "Item.json"), """Name"":""Widget Standard"",""IsActive""", """Name"":""Widget Standard"",""CustomList2"":{""Label"":""Commission Rate"",""Value"":""10""},""IsActive""")
+
+    <Fact>
+    Public Sub SalespersonCommissionOnPaymentsInLocalCurrencyListsThePayments()
+        ' With a sale in another currency paid, the rows were all left out ("Unable to find
+        ' selected entries").
+        Assert.Equal({517.5D, 517.5D, 67.5D, 450D}, Figures(RunOnPayments("OptSalesperson"), "Totals for Taylor, John"))
+    End Sub
+
+    ' Salesperson commission on any payment, in local currency, at the rates of the option given.
+    Private Shared Function RunOnPayments(rates As String) As Workbook
+        Return Run(Function(m) m.MnuRptSPCommission, rates & ",OptPayment,ChkLocal", "ChkIncludeNoSP")
+    End Function
 
     ' Edits the copy's employee card of Mary Jones to hold the notes.
     Private Shared Function MarysNotes(notes As String) As Action(Of String)
