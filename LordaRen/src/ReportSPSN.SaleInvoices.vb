@@ -253,6 +253,8 @@ Partial Module ReportSPSN
         End If
 
         sCrtType = "I"
+        ' A sale that is not an item sale has no item totals, not those of the sale before it.
+        ItemTotal1 = 0 : ItemTotal2 = 0 : ItemComm = 0
         If CommissionSource = "I" And sXInvTypeID = "I" Then
             Get_API_ItemRates(XSaleUID, XSaleID, ItemTotal1, ItemTotal2, ItemComm)
         End If

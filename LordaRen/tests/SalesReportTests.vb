@@ -374,6 +374,13 @@ Public Class SalesReportTests
         Assert.Equal({517.5D, 517.5D, 67.5D, 450D}, Figures(RunOnPayments("OptSalesperson"), "Totals for Taylor, John"))
     End Sub
 
+    <Fact>
+    Public Sub SalespersonCommissionByItemRateOnPaymentsGivesOtherSalesNoItemCommission()
+        ' John Taylor's service sale, paid after Mary Jones's item sale, earns nothing (it took
+        ' her sale's 40 of item commission).
+        OnACopy(Sub() Assert.Equal({517.5D, 517.5D, 67.5D, 450D}, Figures(RunOnPayments("OptItem"), "Totals for Taylor, John")), WidgetStandardAtTenPercent)
+    End Sub
+
     ' Salesperson commission on any payment, in local currency, at the rates of the option given.
     Private Shared Function RunOnPayments(rates As String) As Workbook
         Return Run(Function(m) m.MnuRptSPCommission, rates & ",OptPayment,ChkLocal", "ChkIncludeNoSP")
