@@ -227,9 +227,11 @@ Partial Module ReportSPSN
                 End If
 
                 ' These are scaled in place, so running this branch twice for one invoice would
-                ' apply the share twice.
+                ' apply the share twice. The local freight and tax take the same share.
                 ForeignFreight = Portion * ForeignFreight
                 ForeignTax = Portion * ForeignTax
+                XFreight = Portion * XFreightTot
+                XTax = Portion * XTaxTot
             End If
         End If
         Roundup(XFreight, 2)

@@ -375,6 +375,13 @@ Public Class SalesReportTests
     End Sub
 
     <Fact>
+    Public Sub SalespersonCommissionOnPaymentsInLocalCurrencyTakesTheTaxOfTheSaleInAnotherCurrency()
+        ' Mary Jones's sale in Australian dollars has no GST, so her payments' GST is 144 and net
+        ' 2,840 (that sale took the 37.50 GST of the payment read before it: 181.50 and 2,802.50).
+        Assert.Equal({4904D, 3004D, 144D, 20D, 2840D}, Figures(RunOnPayments("OptSalesperson"), "Totals for Jones, Mary"))
+    End Sub
+
+    <Fact>
     Public Sub SalespersonCommissionByItemRateOnPaymentsGivesOtherSalesNoItemCommission()
         ' John Taylor's service sale, paid after Mary Jones's item sale, earns nothing (it took
         ' her sale's 40 of item commission).
