@@ -299,9 +299,9 @@ Module ReportCFLow
             MainWrapup() : Exit Sub
         End If
 
-        ' Takes characters 4 and 5 of sFromDate as the month, so the value must be in dd/mm/yyyy
-        ' form. A date written dd/07/yyyy gives 7.
-        StartMonth = Val(Mid(sFromDate, 4, 2))
+        ' Takes the month of sFromDate by WinDateFormat: characters 4 and 5 of dd/mm/yyyy, or 1
+        ' and 2 of mm/dd/yyyy. A date written dd/07/yyyy or 07/dd/yyyy gives 7.
+        StartMonth = Val(If(WinDateFormat = "DMY", Mid(sFromDate, 4, 2), Left(sFromDate, 2)))
 
         Dim StartMonthYear As Boolean
         StartMonthYear = False
@@ -2177,10 +2177,10 @@ LoopEng:
                 Progress.Show() : ProgressShowing = True
             End If
 
-            ' The date text is taken as dd/mm/yyyy and rebuilt as yyyy-mm-dd for the string
-            ' comparison with sAPIToDatePlusOne.
+            ' The date text is taken as dd/mm/yyyy or mm/dd/yyyy by WinDateFormat and rebuilt as
+            ' yyyy-mm-dd for the string comparison with sAPIToDatePlusOne.
             sXDate = Left(jv.DateOccurred.Value, 10)
-            sX = Mid$(sXDate, 7, 4) & "-" & Mid$(sXDate, 4, 2) & "-" & Left$(sXDate, 2)
+            sX = Mid$(sXDate, 7, 4) & "-" & If(WinDateFormat = "DMY", Mid$(sXDate, 4, 2) & "-" & Left$(sXDate, 2), Left$(sXDate, 2) & "-" & Mid$(sXDate, 4, 2))
 
             If sX >= sAPIToDatePlusOne Then
             Else

@@ -33,6 +33,7 @@ Module ReportINVBTCOST
         ' These defaults are reset on every run because module and shared fields are not cleared
         ' between reports.
         GroupNameLen = 25
+        HeadingSet2Printed = 0
         LastBuiltItemNbr = 0
         LongestItemCode = 0
         LongestItemName = 0
@@ -821,13 +822,14 @@ NextBuiltComp:
         Roundup(ItemBuiltCost, 2)
         XLWS.Cells(PrimaryItemRow, "F").value = CStr(ItemBuiltCost)
         ' Margin = sale value − built cost. For example, 50.00 − 30.00 = 20.00, which is 40
-        ' percent of sales with CalculatePCSales set, or 66.67 percent of cost without it.
+        ' percent of sales with CalculatePCSales set, or 66.67 percent of cost without it (none on
+        ' a zero cost).
         SalesV = PrimaryItemsRequired * ItemSalePrice
 
         AmtV = SalesV - ItemBuiltCost
         Roundup(AmtV, 2)
         XLWS.Cells(PrimaryItemRow, "H").value = CStr(AmtV)
-        If AmtV > 0 And SalesV > 0 Then
+        If AmtV > 0 And SalesV > 0 And (CalculatePCSales Or ItemBuiltCost > 0) Then
             If CalculatePCSales Then
                 TotV = (AmtV / SalesV) * 100
             Else

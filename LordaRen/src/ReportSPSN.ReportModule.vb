@@ -25,7 +25,9 @@ Partial Module ReportSPSN
         MaxTBItems = 0
         ReDim AryTBItemUID(MaxTBItems), AryTBArySub(MaxTBItems), AryTBoxName(MaxTBItems), AryTBItemSelected(MaxTBItems)
 
-        ReDim ItemRate(20)
+        ' The item rates are listed only as the items are read, so they are kept while the items
+        ' read are kept.
+        If Not SPSN_ItemsRead Then ReDim ItemRate(20)
 
         CreditLineRecsRead = 0
         CurrencyPrinted = 0
@@ -33,7 +35,7 @@ Partial Module ReportSPSN
         XItemListNbr = 0
         LongestCustName = 0
         NbrNoCode = 0
-        NbrRates = 0
+        If Not SPSN_ItemsRead Then NbrRates = 0
         NbrSPrinted = 0
         NewPage = 0
         ' Flags in this report use -1 for True. Not on an Integer is bitwise, so Not -1 is 0,
@@ -136,6 +138,7 @@ Partial Module ReportSPSN
                 If Not SPSN_ItemsRead Then
                     XItemListNbr = 0
                     MaxSPNItemSub = 0
+                    TotSPNItemSub = 0
                     ReDim SpcItemUID(MaxSPNItemSub), SpcItemCode(MaxSPNItemSub), SpcItemName(MaxSPNItemSub)
                     ReDim SpcItemList1ID(MaxSPNItemSub), SpcItemList2ID(MaxSPNItemSub), SpcItemList3ID(MaxSPNItemSub), SpcItemCommRate(MaxSPNItemSub)
                     '          Get MYOB Inventory Item details
@@ -205,7 +208,8 @@ Partial Module ReportSPSN
                                 ' 7.5, and text with no leading digits gives 0.
                                 CommRate = Val(sX)
                             Catch ex As Exception
-                                sX = ""
+                                ' A list with no value gives no rate, not the previous item's.
+                                sX = "" : CommRate = 0
                             End Try
                             UpdateItemArray()
                         End If
@@ -258,9 +262,20 @@ START_READING_NEXT_INVENTORY_ITEM:
                 Dim API2_EmployeesResult As MYOB.AccountRight.SDK.Contracts.Version2.PagedCollection(Of MYOB.AccountRight.SDK.Contracts.Version2.Contact.Employee)
                 Dim APIEmployeeSvc As New MYOB.AccountRight.SDK.Services.Contact.EmployeeService(APIConfig, Nothing, APITokens)
                 Dim API2_Employees As MYOB.AccountRight.SDK.Contracts.Version2.Contact.Employee
+                Dim EmployeeCollection As New VB.Collection
                 Try
+                    ' Cards are read page by page until NextPageLink is Nothing.
                     sX = "?$orderby=UID"
                     API2_EmployeesResult = APIEmployeeSvc.GetRange(APIDataFile, sX, APICredentials)
+                    For Each API2_Employees In API2_EmployeesResult.Items
+                        EmployeeCollection.Add(API2_Employees)
+                    Next
+                    Do Until API2_EmployeesResult.NextPageLink Is Nothing
+                        API2_EmployeesResult = APIEmployeeSvc.GetRange(APIDataFile, API2_EmployeesResult.NextPageLink.Query, APICredentials)
+                        For Each API2_Employees In API2_EmployeesResult.Items
+                            EmployeeCollection.Add(API2_Employees)
+                        Next
+                    Loop
                 Catch ex As Exception
                     sX = "No Employee Cards found"
                     iMsgR = MsgBox(sX)
@@ -268,7 +283,7 @@ START_READING_NEXT_INVENTORY_ITEM:
                     Exit Sub
                 End Try
 
-                For Each API2_Employees In API2_EmployeesResult.Items
+                For Each API2_Employees In EmployeeCollection
                     XItemUID = API2_Employees.UID.ToString
                     sCrtSPName = ""
                     ' Individuals are named "Last, First", or by the one name given when the other
@@ -633,9 +648,11 @@ ANALYSE_APPLIED_AMOUNTS:
                     For CrtSub = 1 To TotInvSub
                         ' Currency filter: "ALL" keeps every sale, an empty selection keeps local
                         ' sales, and otherwise the code must match. Local sales are labelled "
-                        ' LOC". When converting, every code is blanked to five spaces.
+                        ' LOC". When converting, every sale is kept and every code is blanked to
+                        ' five spaces.
                         sCrtForeignCode = AryInvForeignCode(CrtSub)
                         If ForeignSalesFound Then
+                            Okay = True
                             If Not ConvertToLocal Then
                                 Okay = False
                                 If SelectedCurrCode = "ALL" Then

@@ -227,9 +227,11 @@ Partial Module ReportSPSN
                 End If
 
                 ' These are scaled in place, so running this branch twice for one invoice would
-                ' apply the share twice.
+                ' apply the share twice. The local freight and tax take the same share.
                 ForeignFreight = Portion * ForeignFreight
                 ForeignTax = Portion * ForeignTax
+                XFreight = Portion * XFreightTot
+                XTax = Portion * XTaxTot
             End If
         End If
         Roundup(XFreight, 2)
@@ -253,6 +255,8 @@ Partial Module ReportSPSN
         End If
 
         sCrtType = "I"
+        ' A sale that is not an item sale has no item totals, not those of the sale before it.
+        ItemTotal1 = 0 : ItemTotal2 = 0 : ItemComm = 0
         If CommissionSource = "I" And sXInvTypeID = "I" Then
             Get_API_ItemRates(XSaleUID, XSaleID, ItemTotal1, ItemTotal2, ItemComm)
         End If

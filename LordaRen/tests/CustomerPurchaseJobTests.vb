@@ -56,6 +56,23 @@ Public Class CustomerPurchaseJobTests
     End Sub
 
     <Fact>
+    Public Sub CustomerDetailsSaysSoWhenTheAddressesCannotBeRead()
+        Dim signIn = APICredentials
+        Dim waiting As Boolean ' the "Requesting Address details" form still open
+        Try
+            ' The customers are read; then the company file refuses the sign-in, so the address request fails.
+            Dim shown = Harness.RunDialogJob(Sub()
+                                                 Harness.Forms.Main_Form.MnuRptCustDetail.PerformClick()
+                                                 waiting = Harness.Forms.ReadingDBase.Visible
+                                             End Sub, Answers("FilterTALVILIX2", Sub(f) APICredentials = New MYOB.AccountRight.SDK.CompanyFileCredentials("Administrator", "changed")))
+            Assert.False(waiting)
+            Assert.Contains(shown, Function(m) m.StartsWith("Error when reading Contacts"))
+        Finally
+            APICredentials = signIn
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CustomerPaymentsListsEachPaymentAgainstItsInvoices()
         Dim wb = Run(Harness.Forms.Main_Form.MnuRptCustPmts, "FilterCPTHL", Sub(f) Tick(f, "OptSortCust"))
         ' CR000002 of 632.50 paid invoices 00000004 (517.50) and 00000010 (115).
@@ -380,6 +397,34 @@ Public Class CustomerPurchaseJobTests
         Dim wb = Run(Harness.Forms.Main_Form.MnuRptJobAlert, "FilterJBALT")
         Assert.Equal({2395D, 3400D, 1005D}, Figures(wb, "J100").Take(3).ToList())
         Assert.Equal({1165D, 1500D, 335D}, Figures(wb, "J200").Take(3).ToList())
+    End Sub
+
+    ' Over budget, expenses only, on a copy where J200's budget ends with an income account
+    ' (Sales - Services): neither job is an income account, so both are still listed.
+    <Theory>
+    <InlineData("OptJob")>
+    <InlineData("OptGroup")>
+    Public Sub JobBudgetAlertForExpensesOnlyKeepsEveryJob(byWhat As String)
+        Dim wb As Workbook = Nothing
+        Try
+            OnACopy(Sub() wb = Run(Harness.Forms.Main_Form.MnuRptJobAlert, "FilterJBALT", Sub(f) Tick(f, byWhat, "OptOver", "ChkExpenses")),
+                    Sub(folder)
+                        Dim file = IO.Path.Combine(folder, "GeneralLedger", "JobBudget.json")
+                        Dim budgets = JArray.Parse(IO.File.ReadAllText(file))
+                        Dim lines = CType(budgets.Last()("Budgets"), JArray)
+                        Dim fees = lines.Last()
+                        fees.Remove()
+                        lines.AddFirst(fees)
+                        IO.File.WriteAllText(file, budgets.ToString())
+                    End Sub)
+        Finally
+            Harness.Forms.FilterJBALT.ExpensesOnly = False : ReportByCategory = False
+        End Try
+        Dim codes = wb.Sheets.Values.First().Select(Function(r) r(0))
+        Assert.Contains("J100", codes)
+        Assert.Contains("J200", codes)
+        ' The budget total is both jobs' net budgets, 3,400 + 1,500.
+        Assert.Equal(4900D, Figures(wb, "Totals")(1))
     End Sub
 
     ' A budget workbook whose months run July to June with no year, over April 2025 to March 2026,

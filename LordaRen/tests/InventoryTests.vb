@@ -100,6 +100,13 @@ Public Class InventoryTests
         Assert.Equal({2D, 158D, 20D, 40D}, wb.NumbersIn(wb.RowOf("'WIDGET-A")))
     End Sub
 
+    <Fact>
+    Public Sub BuiltItemCostRunAgainHeadsItsComponentSummary()
+        Run(Harness.Forms.Main_Form.MnuRptInvBTC, "FilterINVBTCOST", Sub(f) CType(f, FilterINVBTCOST).OptMYOB.Checked = True)
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptInvBTC, "FilterINVBTCOST", Sub(f) CType(f, FilterINVBTCOST).OptMYOB.Checked = True)
+        Assert.Equal({"Component Summary", "", "On Hand", "Orders", "Orders", "Available", "Required", "Short"}, wb.RowOf("Component Summary").Take(8))
+    End Sub
+
     ' Runs Built Item Cost on a copy whose items the change edits, given each item by its number
     ' and a bill-of-materials line of one of an item; returns the report.
     Private Shared Function BuiltItemCostOnACopy(change As Action(Of Func(Of String, Newtonsoft.Json.Linq.JObject), Func(Of String, Newtonsoft.Json.Linq.JObject))) As Workbook
@@ -165,6 +172,20 @@ Public Class InventoryTests
     Public Sub BuiltItemCostListsAShortBuiltComponentBelowOneThatIsNotShort()
         ' With no WIDGET-A: WIDGET-B (level 2) has enough, WIDGET-A (level 3) is still 5 short.
         Assert.Contains("Widget Standard  (5)", BuiltItemCostOfThreeLevels("WIDGET-A").Text)
+    End Sub
+
+    <Fact>
+    Public Sub BuiltItemCostOfAKitWithoutCostGivesNoMarginOnCost()
+        ' On a copy, KIT-1 is built from SVC-INSTALL only, which has no cost; margins are on cost.
+        CalculatePCSales = 0
+        Try
+            Dim wb = BuiltItemCostOnACopy(Sub(item, line) item("KIT-1")("BillOfMaterials")("Items") = New Newtonsoft.Json.Linq.JArray From {line("SVC-INSTALL")})
+            ' Required, on hand, built cost, sale value and margin; no margin percent.
+            Assert.Equal({1D, 4D, 0D, 160D, 160D}, wb.NumbersIn(wb.RowOf("KIT-1")))
+            Assert.Equal("", wb.RowOf("KIT-1").Last().Trim())
+        Finally
+            CalculatePCSales = -1
+        End Try
     End Sub
 
     <Fact>
@@ -336,6 +357,18 @@ Public Class InventoryTests
                     IO.File.WriteAllLines(file, IO.File.ReadAllLines(file).Select(Function(l) If(l.Contains("""Number"":""KIT-1"""), l.Replace("""CustomList1"":{""Label"":""Colour"",""Value"":""Red""},", ""), l)))
                 End Sub)
         Assert.Equal({"WIDGET-A"}, wb.Sheets.Values.First().Select(Function(r) r(0)).Where(Function(c) c = "KIT-1" Or c.StartsWith("WIDGET")))
+    End Sub
+
+    <Fact>
+    Public Sub StockAlertGroupTotalsLeaveTheItemOnlyColumnsEmpty()
+        ' Sorted by Colour: the Red totals row showed its last item's minimum level, re-order
+        ' quantity, required quantity and supplier item.
+        Dim wb = Run(Harness.Forms.Main_Form.MnuRptInvStkAlert, "FilterINVALT", Sub(f)
+                                                                                 CType(f, FilterINVALT).OptSortGroup.Checked = True
+                                                                                 CType(f, FilterINVALT).OptSortCat1.Checked = True
+                                                                                 CType(f, FilterINVALT).OptAll.Checked = True
+                                                                             End Sub)
+        Assert.Equal({"", "", "", ""}, wb.RowOf("Totals for Red").Skip(6).Take(4))
     End Sub
 
     <Fact>

@@ -277,7 +277,7 @@ Public Class SalesReportTests
 
     <Fact>
     Public Sub SalespersonCommissionTotalsEachSalesperson()
-        Dim wb = Run(Function(m) m.MnuRptSPCommission)
+        Dim wb = Run(Function(m) m.MnuRptSPCommission, "OptSalesperson,OptInvoice")
         Assert.Equal({8561D, 621D, 20D, 7920D}, Figures(wb, "Totals for Jones, Mary"))
     End Sub
 
@@ -286,7 +286,7 @@ Public Class SalesReportTests
         ' On a copy where Mary Jones earns 10%: 10% of her 4,120 of local sales, on each run.
         OnACopy(Sub()
                     For pass As Integer = 1 To 2
-                        Dim wb = Run(Function(m) m.MnuRptSPCommission, "OptInvoice", "ChkLocal,ChkIncludeNoSP")
+                        Dim wb = Run(Function(m) m.MnuRptSPCommission, "OptSalesperson,OptInvoice", "ChkLocal,ChkIncludeNoSP")
                         Assert.Equal({6428.5D, 838.5D, 20D, 5570D, 412D}, Figures(wb, "Totals for Local Currency"))
                     Next
                 End Sub, MarysNotes("Commission Rate 10%"))
@@ -297,10 +297,101 @@ Public Class SalesReportTests
         ' Notes with no space after the labels: 10% of Mary Jones's 4,120 is 412, plus 15% GST
         ' (the first digit of each rate was skipped: 0% and 5%).
         OnACopy(Sub()
-                    Dim wb = Run(Function(m) m.MnuRptSPCommission, "OptInvoice", "ChkLocal,ChkIncludeNoSP")
+                    Dim wb = Run(Function(m) m.MnuRptSPCommission, "OptSalesperson,OptInvoice", "ChkLocal,ChkIncludeNoSP")
                     Assert.Equal({412D, 61.8D}, {Figures(wb, "Totals for Jones, Mary").Last(), Figures(wb, "Plus GST").Single()})
                 End Sub, MarysNotes("Commission Rate10% GST Rate15%"))
     End Sub
+
+    <Fact>
+    Public Sub SalespersonCommissionReadsTheEmployeeCardsPastTheFirstPage()
+        ' A page's worth (400) more employee cards come before the sample's two in UID order; only
+        ' the first page of cards was read, so no transactions were found for Commission.
+        OnACopy(Sub()
+                    Dim wb = Run(Function(m) m.MnuRptSPCommission, "OptSalesperson,OptInvoice")
+                    Assert.Equal({8561D, 621D, 20D, 7920D}, Figures(wb, "Totals for Jones, Mary"))
+                End Sub, MoreRecords(IO.Path.Combine("Contact", "Employee.json"), 400, "LastName"))
+    End Sub
+
+    <Fact>
+    Public Sub SalespersonCommissionByItemRateReadsMoreThan500ItemsAgain()
+        ' No item has a commission rate list, so each run reads the 504 items again and says so
+        ' (the second run wrote past the item arrays, read afresh, after the first run's 504).
+        OnACopy(Sub()
+                    For pass As Integer = 1 To 2
+                        Dim said = RunDialogJob(Sub() Forms.Main_Form.MnuRptSPCommission.PerformClick(), Answers("OptItem,OptInvoice,ChkLocal", "ChkIncludeNoSP"))
+                        Assert.Contains("There is no Custom List set up in Items for Commission Rate ", said)
+                    Next
+                End Sub, MoreRecords(IO.Path.Combine("Inventory", "Item.json"), 500, "Number"))
+    End Sub
+
+    ' Edits the copy's file (a list of records): adds copies of its first record, with UIDs before
+    ' the others' and the field numbered.
+    Private Shared Function MoreRecords(file As String, count As Integer, field As String) As Action(Of String)
+        Return Sub(folder)
+                   Dim f = IO.Path.Combine(folder, file)
+                   Dim records = Newtonsoft.Json.Linq.JArray.Parse(IO.File.ReadAllText(f))
+                   For n = 1 To count
+                       Dim record = records(0).DeepClone()
+                       record("UID") = "00000000-0000-0000-0000-" & n.ToString("D12")
+                       record(field) = "Copy " & n
+                       records.Add(record)
+                   Next
+                   IO.File.WriteAllText(f, records.ToString())
+               End Sub
+    End Function
+
+    <Fact>
+    Public Sub SalespersonCommissionByItemRateGivesNoRateToAnItemWithoutOne()
+        ' Mary Jones earns 10% of Widget Standard's 400 and 200 (the items read after it, with no
+        ' rate, took its 10%: 475).
+        OnACopy(Sub() Assert.Equal(60D, Figures(RunByItemRate(), "Totals for Jones, Mary").Last()), WidgetStandardAtTenPercent)
+    End Sub
+
+    <Fact>
+    Public Sub SalespersonCommissionByItemRateTotalsTheItemsOnTheNextRun()
+        ' The items are read on the first run only; the next run still gives the total of the
+        ' item lines of all rates, 4,750 (it lost the rates listed, leaving out the 10% lines:
+        ' 4,150).
+        OnACopy(Sub()
+                    For pass As Integer = 1 To 2
+                        Assert.Equal({4915.5D, 4750D, 145.5D, 20D, 4750D, 60D}, Figures(RunByItemRate(), "Totals for Jones, Mary"))
+                    Next
+                End Sub, WidgetStandardAtTenPercent)
+    End Sub
+
+    ' Salesperson commission on invoices at the items' rates, in local currency.
+    Private Shared Function RunByItemRate() As Workbook
+        Return Run(Function(m) m.MnuRptSPCommission, "OptItem,OptInvoice,ChkLocal", "ChkIncludeNoSP")
+    End Function
+
+    ' Edits the copy's items: only Widget Standard has a value in list 2, Commission Rate, of 10.
+    Private Shared ReadOnly WidgetStandardAtTenPercent As Action(Of String) = Replacing(IO.Path.Combine("Inventory", "Item.json"), """Name"":""Widget Standard"",""IsActive""", """Name"":""Widget Standard"",""CustomList2"":{""Label"":""Commission Rate"",""Value"":""10""},""IsActive""")
+
+    <Fact>
+    Public Sub SalespersonCommissionOnPaymentsInLocalCurrencyListsThePayments()
+        ' With a sale in another currency paid, the rows were all left out ("Unable to find
+        ' selected entries").
+        Assert.Equal({517.5D, 517.5D, 67.5D, 450D}, Figures(RunOnPayments("OptSalesperson"), "Totals for Taylor, John"))
+    End Sub
+
+    <Fact>
+    Public Sub SalespersonCommissionOnPaymentsInLocalCurrencyTakesTheTaxOfTheSaleInAnotherCurrency()
+        ' Mary Jones's sale in Australian dollars has no GST, so her payments' GST is 144 and net
+        ' 2,840 (that sale took the 37.50 GST of the payment read before it: 181.50 and 2,802.50).
+        Assert.Equal({4904D, 3004D, 144D, 20D, 2840D}, Figures(RunOnPayments("OptSalesperson"), "Totals for Jones, Mary"))
+    End Sub
+
+    <Fact>
+    Public Sub SalespersonCommissionByItemRateOnPaymentsGivesOtherSalesNoItemCommission()
+        ' John Taylor's service sale, paid after Mary Jones's item sale, earns nothing (it took
+        ' her sale's 40 of item commission).
+        OnACopy(Sub() Assert.Equal({517.5D, 517.5D, 67.5D, 450D}, Figures(RunOnPayments("OptItem"), "Totals for Taylor, John")), WidgetStandardAtTenPercent)
+    End Sub
+
+    ' Salesperson commission on any payment, in local currency, at the rates of the option given.
+    Private Shared Function RunOnPayments(rates As String) As Workbook
+        Return Run(Function(m) m.MnuRptSPCommission, rates & ",OptPayment,ChkLocal", "ChkIncludeNoSP")
+    End Function
 
     ' Edits the copy's employee card of Mary Jones to hold the notes.
     Private Shared Function MarysNotes(notes As String) As Action(Of String)

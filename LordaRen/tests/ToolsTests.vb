@@ -477,14 +477,18 @@ Public Class ToolsTests
         c.SelectedIndex = c.Items.Cast(Of Object).ToList().FindIndex(Function(i) i.ToString() = text)
     End Sub
 
-    ' The Create Purchase Orders dialog: the sample order form at its first step, then the given
-    ' answer at its second.
-    Private Shared Function PurchaseOrderDialog(secondStep As Action(Of FilterPurchOrders)) As Dictionary(Of String, Action(Of Form))
+    ' The Create Purchase Orders dialog: the order form (the sample one unless another in the
+    ' output folder is named) at its first step, then the given answer at its second.
+    Private Shared Function PurchaseOrderDialog(secondStep As Action(Of FilterPurchOrders), Optional orderForm As String = Nothing) As Dictionary(Of String, Action(Of Form))
         Return New Dictionary(Of String, Action(Of Form)) From {
             {"FilterPurchOrders", Sub(f)
                                       Dim m = CType(f, FilterPurchOrders)
                                       If StepFlag = 1 Then
-                                          SupplOrderPath = DataFolder : SupplOrderFile = "purchase-order.csv"
+                                          If orderForm Is Nothing Then
+                                              SupplOrderPath = DataFolder : SupplOrderFile = "purchase-order.csv"
+                                          Else
+                                              SupplOrderPath = Harness.OutputFolder & "/" : SupplOrderFile = orderForm
+                                          End If
                                           m.Exit_Renamed.PerformClick()
                                       Else
                                           secondStep(m)
@@ -492,9 +496,10 @@ Public Class ToolsTests
                                   End Sub}}
     End Function
 
-    ' Create Purchase Orders from the sample order form for Acme, previewed; the price from the
-    ' form or the last purchase price; with upload, "Upload - With Report", which a trial refuses.
-    Private Shared Function CreatePurchaseOrder(orderNo As String, supplNo As String, lastPrice As Boolean, Optional upload As Boolean = False) As Workbook
+    ' Create Purchase Orders from the order form (the sample one unless named) for Acme, previewed;
+    ' the price from the form or the last purchase price; with upload, "Upload - With Report",
+    ' which a trial refuses.
+    Private Shared Function CreatePurchaseOrder(orderNo As String, supplNo As String, lastPrice As Boolean, Optional upload As Boolean = False, Optional orderForm As String = Nothing) As Workbook
         Return Harness.RunJob(Sub()
                                   Refused("PORDEXL")
                                   CreatePurchaseOrders("PORDEXL")
@@ -505,7 +510,7 @@ Public Class ToolsTests
                                                                m.OptPreview.Checked = True
                                                                m.Exit_Renamed.PerformClick()
                                                                If upload Then UpdateMYOB = True
-                                                           End Sub))
+                                                           End Sub, orderForm))
     End Function
 
     <Fact>
@@ -529,6 +534,19 @@ Public Class ToolsTests
         ' so the 10 on the order form cost 200.
         Dim wb = CreatePurchaseOrder("00000092", "ACME-78", True)
         Assert.Equal({"WIDGET-A", "Widget Standard", "10", "20", "200"}, wb.RowOf("WIDGET-A").Skip(1).Take(5))
+    End Sub
+
+    <Fact>
+    Public Sub CreatePurchaseOrdersReportsTheRowOfALongItemCode()
+        ' WIDGET-B renamed WIDGET-DELUXE-0042: its code reaches the row number's place in the sort
+        ' key, and its last digits stayed after the row's 2, so row 20042 was read back.
+        File.WriteAllText(Path.Combine(Harness.OutputFolder, "long-code-order.csv"), "[Sheet1]" & vbLf & "Item Code,Description,Qty,Price" & vbLf &
+                          "WIDGET-A,Widget Standard,10,19.50" & vbLf & "WIDGET-DELUXE-0042,Widget Deluxe,5,50.00" & vbLf)
+        Dim wb As Workbook = Nothing
+        OnACopy(Sub() wb = CreatePurchaseOrder("00000093", "ACME-79", False, orderForm:="long-code-order.csv"),
+                Replacing("Inventory/Item.json", """Number"":""WIDGET-B""", """Number"":""WIDGET-DELUXE-0042"""))
+        Assert.Equal({"WIDGET-A", "Widget Standard", "10", "19.5", "195"}, wb.RowOf("WIDGET-A").Skip(1).Take(5))
+        Assert.Equal({"WIDGET-DELUXE-0042", "Widget Deluxe", "5", "50", "250"}, wb.RowOf("WIDGET-DELUXE-0042").Skip(1).Take(5))
     End Sub
 
     <Fact>
@@ -624,6 +642,12 @@ Public Class ToolsTests
     Private Shared Function RunSaleInvoiceLines(fileName As String, upload As Boolean, ParamArray lines As String()) As Workbook
         File.WriteAllText(Path.Combine(Harness.OutputFolder, fileName), "Invoice No.,Date,Customer PO,Card ID,Item Number,Job,Rep,Category,Quantity,Price,GST Amount,Total" & vbCrLf &
                           String.Join(vbCrLf, lines) & vbCrLf)
+        Return RunSaleInvoices(fileName, False, upload)
+    End Function
+
+    ' Runs Create Sale Invoices on the file in the output folder, an order form workbook or a CSV
+    ' file, as RunSaleInvoiceLines says.
+    Private Shared Function RunSaleInvoices(fileName As String, orderForm As Boolean, upload As Boolean) As Workbook
         Return Harness.RunJob(Sub()
                                   Refused("SALETXT")
                                   CreateSaleInvoices("SALETXT")
@@ -631,7 +655,7 @@ Public Class ToolsTests
                                   {"FilterSALECreate", Sub(f)
                                                            Dim m = CType(f, FilterSALECreate)
                                                            If StepFlag = 1 Then
-                                                               m.OptCSV.Checked = True
+                                                               If orderForm Then m.OptExcel.Checked = True Else m.OptCSV.Checked = True
                                                                CustSalesPath = Harness.OutputFolder & "/" : CustSalesFile = fileName
                                                            Else
                                                                m.OptPreview.Checked = True
@@ -650,6 +674,33 @@ Public Class ToolsTests
                                      "00000094,30/06/2027,PO-79,CUS002,WIDGET-B,J200,EMP001,Deluxe widgets,3,95.00,42.75,327.75")
         Dim gst = wb.Sheets.First().Value.Where(Function(r) r(0) = "Plus GST").Select(Function(r) wb.NumbersIn(r).Single())
         Assert.Equal({12D, 42.75D, 54.75D}, gst)
+    End Sub
+
+    ' Runs Create Sale Invoices, previewed, on an order form for Harbour Cafe of 2 WIDGET-A (80
+    ' + 12.00 GST), then 3 WIDGET-B (285 + 42.75 GST).
+    Private Shared Function RunOrderForm() As Workbook
+        File.WriteAllText(Path.Combine(Harness.OutputFolder, "order-form.csv"), "[Sheet1]" & vbLf & "Store Name: Harbour Cafe Ltd,,,,30/06/2027" & vbLf &
+                          "Product Code,Description,Quantity" & vbLf & "WIDGET-A,Widget Standard,2" & vbLf & "WIDGET-B,Widget Deluxe,3" & vbLf)
+        Return RunSaleInvoices("order-form.csv", True, False)
+    End Function
+
+    <Fact>
+    Public Sub CreateSaleInvoicesNamesTheCustomerOfAnOrderForm()
+        ' The customer's name was never taken from its card: the preview showed the last
+        ' customer of an earlier job, Smith, Jane (or no name at all).
+        Dim wb = RunOrderForm()
+        Assert.Equal({"30/06/2027", "CUS001", "Harbour Cafe Ltd", "Widget Standard"}, wb.RowOf("CUS001").Take(4))
+        Assert.Contains("Harbour Cafe Ltd - Sale Invoice Preview", wb.Text)
+    End Sub
+
+    <Fact>
+    Public Sub CreateSaleInvoicesGivesNoGstToAnItemWithoutASellingTaxCode()
+        ' WIDGET-B's selling tax code removed: it took WIDGET-A's 15% GST, 42.75.
+        Dim wb As Workbook = Nothing
+        OnACopy(Sub() wb = RunOrderForm(),
+                Replacing("Inventory/Item.json", """BaseSellingPrice"":95,""SellingUnitOfMeasure"":""ea"",""ItemsPerSellingUnit"":1,""TaxCode"":{""UID"":""71bd391e-50f9-5432-91c7-4cdc7a3f26e2"",""Code"":""GST""},",
+                          """BaseSellingPrice"":95,""SellingUnitOfMeasure"":""ea"",""ItemsPerSellingUnit"":1,"))
+        Assert.Equal(12D, wb.NumbersIn(wb.RowOf("Plus GST")).Single())
     End Sub
 
     <Fact>
